@@ -1,0 +1,57 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents menuMain As MenuStrip
+    Friend WithEvents 処理会社CToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents stsBottom As StatusStrip
+    Friend WithEvents stlblTanmatu As ToolStripStatusLabel
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents bgWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Label2 As Label
+    Friend WithEvents menuItemKaisya As ToolStripMenuItem
+    Friend WithEvents pnlHead As Panel
+    Friend WithEvents pnlUri1 As Panel
+    Friend WithEvents btnD06 As Button
+    Friend WithEvents Button62 As Button
+    Friend WithEvents pnlMaster As Panel
+    Friend WithEvents Button76 As Button
+    Friend WithEvents Button77 As Button
+    Friend WithEvents Button78 As Button
+    Friend WithEvents Button79 As Button
+    Friend WithEvents Button80 As Button
+    Friend WithEvents Button84 As Button
+    Friend WithEvents Button85 As Button
+    Friend WithEvents Button86 As Button
+    Friend WithEvents Button87 As Button
+    Friend WithEvents tabMenu As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents TabPage5 As TabPage
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents pnlSystem As Panel
+    Friend WithEvents Button95 As Button
+    Friend WithEvents Button96 As Button
+    Friend WithEvents Button97 As Button
+    Friend WithEvents Button98 As Button
+    Friend WithEvents Button107 As Button
+    Friend WithEvents Button108 As Button
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Button23 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents Button18 As Button
+    Friend WithEvents Button17 As Button
+    Friend WithEvents Button16 As Button
+    Friend WithEvents Button35 As Button
+    Friend WithEvents Button25 As Button
+    Friend WithEvents Button49 As Button
+    Friend WithEvents Button48 As Button
+    Friend WithEvents Button45 As Button
+    Friend WithEvents Button38 As Button
+    Friend WithEvents その他SToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents menuItemTanmatu As ToolStripMenuItem
+    Friend WithEvents Button75 As Button
+    Friend WithEvents Button89 As Button
+    Friend WithEvents Button83 As Button
+    Friend WithEvents Button82 As Button
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnMenuKai As Button
+    Friend WithEvents btnMenuMst As Button
+    Friend WithEvents btnMenuRireki As Button
+    Friend WithEvents btnMenuSys As Button
+    Friend WithEvents pnlDoc As Panel
+    Friend WithEvents TabTyouhyou As TabControl
+    Friend WithEvents TabPageTyohyoRen As TabPage
+    Friend WithEvents LinkLabel18 As LinkLabel
+    Friend WithEvents LinkLabel51 As LinkLabel
+    Friend WithEvents LinkLabel19 As LinkLabel
+    Friend WithEvents TabPageTyohyoSeq As TabPage
+    Friend WithEvents LinkLabel49 As LinkLabel
+    Friend WithEvents LinkLabel20 As LinkLabel
+    Friend WithEvents TabPageTyohyoSir As TabPage
+    Friend WithEvents TabPageTyohyoZai As TabPage
+    Friend WithEvents TabPageTyohyoNone As TabPage
+    Friend WithEvents Label1 As Label
+    Friend WithEvents pnlInfo As Panel
+    Friend WithEvents Label3 As Label
+    Friend WithEvents pnlInfoMain As Panel
+    Friend WithEvents Button26 As Button
+    Friend WithEvents Button29 As Button
+    Friend WithEvents Button28 As Button
+    Friend WithEvents Button27 As Button
+    Friend WithEvents Button22 As Button
+    Friend WithEvents btnSirDoc As Button
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Button34 As Button
+    Friend WithEvents Button36 As Button
+    Friend WithEvents btnZaiDoc As Button
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Button31 As Button
+    Friend WithEvents Button32 As Button
+    Friend WithEvents TabPage7 As TabPage
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents Button10 As Button
+    Friend WithEvents Button24 As Button
+    Friend WithEvents Button33 As Button
+    Friend WithEvents Button39 As Button
+    Friend WithEvents Button40 As Button
+    Friend WithEvents Button41 As Button
+    Friend WithEvents Button42 As Button
+    Friend WithEvents Button43 As Button
+    Friend WithEvents Button44 As Button
+    Friend WithEvents Button47 As Button
+    Friend WithEvents Button50 As Button
+    Friend WithEvents Button51 As Button
+    Friend WithEvents Button52 As Button
+    Friend WithEvents Button53 As Button
+End Class

@@ -1,0 +1,4 @@
+Partial Class RepairDetailForm
+    Inherits System.Windows.Forms.Form
+
+End Class
