@@ -74,7 +74,7 @@ Partial Public Class FRM_LG02_001
 
 
             'Excel準備
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             '検索情報インスタンス作成
             Call m_Joken.Initialize()

@@ -94,7 +94,7 @@ Partial Public Class FRM_LG02_001
             Dim intRtn As Integer
             Dim strPgId As String = C_JYU_PGID
             Dim strMidasiCap As String = "受注" '比較、表示用 
-            Dim strExeFileNm As String = "SeldaFen_D06.exe"
+            Dim strExeFileNm As String = "FkHb_D06.exe"
             Dim strEntryInfo As String
             Dim strArg As String
             Dim strPgTitle As String

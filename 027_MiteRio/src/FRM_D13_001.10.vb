@@ -112,8 +112,8 @@ Partial Public Class FRM_D13_001
                     ' 商品マスタを検索。
                     If FK02.FK02_Search_Hin(g_sAddLineHinCdDef(1), False, Nothing, FK02.FK02Siyokbn.SiyoOn) = 0 Then
                         ' 商品コードを設定
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine1_HIN_NM1).Dan _
-                                                            , m_SpdInfo.Fld(fldId.AddLine1_HIN_NM1).Retu, g_sAddLineHinCdDef(1))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine1_HIN_CD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.AddLine1_HIN_CD).Retu, g_sAddLineHinCdDef(1))
 
                         ' 入力欄を指定し、値を設定。
                         SpdInput_On_AddLineHinCd_Input(fldId.AddLine1_HIN_NM1 _
@@ -129,8 +129,8 @@ Partial Public Class FRM_D13_001
                     ' 商品マスタを検索。
                     If FK02.FK02_Search_Hin(g_sAddLineHinCdDef(2), False, Nothing, FK02.FK02Siyokbn.SiyoOn) = 0 Then
                         ' 商品コードを設定
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine2_HIN_NM1).Dan _
-                                                            , m_SpdInfo.Fld(fldId.AddLine2_HIN_NM1).Retu, g_sAddLineHinCdDef(2))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine2_HIN_CD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.AddLine2_HIN_CD).Retu, g_sAddLineHinCdDef(2))
                         ' 入力欄を指定し、値を設定。
                         SpdInput_On_AddLineHinCd_Input(fldId.AddLine2_HIN_NM1 _
                                                      , PI_FirstRow _
@@ -142,8 +142,8 @@ Partial Public Class FRM_D13_001
                     ' 商品マスタを検索。
                     If FK02.FK02_Search_Hin(g_sAddLineHinCdDef(3), False, Nothing, FK02.FK02Siyokbn.SiyoOn) = 0 Then
                         ' 商品コードを設定
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine3_HIN_NM1).Dan _
-                                                            , m_SpdInfo.Fld(fldId.AddLine3_HIN_NM1).Retu, g_sAddLineHinCdDef(3))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.AddLine3_HIN_CD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.AddLine3_HIN_CD).Retu, g_sAddLineHinCdDef(3))
 
                         ' 入力欄を指定し、値を設定。
                         SpdInput_On_AddLineHinCd_Input(fldId.AddLine3_HIN_NM1 _
@@ -192,7 +192,7 @@ Partial Public Class FRM_D13_001
             ' Maps the chosen line to its own field IDs so the code below serves any of the three
             ' lines.
             Select Case PI_FldIdx
-                Case fldId.AddLine1_HIN_NM1
+                Case fldId.AddLine1_HIN_CD, fldId.AddLine1_HIN_NM1
                     HIN_NM_Id = fldId.AddLine1_HIN_NM1
                     KIKAKU_Id = fldId.AddLine1_KIKAKU
                     SUR_Id = fldId.AddLine1_SUR
@@ -200,7 +200,7 @@ Partial Public Class FRM_D13_001
                     TANI_NM_Id = fldId.AddLine1_TANI_NM
                     KAZEI_CD_Id = fldId.AddLine1_KAZEI_CD
 
-                Case fldId.AddLine2_HIN_NM1
+                Case fldId.AddLine2_HIN_CD, fldId.AddLine2_HIN_NM1
                     HIN_NM_Id = fldId.AddLine2_HIN_NM1
                     KIKAKU_Id = fldId.AddLine2_KIKAKU
                     SUR_Id = fldId.AddLine2_SUR
@@ -208,7 +208,7 @@ Partial Public Class FRM_D13_001
                     TANI_NM_Id = fldId.AddLine2_TANI_NM
                     KAZEI_CD_Id = fldId.AddLine2_KAZEI_CD
 
-                Case fldId.AddLine3_HIN_NM1
+                Case fldId.AddLine3_HIN_CD, fldId.AddLine3_HIN_NM1
                     HIN_NM_Id = fldId.AddLine3_HIN_NM1
                     KIKAKU_Id = fldId.AddLine3_KIKAKU
                     SUR_Id = fldId.AddLine3_SUR
@@ -322,7 +322,7 @@ Partial Public Class FRM_D13_001
             ' Maps the chosen line to its own field IDs so the code below serves any of the three
             ' lines.
             Select Case PI_FldIdx
-                Case fldId.AddLine1_HIN_NM1
+                Case fldId.AddLine1_HIN_CD, fldId.AddLine1_HIN_NM1
                     HIN_NM_Id = fldId.AddLine1_HIN_NM1
                     KIKAKU_Id = fldId.AddLine1_KIKAKU
                     SUR_Id = fldId.AddLine1_SUR
@@ -330,7 +330,7 @@ Partial Public Class FRM_D13_001
                     TANI_NM_Id = fldId.AddLine1_TANI_NM
                     KAZEI_CD_Id = fldId.AddLine1_KAZEI_CD
 
-                Case fldId.AddLine2_HIN_NM1
+                Case fldId.AddLine2_HIN_CD, fldId.AddLine2_HIN_NM1
                     HIN_NM_Id = fldId.AddLine2_HIN_NM1
                     KIKAKU_Id = fldId.AddLine2_KIKAKU
                     SUR_Id = fldId.AddLine2_SUR
@@ -338,7 +338,7 @@ Partial Public Class FRM_D13_001
                     TANI_NM_Id = fldId.AddLine2_TANI_NM
                     KAZEI_CD_Id = fldId.AddLine2_KAZEI_CD
 
-                Case fldId.AddLine3_HIN_NM1
+                Case fldId.AddLine3_HIN_CD, fldId.AddLine3_HIN_NM1
                     HIN_NM_Id = fldId.AddLine3_HIN_NM1
                     KIKAKU_Id = fldId.AddLine3_KIKAKU
                     SUR_Id = fldId.AddLine3_SUR

@@ -6,8 +6,6 @@ Partial Public Class FRM_D13_001
 
 #Region "定数宣言"
 
-    ''' <summary>該当画面実行ファイル名(受注入力画面)</summary>
-    Private Const C_JYUINP_EXENAME As String = "SeldaFen_D06.exe"
 #End Region
 
 #Region "構造体定義"
@@ -98,16 +96,16 @@ Partial Public Class FRM_D13_001
                 For RowIdx As Integer = 0 To g_SyukkaData.Count - 1
 
                     '行番号取得
-                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(FldIdx.MeisaiIdx).Dan, .Fld(FldIdx.MeisaiIdx).Retu))
+                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu))
 
                     '返却入力終了日を設定
-                    SpdComm.SetCellValue_Date(spd1_Main, RowIdx, .Fld(FldIdx.KonEndYmd).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_END_YMD)
+                    SpdComm.SetCellValue_Date(spd1_Main, RowIdx, .Fld(fldId.KON_END_YMD).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_END_YMD)
                     '返却入力日を設定
-                    SpdComm.SetCellValue_Date(spd1_Main, RowIdx, .Fld(FldIdx.KonInputYmd).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_YMD)
+                    SpdComm.SetCellValue_Date(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_YMD).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_YMD)
                     '返却入力時間を設定
-                    SpdComm.SetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonInputTime).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_TIME)
+                    SpdComm.SetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_TIME).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_TIME)
                     '今回返却数量を設定
-                    SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.KonSur).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_SUR, blnUpdChk)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_SUR).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_HENK_SUR, blnUpdChk)
                     ' Run the quantity-entered handling only when writing the quantity actually
                     ' changed the cell.
                     If blnUpdChk = True Then
@@ -147,15 +145,15 @@ Partial Public Class FRM_D13_001
             End If
 
             '行インデックスを取得
-            Dim intGamenIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow, m_SpdInfo.Fld(FldIdx.MeisaiIdx).Retu)
+            Dim intGamenIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
             FK01.FK01_WriteOpeLog("履歴表示", _
             "受注No: " & g_SyukkaData(intGamenIdx).JYU_NO.Trim & _
             ", 商品コード: " & g_SyukkaData(intGamenIdx).HIN_CD.Trim)
 
             '該当行から品名を取得
-            Dim strHinCd As String = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FldIdx.HinCd).Retu)
-            Dim strHinNm As String = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FldIdx.HinNm1).Retu)
+            Dim strHinCd As String = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+            Dim strHinNm As String = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
 
             'サブウィンドウを表示
             frmSubWindow = New FRM_D13_002(m_Kengen.Excute, intGamenIdx)
@@ -175,7 +173,7 @@ Partial Public Class FRM_D13_001
             frmSubWindow = Nothing
 
             '確認画面で返却入力が行われた時、返却残数量をSpdに再設定
-            SpdComm.SetCellValue_Decimal(spd1_Main, m_curRow, m_SpdInfo.Fld(FldIdx.HenkZanSur).Retu, g_SyukkaData(intGamenIdx).HENK_ZAN_SUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.HENK_ZAN_SUR).Retu, g_SyukkaData(intGamenIdx).HENK_ZAN_SUR)
 
             ' The history window may have entered returns that change the remaining quantity, so
             ' the update button is made usable.
@@ -238,7 +236,7 @@ Partial Public Class FRM_D13_001
                 Exit Sub
             End If
 
-            Dim rntGamenIndex As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + m_SpdInfo.Fld(FldIdx.MeisaiIdx).Dan, m_SpdInfo.Fld(FldIdx.MeisaiIdx).Retu)
+            Dim rntGamenIndex As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
             ' This JDATA_NO is the last argument on the order-entry command line, after the fixed
             ' word for immediate correction.
             Dim strJDataNo As String = CStr(g_SyukkaData(rntGamenIndex).JDATA_NO)
@@ -268,7 +266,7 @@ Partial Public Class FRM_D13_001
             End If
 
             '起動ロック状態を取得
-            lngRtn = FK01.FK01_FncEntry_PGID(m_BgKick_NoWait.TargetPgId, strUsrId, strNetNm, strErrMsg)
+            lngRtn = FK01.FK01_FncEntry_PGID(m_BgKick_NoWait.TargetPgId, strUsrId, strNetNm, strErrMsg, False)
             If lngRtn <> 0 Then
                 ' A positive result means the target program is already running on this or another
                 ' terminal. A negative result keeps the error text returned by the call. Both
@@ -491,21 +489,21 @@ Partial Public Class FRM_D13_001
                 For RowIdx As Integer = 0 To g_SyukkaData.Count - 1
 
                     '行番号取得
-                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(FldIdx.MeisaiIdx).Dan, .Fld(FldIdx.MeisaiIdx).Retu))
+                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu))
 
                     tmpData = g_SyukkaData(lngSyukkaDataIndex)
 
                     '返却残数量を取得
-                    tmpData.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.HenkZanSur).Retu)
+                    tmpData.HENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.HENK_ZAN_SUR).Retu)
 
                     '今回返却日を取得
-                    tmpData.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, RowIdx, .Fld(FldIdx.KonInputYmd).Retu)
+                    tmpData.KON_HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_YMD).Retu)
 
                     '現在の返却終了日を取得
-                    tmpData.KON_END_YMD = SpdComm.GetCellValue_Date(spd1_Main, RowIdx, .Fld(FldIdx.KonEndYmd).Retu)
+                    tmpData.KON_END_YMD = SpdComm.GetCellValue_Date(spd1_Main, RowIdx, .Fld(fldId.KON_END_YMD).Retu)
 
                     '今回返却時間を取得
-                    tmpData.KON_HENK_TIME = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonInputTime).Retu)
+                    tmpData.KON_HENK_TIME = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_TIME).Retu)
                     ' A time shorter than five characters after trimming is saved as blank rather
                     ' than as a partial value. For example, "09:30" is kept, while "9:3" or a
                     ' blank cell is stored as "".
@@ -514,23 +512,23 @@ Partial Public Class FRM_D13_001
                     End If
 
                     '今回返却数量を取得
-                    tmpData.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.KonSur).Retu)
+                    tmpData.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_SUR).Retu)
 
                     '返却予定オフ日を取得
-                    tmpData.KON_OFF_YMD = CStr(SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonOffYmd).Retu))
+                    tmpData.KON_OFF_YMD = CStr(SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.OFF_YMD_KONKAI).Retu))
 
-                    tmpData.KON_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonSoukoCd).Retu)
+                    tmpData.KON_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.SOUKO_CD).Retu)
                     '返却備考
-                    tmpData.HENK_BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.HenkBikou).Retu)
+                    tmpData.HENK_BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.BIKOU).Retu)
 
                     '出荷系メータ取得
-                    tmpData.ODOMETER_START = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(FldIdx.SyukkaOdoStart).Retu))
+                    tmpData.ODOMETER_START = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_START).Retu))
                     '出荷系メータ終了
-                    tmpData.ODOMETER_END = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(FldIdx.SyukkaOdoEnd).Retu))
+                    tmpData.ODOMETER_END = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_END).Retu))
                     '保証区分取得
-                    If SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.HosyoTo).Retu) = "返却日" Then
+                    If SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.HOSYO_TO_FL_NM).Retu) = "返却日" Then
                         tmpData.KON_HOSYO_TO_FL = FKDef.genmHosyoToFl.Henkyaku_Bi
-                    ElseIf SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.HosyoTo).Retu) = "終了日" Then
+                    ElseIf SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.HOSYO_TO_FL_NM).Retu) = "終了日" Then
                         tmpData.KON_HOSYO_TO_FL = FKDef.genmHosyoToFl.ShuRyo_Bi
                     Else
                         ' Any other text, including blank, is treated as the return date.
@@ -543,21 +541,21 @@ Partial Public Class FRM_D13_001
                     '1件目
                     tmpAddLine.Initialize()
 
-                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinCd1).Retu)
-                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaSur1).Retu)
+                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_HIN_CD).Retu)
+                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine1_SUR).Retu)
 
                     ' An extra shipped line is kept only when it has both a product code and a
                     ' nonzero quantity. Negative quantities are kept.
                     If tmpAddLine.HIN_CD.Trim <> "" AndAlso tmpAddLine.SUR <> 0 Then
-                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinNm1).Retu)
-                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKikaku1).Retu)
-                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTanka1).Retu)
-                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaBikou1).Retu)
+                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_HIN_NM1).Retu)
+                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_KIKAKU).Retu)
+                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine1_TANKA).Retu)
+                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_BIKOU).Retu)
                         ' Every extra line uses the row's return warehouse code, not a value of
                         ' its own.
-                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonSoukoCd).Retu)
-                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTani1).Retu)
-                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKazei1).Retu)
+                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.SOUKO_CD).Retu)
+                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_TANI_NM).Retu)
+                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine1_KAZEI_CD).Retu)
 
                         tmpData.AddLineLst.Add(tmpAddLine)
                     End If
@@ -565,17 +563,17 @@ Partial Public Class FRM_D13_001
                     '2件目
                     tmpAddLine.Initialize()
 
-                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinCd2).Retu)
-                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaSur2).Retu)
+                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_HIN_CD).Retu)
+                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine2_SUR).Retu)
 
                     If tmpAddLine.HIN_CD.Trim <> "" AndAlso tmpAddLine.SUR <> 0 Then
-                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinNm2).Retu)
-                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKikaku2).Retu)
-                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTanka2).Retu)
-                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaBikou2).Retu)
-                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonSoukoCd).Retu)
-                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTani2).Retu)
-                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKazei2).Retu)
+                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_HIN_NM1).Retu)
+                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_KIKAKU).Retu)
+                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine2_TANKA).Retu)
+                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_BIKOU).Retu)
+                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.SOUKO_CD).Retu)
+                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_TANI_NM).Retu)
+                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine2_KAZEI_CD).Retu)
 
                         tmpData.AddLineLst.Add(tmpAddLine)
                     End If
@@ -583,17 +581,17 @@ Partial Public Class FRM_D13_001
                     '3件目
                     tmpAddLine.Initialize()
 
-                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinCd3).Retu)
-                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaSur3).Retu)
+                    tmpAddLine.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_HIN_CD).Retu)
+                    tmpAddLine.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine3_SUR).Retu)
 
                     If tmpAddLine.HIN_CD.Trim <> "" AndAlso tmpAddLine.SUR <> 0 Then
-                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaHinNm3).Retu)
-                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKikaku3).Retu)
-                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTanka3).Retu)
-                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaBikou3).Retu)
-                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.KonSoukoCd).Retu)
-                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaTani3).Retu)
-                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(FldIdx.AddKonSyukkaKazei3).Retu)
+                        tmpAddLine.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_HIN_NM1).Retu)
+                        tmpAddLine.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_KIKAKU).Retu)
+                        tmpAddLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.AddLine3_TANKA).Retu)
+                        tmpAddLine.BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_BIKOU).Retu)
+                        tmpAddLine.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.SOUKO_CD).Retu)
+                        tmpAddLine.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_TANI_NM).Retu)
+                        tmpAddLine.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.AddLine3_KAZEI_CD).Retu)
 
                         tmpData.AddLineLst.Add(tmpAddLine)
                     End If

@@ -31,7 +31,7 @@ Partial Public Class FRM_D13_001
                 ' The data index is read from each row's I_SYUKKA_DATA_NO cell, so sheet row order
                 ' and g_SyukkaData order may differ. The loop bound assumes exactly one sheet row
                 ' per data item.
-                ix_Syukka = SpdComm.GetCellValue_Integer(spd1_Main, idx_Spd + m_SpdInfo.Fld(enumColFld.I_SYUKKA_DATA_NO).Dan, m_SpdInfo.Fld(enumColFld.I_SYUKKA_DATA_NO).Retu)
+                ix_Syukka = SpdComm.GetCellValue_Integer(spd1_Main, idx_Spd + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
                 ' Rows with quantity 0 skip the field checks but still reach the cancelled-return
                 ' check further down.
@@ -41,7 +41,7 @@ Partial Public Class FRM_D13_001
                     '終了日
                     If g_SyukkaData(ix_Syukka).KON_END_YMD.Trim = "" Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_END_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_END_YMD).Retu
                         PO_ErrMsg = "終了日を入力して下さい。"
                         GoTo Exit_Function
                     End If
@@ -49,7 +49,7 @@ Partial Public Class FRM_D13_001
                     ' use the same zero-padded year-month-day layout.
                     If g_SyukkaData(ix_Syukka).KON_END_YMD < g_SyukkaData(ix_Syukka).JyuHd.START_YMD Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_END_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_END_YMD).Retu
                         PO_ErrMsg = "終了日には開始日" &
                                     "(" & Com06.ToYMDFormat(g_SyukkaData(ix_Syukka).JyuHd.START_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")" &
                                     "以降の日付を入力して下さい。"
@@ -60,7 +60,7 @@ Partial Public Class FRM_D13_001
                     If (gunyINP_MIN_YMD.Trim <> "" AndAlso g_SyukkaData(ix_Syukka).KON_END_YMD < gunyINP_MIN_YMD) OrElse
                        (gunyINP_MAX_YMD.Trim <> "" AndAlso g_SyukkaData(ix_Syukka).KON_END_YMD > gunyINP_MAX_YMD) Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_END_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_END_YMD).Retu
                         PO_ErrMsg = "終了日に入力可能年月日範囲(" & Com06_DayFmt(gunyINP_MIN_YMD) & "～" & Com06_DayFmt(gunyINP_MAX_YMD) & ")" &
                                      "外の日付は入力できません。（終了日で金額が再計算されるため）"
                         GoTo Exit_Function
@@ -69,19 +69,19 @@ Partial Public Class FRM_D13_001
                     '今回返却
                     If g_SyukkaData(ix_Syukka).KON_HENK_YMD.Trim = "" Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_HENK_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_HENK_YMD).Retu
                         PO_ErrMsg = "今回返却日を入力して下さい。"
                         GoTo Exit_Function
                     End If
                     If g_SyukkaData(ix_Syukka).KON_SOUKO_CD.Trim = "" And g_SyukkaData(ix_Syukka).M52_ZAIKO_YOUHI = genmZaikoYouhi.Need Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_SOUKO_CD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_RM).Retu
                         PO_ErrMsg = "在庫管理必要商品のため今回返却倉庫を入力して下さい。"
                         GoTo Exit_Function
                     End If
                     If g_SyukkaData(ix_Syukka).KON_HENK_YMD < g_SyukkaData(ix_Syukka).JyuHd.START_YMD Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_HENK_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_HENK_YMD).Retu
                         PO_ErrMsg = "今回返却日には開始日" &
                                     "(" & Com06.ToYMDFormat(g_SyukkaData(ix_Syukka).JyuHd.START_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")" &
                                     "以降の日付を入力して下さい。"
@@ -92,7 +92,7 @@ Partial Public Class FRM_D13_001
                     If g_SyukkaData(ix_Syukka).KOKAN_YMD_Min.Trim <> "" AndAlso
                        g_SyukkaData(ix_Syukka).KON_HENK_YMD.Trim <= g_SyukkaData(ix_Syukka).KOKAN_YMD_Min Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_HENK_YMD).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.KON_HENK_YMD).Retu
                         PO_ErrMsg = "この商品は交換入力されています。交換日以前の日付を返却日に指定することはできません。" & vbCrLf &
                                     "入力された日付で返却する場合は先に交換データを削除してください"
                         GoTo Exit_Function
@@ -102,7 +102,7 @@ Partial Public Class FRM_D13_001
                     ' returning 5 passes, 6 fails, and 3 only adds a warning below.
                     If g_SyukkaData(ix_Syukka).KON_HENK_SUR > g_SyukkaData(ix_Syukka).HENK_ZAN_SUR Then
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.HENK_ZAN_SUR).Retu
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.HENK_ZAN_SUR).Retu
                         PO_ErrMsg = "返却残数を超える返却（過返却）はできません。"
                         GoTo Exit_Function
                     End If
@@ -121,7 +121,7 @@ Partial Public Class FRM_D13_001
                         End With
                         If r <> 0 Then
                             PO_ErrRow = idx_Spd
-                            PO_ErrCol = m_SpdInfo.Fld(enumColFld.KON_END_YMD).Retu
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KON_END_YMD).Retu
                             GoTo Exit_Function
                         End If
                     End If
@@ -129,7 +129,7 @@ Partial Public Class FRM_D13_001
                     ' Equal readings pass.
                     If g_SyukkaData(ix_Syukka).ODOMETER_START > g_SyukkaData(ix_Syukka).ODOMETER_END Then
                         PO_ErrRow = idx_Spd                                                                         'コントロールがあるスプレッド（行）
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.ODOMETER_END).Retu                                     'コントロールがあるスプレッド（列）
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.ODOMETER_END).Retu                                     'コントロールがあるスプレッド（列）
                         PO_ErrMsg = "入庫時距離には出庫時距離より大きい値を入力してください"                       'エラーメッセージ
                         GoTo Exit_Function                                                                          'チェック終了
                     End If
@@ -360,7 +360,7 @@ Exit_Function:
             End If
 
             For idx_Spd = 0 To g_SyukkaData.Count - 1
-                ix_Syukka = SpdComm.GetCellValue_Integer(spd1_Main, idx_Spd + m_SpdInfo.Fld(enumColFld.I_SYUKKA_DATA_NO).Dan, m_SpdInfo.Fld(enumColFld.I_SYUKKA_DATA_NO).Retu)
+                ix_Syukka = SpdComm.GetCellValue_Integer(spd1_Main, idx_Spd + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
                 If g_SyukkaData(ix_Syukka).KON_HENK_SUR = 0 Then
                     'No Action
@@ -393,7 +393,7 @@ Exit_Function:
                             End If
                             If items.Bd(w_UriMeiIdx).SUR <> g_SyukkaData(ix_Syukka).KON_HENK_SUR Then
                                 PO_ErrRow = idx_Spd
-                                PO_ErrCol = m_SpdInfo.Fld(enumColFld.HENK_ZAN_SUR).Retu          'コントロールがあるスプレッド（列）
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HENK_ZAN_SUR).Retu          'コントロールがあるスプレッド（列）
                                 PO_ErrMsg = "請求確定済み返却は請求確定日の売上伝票の数量と返却数量が同じときのみ可能です。" & vbCrLf &
                                              "異なる数量を返却する場合は、請求確定済みの日付を戻して通常の返却処理を行ってください。"
                                 GoTo Exit_Function                                  'チェック終了
@@ -411,7 +411,7 @@ Exit_Function:
                     ElseIf w_Ret = 0 Then
                         'エラー
                         PO_ErrRow = idx_Spd
-                        PO_ErrCol = m_SpdInfo.Fld(enumColFld.HENK_ZAN_SUR).Retu          'コントロールがあるスプレッド（列）
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.HENK_ZAN_SUR).Retu          'コントロールがあるスプレッド（列）
                         PO_ErrMsg = "この商品は請求確定日より後の日付で返却されているため、請求確定済み返却はできません"
 
                         GoTo Exit_Function   'チェック終了

@@ -8,7 +8,6 @@ Imports GrapeCity.Win.Editors
 Partial Public Class FRM_D13_001
     Inherits MiteRio.FRM_COM01_001
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Enum MyMode
         InitErr = 0
@@ -427,7 +426,7 @@ Partial Public Class FRM_D13_001
             ' and PI_curRow 7, 7 Mod 3 is 1 and the top row is 6.
             w_TargetTopRow = m_curRow - (PI_curRow Mod m_SpdInfo.DanSuu)
 
-            With m_SpdInfo.Fld(RtnIdx.SyukkaDataNo)
+            With m_SpdInfo.Fld(fldId.SyukkaLstIdx)
                 w_SyukkaDataIdx = SpdComm.GetCellValue_Integer(spd1_Main, w_TargetTopRow + .Dan, .Retu)
             End With
 
@@ -609,7 +608,7 @@ Partial Public Class FRM_D13_001
         Try
             '伝票行解除して行を再設定する
             HideEditor(True)
-            Me.spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(RtnIdx.TenRow).Retu)
+            Me.spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
             Dim w_Font = Me.Font
             Me.Font = New Drawing.Font(w_Font.Name, PI_fontSize)

@@ -1,5 +1,5 @@
 Partial Public Class FRM_D13_001
-    Inherits LornefenBase.FRM_COM01_001
+    Inherits FRM_COM01_001
 
     Private Enum fldId
         HIN_CD = 0
@@ -60,8 +60,19 @@ Partial Public Class FRM_D13_001
         AddLine3_TANI_NM
         AddLine3_KAZEI_CD
         ODOMETER_START
+        PRIVATE_AddLine1_RECORD_NO
+        PRIVATE_AddLine2_RECORD_NO
+        PRIVATE_AddLine3_RECORD_NO
 
         Count_All
+
+        ' 別名で参照される項目
+        VIEW_ROW = SyukkaLstIdx
+        PRIVATE_AddLine1_HIN_CD = AddLine1_HIN_CD
+        PRIVATE_AddLine2_HIN_CD = AddLine2_HIN_CD
+        PRIVATE_AddLine3_HIN_CD = AddLine3_HIN_CD
+        PG_SURYOSEISAN_SKSY_CD = TOKSK_CD
+        PG_SURYOSEISAN_UNPNS_CD = GENBA_CD
     End Enum
 
     Private Enum fldPos

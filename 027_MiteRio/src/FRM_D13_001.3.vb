@@ -522,13 +522,13 @@ Partial Public Class FRM_D13_001
             Dim dan_Top2 As Integer = m_curRow - m_curRow Mod m_SpdInfo.DanSuu
             ' The KYAKUHIN_NO cell holds the record's index into g_SyukkaData, so it must stay in
             ' step with that list.
-            idx = SpdComm.GetCellValue_Integer(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.KYAKUHIN_NO).Dan, m_SpdInfo.Fld(SpdFld.KYAKUHIN_NO).Retu)
+            idx = SpdComm.GetCellValue_Integer(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
             Dim stSyukkaData As MDL_D13_001.gtypSyukkaData = g_SyukkaData(idx)
 
             wSyukkaKikanTo = stSyukkaData.KIKAN_FROM
-            wSijiBi = SpdComm.GetCellValue_Date(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.SIJI_BI).Dan, m_SpdInfo.Fld(SpdFld.SIJI_BI).Retu)
-            Dim wSyukkaCodeSyu As String = SpdComm.GetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.SYUKKA_CODE_SYU).Dan, m_SpdInfo.Fld(SpdFld.SYUKKA_CODE_SYU).Retu)
+            wSijiBi = SpdComm.GetCellValue_Date(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.KON_END_YMD).Dan, m_SpdInfo.Fld(fldId.KON_END_YMD).Retu)
+            Dim wSyukkaCodeSyu As String = SpdComm.GetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Retu)
             ' The code list is sorted before the dialog sees it. After the dialog it is compared
             ' with the cell text as stored, and only a difference rewrites the cell and the count.
             wCdAry = Com06.Com06_StrToList(wSyukkaCodeSyu, " ")
@@ -538,18 +538,18 @@ Partial Public Class FRM_D13_001
             If FK21.ShowSansyo(Me, stSyukkaData.HIN_SYU_BNR, wSyukkaKikanTo, wSijiBi, wCdAry, wOutNissu) = 0 Then
                 Dim sCodeSyu As String = Com06.Com06_ListToStr(wCdAry, " ")
                 If wSyukkaCodeSyu <> sCodeSyu Then
-                    SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.SYUKKA_CODE_SYU).Dan, m_SpdInfo.Fld(SpdFld.SYUKKA_CODE_SYU).Retu, sCodeSyu, True)
+                    SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Retu, sCodeSyu, True)
 
                     ' An empty code list gives 0 days directly, without calling Get_OffNissu.
                     If sCodeSyu.Trim = "" Then
                         btnEditorOffYmd.Text = "0日"
-                        SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.CNT_OFF_DAY_SYU).Dan, m_SpdInfo.Fld(SpdFld.CNT_OFF_DAY_SYU).Retu, "0日", False)
+                        SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Retu, "0日", False)
                     Else
                         ' The button caption and the count cell are set together so they always
                         ' show the same day count.
                         wOffNissu = FK21.Get_OffNissu(sCodeSyu, stSyukkaData.KIKAN_FROM, wSijiBi)
                         btnEditorOffYmd.Text = CStr(wOffNissu) & "日"
-                        SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(SpdFld.CNT_OFF_DAY_SYU).Dan, m_SpdInfo.Fld(SpdFld.CNT_OFF_DAY_SYU).Retu, CStr(wOffNissu) & "日", False)
+                        SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Retu, CStr(wOffNissu) & "日", False)
                     End If
                 End If
             End If

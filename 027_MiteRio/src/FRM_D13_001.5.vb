@@ -14,10 +14,9 @@ Partial Public Class FRM_D13_001
     ''' <summary>
     ''' スプレッド項目情報セット
     ''' </summary>
+    ''' <remarks>1明細1行。項目 i は列 i（fldId の順）、Count_Dsp 以降は非表示項目。</remarks>
     Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
 
-        ' The result stays -255 unless every field gets defined. 0 means success with PO_ErrMsg
-        ' empty.
         SetSpdInfo = -255
 
         Try
@@ -25,338 +24,62 @@ Partial Public Class FRM_D13_001
 
             With m_SpdInfo
                 .DanSuu = 1  '----- *** 段数設定 *** -----
-                .ColCnt_Dsp = 0  ' _ 下で内部カウント（0加算後トータル）
-                .ColCnt_All = 0  ' _ 下で内部カウント（0加算後トータル）
-                .FldCnt_Dsp = fldId.FldCnt_Dsp '  _ 実際の項目数の設定は都度要
-                .FldCnt_All = fldId.Act_Qty '  _ 実際の項目数の設定は都度要
-                ' Fld holds one slot per fldId value below Act_Qty and is indexed by the enum
-                ' value itself. Both loops and every m_SpdInfo.Fld(fldId.X) lookup rely on each
-                ' integer from 0 to Act_Qty - 1 being a fldId member with a case below.
+                .FldCnt_Dsp = fldId.Count_Dsp
+                .FldCnt_All = fldId.Count_All
+                .ColCnt_Dsp = fldId.Count_Dsp
+                .ColCnt_All = fldId.Count_All
                 ReDim .Fld(.FldCnt_All - 1)
 
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
             End With
 
-            '--------------------------------------
-            'スプレッド項目定義設定 ※表示項目
-            '--------------------------------------
-            For i As Integer = 0 To fldId.FldCnt_Dsp - 1
+            For i As Integer = 0 To fldId.Count_All - 1
                 With m_SpdInfo.Fld(i)
                     .Initialize()
 
-                    ' Nm is the enum member name, so renaming a fldId member changes the stored
-                    ' field name.
                     .Nm = CType(i, fldId).ToString() '内部Cd値
+                    .Retu = i  '列
                     .Dan = 0  '行
 
-                    .IsDisp = True
-                    .IsSkip = False
-                    .CanEditAsNewRow = False
+                    .IsDisp = (i < fldId.Count_Dsp)
+                    '表示のみの項目（商品～返却残数）と非表示項目はスキップ
+                    .IsSkip = (i <= fldId.HENK_ZAN_SUR OrElse Not .IsDisp)
+                    '返却日・終了日・時刻・返却数は読込直後から入力可（他は行の状態で SpdSetCellState_OneLine が決める）
+                    .CanEditAsNewRow = (fldId.KON_HENK_YMD <= i AndAlso i <= fldId.KON_HENK_SUR)
 
-                    ' Every index from 0 to FldCnt_Dsp - 1 needs a case here. An index with no
-                    ' case sets PO_ErrMsg and leaves the function returning -255, so a new
-                    ' displayed fldId member needs both a case and a Retu.
                     Select Case i
-                        Case fldId.Str_Nm
-                            .Retu = 0  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
+                        Case fldId.SUR, fldId.HENK_ZAN_SUR, fldId.KON_HENK_SUR, fldId.AddLine1_SUR, fldId.AddLine2_SUR, fldId.AddLine3_SUR
+                            .CellStyleNm = C_STYLENAME_SUR
+                            .ValueAsNewRow = 0D
+                        Case fldId.AddLine1_TANKA, fldId.AddLine2_TANKA, fldId.AddLine3_TANKA
+                            .CellStyleNm = C_STYLENAME_TANKA
+                            .ValueAsNewRow = 0D
+                        Case fldId.KON_HENK_YMD, fldId.KON_END_YMD
+                            .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Etr_Nm
-                            .Retu = 1  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Nau_Nm
-                            .Retu = 2  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Car1_Nm
-                            .Retu = 3  '列
+                        Case fldId.ODOMETER_END
+                            .CellStyleNm = C_STYLENAME_DISTANCE
+                            .ValueAsNewRow = 0
+                        Case fldId.SyukkaLstIdx, fldId.SYUKKA_DATA_NO, fldId.ODOMETER_START
+                            .CellStyleNm = C_STYLENAME_INTEGER
+                            .ValueAsNewRow = 0
+                        Case fldId.JYU_NO
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Car2_Nm
-                            .Retu = 4  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Car3_Nm
-                            .Retu = 5  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Car4_Nm
-                            .Retu = 6  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Car5_Nm
-                            .Retu = 7  '列
+                        Case fldId.HIN_SYU_RM, fldId.KON_HENK_TIME, fldId.OFF_YMD_Btn
                             .CellStyleNm = C_STYLENAME_TEXT_MID
-
-                            .ValueAsNewRow = ""
-                            .IsSkip = True
-                        Case fldId.Sbn_Nm
-                            .Retu = 8  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                            .IsSkip = True
-                        Case fldId.Syu_Nm
-                            .Retu = 9  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                            .IsSkip = True
-                        Case fldId.UnchinSyuFromKbn_Nm
-                            .Retu = 10  '列
-                            .CellStyleNm = C_STYLENAME_YMD
-
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.UnchinSyuToKbn_Nm
-                            .Retu = 11  '列
-                            .CellStyleNm = C_STYLENAME_YMD
-
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.UnchinSyuTo_Nm
-                            .Retu = 12  '列
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.Nisugata_Nm
-                            .Retu = 13  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                            .CanEditAsNewRow = True
-                        Case fldId.KikakuUCh
-                            .Retu = 14  '列
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-
-                            .ValueAsNewRow = ""
-                        Case fldId.KikakuSUCh
-                            .Retu = 15  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.KikakuUTo
-                            .Retu = 16  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.KikakuSUTo
-                            .Retu = 17  '列
-                            .CellStyleNm = C_STYLENAME_DISTANCE
-
-                            .ValueAsNewRow = 0
-                        Case fldId.Syuka_Dat
-                            .Retu = 18  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Tyaku_Dat
-                            .Retu = 19  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Ymd_SanHakkou
-                            .Retu = 20  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Bin_Kbn_Nm
-                            .Retu = 21  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Syuka_Time
-                            .Retu = 22  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.Kyori_Su
-                            .Retu = 23  '列
-                            .CellStyleNm = C_STYLENAME_TANKA
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.Tokusei_Nm
-                            .Retu = 24  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Taiou_Kbn_Nm
-                            .Retu = 25  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Tehai_Kbn_Nm
-                            .Retu = 26  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Sir_No
-                            .Retu = 27  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Unchin_Su
-                            .Retu = 28  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.Unchin_Tanka
-                            .Retu = 29  '列
-                            .CellStyleNm = C_STYLENAME_TANKA
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.UnchinHikDen_Kbn_Nm
-                            .Retu = 30  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.UnchinHikDen_Cd
-                            .Retu = 31  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.UnchinHikDen_NmR
-                            .Retu = 32  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.UnchinMeisaiDen_Kbn_Nm
-                            .Retu = 33  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.UnchinMeisaiDen_No
-                            .Retu = 34  '列
-                            .CellStyleNm = C_STYLENAME_SUR
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.Yosya_Su
-                            .Retu = 35  '列
-                            .CellStyleNm = C_STYLENAME_TANKA
-
-                            .ValueAsNewRow = 0D
-                        Case fldId.Yosya_Tanka
-                            .Retu = 36  '列
-                            .CellStyleNm = C_STYLENAME_TEXT
-
                             .ValueAsNewRow = ""
                         Case Else
-                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
-                                        "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-                            Exit Function
+                            .CellStyleNm = C_STYLENAME_TEXT
+                            .ValueAsNewRow = ""
                     End Select
-
-                    '（内部項目数 算出）
-                    If (.Retu + .ColSpan) > m_SpdInfo.ColCnt_Dsp Then
-                        m_SpdInfo.ColCnt_Dsp = (.Retu + .ColSpan)
-                        m_SpdInfo.ColCnt_All = (.Retu + .ColSpan)
-                    End If
                 End With
             Next
-
-            '--------------------------------------
-            '以下、非表示項目分のフィールド定義設定（連番継続で行う場合）
-            '--------------------------------------
-            Dim iRetu As Integer = m_SpdInfo.ColCnt_Dsp - 1
-            For i As Integer = fldId.FldCnt_Dsp To fldId.Act_Qty - 1
-                iRetu += 1
-                With m_SpdInfo.Fld(i)
-                    .Initialize()
-
-                    .Nm = CType(i, fldId).ToString() '内部Cd値
-                    .Retu = iRetu  '列
-                    .Dan = 0  '行
-
-                    .IsDisp = False
-                    .IsSkip = True
-                    .CanEditAsNewRow = False
-
-                    Select Case i
-                        Case fldId.UnsouKbn_Nm
-                            .CellStyleNm = C_STYLENAME_INTEGER
-
-                            .ValueAsNewRow = 0
-                        Case fldId.Yosya_Cd
-                            .CellStyleNm = C_STYLENAME_INTEGER
-
-                            .ValueAsNewRow = 0
-                        Case fldId.Yosya_Nm
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.InJika_Su
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Jyutyu_Su
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.Bikou_Nm
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.OutJika_Su
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Sir_No_Seq
-                            .CellStyleNm = C_STYLENAME_TEXT
-
-                            .ValueAsNewRow = ""
-                        Case fldId.Str_Cd
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.Nyuka_Kbn
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.Tokusei_Cd
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.Syabantyo_No
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.InsertDateTime
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        ' ROW gets no ValueAsNewRow here and keeps whatever Initialize set.
-                        Case fldId.ROW
-                            .CellStyleNm = C_STYLENAME_DISTANCE
-                        Case Else
-                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
-                                        "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-                            Exit Function
-                    End Select
-
-                    '（内部項目数 算出）
-                    If (.Retu + 1) > m_SpdInfo.ColCnt_All Then
-                        m_SpdInfo.ColCnt_All = (.Retu + 1)
-                    End If
-                End With
-            Next
-
 
             SetSpdInfo = 0
 
         Catch ex As Exception
-            ' GetFrame(0) of a trace created here is this method itself, so the message names this
-            ' class and method, not where the exception was thrown. Every Catch in this file
-            ' builds its message the same way.
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
 
@@ -431,13 +154,13 @@ Partial Public Class FRM_D13_001
 
             '倉庫使用（する）でないなら画面項目非表示
             If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(fldId.KikakuSUCh)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                m_SpdInfo.Fld(fldId.OutJika_Su).IsYuko = False
+                m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
             End If
 
             DispSetting_By_DenpyoKinou = 0
@@ -502,18 +225,18 @@ Partial Public Class FRM_D13_001
                     End With
                 Next
 
-                With m_SpdInfo.Fld(fldId.Nau_Nm)
+                With m_SpdInfo.Fld(fldId.KIKAKU)
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE        '規格ラベル
                 End With
-                With m_SpdInfo.Fld(fldId.Bin_Kbn_Nm)
+                With m_SpdInfo.Fld(fldId.AddLine1_KIKAKU)
                     ' These header writes use row 1 instead of .Dan, so the column header needs at
                     ' least two rows for them to land on a header cell.
                     spd1_Main.ColumnHeader.Cells(1, .Retu).Value = FK01.gstrKIKAKU_TITLE        '規格ラベル
                 End With
-                With m_SpdInfo.Fld(fldId.Sir_No)
+                With m_SpdInfo.Fld(fldId.AddLine2_KIKAKU)
                     spd1_Main.ColumnHeader.Cells(1, .Retu).Value = FK01.gstrKIKAKU_TITLE        '規格ラベル
                 End With
-                With m_SpdInfo.Fld(fldId.UnchinMeisaiDen_Kbn_Nm)
+                With m_SpdInfo.Fld(fldId.AddLine3_KIKAKU)
                     spd1_Main.ColumnHeader.Cells(1, .Retu).Value = FK01.gstrKIKAKU_TITLE        '規格ラベル
                 End With
 

@@ -165,25 +165,25 @@ Partial Public Class FRM_D13_001
             ' code, supplier code or customer code. That code is read here, before the field
             ' switch, so it can be passed to FK04_SetCombo_KanriNo.
             Select Case m_curCol
-                Case m_SpdInfo.Fld(FK07.enumCol.eKanriNo).Retu
-                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FK07.enumCol.eHinCd).Retu)
-                Case m_SpdInfo.Fld(FK07.enumCol.eKanriNoR).Retu
-                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FK07.enumCol.eSirCd).Retu)
-                Case m_SpdInfo.Fld(FK07.enumCol.eHeadKanriNo).Retu
-                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(FK07.enumCol.eTokuisakiCd).Retu)
+                Case m_SpdInfo.Fld(fldId.AddLine1_KIKAKU).Retu
+                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.AddLine1_HIN_CD).Retu)
+                Case m_SpdInfo.Fld(fldId.AddLine2_KIKAKU).Retu
+                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.AddLine2_HIN_CD).Retu)
+                Case m_SpdInfo.Fld(fldId.AddLine3_KIKAKU).Retu
+                    strComboGetValue = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.AddLine3_HIN_CD).Retu)
             End Select
             ' The processing date of the current row is read for every cell. Only the lot-number
             ' list loading uses it.
-            strDate = SpdComm.GetCellValue_Date(spd1_Main, m_curRow, m_SpdInfo.Fld(FK07.enumCol.eSyoriYmd).Retu)
+            strDate = SpdComm.GetCellValue_Date(spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.KON_HENK_YMD).Retu)
             Select Case intFldNo
-                Case FK07.enumCol.eSyoriYmd
+                Case fldId.KON_HENK_YMD
                     ' Both date fields share one date editor.
                     If blnEditable = True Then m_curEditor = Me.txtEditorYmd
-                Case FK07.enumCol.eSyoriYmd_Str
+                Case fldId.KON_END_YMD
                     If blnEditable = True Then m_curEditor = Me.txtEditorYmd
-                Case FK07.enumCol.eSysYmd_Time
+                Case fldId.KON_HENK_TIME
                     If blnEditable = True Then m_curEditor = Me.txtEditorTime
-                Case FK07.enumCol.eUripriSuryo
+                Case fldId.KON_HENK_SUR
                     If blnEditable = True Then
                         ' txtEditorNum, txtEditorStr_Nm and txtEditorStr_Cd are shared by several
                         ' columns. Each case must set every property again, or limits, formats and
@@ -200,14 +200,14 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorNum
                     End If
-                Case FK07.enumCol.eTegataKbn_Str
+                Case fldId.OFF_YMD_Btn
                     If blnEditable = True Then m_curEditor = Me.btnEditorOffYmd
 
-                Case FK07.enumCol.eOkurijyoSaki_Nm
+                Case fldId.SOUKO_RM
                     ' Unlike the other cases, this one is not gated by cell editability. It shows
                     ' whenever the field is valid and displayed. Typing is blocked by ReadOnly, so
                     ' the value can change only through the enabled side button.
-                    If m_SpdInfo.Fld(FK07.enumCol.eOkurijyoSaki_Nm).IsYuko = True AndAlso m_SpdInfo.Fld(FK07.enumCol.eOkurijyoSaki_Nm).IsDisp = True Then
+                    If m_SpdInfo.Fld(fldId.SOUKO_RM).IsYuko = True AndAlso m_SpdInfo.Fld(fldId.SOUKO_RM).IsDisp = True Then
                         With Me.txtEditorStr_Nm
                             .MaxLength = 10
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -221,7 +221,7 @@ Partial Public Class FRM_D13_001
                         m_curEditor = Me.txtEditorStr_Nm
                     End If
 
-                Case FK07.enumCol.eKakutyoZokusei2_Nm
+                Case fldId.BIKOU
                     If blnEditable = True Then
                         With Me.txtEditorStr_Nm
                             .MaxLength = 40
@@ -236,7 +236,7 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorStr_Nm
                     End If
-                Case FK07.enumCol.eSuryo
+                Case fldId.ODOMETER_END
                     If blnEditable = True Then
                         With Me.txtEditorNum
                             .MinValue = 0
@@ -250,9 +250,9 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorNum
                     End If
-                Case FK07.enumCol.eTani
+                Case fldId.HOSYO_TO_FL_NM
                     If blnEditable = True Then m_curEditor = Me.cboEditor
-                Case FK07.enumCol.eHinCd, FK07.enumCol.eSirCd, FK07.enumCol.eTokuisakiCd
+                Case fldId.AddLine1_HIN_CD, fldId.AddLine2_HIN_CD, fldId.AddLine3_HIN_CD
                     If blnEditable = True Then
                         With Me.txtEditorStr_Cd
                             ' Codes are limited to 14 characters with no spaces. The format and
@@ -267,7 +267,7 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorStr_Cd
                     End If
-                Case FK07.enumCol.eHinNm_Str, FK07.enumCol.eHinNmR, FK07.enumCol.eHeadHinNm
+                Case fldId.AddLine1_HIN_NM1, fldId.AddLine2_HIN_NM1, fldId.AddLine3_HIN_NM1
                     If blnEditable = True Then
                         With Me.txtEditorStr_Nm
                             .MaxLength = 40
@@ -281,7 +281,7 @@ Partial Public Class FRM_D13_001
                         m_curEditor = Me.txtEditorStr_Nm
                     End If
 
-                Case FK07.enumCol.eKanriNo, FK07.enumCol.eKanriNoR, FK07.enumCol.eHeadKanriNo
+                Case fldId.AddLine1_KIKAKU, fldId.AddLine2_KIKAKU, fldId.AddLine3_KIKAKU
                     If blnEditable = True Then
                         With Me.cboEditor_KanriNo
                             .MaxLength = 20
@@ -298,7 +298,7 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.cboEditor_KanriNo
                     End If
-                Case FK07.enumCol.eSuu, FK07.enumCol.eSuuR, FK07.enumCol.eHeadSuu
+                Case fldId.AddLine1_SUR, fldId.AddLine2_SUR, fldId.AddLine3_SUR
                     If blnEditable = True Then
                         With Me.txtEditorNum
                             .orgMinValue = -9999999
@@ -310,7 +310,7 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorNum
                     End If
-                Case FK07.enumCol.eKanTanka, FK07.enumCol.eKanTankaR, FK07.enumCol.eHeadKanTanka
+                Case fldId.AddLine1_TANKA, fldId.AddLine2_TANKA, fldId.AddLine3_TANKA
                     If blnEditable = True Then
                         With Me.txtEditorNum
                             ' Unit price allows 9 integer digits. The decimal places come from
@@ -324,7 +324,7 @@ Partial Public Class FRM_D13_001
                         End With
                         m_curEditor = Me.txtEditorNum
                     End If
-                Case FK07.enumCol.eKanTankaRemark, FK07.enumCol.eKanTankaRemarkR, FK07.enumCol.eHeadKanTankaRemark
+                Case fldId.AddLine1_BIKOU, fldId.AddLine2_BIKOU, fldId.AddLine3_BIKOU
                     If blnEditable = True Then
                         With Me.txtEditorStr_Nm
                             .MaxLength = 40
@@ -408,7 +408,7 @@ Partial Public Class FRM_D13_001
                     decValue = SpdComm.GetCellValue_Decimal(Me.spd1_Main, m_curRow, m_curCol)
 
                     Select Case intFld
-                        Case FK07.enumCol.eUripriSuryo
+                        Case fldId.KON_HENK_SUR
                             ' When the first slip-type entry has SUR_FUGO = -1 and the stored
                             ' value is zero or less, only negative input is allowed. m_DenkuUriHen
                             ' must hold at least one element, or this throws and the catch shows a
@@ -418,7 +418,7 @@ Partial Public Class FRM_D13_001
                             Else
                                 SignStatus = GrapeCity.Win.Editors.ValueSignControl.Both
                             End If
-                        Case FK07.enumCol.eSuryo
+                        Case fldId.ODOMETER_END
                             ' Quantity accepts positive values only. Numeric fields not listed
                             ' here keep the Both default.
                             SignStatus = GrapeCity.Win.Editors.ValueSignControl.Positive
@@ -447,11 +447,11 @@ Partial Public Class FRM_D13_001
 
 
                     Select Case intFld
-                        Case FK07.enumCol.eKanriNo, FK07.enumCol.eKanriNoR, FK07.enumCol.eHeadKanriNo
+                        Case fldId.AddLine1_KIKAKU, fldId.AddLine2_KIKAKU, fldId.AddLine3_KIKAKU
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Text = SpdComm.GetCellValue_String(Me.spd1_Main, m_curRow, m_curCol)
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
-                        Case FK07.enumCol.eTani
-                            strCboValue = SpdComm.GetCellValue_String(Me.spd1_Main, m_curRow, m_SpdInfo.Fld(FK07.enumCol.eTani).Retu)
+                        Case fldId.HOSYO_TO_FL_NM
+                            strCboValue = SpdComm.GetCellValue_String(Me.spd1_Main, m_curRow, m_SpdInfo.Fld(fldId.HOSYO_TO_FL_NM).Retu)
                             ' Only the exact text "返却日" selects index 0. Any other text, including
                             ' empty, selects index 1.
                             If strCboValue = "返却日" Then

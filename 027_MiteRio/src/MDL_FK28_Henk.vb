@@ -1,9 +1,9 @@
 Option Strict On
 Option Explicit On
 
-Imports LornefenCommon.Com01Def
-Imports LornefenCommon.Com06
-Imports LornefenCommon.FKDef
+Imports MiteRio.Com01Def
+Imports MiteRio.Com06
+Imports MiteRio.FKDef
 Imports MiteRio.FK01
 
 ''' <summary>

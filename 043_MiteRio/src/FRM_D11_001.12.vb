@@ -305,21 +305,21 @@ Partial Public Class FRM_D11_001
                 ' row and column, not from the control name.
                 GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, FldIdx, 0)
                 Select Case FldIdx
-                    Case spd_D11_Main.De_DelFlg
+                    Case fldId.DelChk
                         Me.lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい。レンタル系の明細は行削除できません"
-                    Case spd_D11_Main.DeDenKbn
+                    Case fldId.DENKU_RM
                         Me.lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case spd_D11_Main.De_SyukkaKbn
+                    Case fldId.SYUKKA_RM
                         Me.lblSetumei.Text = "【出荷区分】受注明細に紐付く明細の場合のみ入力可能です。売上数量の入力時に自動変更されますので、通常は入力不要です"
-                    Case spd_D11_Main.DeSyohin
+                    Case fldId.HIN_CD
                         Me.lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります。F3=商品登録"
-                    Case spd_D11_Main.DeSyohinNm
+                    Case fldId.HIN_NM1
                         Me.lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
-                    Case spd_D11_Main.De_GoodsKikaku
+                    Case fldId.KIKAKU
                         ' The title comes from gstrKIKAKU_TITLE, so the label follows that
                         ' setting.
                         Me.lblSetumei.Text = "【" & gstrKIKAKU_TITLE & "】単品管理する商品のみ入力できます。単品管理する商品の場合、指定必須です"
-                    Case spd_D11_Main.De_Souko
+                    Case fldId.SOUKO_RM
                         ' The warehouse text is shown only when warehouse use is enabled.
                         ' Otherwise the label stays blank.
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
@@ -327,74 +327,74 @@ Partial Public Class FRM_D11_001
                                 "ただし、レンタルの返却明細は返却倉庫が設定されます。継続明細には倉庫は設定されません。" &
                                 "F3=貸出機材確認表(単品管理する商品)/商品予定表(単品管理しない商品)、F4(space)=倉庫参照画面"
                         End If
-                    Case spd_D11_Main.DeQty
+                    Case fldId.SUR
                         Me.lblSetumei.Text = "【売上数量】入力すると原価および金額が自動的に再計算されます"
-                    Case spd_D11_Main.DeTaniNM
+                    Case fldId.TANI_NM
                         Me.lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
-                    Case spd_D11_Main.de_shohinsyubetsu
+                    Case fldId.HIN_SYU_RM
                         Me.lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
-                    Case spd_D11_Main.DeHaitaKbn
+                    Case fldId.HAIT_KBN_NM
                         Me.lblSetumei.Text = "【配達区分】リストから選択して下さい"
-                    Case spd_D11_Main.DeKyusi
+                    Case fldId.OFF_YMD_Btn
                         Me.lblSetumei.Text = "【休止日ボタン】クリックで休止日設定画面が表示されます"
-                    Case spd_D11_Main.DeTukisu
+                    Case fldId.TUKISU
                         Me.lblSetumei.Text = "【月数】請求期間の月数が自動表示されます"
-                    Case spd_D11_Main.DeHiSu
+                    Case fldId.NISSU
                         Me.lblSetumei.Text = "【日数】請求期間から休止日を引いた日数が自動表示されます"
-                    Case spd_D11_Main.DeUriGenTanka
+                    Case fldId.GENTANKA
                         Me.lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
-                    Case spd_D11_Main.DeUriGen
+                    Case fldId.GENKA
                         Me.lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
-                    Case spd_D11_Main.DeUriTanka
+                    Case fldId.TANKA
                         Me.lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。" &
                                              "F3=売上単価履歴画面、F4(space)=売上単価計算画面"
-                    Case spd_D11_Main.DeUriKin
+                    Case fldId.KIN
                         Me.lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
-                    Case spd_D11_Main.DeKihonTanka, spd_D11_Main.DeKihonGen, spd_D11_Main.DeKihonTanka_Hire, spd_D11_Main.DeKihonKin
+                    Case fldId.KIHON_GENTANKA, fldId.KIHON_GENKA, fldId.KIHON_TANKA, fldId.KIHON_KIN
                         Me.lblSetumei.Text = "【基本料原単価～基本料金額】基本料に関する各種金額を入力します"
-                    Case spd_D11_Main.DeHosyoTanka, spd_D11_Main.DeHosyoGen, spd_D11_Main.DeHosyoTanka_Hire, spd_D11_Main.DeHosyoKin
+                    Case fldId.HOSYO_GENTANKA, fldId.HOSYO_GENKA, fldId.HOSYO_TANKA, fldId.HOSYO_KIN
                         Me.lblSetumei.Text = "【補償料原単価～補償料金額】補償料に関する各種金額を入力します"
-                    Case spd_D11_Main.DeShiiresaki
+                    Case fldId.SIRSK_RM
                         Me.lblSetumei.Text = "【仕入先】この明細の商品の仕入先ｺｰﾄﾞを入力します（カーソルが離れると仕入先略名が表示されます）。仕入先を入力することで明細表で仕入先別原価を集計できます。売上内訳表ではWﾚﾝﾀﾙ(ﾚﾝﾀﾙのみ)に集計されます"
-                    Case spd_D11_Main.DeBiko
+                    Case fldId.BIKOU
                         Me.lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
-                    Case spd_D11_Main.DeChk
+                    Case fldId.CHECK_MK
                         Me.lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case spd_D11_Main.DeHen
+                    Case fldId.HenkSumi
                         Me.lblSetumei.Text = "【返却】全数返却済みの場合「済」が表示されます"
-                    Case spd_D11_Main.DeKazeiKbn
+                    Case fldId.KAZEI_RM
                         Me.lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
-                    Case spd_D11_Main.DeHosyoKazei
+                    Case fldId.HOSYO_KAZEI_RM
                         Me.lblSetumei.Text = "【補償料課税区分】商品コード入力時にマスタの補償料用課税区分が自動設定されます"
-                    Case spd_D11_Main.DeHosyoStDt
+                    Case fldId.HOSYO_KIKAN_FROM
                         Me.lblSetumei.Text = "【補償請求期間】補償料タイプが定額の場合に限り、補償請求期間の開始日を変更できます。"
-                    Case spd_D11_Main.DeHosyo_NmEndDt
+                    Case fldId.HOSYO_KIKAN_TO
                         Me.lblSetumei.Text = "【補償請求期間】補償料タイプが定額の場合に限り、補償請求期間の終了日を変更できます。"
-                    Case spd_D11_Main.DeZei_student, spd_D11_Main.DeZei_gyo, spd_D11_Main.DeZei_hire
+                    Case fldId.GYO_ZEI, fldId.KIHON_GYO_ZEI, fldId.HOSYO_GYO_ZEI
                         Me.lblSetumei.Text = "【消費税】行毎外税のみ入力可能。各行の消費税です"
-                    Case spd_D11_Main.DeSyukkaKm
+                    Case fldId.ODOMETER_START
                         Me.lblSetumei.Text = "【出庫時距離（km）】機材タイプが車両で単品管理する商品の場合に受注入力の出庫時距離を表示します"
-                    Case spd_D11_Main.DeNyuukaKm
+                    Case fldId.ODOMETER_END
                         Me.lblSetumei.Text = "【入庫時距離（km）】機材タイプが車両で単品管理する商品の場合に返却伝票の入庫時距離を表示します"
                 End Select
                 ' This second pass runs after the text is set. It blanks the text for columns that
                 ' display settings hide, so help never describes a column the user cannot see.
                 Select Case FldIdx
-                    Case spd_D11_Main.DeUriGenTanka, spd_D11_Main.DeUriGen, spd_D11_Main.DeKihonTanka, spd_D11_Main.DeKihonGen _
-                        , spd_D11_Main.DeHosyoTanka, spd_D11_Main.DeHosyoGen
+                    Case fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA _
+                        , fldId.HOSYO_GENTANKA, fldId.HOSYO_GENKA
                         ' Cost columns lose their text when the D11_Genka display item is off.
                         If g_Settei.Hyoji_ItemValue(kbn_Hyoji.D11_Genka) = False Then
                             Me.lblSetumei.Text = ""
                         End If
-                    Case spd_D11_Main.DeShiiresaki
+                    Case fldId.SIRSK_RM
                         ' The supplier column depends on the D11_TankaKin display item, not on
                         ' D11_Genka.
                         If g_Settei.Hyoji_ItemValue(kbn_Hyoji.D11_TankaKin) = False Then
                             Me.lblSetumei.Text = ""
                         End If
-                    Case spd_D11_Main.DeUriTanka, spd_D11_Main.DeUriKin, _
-                         spd_D11_Main.DeKihonTanka_Hire, spd_D11_Main.DeKihonKin, _
-                         spd_D11_Main.DeHosyoTanka_Hire, spd_D11_Main.DeHosyoKin
+                    Case fldId.TANKA, fldId.KIN, _
+                         fldId.KIHON_TANKA, fldId.KIHON_KIN, _
+                         fldId.HOSYO_TANKA, fldId.HOSYO_KIN
                         'OKのままとする
                 End Select
         End Select

@@ -43,7 +43,7 @@ Partial Public Class FRM_D11_001
                 ' below adds a field's Dan offset to ii.
                 ii = i * m_SpdInfo.DanSuu
                 '非表示項目格納
-                spdRow = SpdComm.GetCellValue_Integer(spd1_Main, ii + m_SpdInfo.Fld(eBodyFld.GENID).Dan, m_SpdInfo.Fld(eBodyFld.GENID).Retu)
+                spdRow = SpdComm.GetCellValue_Integer(spd1_Main, ii + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
                 ' The hidden record is looked up by the GENID value read back from the row that
                 ' was just added, not by i. The list was cleared above, so this lookup only works
@@ -55,10 +55,10 @@ Partial Public Class FRM_D11_001
                     spd1_Main.RowHeader.Cells(ii, 0).Value = PI_Bd(i).LINE_NO
 
                     'チェック
-                    SpdComm.SetCellValue_Boolean(spd1_Main, ii + .Fld(eBodyFld.C_MEI).Dan, .Fld(eBodyFld.C_MEI).Retu, False)
+                    SpdComm.SetCellValue_Boolean(spd1_Main, ii + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
 
                     '伝区
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.DENKU_RM).Dan, .Fld(eBodyFld.DENKU_RM).Retu, PI_Bd(i).DENKU_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(i).DENKU_RM)
 
                     '出荷
                     Dim SyukkaName As String = ""
@@ -73,38 +73,38 @@ Partial Public Class FRM_D11_001
                             SyukkaName = ""
 
                     End Select
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.SYUKKA_FL).Dan, .Fld(eBodyFld.SYUKKA_FL).Retu, SyukkaName)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, SyukkaName)
 
                     '品番
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.HIN_CD).Dan, .Fld(eBodyFld.HIN_CD).Retu, PI_Bd(i).HIN_CD)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(i).HIN_CD)
                     '品名
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.HIN_NM1).Dan, .Fld(eBodyFld.HIN_NM1).Retu, PI_Bd(i).HIN_NM1)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(i).HIN_NM1)
 
                     '規格
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.KIKAKU).Dan, .Fld(eBodyFld.KIKAKU).Retu, PI_Bd(i).KIKAKU)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(i).KIKAKU)
 
                     ' The warehouse cell and the hidden SOUKO_CD are filled only when warehouses
                     ' are in use. Otherwise both keep the values the new row started with.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         '倉庫
-                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.SOUKO_RM).Dan, .Fld(eBodyFld.SOUKO_RM).Retu, PI_Bd(i).SOUKO_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_Bd(i).SOUKO_RM)
                     End If
 
                     '数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.SUR).Dan, .Fld(eBodyFld.SUR).Retu, PI_Bd(i).SUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(i).SUR)
 
                     '単位名
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.TANI_NM).Dan, .Fld(eBodyFld.TANI_NM).Retu, PI_Bd(i).TANI_NM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(i).TANI_NM)
                     '品種略称
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.HIN_SYU_RM).Dan, .Fld(eBodyFld.HIN_SYU_RM).Retu, PI_Bd(i).HIN_SYU_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_Bd(i).HIN_SYU_RM)
                     '開始
-                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(eBodyFld.KIKAN_FROM).Dan, .Fld(eBodyFld.KIKAN_FROM).Retu, PI_Bd(i).KIKAN_FROM)
+                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu, PI_Bd(i).KIKAN_FROM)
                     '　ー
                     '終了
-                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(eBodyFld.KIKAN_TO).Dan, .Fld(eBodyFld.KIKAN_TO).Retu, PI_Bd(i).KIKAN_TO)
+                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu, PI_Bd(i).KIKAN_TO)
 
                     '廃変区分
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.HAIT_KBN).Dan, .Fld(eBodyFld.HAIT_KBN).Retu, m_HaitKbn(FK07_GetHaiHenIdx(m_HaitKbn, PI_Bd(i).HAIT_KBN, 0)).HAIHEN_NM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07_GetHaiHenIdx(m_HaitKbn, PI_Bd(i).HAIT_KBN, 0)).HAIHEN_NM)
 
                     '月数
                     Dim sGetsu As String = ""
@@ -123,16 +123,16 @@ Partial Public Class FRM_D11_001
                             sGetsu = PI_Bd(i).OFF_YMD_Lst.Count & "日"
                     End Select
 
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.TukiSu_Rm).Dan, .Fld(eBodyFld.TukiSu_Rm).Retu, sGetsu)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, sGetsu)
 
                     '月数
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.TUKISU).Dan, .Fld(eBodyFld.TUKISU).Retu, PI_Bd(i).TUKISU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, PI_Bd(i).TUKISU)
                     '日数
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.NISSU).Dan, .Fld(eBodyFld.NISSU).Retu, PI_Bd(i).NISSU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, PI_Bd(i).NISSU)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.GENTANKA).Dan, .Fld(eBodyFld.GENTANKA).Retu, PI_Bd(i).GENTANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.GENKA).Dan, .Fld(eBodyFld.GENKA).Retu, PI_Bd(i).GENKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.TANKA).Dan, .Fld(eBodyFld.TANKA).Retu, PI_Bd(i).TANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(i).GENTANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, PI_Bd(i).GENKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(i).TANKA)
                     '金額
                     'GRI-D12-JPカスタマイズ 20170519
 
@@ -143,60 +143,60 @@ Partial Public Class FRM_D11_001
                         ' The 999999999 document number marks bulk input. The same test zeroes the
                         ' hidden ZEI and locks row deletion below, so all three checks must change
                         ' together.
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.IkkatuZeiRieki).Dan, .Fld(eBodyFld.IkkatuZeiRieki).Retu, PI_Bd(i).IKKATUZEI)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(i).IKKATUZEI)
                     Else
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.IkkatuZeiRieki).Dan, .Fld(eBodyFld.IkkatuZeiRieki).Retu, PI_Bd(i).KIN)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(i).KIN)
                     End If
 
 
                     ' Base-charge and warranty amounts come from each line's KihonLine and
                     ' HosyoLine sub-records.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.KIHON_GENTANKA).Dan, .Fld(eBodyFld.KIHON_GENTANKA).Retu, PI_Bd(i).KihonLine.GENTANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.KIHON_GENKA).Dan, .Fld(eBodyFld.KIHON_GENKA).Retu, PI_Bd(i).KihonLine.GENKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.KIHON_TANKA).Dan, .Fld(eBodyFld.KIHON_TANKA).Retu, PI_Bd(i).KihonLine.TANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.KIHON_KIN).Dan, .Fld(eBodyFld.KIHON_KIN).Retu, PI_Bd(i).KihonLine.KIN)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.HOSYO_GENTANKA).Dan, .Fld(eBodyFld.HOSYO_GENTANKA).Retu, PI_Bd(i).HosyoLine.GENTANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.HOSYO_GENKA).Dan, .Fld(eBodyFld.HOSYO_GENKA).Retu, PI_Bd(i).HosyoLine.GENKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.HOSYO_TANKA).Dan, .Fld(eBodyFld.HOSYO_TANKA).Retu, PI_Bd(i).HosyoLine.TANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.HOSYO_KIN).Dan, .Fld(eBodyFld.HOSYO_KIN).Retu, PI_Bd(i).HosyoLine.KIN)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, PI_Bd(i).KihonLine.GENTANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, PI_Bd(i).KihonLine.GENKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, PI_Bd(i).KihonLine.TANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, PI_Bd(i).KihonLine.KIN)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, PI_Bd(i).HosyoLine.GENTANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, PI_Bd(i).HosyoLine.GENKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, PI_Bd(i).HosyoLine.TANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, PI_Bd(i).HosyoLine.KIN)
 
                     '仕入先
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.SIRSK_RM).Dan, .Fld(eBodyFld.SIRSK_RM).Retu, PI_Bd(i).SIRSK_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(i).SIRSK_RM)
 
                     '備考
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.BIKOU).Dan, .Fld(eBodyFld.BIKOU).Retu, PI_Bd(i).BIKOU)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(i).BIKOU)
 
                     'チェックマーク
-                    SpdComm.SetCellValue_Boolean(spd1_Main, ii + .Fld(eBodyFld.CHECK_MK).Dan, .Fld(eBodyFld.CHECK_MK).Retu, PI_Bd(i).CHECK_MK <> 0)
+                    SpdComm.SetCellValue_Boolean(spd1_Main, ii + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, PI_Bd(i).CHECK_MK <> 0)
 
                     '赤明細返済済
                     If PI_Bd(i).RENT_MEIS_TYPE = genmRentMeisType.Henzumi Then
                         ' Only Henzumi lines show the settled mark; every other type clears the
                         ' cell.
-                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.AkaMesiHenzmi).Dan, .Fld(eBodyFld.AkaMesiHenzmi).Retu, "済")
+                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HenkSumi).Dan, .Fld(fldId.HenkSumi).Retu, "済")
                     Else
-                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.AkaMesiHenzmi).Dan, .Fld(eBodyFld.AkaMesiHenzmi).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HenkSumi).Dan, .Fld(fldId.HenkSumi).Retu, "")
                     End If
                     '課税区分
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.KAZEI_RM).Dan, .Fld(eBodyFld.KAZEI_RM).Retu, PI_Bd(i).KAZEI_RM)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(i).KAZEI_RM)
 
                     '保証課税区分名
-                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(eBodyFld.HOSYO_KAZEI_RIT).Dan, .Fld(eBodyFld.HOSYO_KAZEI_RIT).Retu, PI_Bd(i).HosyoLine.KAZEI_RM)
-                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(eBodyFld.KIKAN_FROM_HOS).Dan, .Fld(eBodyFld.KIKAN_FROM_HOS).Retu, PI_Bd(i).HosyoLine.KIKAN_FROM)
-                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(eBodyFld.KIKAN_TO_HOS).Dan, .Fld(eBodyFld.KIKAN_TO_HOS).Retu, PI_Bd(i).HosyoLine.KIKAN_TO)
+                    SpdComm.SetCellValue_String(spd1_Main, ii + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, PI_Bd(i).HosyoLine.KAZEI_RM)
+                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(fldId.HOSYO_KIKAN_FROM).Dan, .Fld(fldId.HOSYO_KIKAN_FROM).Retu, PI_Bd(i).HosyoLine.KIKAN_FROM)
+                    SpdComm.SetCellValue_Date(spd1_Main, ii + .Fld(fldId.HOSYO_KIKAN_TO).Dan, .Fld(fldId.HOSYO_KIKAN_TO).Retu, PI_Bd(i).HosyoLine.KIKAN_TO)
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.NISSU_HOS).Dan, .Fld(eBodyFld.NISSU_HOS).Retu, PI_Bd(i).HosyoLine.NISSU)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, PI_Bd(i).HosyoLine.NISSU)
 
                     'Odometer Start
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.OdometerStart).Dan, .Fld(eBodyFld.OdometerStart).Retu, PI_Bd(i).ODOMETER_START)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.ODOMETER_START).Dan, .Fld(fldId.ODOMETER_START).Retu, PI_Bd(i).ODOMETER_START)
                     'Odometer End
-                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.OdometerEnd).Dan, .Fld(eBodyFld.OdometerEnd).Retu, PI_Bd(i).ODOMETER_END)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.ODOMETER_END).Dan, .Fld(fldId.ODOMETER_END).Retu, PI_Bd(i).ODOMETER_END)
 
                     ' If JDATA_NO is 0, the switch-date and due-date cells are not written and
                     ' keep whatever the new row gave them.
                     If PI_Bd(i).JDATA_NO <> 0 Then
                         '請求データがある場合
-                        With .Fld(eBodyFld.KirikaeYmd)
+                        With .Fld(fldId.KirikaeYmd_addOffYmd)
                             ' Only month-switch rentals get a computed date. Other classes get an
                             ' empty date.
                             If PI_Bd(i).HIN_SYU_BNR = genmHinSyuBnr.Rent_TukigimeKirikae Then
@@ -210,7 +210,7 @@ Partial Public Class FRM_D11_001
                         End With
 
                         '追加請求分の出来事もセット
-                        With .Fld(eBodyFld.OuTouYmd)
+                        With .Fld(fldId.OutouYmd_addOffYmd)
                             If PI_Bd(i).HIN_SYU_BNR = genmHinSyuBnr.Rent_TukigimeKirikae Then
                                 Dim sHenkyakuBi As String = FK23Uri.Calc_OutouYmd_addOffYmd(PI_Bd(i).Syukka_OFF_YMD, m_UriOld.JyuStartYmd)
                                 SpdComm.SetCellValue_Date(spd1_Main, ii + .Dan, .Retu, sHenkyakuBi)
@@ -225,13 +225,13 @@ Partial Public Class FRM_D11_001
                         'GRI-D12-JPカスタマイズ 20170626
 
                         '消費税額(通常)をスプレッドにセットします
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.ZEI).Dan, .Fld(eBodyFld.ZEI).Retu, PI_Bd(i).ZEI)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GYO_ZEI).Dan, .Fld(fldId.GYO_ZEI).Retu, PI_Bd(i).ZEI)
 
                         '消費税額(基本料金)をスプレッドにセットします
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.KihonZei).Dan, .Fld(eBodyFld.KihonZei).Retu, PI_Bd(i).KihonLine.ZEI)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIHON_GYO_ZEI).Dan, .Fld(fldId.KIHON_GYO_ZEI).Retu, PI_Bd(i).KihonLine.ZEI)
 
                         '消費税額(保証料)をスプレッドにセットします
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(eBodyFld.HosyoZei).Dan, .Fld(eBodyFld.HosyoZei).Retu, PI_Bd(i).HosyoLine.ZEI)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.HOSYO_GYO_ZEI).Dan, .Fld(fldId.HOSYO_GYO_ZEI).Retu, PI_Bd(i).HosyoLine.ZEI)
 
                     End If
 
@@ -346,11 +346,11 @@ Partial Public Class FRM_D11_001
                             OrElse m_UriNew.DEN_NO = 999999999 _
                             OrElse (PI_Bd(i).RENTAL_FL = 1 And PI_Bd(i).RENT_MEIS_TYPE = genmRentMeisType.Mihen) _
                             OrElse (PI_Bd(i).RENTAL_FL = 1 And PI_Bd(i).RENT_MEIS_TYPE = genmRentMeisType.Henzumi) Then
-                            spd1_Main.Cells(ii + .Fld(eBodyFld.C_MEI).Dan, .Fld(eBodyFld.C_MEI).Retu).Locked = True
-                            SpdComm.SetCellState_Editable(spd1_Main, ii + .Fld(eBodyFld.C_MEI).Dan, .Fld(eBodyFld.C_MEI).Retu, (False))
+                            spd1_Main.Cells(ii + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                            SpdComm.SetCellState_Editable(spd1_Main, ii + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, (False))
                         Else
-                            spd1_Main.Cells(ii + .Fld(eBodyFld.C_MEI).Dan, .Fld(eBodyFld.C_MEI).Retu).Locked = False
-                            SpdComm.SetCellState_Editable(spd1_Main, ii + .Fld(eBodyFld.C_MEI).Dan, .Fld(eBodyFld.C_MEI).Retu, (True))
+                            spd1_Main.Cells(ii + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                            SpdComm.SetCellState_Editable(spd1_Main, ii + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, (True))
                         End If
                     End With
 
@@ -410,8 +410,8 @@ Partial Public Class FRM_D11_001
 
                 ' The cursor goes to the DENKU_RM field of the first record. Its sheet row is just
                 ' that field's Dan offset, because record 0 starts at row 0.
-                m_curRow = 0 + m_SpdInfo.Fld(eBodyFld.DENKU_RM).Dan
-                m_curCol = m_SpdInfo.Fld(eBodyFld.DENKU_RM).Retu
+                m_curRow = 0 + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                m_curCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
 
                 With spd1
                     .ActiveSheet.SetActiveCell(m_curRow, m_curCol)

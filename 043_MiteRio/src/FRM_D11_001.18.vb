@@ -51,7 +51,7 @@ Partial Public Class FRM_D11_001
             ' Fields of typUriBd not assigned below keep the values set by Initialize.
             Dim typUriBd As New CLS_D11_Uri.gtypUriBd : typUriBd.Initialize()
 
-            With m_SpdInfo.Fld(A02.SpdFld.HIDE_IDX)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 ' The line's HIDE_IDX cell holds its index into m_SpdHideFldLst. Every other cell
                 ' of the line sits at PI_FirstRow plus the field's Dan offset, in column Retu.
                 WK_Row = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -64,46 +64,46 @@ Partial Public Class FRM_D11_001
                 ' The index found here selects the sign factors used for the quantity and every
                 ' unit price below.
                 WK_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WK_DenkuCD)
-                WK_JmeiCD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.JMEI_CD).Dan, .Fld(A02.SpdFld.JMEI_CD).Retu)
-                WK_Su = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.SU).Dan, .Fld(A02.SpdFld.SU).Retu)
+                WK_JmeiCD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                WK_Su = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 WK_HinsyuCD = typSpdHide.HIN_SYU_CD        '入力されている品種コード
                 WK_HinsyuBNR = typSpdHide.HIN_SYU_BNR      '入力されている品種区分
-                WK_KikanFrom = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIKAN_FROM).Dan, .Fld(A02.SpdFld.KIKAN_FROM).Retu)
-                WK_KikanTo = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIKAN_TO).Dan, .Fld(A02.SpdFld.KIKAN_TO).Retu)
-                WK_TUKISU = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TUKISU).Dan, .Fld(A02.SpdFld.TUKISU).Retu)
-                WK_NISSU = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu)
-                WK_GenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_TNK).Dan, .Fld(A02.SpdFld.GENKA_TNK).Retu)  '原価単価
-                WK_Tanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TANKA).Dan, .Fld(A02.SpdFld.TANKA).Retu)
-                WK_KihonGenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu)
-                WK_KihonTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu)
-                WK_HosyoGenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu)
-                WK_HosyoTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu)
+                WK_KikanFrom = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
+                WK_KikanTo = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
+                WK_TUKISU = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                WK_NISSU = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                WK_GenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)  '原価単価
+                WK_Tanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                WK_KihonGenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
+                WK_KihonTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
+                WK_HosyoGenTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu)
+                WK_HosyoTanka = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu)
 
-                WK_HosyoFrom = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_FROM).Dan, .Fld(A02.SpdFld.HOSYO_FROM).Retu)
-                WK_HosyoTo = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TO).Dan, .Fld(A02.SpdFld.HOSYO_TO).Retu)
-                WK_KirikaeYmd = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIRIKAE_YMD).Dan, .Fld(A02.SpdFld.KIRIKAE_YMD).Retu)
-                WK_OutouYmd = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.OUTOU_YMD).Dan, .Fld(A02.SpdFld.OUTOU_YMD).Retu)
+                WK_HosyoFrom = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIKAN_FROM).Dan, .Fld(fldId.HOSYO_KIKAN_FROM).Retu)
+                WK_HosyoTo = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIKAN_TO).Dan, .Fld(fldId.HOSYO_KIKAN_TO).Retu)
+                WK_KirikaeYmd = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KirikaeYmd_addOffYmd).Dan, .Fld(fldId.KirikaeYmd_addOffYmd).Retu)
+                WK_OutouYmd = GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.OutouYmd_addOffYmd).Dan, .Fld(fldId.OutouYmd_addOffYmd).Retu)
 
                 ' Signs follow the category, whatever the user typed: the absolute value is
                 ' multiplied by SUR_FUGO. A quantity of -3 under a SUR_FUGO of 1 becomes 3, and 5
                 ' under a SUR_FUGO of -1 becomes -5. This runs before the Select, so any branch
                 ' that keeps a value keeps the signed one.
                 WK_Su = Math.Abs(WK_Su) * m_Denku(WK_DenkuIdx).SUR_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.SU).Dan, .Fld(A02.SpdFld.SU).Retu, WK_Su, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WK_Su, False)
                 ' Every unit price takes TANKA_FUGO: cost and sale, main, base and guarantee. A
                 ' unit price of 1200 under a TANKA_FUGO of -1 becomes -1200.
                 WK_GenTanka = Math.Abs(WK_GenTanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_TNK).Dan, .Fld(A02.SpdFld.GENKA_TNK).Retu, WK_GenTanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WK_GenTanka, False)
                 WK_Tanka = Math.Abs(WK_Tanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TANKA).Dan, .Fld(A02.SpdFld.TANKA).Retu, WK_Tanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WK_Tanka, False)
                 WK_KihonGenTanka = Math.Abs(WK_KihonGenTanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu, WK_KihonGenTanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WK_KihonGenTanka, False)
                 WK_KihonTanka = Math.Abs(WK_KihonTanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu, WK_KihonTanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WK_KihonTanka, False)
                 WK_HosyoGenTanka = Math.Abs(WK_HosyoGenTanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu, WK_HosyoGenTanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, WK_HosyoGenTanka, False)
                 WK_HosyoTanka = Math.Abs(WK_HosyoTanka) * m_Denku(WK_DenkuIdx).TANKA_FUGO
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
 
                 ' Fields are cleared only when JMEI_SEQ is 0. For any other value the line keeps
                 ' its contents, and only the sign correction above applies.
@@ -118,8 +118,8 @@ Partial Public Class FRM_D11_001
                             ' and name cells. No amount field is reset before the recalculation.
                             If WK_JmeiCD = "" Then
                                 '品目未入力の場合
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_SRC_CD).Dan, .Fld(A02.SpdFld.POPUP_SRC_CD).Retu, "", False)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_JMEI_NM).Dan, .Fld(A02.SpdFld.POPUP_JMEI_NM).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
                             Else
                                 ' A kind class of 101 or more is replaced by kind "001", and the
                                 ' class is reloaded from that master row. The class used in the
@@ -131,7 +131,7 @@ Partial Public Class FRM_D11_001
                                     typSpdHide.HIN_SYU_CD = WK_HinsyuCD
                                     WK_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WK_HinsyuCD, 0)
                                     '品種再表示
-                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HIN_SYU_RM).Dan, .Fld(A02.SpdFld.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
+                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
                                     ' The local class is updated along with the hidden one.
                                     ' typUriBd takes its class from typSpdHide, while the base and
                                     ' guarantee calculations take it from WK_HinsyuBNR, so both
@@ -143,8 +143,8 @@ Partial Public Class FRM_D11_001
                                 End If
 
                                 WK_NISSU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu, WK_NISSU, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NOBE_NISSU).Dan, .Fld(A02.SpdFld.NOBE_NISSU).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WK_NISSU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
                             End If
 
                         ' Beyond what 510/520 resets, these also clear HAIT_KBN_CD, the off dates
@@ -155,42 +155,42 @@ Partial Public Class FRM_D11_001
 
                             If WK_JmeiCD = "" Then
                                 '品目未入力の場合
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_SRC_CD).Dan, .Fld(A02.SpdFld.POPUP_SRC_CD).Retu, "", False)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_JMEI_NM).Dan, .Fld(A02.SpdFld.POPUP_JMEI_NM).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
                             Else
                                 If WK_HinsyuBNR >= 101 Then  '優待品種区分
                                     WK_HinsyuCD = "001"
                                     typSpdHide.HIN_SYU_CD = WK_HinsyuCD
                                     WK_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WK_HinsyuCD, 0)
                                     '品種再表示
-                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HIN_SYU_RM).Dan, .Fld(A02.SpdFld.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
+                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
                                     WK_HinsyuBNR = m_Hinsyu(WK_HinsyuIdx).HIN_SYU_BNR
                                     '品種区分
                                     typSpdHide.HIN_SYU_BNR = WK_HinsyuBNR
 
                                 End If
                                 typSpdHide.HAIT_KBN_CD = ""
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HAIT_KBN_CD).Dan, .Fld(A02.SpdFld.HAIT_KBN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 typSpdHide.OFF_YMD = ""
                                 ' OFF_YMD_Lst is rebuilt from the emptied string so that the list
                                 ' and OFF_YMD stay in step.
                                 typSpdHide.OFF_YMD_Lst = Com06_StrToList(typSpdHide.OFF_YMD, " ")    'オフ要除外日付
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.OFF_YMD).Dan, .Fld(A02.SpdFld.OFF_YMD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, "", False)
 
                                 WK_TUKISU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TUKISU).Dan, .Fld(A02.SpdFld.TUKISU).Retu, WK_TUKISU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WK_TUKISU, False)
                                 WK_NISSU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu, WK_NISSU, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NOBE_NISSU).Dan, .Fld(A02.SpdFld.NOBE_NISSU).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WK_NISSU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
 
                                 ' The base cost unit price is rewritten with its sign-corrected
                                 ' value and kept, while the base cost amount is set to 0. When the
                                 ' base amount step below runs, it works from this kept price.
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu, WK_KihonGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_KIN).Dan, .Fld(A02.SpdFld.KIHON_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WK_KihonGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                                 WK_KihonTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu, WK_KihonTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_KIN).Dan, .Fld(A02.SpdFld.KIHON_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WK_KihonTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                                 ' Hidden tax values are zeroed together with the amounts, so the
                                 ' hidden record matches the cleared cells.
@@ -200,17 +200,17 @@ Partial Public Class FRM_D11_001
                                 typSpdHide.KIHON_GEN_ZEI = 0
 
                                 WK_HosyoGenTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu, WK_HosyoGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, WK_HosyoGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, 0, False)
                                 WK_HosyoTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_KIN).Dan, .Fld(A02.SpdFld.HOSYO_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, 0, False)
                                 typSpdHide.HOSYO_ZEIOFF = 0
                                 typSpdHide.HOSYO_ZEI = 0
                                 typSpdHide.HOSYO_GEN_ZEIOFF = 0     '消費税計上区分(保証料)
                                 typSpdHide.HOSYO_GEN_ZEI = 0        '消費税計上区分(保証料)
                                 typSpdHide.HOSYO_KAZEI_CD = ""      '課税区分(保証料)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Dan, .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, "", False)
                             End If
 
 
@@ -220,44 +220,44 @@ Partial Public Class FRM_D11_001
 
                             If WK_JmeiCD = "" Then
                                 '品目未入力の場合
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_SRC_CD).Dan, .Fld(A02.SpdFld.POPUP_SRC_CD).Retu, "", False)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_JMEI_NM).Dan, .Fld(A02.SpdFld.POPUP_JMEI_NM).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
                             Else
                                 If WK_HinsyuBNR >= 101 Then  '優待品種区分
                                     WK_HinsyuCD = "001"
                                     typSpdHide.HIN_SYU_CD = WK_HinsyuCD
                                     WK_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WK_HinsyuCD, 0)
                                     '品種再表示
-                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HIN_SYU_RM).Dan, .Fld(A02.SpdFld.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
+                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
                                     WK_HinsyuBNR = m_Hinsyu(WK_HinsyuIdx).HIN_SYU_BNR
                                     '品種区分
                                     typSpdHide.HIN_SYU_BNR = WK_HinsyuBNR
 
                                 End If
                                 typSpdHide.HAIT_KBN_CD = ""
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HAIT_KBN_CD).Dan, .Fld(A02.SpdFld.HAIT_KBN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 typSpdHide.OFF_YMD = ""
                                 typSpdHide.OFF_YMD_Lst = Com06_StrToList(typSpdHide.OFF_YMD, " ")    'オフ要除外日付
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.OFF_YMD).Dan, .Fld(A02.SpdFld.OFF_YMD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, "", False)
 
                                 WK_TUKISU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TUKISU).Dan, .Fld(A02.SpdFld.TUKISU).Retu, WK_TUKISU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WK_TUKISU, False)
                                 WK_NISSU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu, WK_NISSU, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NOBE_NISSU).Dan, .Fld(A02.SpdFld.NOBE_NISSU).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WK_NISSU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
 
                                 WK_GenTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_TNK).Dan, .Fld(A02.SpdFld.GENKA_TNK).Retu, WK_GenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_KIN).Dan, .Fld(A02.SpdFld.GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WK_GenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
 
                                 typSpdHide.GEN_ZEIOFF = 0
                                 typSpdHide.GEN_ZEI = 0
 
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu, WK_KihonGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_KIN).Dan, .Fld(A02.SpdFld.KIHON_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WK_KihonGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                                 WK_KihonTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu, WK_KihonTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_KIN).Dan, .Fld(A02.SpdFld.KIHON_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WK_KihonTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                                 typSpdHide.KIHON_ZEIOFF = 0
                                 typSpdHide.KIHON_ZEI = 0
@@ -265,17 +265,17 @@ Partial Public Class FRM_D11_001
                                 typSpdHide.KIHON_GEN_ZEI = 0
 
                                 WK_HosyoGenTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu, WK_HosyoGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, WK_HosyoGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, 0, False)
                                 WK_HosyoTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_KIN).Dan, .Fld(A02.SpdFld.HOSYO_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, 0, False)
                                 typSpdHide.HOSYO_ZEIOFF = 0
                                 typSpdHide.HOSYO_ZEI = 0
                                 typSpdHide.HOSYO_GEN_ZEIOFF = 0     '消費税計上区分(保証料)
                                 typSpdHide.HOSYO_GEN_ZEI = 0        '消費税計上区分(保証料)
                                 typSpdHide.HOSYO_KAZEI_CD = ""      '課税区分(保証料)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Dan, .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, "", False)
                             End If
                         ' Same as 512/522, plus the base cost unit price is cleared. The warehouse
                         ' code is also cleared when warehouses are in use.
@@ -283,15 +283,15 @@ Partial Public Class FRM_D11_001
 
                             If WK_JmeiCD = "" Then
                                 '品目未入力の場合
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_SRC_CD).Dan, .Fld(A02.SpdFld.POPUP_SRC_CD).Retu, "", False)
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_JMEI_NM).Dan, .Fld(A02.SpdFld.POPUP_JMEI_NM).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
                             Else
                                 If WK_HinsyuBNR >= 101 Then  '優待品種区分
                                     WK_HinsyuCD = "001"
                                     typSpdHide.HIN_SYU_CD = WK_HinsyuCD
                                     WK_HinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WK_HinsyuCD, 0)
                                     '品種再表示
-                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HIN_SYU_RM).Dan, .Fld(A02.SpdFld.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
+                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_RM, False)
                                     WK_HinsyuBNR = m_Hinsyu(WK_HinsyuIdx).HIN_SYU_BNR
                                     '品種区分
                                     typSpdHide.HIN_SYU_BNR = WK_HinsyuBNR
@@ -303,34 +303,34 @@ Partial Public Class FRM_D11_001
                                 If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                     '倉庫を使うの場合
                                     typSpdHide.SOUKO_CD = ""        '倉庫コード
-                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_SOUKO_CD).Dan, .Fld(A02.SpdFld.HR_SOUKO_CD).Retu, "", False)
+                                    SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
                                 End If
 
                                 typSpdHide.HAIT_KBN_CD = ""
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HAIT_KBN_CD).Dan, .Fld(A02.SpdFld.HAIT_KBN_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 typSpdHide.OFF_YMD = ""
                                 typSpdHide.OFF_YMD_Lst = Com06_StrToList(typSpdHide.OFF_YMD, " ")    'オフ要除外日付
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.OFF_YMD).Dan, .Fld(A02.SpdFld.OFF_YMD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, "", False)
 
                                 WK_TUKISU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TUKISU).Dan, .Fld(A02.SpdFld.TUKISU).Retu, WK_TUKISU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WK_TUKISU, False)
                                 WK_NISSU = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu, WK_NISSU, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NOBE_NISSU).Dan, .Fld(A02.SpdFld.NOBE_NISSU).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WK_NISSU, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
 
                                 WK_GenTanka = 0      '「原価単価」をクリア
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_TNK).Dan, .Fld(A02.SpdFld.GENKA_TNK).Retu, WK_GenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_KIN).Dan, .Fld(A02.SpdFld.GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WK_GenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
 
                                 typSpdHide.GEN_ZEIOFF = 0
                                 typSpdHide.GEN_ZEI = 0
 
                                 WK_KihonGenTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu, WK_KihonGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_KIN).Dan, .Fld(A02.SpdFld.KIHON_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WK_KihonGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                                 WK_KihonTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu, WK_KihonTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_KIN).Dan, .Fld(A02.SpdFld.KIHON_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WK_KihonTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                                 typSpdHide.KIHON_ZEIOFF = 0
                                 typSpdHide.KIHON_ZEI = 0
@@ -338,11 +338,11 @@ Partial Public Class FRM_D11_001
                                 typSpdHide.KIHON_GEN_ZEI = 0
 
                                 WK_HosyoGenTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu, WK_HosyoGenTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, WK_HosyoGenTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, 0, False)
                                 WK_HosyoTanka = 0
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
-                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_KIN).Dan, .Fld(A02.SpdFld.HOSYO_KIN).Retu, 0, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
+                                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, 0, False)
 
                                 typSpdHide.HOSYO_ZEIOFF = 0
                                 typSpdHide.HOSYO_ZEI = 0
@@ -350,32 +350,32 @@ Partial Public Class FRM_D11_001
                                 typSpdHide.HOSYO_GEN_ZEI = 0        '消費税計上区分(保証料)
                                 typSpdHide.HOSYO_KAZEI_CD = ""      '課税区分(保証料)
 
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Dan, .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, "", False)
                             End If
                         ' Any other category, 590 included, wipes the line: item, quantity, unit,
                         ' kind, every price and amount, tax codes, supplier and the hidden item
                         ' master values. Period, guarantee, switch and due dates are left
                         ' untouched.
                         Case Else
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.JMEI_CD).Dan, .Fld(A02.SpdFld.JMEI_CD).Retu, "", False)
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_SRC_CD).Dan, .Fld(A02.SpdFld.POPUP_SRC_CD).Retu, "", False)
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.POPUP_JMEI_NM).Dan, .Fld(A02.SpdFld.POPUP_JMEI_NM).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
 
                             If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 '倉庫を使うの場合
                                 typSpdHide.SOUKO_CD = ""        '倉庫コード
-                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_SOUKO_CD).Dan, .Fld(A02.SpdFld.HR_SOUKO_CD).Retu, "", False)
+                                SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
                             End If
 
                             ' WK_Su is zeroed as well, so the calculation below runs on a quantity
                             ' of 0.
                             WK_Su = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.SU).Dan, .Fld(A02.SpdFld.SU).Retu, WK_Su, False)
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TANI_NM).Dan, .Fld(A02.SpdFld.TANI_NM).Retu, "", False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WK_Su, False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, "", False)
 
                             WK_HinsyuCD = ""        '品種CD
                             typSpdHide.HIN_SYU_CD = WK_HinsyuCD
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HIN_SYU_RM).Dan, .Fld(A02.SpdFld.HIN_SYU_RM).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, "", False)
                             ' The kind class is set to Hanbai rather than left blank, so the
                             ' calculations below still receive a defined class when no kind code
                             ' remains.
@@ -384,37 +384,37 @@ Partial Public Class FRM_D11_001
 
 
                             typSpdHide.HAIT_KBN_CD = ""
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HAIT_KBN_CD).Dan, .Fld(A02.SpdFld.HAIT_KBN_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                             typSpdHide.OFF_YMD = ""
                             typSpdHide.OFF_YMD_Lst = Com06_StrToList(typSpdHide.OFF_YMD, " ")    'オフ要除外日付
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.OFF_YMD).Dan, .Fld(A02.SpdFld.OFF_YMD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, "", False)
 
                             WK_TUKISU = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TUKISU).Dan, .Fld(A02.SpdFld.TUKISU).Retu, WK_TUKISU, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WK_TUKISU, False)
                             WK_NISSU = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NISSU).Dan, .Fld(A02.SpdFld.NISSU).Retu, WK_NISSU, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.NOBE_NISSU).Dan, .Fld(A02.SpdFld.NOBE_NISSU).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WK_NISSU, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
 
                             WK_GenTanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_TNK).Dan, .Fld(A02.SpdFld.GENKA_TNK).Retu, WK_GenTanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_KIN).Dan, .Fld(A02.SpdFld.GENKA_KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WK_GenTanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
 
                             typSpdHide.GEN_ZEIOFF = 0
                             typSpdHide.GEN_ZEI = 0
 
                             WK_Tanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.TANKA).Dan, .Fld(A02.SpdFld.TANKA).Retu, WK_Tanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIN).Dan, .Fld(A02.SpdFld.KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WK_Tanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
 
                             typSpdHide.ZEIOFF = 0
                             typSpdHide.ZEI = 0
 
                             WK_KihonGenTanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_TNK).Dan, .Fld(A02.SpdFld.KIHON_GENKA_TNK).Retu, WK_KihonGenTanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_KIN).Dan, .Fld(A02.SpdFld.KIHON_GENKA_KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WK_KihonGenTanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                             WK_KihonTanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_TANKA).Dan, .Fld(A02.SpdFld.KIHON_TANKA).Retu, WK_KihonTanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_KIN).Dan, .Fld(A02.SpdFld.KIHON_KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WK_KihonTanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                             typSpdHide.KIHON_ZEIOFF = 0
                             typSpdHide.KIHON_ZEI = 0
@@ -422,11 +422,11 @@ Partial Public Class FRM_D11_001
                             typSpdHide.KIHON_GEN_ZEI = 0
 
                             WK_HosyoGenTanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_TNK).Retu, WK_HosyoGenTanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, WK_HosyoGenTanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, 0, False)
                             WK_HosyoTanka = 0
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_TANKA).Dan, .Fld(A02.SpdFld.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
-                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_KIN).Dan, .Fld(A02.SpdFld.HOSYO_KIN).Retu, 0, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, WK_HosyoTanka, False)
+                            SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, 0, False)
 
                             typSpdHide.HOSYO_ZEIOFF = 0
                             typSpdHide.HOSYO_ZEI = 0
@@ -434,11 +434,11 @@ Partial Public Class FRM_D11_001
                             typSpdHide.HOSYO_GEN_ZEI = 0        '消費税計上区分(保証料)
 
                             typSpdHide.SIRSK_CD = ""
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.SIRSK_CD).Dan, .Fld(A02.SpdFld.SIRSK_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "", False)
                             typSpdHide.KAZEI_CD = ""
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KAZEI_CD).Dan, .Fld(A02.SpdFld.KAZEI_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, "", False)
                             typSpdHide.HOSYO_KAZEI_CD = ""      '課税区分(保証料)
-                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Dan, .Fld(A02.SpdFld.HR_HOSYO_KAZEI_CD).Retu, "", False)
+                            SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, "", False)
                             typSpdHide.ZEIRIT = 0
                             typSpdHide.HOSYO_ZEIRIT = 0
 
@@ -503,14 +503,14 @@ Partial Public Class FRM_D11_001
                 WK_Kin = typUriBd.KIN
 
                 '計算結果金額を、グリッドにセット
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIN).Dan, .Fld(A02.SpdFld.KIN).Retu, WK_Kin, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WK_Kin, False)
                 '再計算不許可
                 SpdInput_On_Kin(PI_FirstRow, False)
 
                 FK23Uri.AutoCalc_Genka(m_UriOld, typUriBd, "エラー表示する")
                 WK_GenkaKin = typUriBd.GENKA
                 '計算結果原価金額を、グリッドにセット
-                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.GENKA_KIN).Dan, .Fld(A02.SpdFld.GENKA_KIN).Retu, WK_GenkaKin, False)
+                SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WK_GenkaKin, False)
                 '再計算不許可
                 SpdInput_On_Genka(PI_FirstRow, False)
 
@@ -530,7 +530,7 @@ Partial Public Class FRM_D11_001
                     ' The base cost amount is rounded with the fixed UpDown setting, while the
                     ' base sales amount below uses the customer's KNG_HSU_FL. This block runs only
                     ' when m_UriNew.KEIZOKU_FL is 0.
-                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_GENKA_KIN).Dan, .Fld(A02.SpdFld.KIHON_GENKA_KIN).Retu, WK_KihonGenkaKin, False)
+                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, WK_KihonGenkaKin, False)
                     SpdInput_On_KihonGenka(PI_FirstRow, False)
 
                     '-----------------------------------------------------------
@@ -545,7 +545,7 @@ Partial Public Class FRM_D11_001
                                             WK_KihonKin)
 
                     '計算結果を、グリッドにセット
-                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.KIHON_KIN).Dan, .Fld(A02.SpdFld.KIHON_KIN).Retu, WK_KihonKin, False)
+                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, WK_KihonKin, False)
                     '再計算不許可
                     SpdInput_On_KihonKin(PI_FirstRow, False)
 
@@ -577,7 +577,7 @@ Partial Public Class FRM_D11_001
                                       WK_HosyoGenkaKin)
 
                     '計算結果を、グリッドにセット
-                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Dan, .Fld(A02.SpdFld.HOSYO_GENKA_KIN).Retu, WK_HosyoGenkaKin, False)
+                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, WK_HosyoGenkaKin, False)
                     '再計算不許可
                     SpdInput_On_HosyoGenka(PI_FirstRow, False)
                     '-----------------------------------------------------------
@@ -593,7 +593,7 @@ Partial Public Class FRM_D11_001
                                             WK_HosyoKin)
 
                     '計算結果を、グリッドにセット
-                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(A02.SpdFld.HOSYO_KIN).Dan, .Fld(A02.SpdFld.HOSYO_KIN).Retu, WK_HosyoKin, False)
+                    SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, WK_HosyoKin, False)
                     '再計算不許可
                     SpdInput_On_HosyoKin(PI_FirstRow, False)
 
@@ -613,7 +613,7 @@ Partial Public Class FRM_D11_001
                     '削除可能にする
                     If m_GamenKyoka.RowDel Then
                         '1列目のロック解除
-                        With m_SpdInfo.Fld(A02.SpdFld.ROWCTRL)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             ' The row control cell is unlocked only with delete permission.
                             ' Without it, the cell keeps its lock even after a new line is added
                             ' below.

@@ -53,10 +53,6 @@ Partial Public Class FRM_D11_001
 
     Private m_grpHdHeight As Integer = 0            ' 納品情報(ファンクションボタン下) 詳細モード時の高さ
 
-    Private Structure typSpdHideFld
-        Dim Col As Integer
-        Dim Status As Boolean
-    End Structure
     ''' <summary> チェック状況で項目を隠す制御前準備データを控えるためのリスト</summary>
     ''' <remarks></remarks>
     Private m_SpdHideFldLst As List(Of typSpdHideFld) = New List(Of typSpdHideFld)
@@ -68,8 +64,6 @@ Partial Public Class FRM_D11_001
     Private m_sKnskInitJigyouCd As String = ""
     ''' <summary>初期表示処理で得られた現在の回収条件を保持します(FlagにMode.Add_1を含む場合にのみ有効)</summary>
     Private m_sKaisyuCd As String = ""
-    ''' <summary>一括伝票登録ボタンを押下した状態で初期処理がされた場合に、一括伝票入力ウィンドウのインスタンスを格納します</summary>
-    Private m_DenpyoIkkatuForm As FRM_D14_001
     ''' <summary>一括伝票入力から呼ばれているかを判定するフラグ</summary>
     Private m_blnIkkatuDenpyo As Boolean = False
 

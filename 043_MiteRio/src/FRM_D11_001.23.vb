@@ -33,26 +33,26 @@ Partial Public Class FRM_D11_001
 
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             ' The Mark cell holds an index into m_SpdHideFldLst, not a grid row. A missing or
             ' stale index throws here and the row is left unchanged apart from the error message.
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             '表示項目
             WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(SurSuu).Dan, m_SpdInfo.Fld(SurSuu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_TukiSu = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(TukiSu).Dan, m_SpdInfo.Fld(TukiSu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
             WW_NisSu = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(NisSu).Dan, m_SpdInfo.Fld(NisSu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu)
 
             WW_KikanFrom = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_F).Dan, m_SpdInfo.Fld(DATE_KIKAN_F).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
             WW_KikanTo = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_T).Dan, m_SpdInfo.Fld(DATE_KIKAN_T).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
 
             WW_GenTanka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                     PI_FirstRow + m_SpdInfo.Fld(GenTanka).Dan, m_SpdInfo.Fld(GenTanka).Retu)
+                                                     PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
             WW_Genka = 0
 
             '売上構造体
@@ -75,7 +75,7 @@ Partial Public Class FRM_D11_001
             ' False is passed as the last argument here, unlike the other cell writes, which pass
             ' a flag variable.
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                                         PI_FirstRow + m_SpdInfo.Fld(GeniConperXSur).Dan, m_SpdInfo.Fld(GeniConperXSur).Retu,
+                                         PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu,
                                          WW_Genka, False)
 
             ' The cost must be written to its cell first, because SpdInput_On_Genka reads it back
@@ -123,30 +123,30 @@ Partial Public Class FRM_D11_001
 
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             '表示項目
             WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(SurSuu).Dan, m_SpdInfo.Fld(SurSuu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_TukiSu = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(TukiSu).Dan, m_SpdInfo.Fld(TukiSu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
             WW_NisSu = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(NisSu).Dan, m_SpdInfo.Fld(NisSu).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu)
 
             WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                    PI_FirstRow + m_SpdInfo.Fld(TANKA).Dan, m_SpdInfo.Fld(TANKA).Retu)
+                                                    PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
 
             WW_KikanFrom = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_F).Dan, m_SpdInfo.Fld(DATE_KIKAN_F).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
             WW_KikanTo = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_T).Dan, m_SpdInfo.Fld(DATE_KIKAN_T).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
             ' The two adjusted dates are copied into WW_Uri only for the amount calculation; the
             ' cost calculation in SpdInput_On_GenTanka does not set them.
             WW_KirikaeYmd_addOffYmd = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(KirikaeYmd_addOffYmd).Dan, m_SpdInfo.Fld(KirikaeYmd_addOffYmd).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KirikaeYmd_addOffYmd).Dan, m_SpdInfo.Fld(fldId.KirikaeYmd_addOffYmd).Retu)
             WW_OutouYmd_addOffYmd = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(OutouYmd_addOffYmd).Dan, m_SpdInfo.Fld(OutouYmd_addOffYmd).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.OutouYmd_addOffYmd).Dan, m_SpdInfo.Fld(fldId.OutouYmd_addOffYmd).Retu)
 
             WW_Kin = 0
 
@@ -170,7 +170,7 @@ Partial Public Class FRM_D11_001
 
             '不足分は強制設定
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                                        PI_FirstRow + m_SpdInfo.Fld(Kin).Dan, m_SpdInfo.Fld(Kin).Retu,
+                                        PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu,
                                         WW_Kin, WW_Flg)
 
             If WW_Flg Then
@@ -207,11 +207,11 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             WW_Genka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                    PI_FirstRow + m_SpdInfo.Fld(GeniConperXSur).Dan, m_SpdInfo.Fld(GeniConperXSur).Retu)
+                                                    PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)
 
             '消費税再計算 
             FK23Uri.AutoCalc_LineZei(WW_Genka, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL,
@@ -226,7 +226,7 @@ Partial Public Class FRM_D11_001
                                  FKDef.genmKngHsuFl.UpDown, WW_GenkaHosyoKin)
                 '不足分は強制設定
                 SpdComm.SetCellValue_Decimal(spd1_Main,
-                                             PI_FirstRow + m_SpdInfo.Fld(HosyoGeniConperXSur).Dan, m_SpdInfo.Fld(HosyoGeniConperXSur).Retu,
+                                             PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_GENKA).Retu,
                                              WW_GenkaHosyoKin, WW_Flg)
                 If WW_Flg Then
                     ' False is passed so the nested handler skips RefreshTotal. Totals are then
@@ -268,11 +268,11 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             WW_Kin = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Kin).Dan, m_SpdInfo.Fld(Kin).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
 
             '消費税再計算 
             FK23Uri.AutoCalc_LineZei(WW_Kin, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL,
@@ -284,7 +284,7 @@ Partial Public Class FRM_D11_001
             ' modes the recomputed tax lives only in m_SpdHideFldLst.
             If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto Then
                 SpdComm.SetCellValue_Decimal(spd1_Main,
-                                             PI_FirstRow + m_SpdInfo.Fld(SyouhiZeiGaku).Dan, m_SpdInfo.Fld(SyouhiZeiGaku).Retu,
+                                             PI_FirstRow + m_SpdInfo.Fld(fldId.GYO_ZEI).Dan, m_SpdInfo.Fld(fldId.GYO_ZEI).Retu,
                                              m_SpdHideFldLst(WW_Idx).ZEI, WW_Flg)
             End If
 
@@ -337,13 +337,13 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             WW_Su = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(SurSuu).Dan, m_SpdInfo.Fld(SurSuu).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_GenTanka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                       PI_FirstRow + m_SpdInfo.Fld(KihonGenTanka).Dan, m_SpdInfo.Fld(KihonGenTanka).Retu)
+                                                       PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
             WW_Genka = 0
 
             '基本原価自動計算
@@ -351,7 +351,7 @@ Partial Public Class FRM_D11_001
 
             '不足分は強制設定
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                                         PI_FirstRow + m_SpdInfo.Fld(KihonGeniConperXSur).Dan, m_SpdInfo.Fld(KihonGeniConperXSur).Retu,
+                                         PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu,
                                          WW_Genka, WW_GenkaNo)
             '計算結果あり
             If WW_GenkaNo Then
@@ -388,13 +388,13 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             WW_Su = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                PI_FirstRow + m_SpdInfo.Fld(SurSuu).Dan, m_SpdInfo.Fld(SurSuu).Retu)
+                                                PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(KihonTanka).Dan, m_SpdInfo.Fld(KihonTanka).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
             WW_Kin = 0
 
             '基本金額自動計算
@@ -402,7 +402,7 @@ Partial Public Class FRM_D11_001
 
             '不足分は強制設定
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                                         PI_FirstRow + m_SpdInfo.Fld(KihonKin).Dan, m_SpdInfo.Fld(KihonKin).Retu,
+                                         PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu,
                                          WW_Kin, WW_KinNo)
             '計算結果あり
             If WW_KinNo Then
@@ -435,12 +435,12 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             Dim m_KihonGenka As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                    PI_FirstRow + m_SpdInfo.Fld(KihonGeniConperXSur).Dan,
-                                                    m_SpdInfo.Fld(KihonGeniConperXSur).Retu)
+                                                    PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan,
+                                                    m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu)
 
             '消費税計算 
             FK23Uri.AutoCalc_LineZei(m_KihonGenka, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL,
@@ -478,12 +478,12 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             Dim m_KihonKin As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                     PI_FirstRow + m_SpdInfo.Fld(KihonKin).Dan,
-                                                     m_SpdInfo.Fld(KihonKin).Retu)
+                                                     PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan,
+                                                     m_SpdInfo.Fld(fldId.KIHON_KIN).Retu)
 
             '消費税計算 
             FK23Uri.AutoCalc_LineZei(m_KihonKin, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL,
@@ -496,7 +496,7 @@ Partial Public Class FRM_D11_001
             ' modes it stays in the hidden list.
             If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto Then
                 SpdComm.SetCellValue_Decimal(spd1_Main,
-                                             PI_FirstRow + m_SpdInfo.Fld(KihonSyouhiZeiGaku).Dan, m_SpdInfo.Fld(KihonSyouhiZeiGaku).Retu,
+                                             PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Dan, m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Retu,
                                              m_SpdHideFldLst(WW_Idx).KIHON_ZEI, WW_RCal)
             End If
 
@@ -537,19 +537,19 @@ Partial Public Class FRM_D11_001
         Try
             '■非表示退避項目郡
             WW_Idx = SpdComm.GetCellValue_Integer(spd1_Main,
-                                                  PI_FirstRow + m_SpdInfo.Fld(Mark).Dan, m_SpdInfo.Fld(Mark).Retu)
+                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_Hide = m_SpdHideFldLst(WW_Idx)
 
             WW_Su = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(SurSuu).Dan, m_SpdInfo.Fld(SurSuu).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
 
             WW_KikanFrom = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_F).Dan, m_SpdInfo.Fld(DATE_KIKAN_F).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
             WW_KikanTo = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(DATE_KIKAN_T).Dan, m_SpdInfo.Fld(DATE_KIKAN_T).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
 
             WW_HosyoGenTanka = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                                       PI_FirstRow + m_SpdInfo.Fld(HosyoGenTanka).Dan, m_SpdInfo.Fld(HosyoGenTanka).Retu)
+                                                       PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Retu)
 
             ' The guarantee period comes from the fields at index 35 and 37, not from DATE_KIKAN_F
             ' and DATE_KIKAN_T.
@@ -570,7 +570,7 @@ Partial Public Class FRM_D11_001
 
             '不足分は強制設定
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                                         PI_FirstRow + m_SpdInfo.Fld(HosyoGeniConperXSur).Dan, m_SpdInfo.Fld(HosyoGeniConperXSur).Retu,
+                                         PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_GENKA).Retu,
                                          WW_HosyoGenka, WW_HosyoGenkaNo)
             '計算結果あり
             If WW_HosyoGenkaNo Then

@@ -38,28 +38,17 @@ Partial Public Class FRM_D11_001
     Private Sub ZeroClearWhenOverFlow(ByVal PI_FirstRow As Integer)
 
         ' Each cell is addressed as PI_FirstRow plus the field's Dan offset, at column Retu. The
-        ' six total cells are always zeroed. The detail cells are zeroed only when
+        ' cost cells are always zeroed. The quantity and sale cells are zeroed only when
         ' m_bGenkaOnlyEdit is False.
         With m_SpdInfo
             If m_bGenkaOnlyEdit = False Then
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.JssKosu).Dan, .Fld(SpdDef.JssKosu).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.JssKen).Dan, .Fld(SpdDef.JssKen).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.HantyoGs).Dan, .Fld(SpdDef.HantyoGs).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.HntKen).Dan, .Fld(SpdDef.HntKen).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.SuryoKei).Dan, .Fld(SpdDef.SuryoKei).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.TuujyoGs).Dan, .Fld(SpdDef.TuujyoGs).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.TuujyoGm).Dan, .Fld(SpdDef.TuujyoGm).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.UriTanka).Dan, .Fld(SpdDef.UriTanka).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.GenSyohinZk).Dan, .Fld(SpdDef.GenSyohinZk).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.GenJidoriZk).Dan, .Fld(SpdDef.GenJidoriZk).Retu, 0, False)
+                For Each intFld As Integer In New Integer() {fldId.SUR, fldId.TANKA, fldId.KIN, fldId.KIHON_TANKA, fldId.KIHON_KIN, fldId.HOSYO_TANKA, fldId.HOSYO_KIN}
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(intFld).Dan, .Fld(intFld).Retu, 0, False)
+                Next
             End If
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_Suryo).Dan, .Fld(SpdDef.Kei_Suryo).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_Ks).Dan, .Fld(SpdDef.Kei_Ks).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_KsRitu).Dan, .Fld(SpdDef.Kei_KsRitu).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_GsTg).Dan, .Fld(SpdDef.Kei_GsTg).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_GmTg).Dan, .Fld(SpdDef.Kei_GmTg).Retu, 0, False)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDef.Kei_UriTg).Dan, .Fld(SpdDef.Kei_UriTg).Retu, 0, False)
-
+            For Each intFld As Integer In New Integer() {fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA, fldId.HOSYO_GENTANKA, fldId.HOSYO_GENKA}
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(intFld).Dan, .Fld(intFld).Retu, 0, False)
+            Next
         End With
 
     End Sub

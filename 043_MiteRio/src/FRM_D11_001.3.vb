@@ -3,8 +3,6 @@ Imports System.ComponentModel
 Partial Public Class FRM_D11_001
     Inherits FRM_COM01_001
 
-    Private Const C_TOKMST_EXENAME As String = "SeldaFen_M32.exe"
-    Private Const C_GENBAMST_EXENAME As String = "SeldaFen_M33.exe"
 
 
 #Region "フォーカスコントロールイベント"
@@ -171,7 +169,7 @@ Partial Public Class FRM_D11_001
         Const KENSAKU_HANI As FK03Uri.genmFK03UriInitialCond_LogData = FK03Uri.genmFK03UriInitialCond_LogData.OutOfUse
         Const CD_KEIJO As FK03Uri.genmFK03InitialCond_KeijoFl = FK03Uri.genmFK03InitialCond_KeijoFl.Any
 
-        ' The list starts empty and the search dialog fills it. On RtnSuccess, element 0 is read,
+        ' The list starts empty and the search dialog fills it. On 0, element 0 is read,
         ' so the dialog must add at least one entry when it succeeds.
         Dim typUri As List(Of FK03Uri.gtypFK03Uri) = New List(Of FK03Uri.gtypFK03Uri)
         Select Case e.KeyCode
@@ -182,7 +180,7 @@ Partial Public Class FRM_D11_001
                     Dim nRtn As Integer = FK03Uri.ShowSansyo(Me, typUri, CD_KEIJO, , , KENSAKU_HANI)
                     ' Runs whether the search succeeded or was cancelled.
                     Call FK01.FK01_FncToTopGamen(Me.Handle, "")
-                    If nRtn = RtnSuccess Then
+                    If nRtn = 0 Then
                         txtDenNo.Text = typUri(0).DEN_NO
                         ' Clearing Modified stops txtDenNo_Validating from looking the slip up
                         ' again. That handler only queries when Modified is set.
@@ -238,7 +236,7 @@ Partial Public Class FRM_D11_001
                             '参照を明示的にコールし、その後個々のアプリに制御を戻してブロッキングする
                             Dim nRtn As Integer = FK03Uri.ShowSansyo(Me, typUri, CD_KEIJO, , , KENSAKU_HANI)
                             Call FK01.FK01_FncToTopGamen(Me.Handle, "")
-                            If nRtn = RtnSuccess Then
+                            If nRtn = 0 Then
                                 With typUri(0)
                                     txtDenNo.Text = .DEN_NO
                                     txtDenNo.Modified = False
@@ -303,7 +301,7 @@ Partial Public Class FRM_D11_001
                             .OrderBy = "D11.DEN_YMD DESC, D11.DATA_NO DESC"
                         End With
                         nRtn = m_clsUri.GetDenpyoLst(typUri, sErrMsg)
-                        ' Here success is 0, not RtnSuccess. When it is 0, typUri(i) is read, so
+                        ' Here success is 0, not 0. When it is 0, typUri(i) is read, so
                         ' at least one row must come back.
                         If nRtn = 0 Then
                             Dim i As Integer = 0
@@ -405,7 +403,7 @@ Partial Public Class FRM_D11_001
                     nRtn = FK02.FK02_Search_Toksk(txtTokskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd)
                     '戻り値がRtnSuccessの場合のみ、コードをAssignする
                     '※Modifiedをここでリセットしているのは参照起動後の値セットによるＶ処理をキャンセルの為。起動するコントロールの種類によっては不要な場合もありうる。
-                    If nRtn = RtnSuccess Then
+                    If nRtn = 0 Then
                         ' Picking the same customer keeps every field, but SubModeAdd_2 still
                         ' runs. A different customer clears the site fields first, because a site
                         ' belongs to a customer.
@@ -416,7 +414,7 @@ Partial Public Class FRM_D11_001
                             nRtn = GetTokskStruct(FK02.gusrFK02_Toksk.TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn)
                             ' On failure the site fields are already cleared while the customer
                             ' text is unchanged. SubModeAdd_2 is skipped.
-                            If nRtn <> RtnSuccess Then
+                            If nRtn <> 0 Then
                                 '正常終了でない場合は処理を終了する
                                 Exit Sub
                             End If
@@ -456,10 +454,10 @@ Partial Public Class FRM_D11_001
                         nRtn = FK02.FK02_Search_Toksk(txtTokskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd)
                         '戻り値がRtnSuccessの場合のみ、コードをAssignする
                         '※Modifiedをここでリセットしているのは参照起動後の値セットによるＶ処理をキャンセルの為。
-                        If nRtn = RtnSuccess Then
+                        If nRtn = 0 Then
 
                             nRtn = GetTokskStruct(FK02.gusrFK02_Toksk.TOKSK_CD, "", MstDef.defFindSiyoKbn.SiyoOn)
-                            If nRtn = RtnSuccess Then
+                            If nRtn = 0 Then
                                 With m_Toksk
                                     txtTokskCd.Text = .CD : txtTokskCd.Modified = False
                                     txtTokskNm1.Text = .NM1 : txtTokskNm2.Text = .NM2
@@ -499,7 +497,7 @@ Partial Public Class FRM_D11_001
             txtGenbaCd.Text = "" : txtGenbaCd.Modified = False : txtGenbaNm1.Text = "" : txtGenbaNm2.Text = "" : m_GenbaRec.Initialize()
 
             If txtTokskCd.Text <> "" Then
-                If GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.SiyoOn) = RtnSuccess Then
+                If GetTokskStruct(txtTokskCd.Text, "", MstDef.defFindSiyoKbn.SiyoOn) = 0 Then
                     With m_Toksk
                         ' The field takes the code as stored in the master, not the text as typed.
                         txtTokskCd.Text = .CD
@@ -576,7 +574,7 @@ Partial Public Class FRM_D11_001
                     nRtn = FK02.FK02_Search_Genba(txtTokskCd.Text, txtGenbaCd.Text, True, FK02.FK02Siyokbn.SiyoOn)
                     '戻り値がRtnSuccessのときのみ、各項目設定と検索項目に対する属性の設定を行う
                     '※Modifiedをここでリセットしているのは参照起動後の値セットによるＶ処理をキャンセルの為。起動するコントロールの種類によっては不要な場合もありうる。
-                    If nRtn = RtnSuccess Then
+                    If nRtn = 0 Then
                         ' m_GenbaRec takes the selection even when its code equals the current
                         ' one.
                         m_GenbaRec = FK02.gusrFK02_Genba

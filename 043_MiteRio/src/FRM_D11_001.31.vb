@@ -361,11 +361,11 @@ Partial Public Class FRM_D11_001
                     Not (m_UriNew.IMPORT_FL = 1 And m_UriNew.Bd(wSpdRow).HIN_SYU_BNR >= 101) Then
                         ' Editability of each cell decides whether the sign and zero checks look
                         ' at that value. A locked cell is never judged, whatever it holds.
-                        wIsSuryoInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(spd_ColNo.SURYO).Dan, m_SpdInfo.Fld(spd_ColNo.SURYO).Retu)
-                        wIsGentankaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(spd_ColNo.GENTAN).Dan, m_SpdInfo.Fld(spd_ColNo.GENTAN).Retu)
-                        wIsTankaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(spd_ColNo.TAN).Dan, m_SpdInfo.Fld(spd_ColNo.TAN).Retu)
-                        wIsGenkaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(spd_ColNo.GENKA).Dan, m_SpdInfo.Fld(spd_ColNo.GENKA).Retu)
-                        wIsKingakuInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KIN).Dan, m_SpdInfo.Fld(spd_ColNo.KIN).Retu)
+                        wIsSuryoInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+                        wIsGentankaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
+                        wIsTankaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
+                        wIsGenkaInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)
+                        wIsKingakuInput = GetCellState_Editable(spd1_Main, wSpdBrow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
 
                         Select Case Trim(m_UriNew.Bd(wSpdRow).DENKU_CD)
 
@@ -373,8 +373,8 @@ Partial Public Class FRM_D11_001
 
                                 '商品コード
                                 If Trim(m_UriNew.Bd(wSpdRow).HIN_CD) = "" Then
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                     PO_ErrMsg = "商品コードを入力して下さい。"
                                     GoTo ErrCheck_Exit
                                 End If
@@ -388,8 +388,8 @@ Partial Public Class FRM_D11_001
                             wHin = New FK02.gtypFK02_SearchCondHin
                             wResult = FK02.FK02_Search_Hin(m_UriNew.Bd(wSpdRow).HIN_CD, False, wHin, FK02.FK02Siyokbn.SiyoAll)
                             If wResult <> 0 Then
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 ' Result 15 means the product was removed by another terminal.
                                 ' Other non-zero results exit without setting a message here.
                                 If wResult = 15 Then
@@ -400,8 +400,8 @@ Partial Public Class FRM_D11_001
 
                             '仕入経費用商品は入力不可
                             If FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "この商品コードは仕入経費用商品のため、受注・売上伝票では入力できません。"
                                 GoTo ErrCheck_Exit
                             End If
@@ -431,8 +431,8 @@ Partial Public Class FRM_D11_001
                                             m_UriNew.Bd(wSpdRow).HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_HigimeIkkatu AndAlso
                                       m_UriNew.Bd(wSpdRow).OFF_YMD_Lst.Count > m_UriNew.Bd(wSpdRow).JyuNissu Then
 
-                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KYU_NISSU).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KYU_NISSU).Retu
+                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Retu
                                         PO_ErrMsg = "休止日数が受注時の日数(" & m_UriNew.Bd(wSpdRow).JyuNissu & "日)を超えています。"
                                         GoTo ErrCheck_Exit
                                     End If
@@ -448,8 +448,8 @@ Partial Public Class FRM_D11_001
                                                 ' are filled in; a half-filled period passes here.
                                                 If m_UriNew.Bd(wSpdRow).HosyoLine.KIKAN_TO.Trim <> "" AndAlso
                                                             m_UriNew.Bd(wSpdRow).HosyoLine.KIKAN_FROM.Trim <> "" AndAlso m_UriNew.Bd(wSpdRow).HosyoLine.KIKAN_TO < m_UriNew.Bd(wSpdRow).HosyoLine.KIKAN_FROM Then
-                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HOSYOKIKAN_TO).Dan
-                                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HOSYOKIKAN_TO).Retu
+                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan
+                                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu
                                                     PO_ErrMsg = "補償料請求期間Toには補償料請求期間From以降の日付を入力して下さい。"
                                                     GoTo ErrCheck_Exit
                                                 End If
@@ -466,8 +466,8 @@ Partial Public Class FRM_D11_001
                             ' may leave it blank.
                             Select Case Trim(m_UriNew.Bd(wSpdRow).DENKU_CD)
                                 Case "510", "520", "511", "521"
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KIKAKU).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KIKAKU).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.KIKAKU).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                                     PO_ErrMsg = gstrKIKAKU_TITLE & "を指定してください"
                                     GoTo ErrCheck_Exit
                             End Select
@@ -480,8 +480,8 @@ Partial Public Class FRM_D11_001
 
                             Select Case Trim(m_UriNew.Bd(wSpdRow).DENKU_CD)
                                 Case "510", "520", "511", "521", "512", "522"
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.SOUKO).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.SOUKO).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_RM).Retu
                                     PO_ErrMsg = "この明細の商品は在庫管理要否＝要のため、倉庫を入力して下さい。"
                                     GoTo ErrCheck_Exit
 
@@ -507,8 +507,8 @@ Partial Public Class FRM_D11_001
                                             Case 0
                                             Case 100, 200, 300
                                                 If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
-                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                     ' Warning dialog pattern: the form is enabled and
                                                     ' the editor is opened on the offending cell so the
                                                     ' user can see which line is meant. The form is
@@ -533,14 +533,14 @@ Partial Public Class FRM_D11_001
                                                         GoTo ErrCheck_Exit
                                                     End If
                                                 Else
-                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                     GoTo ErrCheck_Exit
                                                 End If
 
                                             Case Else
-                                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 GoTo ErrCheck_Exit
                                         End Select
                                 End Select
@@ -580,8 +580,8 @@ Partial Public Class FRM_D11_001
                                 '"使用しない"設定の場合
 
                                 'エラーメッセージをだす
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 Me.Enabled = True
                                 HideEditor(False)
                                 spd1.Focus()
@@ -605,8 +605,8 @@ Partial Public Class FRM_D11_001
                             ' the matched tax category. The sale date may equal it but not fall
                             ' before it.
                             If txtDenYmd.Text < wMinSekou Then
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KAZEI_KBN).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KAZEI_KBN).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "指定した税区分の施工日(" & Com06_DayFmt(wMinSekou) & _
                                             ")より売上日が古い日付になっているため、登録できません。"
                                 GoTo ErrCheck_Exit
@@ -616,8 +616,8 @@ Partial Public Class FRM_D11_001
                             If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi AndAlso
                                     m_UriNew.Bd(wSpdRow).ZEIRIT <> 0 Then
                                 '税計算なしであれば課税区分は税率が0％であること
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KAZEI_KBN).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KAZEI_KBN).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                                 GoTo ErrCheck_Exit
                             End If
@@ -800,8 +800,8 @@ Partial Public Class FRM_D11_001
 
                                 ' The cursor goes to the quantity cell even when it was the price,
                                 ' amount or cost sign that failed.
-                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.SUR).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.SUR).Retu
+                                PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.SUR).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.SUR).Retu
                                 Me.Enabled = True
                                 HideEditor(False)
                                 spd1.Focus()
@@ -837,11 +837,11 @@ Partial Public Class FRM_D11_001
                                 If (wIsSuryoInput AndAlso m_UriNew.Bd(wSpdRow).SUR = 0) OrElse _
                                     (wIsKingakuInput AndAlso m_UriNew.Bd(wSpdRow).KIN = 0) Then
                                     If m_UriNew.Bd(wSpdRow).SUR = 0 Then
-                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.SURYO).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.SURYO).Retu
+                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.SUR).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.SUR).Retu
                                     Else
-                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KIN).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KIN).Retu
+                                        PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.KIN).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.KIN).Retu
                                     End If
                                     Me.Enabled = True
                                     HideEditor(False)
@@ -876,8 +876,8 @@ Partial Public Class FRM_D11_001
                                     ' continue, and any other value blocks.
                                     If (m_UriNew.Bd(wSpdRow).GENKA > m_UriNew.Bd(wSpdRow).KIN) Then
                                         If gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
-                                            PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.GENKA).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.GENKA).Retu
+                                            PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                             Me.Enabled = True
                                             HideEditor(False)
                                             spd1.Focus()
@@ -894,8 +894,8 @@ Partial Public Class FRM_D11_001
                                                 GoTo ErrCheck_Exit
                                             End If
                                         Else
-                                            PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.GENKA).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.GENKA).Retu
+                                            PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                             PO_ErrMsg = "売上原価が売上金額を超えています。（行No＝" & m_UriNew.Bd(wSpdRow).LINE_NO & "）"
                                             GoTo ErrCheck_Exit
                                         End If
@@ -911,8 +911,8 @@ Partial Public Class FRM_D11_001
                             If m_UriNew.Bd(wSpdRow).KIN = 0 Then
                                 '金額が0の時、消費税に値が入っていたらエラーとする
                                 If m_UriNew.Bd(wSpdRow).ZEI <> 0 Then
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KIN_ZEI).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KIN_ZEI).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.GYO_ZEI).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.GYO_ZEI).Retu
                                     PO_ErrMsg = "金額が０円のため消費税は指定できません（行No＝" & m_UriNew.Bd(wSpdRow).LINE_NO & "）"
                                     GoTo ErrCheck_Exit
                                 End If
@@ -920,8 +920,8 @@ Partial Public Class FRM_D11_001
                             If m_UriNew.Bd(wSpdRow).KihonLine.KIN = 0 Then
                                 '基本料が0の時、消費税に値が入っていたらエラーとする
                                 If m_UriNew.Bd(wSpdRow).KihonLine.ZEI <> 0 Then
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.KI_ZEI).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.KI_ZEI).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Retu
                                     PO_ErrMsg = "基本料が０円のため基本料消費税は指定できません（行No＝" & m_UriNew.Bd(wSpdRow).LINE_NO & "）"
                                     GoTo ErrCheck_Exit
                                 End If
@@ -929,8 +929,8 @@ Partial Public Class FRM_D11_001
                             If m_UriNew.Bd(wSpdRow).HosyoLine.KIN = 0 Then
                                 '補償料が0の時、消費税に値が入っていたらエラーとする
                                 If m_UriNew.Bd(wSpdRow).HosyoLine.ZEI <> 0 Then
-                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(spd_ColNo.HOSYO_ZEI).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HOSYO_ZEI).Retu
+                                    PO_ErrRow = wSpdBrow + m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Retu
                                     PO_ErrMsg = "補償料が０円のため補償料消費税は指定できません（行No＝" & m_UriNew.Bd(wSpdRow).LINE_NO & "）"
                                     GoTo ErrCheck_Exit
                                 End If
@@ -954,8 +954,8 @@ Partial Public Class FRM_D11_001
             '---------------------------------------------------------------------------
             '明細0行
             If m_BdTotal.LineCnt = 0 Then
-                PO_ErrRow = 0 + m_SpdInfo.Fld(spd_ColNo.HIN).Dan
-                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.HIN).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 ' Outside add mode the message adds how to delete the slip, since an empty slip
                 ' cannot be saved to delete it.
@@ -969,8 +969,8 @@ Partial Public Class FRM_D11_001
             If m_BdTotal.LineCnt > 255 Then
                 ' The cursor goes to the quantity cell of the last spreadsheet line. For example,
                 ' with 300 lines and DanSuu 2, the row is 299 × 2 + Dan.
-                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(spd_ColNo.SUR).Dan
-                PO_ErrCol = m_SpdInfo.Fld(spd_ColNo.SUR).Retu
+                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SUR).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.SUR).Retu
                 PO_ErrMsg = "明細が" & 255 & "行を超えています。"
                 GoTo ErrCheck_Exit
             End If

@@ -6,11 +6,6 @@ Imports GrapeCity.Win.Editors.Fields
 Partial Public Class FRM_D11_001
     Inherits FRM_COM01_001
 
-    ''' <summary>
-    ''' Blocks the calling thread. In this class it is called only from the kick worker, never from
-    ''' the UI thread.
-    ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 
     ''' <summary>

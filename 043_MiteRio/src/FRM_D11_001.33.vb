@@ -188,7 +188,7 @@ Partial Public Class FRM_D11_001
     ''' </summary>
     Private Sub bgwKick_NoWait_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwKick_NoWait.DoWork
         Try
-            e.Result = gintRetCd_AbnmlEnd
+            e.Result = -255
             m_BgKick_NoWait.ErrMsg = ""
             Dim wkWaitSec As Integer = 0
 
@@ -197,7 +197,7 @@ Partial Public Class FRM_D11_001
                 ' A return of 15 means the handle is not registered yet, so polling continues. Any
                 ' other non-normal code leaves the result as AbnmlEnd, with the reason in ErrMsg.
                 Select Case ReadPgHandle(m_BgKick_NoWait.TargetPgId, m_BgKick_NoWait.ErrMsg)
-                    Case gintRetCd_Normal
+                    Case 0
                         Exit Do
                     Case 15
                         wkWaitSec += 1
@@ -212,7 +212,7 @@ Partial Public Class FRM_D11_001
                 End Select
             Loop
 
-            e.Result = gintRetCd_Normal
+            e.Result = 0
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -229,7 +229,7 @@ Partial Public Class FRM_D11_001
         Try
 
             'RunWorkerAsyncの結果を受け取る
-            If CInt(e.Result) <> gintRetCd_Normal Then
+            If CInt(e.Result) <> 0 Then
                 If m_BgKick_NoWait.ErrMsg <> "" Then
                     strErrMsg = m_BgKick_NoWait.ErrMsg
                 Else
@@ -394,7 +394,7 @@ Partial Public Class FRM_D11_001
                         ' The editor is closed and the active cell reset before the dialog opens,
                         ' so no pending cell edit is left open while settings change.
                         Call HideEditor(True)
-                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(GridLoc.KmkData).Retu)
+                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
                         Dim frmNew As New FRM_D11_005
                         If frmNew.ShowDialog() = Windows.Forms.DialogResult.OK Then
                             Call ChangeFromSettei_Hyoji()
@@ -464,7 +464,7 @@ Partial Public Class FRM_D11_001
 
     End Sub
     Private Function ChangeSeqskCd(ByRef PO_ErrMsg As String) As Integer
-        ChangeSeqskCd = gintRetCd_AbnmlEnd
+        ChangeSeqskCd = -255
         PO_ErrMsg = ""
 
         '請求先コードを更新する
@@ -472,7 +472,7 @@ Partial Public Class FRM_D11_001
 
         '請求先マスタ再読込み
         Dim intRtn As Integer = m_clsToksk.GetOneToksk(m_Toksk.SEQSK_CD.Trim, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
-        If intRtn = gintRetCd_Normal Then
+        If intRtn = 0 Then
             m_Seqsk = m_clsToksk.myData
         ElseIf intRtn = 15 Then
             PO_ErrMsg = "システムエラーです。請求先のデータが削除されています。" _
@@ -513,7 +513,7 @@ Partial Public Class FRM_D11_001
         SyoriBtnChg(SyoriBtnIdxCom.F5, _
                     CInt(m_GamenKyoka.DbKousin) * -1)
 
-        ChangeSeqskCd = gintRetCd_Normal
+        ChangeSeqskCd = 0
         Return ChangeSeqskCd
     End Function
 #End Region
@@ -558,69 +558,22 @@ Partial Public Class FRM_D11_001
                             btnMemo.Visible = booCheck
                             lblMemo.Visible = booCheck
                             targetCtl = btnMemo 'クリック時に表示させるコントロール1つ
-                        Case 6
-                            Dim wkList As New List(Of SpdComm2.gtypSpdFldInfo)
-
-                            'Spreadヘッダー表示
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Hachu_Font10))
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.TaniKbn))
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Kosu_Head))
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Irisu_Head))
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Suryo_Head))
-                            wkList.Add(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Kuchisu_Head))
-                            For jx As Integer = 0 To wkList.Count - 1
-                                ' Header captions are hidden by making their text transparent
-                                ' rather than hiding the cell, so the header layout keeps its
-                                ' columns.
-                                spd1_Main.ColumnHeader.Cells(wkList(jx).Dan, wkList(jx).Retu).ForeColor = If(booCheck, Color.Black, Color.Transparent)
+                        Case 6 '原価（見出しを隠す）
+                            For Each intFld As Integer In New Integer() {fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA, fldId.HOSYO_GENTANKA, fldId.HOSYO_GENKA}
+                                spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(intFld).Dan, m_SpdInfo.Fld(intFld).Retu).ForeColor = If(booCheck, Color.Black, Color.Transparent)
                             Next
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 7
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Kosu).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 8
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Irisu).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 9
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Suryo).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 10
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Kuchisu).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 11
-                            Dim spFld = m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Kobetu)
-                            spd1_Main.ColumnHeader.Cells(spFld.Dan, spFld.Retu).ForeColor = If(booCheck, Color.Black, Color.Transparent)
-                        Case 12
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Tanka).Retu).Visible = booCheck
-
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 13
-                            '外税
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.KingakuGaizei).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 14
-                            '消費税関連
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.TaniritsuKeigen).Retu).Visible = booCheck
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.TaxtekiyoCd).Retu).Visible = booCheck
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.TaxtekiyoNm).Retu).Visible = booCheck
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.Zeigaku).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-                        Case 15
-                            '消費税分外税金額
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.ZeigakuSoto).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
-
-                        Case 16
-                            '税込金額
-                            spd1_Main.Columns(m_SpdInfo.Fld(SpdDef_D11_01.GridLoc_D10_01.KingakuZeikomi).Retu).Visible = booCheck
-                            targetCtl = Nothing 'クリック時に表示させるコントロール1つ
+                        Case 7 '月極切替日・応当日
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KirikaeYmd_addOffYmd).Retu).Visible = booCheck
+                        Case 8 '基本料金額（見出しを隠す）
+                            spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu).ForeColor = If(booCheck, Color.Black, Color.Transparent)
+                        Case 9 '補償料
+                            For Each intFld As Integer In New Integer() {fldId.HOSYO_TANKA, fldId.HOSYO_KIN, fldId.HOSYO_KIKAN_FROM, fldId.HOSYO_KIKAN_TO, fldId.HosyoKikan_Between, fldId.HOSYO_NISSU}
+                                spd1_Main.Columns(m_SpdInfo.Fld(intFld).Retu).Visible = booCheck
+                            Next
+                        Case 10 '距離
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.ODOMETER_START).Retu).Visible = booCheck
+                        Case 11 '仕入先（見出しを隠す）
+                            spd1_Main.ColumnHeader.Cells(m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu).ForeColor = If(booCheck, Color.Black, Color.Transparent)
                     End Select
 
                     ' The parent scroll panel is only ever made visible here. Turning a setting
@@ -638,10 +591,10 @@ Partial Public Class FRM_D11_001
                     ' Settings are stored per input user when the per-user display setting is
                     ' enabled. Otherwise they go under the shared user key 9999.
                     If FK01.gunyHYOJI_SETTEI_TANTO = genmKyokaKbn.Ari Then
-                        Call FK01.FK01_WriteUnyoInfo(C_PGID, FK01.gstrInpMan, wkKey,
+                        Call FK01.FK01_WriteUnyoInfo("D11", FK01.gstrInpMan, wkKey,
                                                         If(booCheck = True, "1", "0"), "", True, True, "", "", "", "")
                     Else
-                        Call FK01.FK01_WriteUnyoInfo(C_PGID, "9999", wkKey,
+                        Call FK01.FK01_WriteUnyoInfo("D11", "9999", wkKey,
                                                         If(booCheck = True, "1", "0"), "", True, True, "", "", "", "")
                     End If
                 Next

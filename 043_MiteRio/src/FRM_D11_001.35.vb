@@ -74,6 +74,8 @@ Partial Class FRM_D11_001
         KickYoteiLst = 2
         KickNhnLst = 3
         Mst_NoWait = 4
+        WaitTargetPgClose = 5
+        WaitTargetPgClose_Sumi = 6
     End Enum
 
     Private Enum bgKousinResult

@@ -103,7 +103,7 @@ Partial Public Class FRM_D11_001
                                     iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, gnrHinSyuBnr, gnrTanka, False)
                                 ' Any category of 101 or above takes the same rental price lookup
                                 ' as Rent_Uri.
-                                Case Is >= 101
+                                Case Is >= CType(101, FKDef.genmHinSyuBnr)
                                     iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, gnrHinSyuBnr, gnrTanka, False)
                                 Case Else
                                     iRtn = FK08.ShowUriTnkBox_Hanbai(Me, m_FK08UriTnkArg, gnrHinCd, gnrHinSyuBnr, gnrTanka)

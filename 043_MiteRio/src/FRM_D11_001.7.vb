@@ -284,7 +284,7 @@ Partial Public Class FRM_D11_001
                 .AddList("一部", FKDef.genmSyukkaFl.Itibu)
             End With
 
-            SetStaticCombo = FKCom01.C_RTNCD_NORMAL
+            SetStaticCombo = 0
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -345,96 +345,96 @@ Partial Public Class FRM_D11_001
         PO_ErrMsg = ""
 
         '変数定義
-        Dim R_IntRtnCd As Integer = FKCom01.C_RTNCD_NORMAL
+        Dim R_IntRtnCd As Integer = 0
 
         Try
 
             ''チェックボックス
             R_IntRtnCd = SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''Text
             R_IntRtnCd = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center, "")
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''Text
             R_IntRtnCd = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center, "")
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''Text
             R_IntRtnCd = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, "")
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''日付
             R_IntRtnCd = SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, FarPoint.Win.Spread.CellType.DateTimeFormat.ShortDate, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''金額
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''金額（小数点なし）
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''金額（小数点なしでゼロ表示なし）
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER_HIDE_ZERO, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, False, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''キロ数（小数点付上2位）
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_DISTANCE, 0, 0D, 999999D, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''数量
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''重量
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''単価
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''原価
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GENKA, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ''原単価
             R_IntRtnCd = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GEN_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If R_IntRtnCd <> FKCom01.C_RTNCD_NORMAL Then
+            If R_IntRtnCd <> 0 Then
                 Exit Function
             End If
 
             ' Reached only when every style above returned C_RTNCD_NORMAL.
-            SpdMakeNamedStyle = FKCom01.C_RTNCD_NORMAL
+            SpdMakeNamedStyle = 0
 
             Exit Function
 
@@ -470,368 +470,89 @@ Partial Public Class FRM_D11_001
             '各種項目数の設定
             With m_SpdInfo
                 ' Each record takes two grid rows: Dan 0 is the upper row and Dan 1 the lower.
-                ' This is why idSelChk uses RowSpan 2.
+                ' This is why DelChk uses RowSpan 2.
                 .DanSuu = 2                   '段数
                 .ColCnt_Dsp = 0               '列数（表示ベース、以降のSpdFldInfoでのセット値により出力時に更新）
                 .ColCnt_All = 0               '列数（全データベース、以降のSpdFldInfoでのセット値により出力時に更新）
-                ' Only fields below idHiddenBeginOfRow are displayed, so the order of fldId
+                ' Only fields below Count_Dsp are displayed, so the order of fldId
                 ' decides which fields show.
-                .FldCnt_Dsp = fldId.idHiddenBeginOfRow         '項目数（表示ベース）
-                ' FldCnt_All counts fields 0 through idHiddenEndOfRow, so Fld holds exactly one
-                ' entry per fldId value and is indexed by it.
-                .FldCnt_All = fldId.idHiddenEndOfRow + 1         '項目数（全データベース）
-                ReDim .Fld(.FldCnt_All - 1)   '実データベース数は[項目数（全データベース）- 1]
+                .FldCnt_Dsp = fldId.Count_Dsp                 '項目数（表示ベース）
+                .FldCnt_All = fldId.Count_All                 '項目数（全データベース）
+                ReDim .Fld(.FldCnt_All - 1)
                 '空白行取得時選択項目情報
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
             End With
 
-            For i As Integer = 0 To fldId.idHiddenBeginOfRow - 1
-
+            '項目の位置（列・段）はデザイナの見出し2段に合わせる
+            For i As Integer = 0 To fldId.Count_All - 1
                 With m_SpdInfo.Fld(i)
                     .Initialize()
                     .Nm = CType(i, fldId).ToString
-                    .IsDisp = True
-                    .IsSkip = False
-                    ' IsDisp, IsSkip and CanEditAsNewRow get their defaults before the Select, and
-                    ' each Case overrides only what differs. CanEditAsNewRow ends up True only for
-                    ' idGyoNo, idSyubetu, idBikou3F and idUtiwake.
-                    .CanEditAsNewRow = False
-
                     Select Case i
-                        Case fldId.idSelChk            '選択
-                            .Retu = 0
-                            .Dan = 0
-                            .RowSpan = 2
-                            .IsSkip = True
-                            .CellStyleNm = C_STYLENAME_CHK
-                            .ValueAsNewRow = False
-                        Case fldId.idGyoNo            '行№
-                            .Retu = 1
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.idRenNo            '連番
-                            .Retu = 1
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idSyubetu          '種別
-                            .Retu = 2
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.idSyubetuName      '種別名
-                            .Retu = 2
-                            .Dan = 1
-                            .ColSpan = 2
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idHin_cd           '品コード
-                            .Retu = 3
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idhin_nm           '品名
-                            .Retu = 4
-                            .Dan = 0
-                            .ColSpan = 2
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idsu          '数量
-                            .Retu = 4
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_SUR
-                            .ValueAsNewRow = 0D
-                        Case fldId.idTani           '単位
-                            .Retu = 5
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idKei_kbn           '計量
-                            .Retu = 6
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idDatebet        '日付別
-                            .Retu = 7
-                            .Dan = 0
-                            .ColSpan = 2
-                            .IsSkip = True
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-                        Case fldId.idDatebetF  '日付別F
-                            ' The range fields interlock. idDatebet spans columns 7 and 8 on the
-                            ' upper row with the "～" marker at 9, while idDatebetT spans 8 and 9
-                            ' on the lower row. idMinDate, idMinDateF and idMinDateT repeat this
-                            ' layout at columns 21 to 23.
-                            .Retu = 9
-                            .Dan = 0
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = "～"
-                        Case fldId.idDatebetT  '日付別T
-                            .Retu = 8
-                            .Dan = 1
-                            .ColSpan = 2
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-                        Case fldId.idHin_kbn        '品区分
-                            .Retu = 10
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idHin_kbnF  '品区分F
-                            .Retu = 10
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-                        Case fldId.idToroku_kbn     '登録区分
-                            .Retu = 11
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKyu_kbn     '休区分
-                            .Retu = 11
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenTani_tank    '原単単価
-                            '2022/01/14 修正 ---------------
-                            .Retu = 12
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GEN_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenKe_genka  '原数（原価）
-                            .Retu = 13
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GENKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idTani_tanka     '単価
-                            .Retu = 12
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKe_kingaku     '数（金額）
-                            .Retu = 13
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenTani_tank2    '原単単価(対訳)
-                            '2022/01/14 修正 ---------------
-                            .Retu = 14
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GEN_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenKe_genka2  '原数（原価）(対訳)
-                            .Retu = 15
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GENKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idTani_tanka2     '単価(対訳)
-                            .Retu = 14
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKe_kingaku2     '数（金額）(対訳)
-                            .Retu = 15
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenTani_tank3    '原単単価3
-                            '2022/01/14 修正 ---------------
-                            .Retu = 16
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GEN_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idGenKe_genka3  '原数（原価）3
-                            .Retu = 17
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_GENKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idTani_tanka3     '単価(3)
-                            .Retu = 16
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TANKA
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKe_kingaku3     '数（金額）3
-                            .Retu = 17
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                        Case fldId.idBikou3          '備考(業務ヘルプ)
-                            .Retu = 18
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idBikou3F         '備考(業務ヘルプ)
-                            .Retu = 18
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                            .CanEditAsNewRow = True
-                        Case fldId.idUtiwake            '内訳行
-                            .Retu = 19
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_CHK
-                            .ValueAsNewRow = False
-                            .CanEditAsNewRow = True
-                        Case fldId.idUtiwakeF
-                            .Retu = 19
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = ""
-                        Case fldId.idBanSam         '番線（一般備考）
-                            .Retu = 20
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idBanSamF
-                            .Retu = 20
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_TEXT
-                            .ValueAsNewRow = ""
-                        Case fldId.idMinDate            '最低引取日
-                            .Retu = 21
-                            .Dan = 0
-                            .ColSpan = 2
-                            .IsSkip = True
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-
-                        Case fldId.idMinDateF
-                            .Retu = 23
-                            .Dan = 0
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_TEXT_MID
-                            .ValueAsNewRow = "～"
-
-                        Case fldId.idMinDateT
-                            .Retu = 22
-                            .Dan = 1
-                            .ColSpan = 2
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-                            '◆予定数 追加 ---------->>>>>>>>>>
-                        Case fldId.idYoteiSu        '予定数
-                            .Retu = 24
-                            .Dan = 1
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = 0D
-                            '◆予定数 追加 ----------<<<<<<<<<<
-                        Case fldId.idLimitDate       '締め日
-                            .Retu = 25
-                            .Dan = 0
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-                        Case fldId.idLimitTime       '締め時間
-                            .Retu = 25
-                            .Dan = 1
-                            .IsSkip = True     '2312 要望
-                            .CellStyleNm = C_STYLENAME_YMD
-                            .ValueAsNewRow = ""
-                        Case fldId.idKm             'キロ
-                            .Retu = 26
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_DISTANCE
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKg             'キロ(対訳)
-                            .Retu = 26
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_DISTANCE
-                            .ValueAsNewRow = 0D
-                        Case fldId.idKidouDai   '起動代
-                            .Retu = 27
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                            .IsSkip = True  'セットされないので飛ばす
-                        Case fldId.idHaisouDai   '配送料
-                            .Retu = 28
-                            .Dan = 0
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                            .IsSkip = True  'セットされないので飛ばす
-                        Case fldId.idHaisouDaiF   '配送料補助
-                            .Retu = 28
-                            .Dan = 1
-                            .CellStyleNm = C_STYLENAME_KIN
-                            .ValueAsNewRow = 0D
-                            .IsSkip = True  'セットされないので飛ばす
-                        ' Every fldId value below idHiddenBeginOfRow needs its own Case. A missing
-                        ' one stops the loop here with -255, and the later entries of Fld are left
-                        ' uninitialised.
+                        Case fldId.DelChk : SetFldPos(m_SpdInfo.Fld(i), 0, 0, C_STYLENAME_CHK, False, 2) : .IsSkip = True
+                        Case fldId.DENKU_RM : SetFldPos(m_SpdInfo.Fld(i), 1, 0, C_STYLENAME_TEXT, "") : .CanEditAsNewRow = True
+                        Case fldId.SYUKKA_RM : SetFldPos(m_SpdInfo.Fld(i), 1, 1, C_STYLENAME_TEXT, "")
+                        Case fldId.HIN_CD : SetFldPos(m_SpdInfo.Fld(i), 2, 0, C_STYLENAME_TEXT, "") : .CanEditAsNewRow = True
+                        Case fldId.HIN_NM1 : SetFldPos(m_SpdInfo.Fld(i), 2, 1, C_STYLENAME_TEXT, "", 1, 2)
+                        Case fldId.KIKAKU : SetFldPos(m_SpdInfo.Fld(i), 3, 0, C_STYLENAME_TEXT, "")
+                        Case fldId.SOUKO_RM : SetFldPos(m_SpdInfo.Fld(i), 4, 0, C_STYLENAME_TEXT, "", 1, 2)
+                        Case fldId.SUR : SetFldPos(m_SpdInfo.Fld(i), 4, 1, C_STYLENAME_SUR, 0D)
+                        Case fldId.TANI_NM : SetFldPos(m_SpdInfo.Fld(i), 5, 1, C_STYLENAME_TEXT, "")
+                        Case fldId.HIN_SYU_RM : SetFldPos(m_SpdInfo.Fld(i), 6, 0, C_STYLENAME_TEXT, "")
+                        Case fldId.KIKAN_FROM : SetFldPos(m_SpdInfo.Fld(i), 7, 0, C_STYLENAME_YMD, "", 1, 2)
+                        Case fldId.Kikan_Between : SetFldPos(m_SpdInfo.Fld(i), 9, 0, C_STYLENAME_TEXT_MID, "～") : .IsSkip = True
+                        Case fldId.KIKAN_TO : SetFldPos(m_SpdInfo.Fld(i), 8, 1, C_STYLENAME_YMD, "", 1, 2)
+                        Case fldId.HAIT_KBN_NM : SetFldPos(m_SpdInfo.Fld(i), 10, 0, C_STYLENAME_TEXT, "")
+                        Case fldId.OFF_YMD_Btn : SetFldPos(m_SpdInfo.Fld(i), 10, 1, C_STYLENAME_TEXT_MID, "")
+                        Case fldId.TUKISU : SetFldPos(m_SpdInfo.Fld(i), 11, 0, C_STYLENAME_INTEGER, 0D)
+                        Case fldId.NISSU : SetFldPos(m_SpdInfo.Fld(i), 11, 1, C_STYLENAME_INTEGER, 0D)
+                        Case fldId.GENTANKA : SetFldPos(m_SpdInfo.Fld(i), 12, 0, C_STYLENAME_GEN_TANKA, 0D)
+                        Case fldId.GENKA : SetFldPos(m_SpdInfo.Fld(i), 13, 0, C_STYLENAME_GENKA, 0D)
+                        Case fldId.TANKA : SetFldPos(m_SpdInfo.Fld(i), 12, 1, C_STYLENAME_TANKA, 0D)
+                        Case fldId.KIN : SetFldPos(m_SpdInfo.Fld(i), 13, 1, C_STYLENAME_KIN, 0D)
+                        Case fldId.KIHON_GENTANKA : SetFldPos(m_SpdInfo.Fld(i), 14, 0, C_STYLENAME_GEN_TANKA, 0D)
+                        Case fldId.KIHON_GENKA : SetFldPos(m_SpdInfo.Fld(i), 15, 0, C_STYLENAME_GENKA, 0D)
+                        Case fldId.KIHON_TANKA : SetFldPos(m_SpdInfo.Fld(i), 14, 1, C_STYLENAME_TANKA, 0D)
+                        Case fldId.KIHON_KIN : SetFldPos(m_SpdInfo.Fld(i), 15, 1, C_STYLENAME_KIN, 0D)
+                        Case fldId.HOSYO_GENTANKA : SetFldPos(m_SpdInfo.Fld(i), 16, 0, C_STYLENAME_GEN_TANKA, 0D)
+                        Case fldId.HOSYO_GENKA : SetFldPos(m_SpdInfo.Fld(i), 17, 0, C_STYLENAME_GENKA, 0D)
+                        Case fldId.HOSYO_TANKA : SetFldPos(m_SpdInfo.Fld(i), 16, 1, C_STYLENAME_TANKA, 0D)
+                        Case fldId.HOSYO_KIN : SetFldPos(m_SpdInfo.Fld(i), 17, 1, C_STYLENAME_KIN, 0D)
+                        Case fldId.SIRSK_RM : SetFldPos(m_SpdInfo.Fld(i), 18, 0, C_STYLENAME_TEXT, "")
+                        Case fldId.BIKOU : SetFldPos(m_SpdInfo.Fld(i), 18, 1, C_STYLENAME_TEXT, "")
+                        Case fldId.CHECK_MK : SetFldPos(m_SpdInfo.Fld(i), 19, 0, C_STYLENAME_CHK, False)
+                        Case fldId.HenkSumi : SetFldPos(m_SpdInfo.Fld(i), 19, 1, C_STYLENAME_TEXT_MID, "")
+                        Case fldId.KAZEI_RM : SetFldPos(m_SpdInfo.Fld(i), 20, 0, C_STYLENAME_TEXT, "")
+                        Case fldId.HOSYO_KAZEI_RM : SetFldPos(m_SpdInfo.Fld(i), 20, 1, C_STYLENAME_TEXT, "")
+                        Case fldId.HOSYO_KIKAN_FROM : SetFldPos(m_SpdInfo.Fld(i), 21, 0, C_STYLENAME_YMD, "", 1, 2)
+                        Case fldId.HosyoKikan_Between : SetFldPos(m_SpdInfo.Fld(i), 23, 0, C_STYLENAME_TEXT_MID, "～") : .IsSkip = True
+                        Case fldId.HOSYO_KIKAN_TO : SetFldPos(m_SpdInfo.Fld(i), 22, 1, C_STYLENAME_YMD, "", 1, 2)
+                        Case fldId.HOSYO_NISSU : SetFldPos(m_SpdInfo.Fld(i), 24, 0, C_STYLENAME_INTEGER, 0D, 2)
+                        Case fldId.KirikaeYmd_addOffYmd : SetFldPos(m_SpdInfo.Fld(i), 25, 0, C_STYLENAME_YMD, "")
+                        Case fldId.OutouYmd_addOffYmd : SetFldPos(m_SpdInfo.Fld(i), 25, 1, C_STYLENAME_YMD, "")
+                        Case fldId.ODOMETER_START : SetFldPos(m_SpdInfo.Fld(i), 26, 0, C_STYLENAME_DISTANCE, 0D)
+                        Case fldId.ODOMETER_END : SetFldPos(m_SpdInfo.Fld(i), 26, 1, C_STYLENAME_DISTANCE, 0D)
+                        Case fldId.GYO_ZEI : SetFldPos(m_SpdInfo.Fld(i), 27, 0, C_STYLENAME_KIN, 0D)
+                        Case fldId.KIHON_GYO_ZEI : SetFldPos(m_SpdInfo.Fld(i), 28, 0, C_STYLENAME_KIN, 0D)
+                        Case fldId.HOSYO_GYO_ZEI : SetFldPos(m_SpdInfo.Fld(i), 28, 1, C_STYLENAME_KIN, 0D)
                         Case Else
-                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbNewLine &
-                                "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-
-                            Exit Function
+                            '隠し項目（明細の非表示情報リストの位置）
+                            SetFldPos(m_SpdInfo.Fld(i), 29, 0, C_STYLENAME_INTEGER, 0)
+                            .IsDisp = False
+                            .IsSkip = True
                     End Select
 
                     '列数[ColCnt_**]の値更新
-                    If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
-                        'NOTE 行/列の移動表示制御用にColCnt_Dspは取得・設定しておく必要がある。
+                    If .IsDisp AndAlso .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
                         m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
-                        ' Both counts track the rightmost column reached, Retu plus ColSpan.
-                        ' idDatebet at column 7 spanning 2 raises them to at least 9. They stay
-                        ' equal after this loop; only the hidden fields below widen ColCnt_All.
+                    End If
+                    If .Retu + .ColSpan > m_SpdInfo.ColCnt_All Then
                         m_SpdInfo.ColCnt_All = .Retu + .ColSpan
                     End If
-
                 End With
             Next
-
-            '隠し項目(スプレッドの2段目まで定義)
-            Dim Retu As Integer = m_SpdInfo.ColCnt_Dsp
-            ' Dan starts at -1 so that the first increment puts the first hidden field on row 0 of
-            ' the first column past the visible ones.
-            Dim Dan As Integer = -1
-            ' Hidden fields go to the right of the last visible column, two per column. Dan
-            ' alternates 0 and 1, and Retu steps on every third field. With ColCnt_Dsp = 29, the
-            ' first three hidden fields would land at (29,0), (29,1) and (30,0).
-            For i As Integer = fldId.idHiddenBeginOfRow To fldId.idHiddenEndOfRow
-                Dan += 1
-                If Dan > 1 Then
-                    Dan = 0
-                    Retu += 1
-                End If
-
-                With m_SpdInfo.Fld(i)
-                    .Initialize()
-                    .Nm = CType(i, fldId).ToString
-                    .Retu = Retu
-                    .Dan = Dan
-                    .IsDisp = False
-                    .IsSkip = True
-                    .CanEditAsNewRow = False
-                    ' Only idHiddenEndOfRow has a definition here. Any other field in this range
-                    ' returns -255 with the mismatch message, so this loop succeeds only while
-                    ' idHiddenBeginOfRow and idHiddenEndOfRow are the same member. A new hidden
-                    ' field needs its own branch.
-                    If i = fldId.idHiddenEndOfRow Then
-                        .CellStyleNm = C_STYLENAME_INTEGER
-                        .ValueAsNewRow = 0
-                    Else
-                        PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbNewLine &
-                                "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-
-                        Exit Function
-                    End If
-
-                    '列数[ColCnt_All]の値更新
-                    If .Retu + 1 > m_SpdInfo.ColCnt_All Then
-                        'NOTE 行/列の移動表示制御用にColCnt_Dspは取得・設定しておく必要がある。
-                        m_SpdInfo.ColCnt_All = .Retu + 1
-                    End If
-                End With
-            Next
-            SetSpdInfo = FKCom01.C_RTNCD_NORMAL
+            SetSpdInfo = 0
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
@@ -844,6 +565,22 @@ Partial Public Class FRM_D11_001
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' 項目の位置・スタイル・新規行の初期値を設定
+    ''' </summary>
+    Private Sub SetFldPos(ByRef PO_Fld As SpdComm2.gtypSpdFldInfo, ByVal PI_Retu As Integer, ByVal PI_Dan As Integer,
+                          ByVal PI_StyleNm As String, ByVal PI_Value As Object,
+                          Optional ByVal PI_RowSpan As Integer = 1, Optional ByVal PI_ColSpan As Integer = 1)
+        With PO_Fld
+            .Retu = PI_Retu
+            .Dan = PI_Dan
+            .RowSpan = PI_RowSpan
+            .ColSpan = PI_ColSpan
+            .CellStyleNm = PI_StyleNm
+            .ValueAsNewRow = PI_Value
+        End With
+    End Sub
 
 #Region "ショートカットキー設定"
     ''' <summary>
@@ -862,7 +599,7 @@ Partial Public Class FRM_D11_001
             WW_InvalidCtrls.Clear()
             ' The exclusion list is empty, so no control on the form has its shortcuts turned off.
             Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, WW_InvalidCtrls.ToArray, False)
-            SetShortcutsAll = FKCom01.C_RTNCD_NORMAL
+            SetShortcutsAll = 0
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)

@@ -1,17 +1,6 @@
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using System.Windows.Forms;
-using AstCmnMan = MiteRio.CmnModule.CmnLorneFenMan;
-using AstCon = MiteRio.CmnModule.CmnConstant;
-using AstDba = MiteRio.CmnModule.CmnDbAccess;
-using AstDm = MiteRio.CmnModule.CmnDataMan;
-using AstErr = MiteRio.CmnModule.CmnErrMsg;
-using AstEvent = MiteRio.CmnModule.CmnEvent;
-using AstFcpark = MiteRio.CmnModule.CmnFarPointPrint;
-using AstFprw = MiteRio.CmnModule.CmnFarpointMan;
-using AstGrp = MiteRio.CmnModule.CmnGrpMan;
-using AstInput = MiteRio.CmnModule.CmnInputRestrict;
-using AstCnv = MiteRio.CmnModule.CmnValueConversion;
 
 namespace MiteRio
 {

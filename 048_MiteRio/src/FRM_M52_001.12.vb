@@ -270,7 +270,7 @@ Partial Public Class FRM_M52_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCd.KeyDown
         ' Only Enter is handled. Other keys pass through unchanged.
         If e.KeyCode = Keys.Enter Then
             If txtCd.Text <> "" Then

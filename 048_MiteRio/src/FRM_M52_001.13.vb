@@ -15,7 +15,7 @@ Partial Public Class FRM_M52_001
     ''' return value 15 opens an empty entry in add mode, and any other non-negative value loads the
     ''' record for editing.
     ''' </summary>
-    Private Sub txtCd_Validated(sender As Object, e As EventArgs)
+    Private Sub txtCd_Validated(sender As Object, e As EventArgs) Handles txtCd.Validated
         Dim strErrMsg As String = ""
         Try
             If txtCd.Text = "" Then Return
@@ -487,7 +487,7 @@ Partial Public Class FRM_M52_001
 
     End Sub
 
-    Private Sub txtKobetuNm1_Validated(sender As Object, e As EventArgs)
+    Private Sub txtKobetuNm1_Validated(sender As Object, e As EventArgs) Handles txtNm1.Validated
         ' The short name is filled from the product name only while it is blank, so a value the
         ' user typed is never overwritten.
         If Trim(txtRm.Text) = "" Then
@@ -497,7 +497,7 @@ Partial Public Class FRM_M52_001
     End Sub
 
 
-    Private Sub txtCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String)
+    Private Sub txtCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtCd.SansyoSelected
         ' Moving focus off the sender raises its validation events, so the chosen code is
         ' processed as if it had been typed.
         SelectNextControl(CType(sender, Control), True, True, True, True)
@@ -617,7 +617,7 @@ Partial Public Class FRM_M52_001
     '機能説明  : 
     '備考      : 
     '************************************************************
-    Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
         Try
 
             ' The result is preset to -255 so that an exception in KousinHin, which the Catch
@@ -646,7 +646,7 @@ Partial Public Class FRM_M52_001
     '機能説明  : 
     '備考      : 
     '************************************************************
-    Private Sub bgWorkerKousin_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub bgWorkerKousin_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgWorkerKousin.ProgressChanged
     End Sub
 
     '************************************************************
@@ -655,7 +655,7 @@ Partial Public Class FRM_M52_001
     '機能説明  : 
     '備考      : 
     '************************************************************
-    Private Sub bgWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub bgWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
         Dim strErrMsg As String = ""
         Try
             ' Only -255 takes this path. Any other value, negative values included, continues to

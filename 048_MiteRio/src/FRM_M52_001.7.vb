@@ -676,7 +676,7 @@ Partial Public Class FRM_M52_001
 
     End Function
 
-    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String)
+    Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranMstCd.SansyoSelected
 
         Dim Shtmst As SheetView = spdMaster.ActiveSheet
 

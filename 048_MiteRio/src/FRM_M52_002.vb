@@ -64,7 +64,7 @@ Public Class FRM_M52_002
             m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             ' EXCELがインストールされていない場合はEXCELタブを使用不可にする
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            Try : m_ExcelType = Type.GetTypeFromProgID("Excel.Application") : Catch : m_ExcelType = Nothing : End Try
             If m_ExcelType Is Nothing Then
                 TabControl1.TabPages.RemoveAt(1)
                 btnExcel.Enabled = False                ' EXCEL出力ボタンを不可にする

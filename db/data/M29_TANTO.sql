@@ -1,0 +1,4 @@
+-- 担当者 (9999 は全プログラムを使えるシステム管理者)
+INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, SIYO_KBN) VALUES
+    ('01', '9999', N'システム管理者', N'管理者', 1)
+GO
