@@ -158,7 +158,7 @@ Public Module Com06
     ''' <param name="PI_Byte">バイト数</param>
     ''' <param name="PI_LR">"L":左から、"R":右から</param>
     ''' <param name="PI_blnPad">True:足りない分を空白で埋める</param>
-    Public Function Com06_StrCut(ByVal PI_Value As String, ByVal PI_Byte As Integer, ByVal PI_LR As String, ByVal PI_blnPad As Boolean) As String
+    Public Function Com06_StrCut(ByVal PI_Value As String, ByVal PI_Byte As Integer, ByVal PI_LR As String, Optional ByVal PI_blnPad As Boolean = False) As String
         Dim sb As New System.Text.StringBuilder
         Dim strVal As String = If(PI_Value, "")
         Dim intLen As Integer = 0

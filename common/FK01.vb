@@ -508,18 +508,19 @@ Public Module FK01
     ''' </summary>
     ''' <param name="PI_KeyNm">キーの名称 (空なら変えない)</param>
     ''' <returns>0:正常、-1:エラー</returns>
-    Public Function FK01_WriteUnyoInfo(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_Key As String,
-                                       ByVal PI_Value As String, ByRef PO_ErrMsg As String,
+    Public Function FK01_WriteUnyoInfo(ByRef PI_PgId As String, ByRef PI_TanCd As String, ByRef PI_Key As String,
+                                       ByRef PI_Value As String, ByRef PO_ErrMsg As String,
                                        Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True,
                                        Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Bikou1 As String = "",
                                        Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_Bikou3 As String = "") As Integer
         Dim intCnt As Integer = 0
+        Dim strPrm() As String = {PI_PgId, PI_TanCd, PI_Key, If(PI_Value, ""), If(PI_KeyNm, ""), gcnnMain.GetSvrTime(False)}
         Dim prm As Func(Of SqlClient.SqlParameter()) =
             Function() New SqlClient.SqlParameter() {
-                New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd), New SqlClient.SqlParameter("@PG_ID", PI_PgId),
-                New SqlClient.SqlParameter("@TAN_CD", PI_TanCd), New SqlClient.SqlParameter("@UNYO_KEY", PI_Key),
-                New SqlClient.SqlParameter("@UNYO_VAL", If(PI_Value, "")), New SqlClient.SqlParameter("@KEY_NM", If(PI_KeyNm, "")),
-                New SqlClient.SqlParameter("@MNT_YMD", gcnnMain.GetSvrTime(False)), New SqlClient.SqlParameter("@INPMAN", gstrInpMan)}
+                New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd), New SqlClient.SqlParameter("@PG_ID", strPrm(0)),
+                New SqlClient.SqlParameter("@TAN_CD", strPrm(1)), New SqlClient.SqlParameter("@UNYO_KEY", strPrm(2)),
+                New SqlClient.SqlParameter("@UNYO_VAL", strPrm(3)), New SqlClient.SqlParameter("@KEY_NM", strPrm(4)),
+                New SqlClient.SqlParameter("@MNT_YMD", strPrm(5)), New SqlClient.SqlParameter("@INPMAN", gstrInpMan)}
 
         PO_ErrMsg = ""
         Try
@@ -716,7 +717,7 @@ Public Module FK01
     ''' 画面を最前面にする
     ''' </summary>
     ''' <returns>0:正常、-1:画面が無い</returns>
-    Public Function FK01_FncToTopGamen(ByVal PI_Hwnd As IntPtr, ByRef PO_ErrMsg As String) As Integer
+    Public Function FK01_FncToTopGamen(ByRef PI_Hwnd As IntPtr, ByRef PO_ErrMsg As String) As Integer
         PO_ErrMsg = ""
         If WinCtl.ToTop(PI_Hwnd, False) Then Return 0
         PO_ErrMsg = "画面を最前面にできませんでした。"
@@ -1024,7 +1025,7 @@ Public Module FK01
     ''' <summary>
     ''' タイトルメニューに共通の項目 (担当者が使えるマスタ登録プログラム。Tag はプログラムID) を加える
     ''' </summary>
-    Public Sub FK01_SetTitleMenu(ByVal PI_Menu As MenuStrip)
+    Public Sub FK01_SetTitleMenu(ByRef PI_Menu As MenuStrip)
         Dim ds As New DataSet
         Dim mnuMst As New ToolStripMenuItem("マスタ(&M)")
 

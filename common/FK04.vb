@@ -63,6 +63,15 @@ Public Module FK04
     End Function
 
     ''' <summary>
+    ''' 単位 (商品マスタ M52_HIN で使われている単位) をコンボに設定する
+    ''' </summary>
+    ''' <returns>0:正常、-1:エラー</returns>
+    Public Function FK04_SetCombo_Tani(ByVal PI_blnBlank As Boolean, ByRef PO_ErrMsg As String, ByVal ParamArray PI_Combo() As Object) As Integer
+        Return SetCombo("SELECT DISTINCT TANI_NM AS CD, TANI_NM AS NM FROM M52_HIN WHERE KAISYA_CD = @KAISYA_CD AND ISNULL(TANI_NM, '') <> '' ORDER BY TANI_NM",
+                        "単位", PI_blnBlank, PO_ErrMsg, PI_Combo, New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd))
+    End Function
+
+    ''' <summary>
     ''' 商品の管理番号 (M57_TANPIN) をコンボに設定する (表示・コードとも管理番号)
     ''' </summary>
     ''' <param name="PI_HinCd">商品コード</param>

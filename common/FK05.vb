@@ -57,7 +57,7 @@ Public Module FK05
     ''' <param name="PI_Data">行</param>
     ''' <param name="PO_SelIdx">選んだ行の位置</param>
     ''' <returns>0:選んだ、-1:キャンセル</returns>
-    Public Function ShowSansyo(ByVal PI_Owner As Form, ByVal PI_Title As String, ByVal PI_ColStyles As gtypFK05ColStyles,
+    Public Function ShowSansyo(ByRef PI_Owner As Form, ByVal PI_Title As String, ByVal PI_ColStyles As gtypFK05ColStyles,
                                ByVal PI_Data As List(Of gtypFK05Data), ByRef PO_SelIdx As Integer) As Integer
         Dim typCol() As gtypFK05Col = PI_ColStyles.Cols
 

@@ -95,7 +95,7 @@ Public Module FK11
     ''' <param name="PO_AvgTnk">平均単価 (仕入が無ければ0)</param>
     ''' <returns>0:正常、-255:エラー</returns>
     Public Function FK11_CalcSoukoAvgTnk(ByVal PI_DataNo As Integer, ByVal PI_SoukoCd As String, ByVal PI_HinCd As String,
-                                         ByVal PI_TaxProcFl As Integer, ByVal PI_KjnYmd As String, ByRef PO_AvgTnk As Decimal,
+                                         ByVal PI_TaxProcFl As genmTaxProcFl, ByVal PI_KjnYmd As String, ByRef PO_AvgTnk As Decimal,
                                          ByRef PO_ErrMsg As String) As Integer
         Dim ds As New DataSet
 

@@ -73,7 +73,7 @@ Public Module FKDef
     ''' <summary>プログラム起動状態チェック結果</summary>
     Public Enum enmCheckPGstatus As Integer
         Nashi = 0               '起動なし（登録可）
-        ShoriYuko = 1           '表示中
+        ShoriYuko = 15          '表示中
         Ima_syori_PG_NG = 7     '処理中のため不可
     End Enum
 

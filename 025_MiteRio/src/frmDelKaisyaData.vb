@@ -56,7 +56,7 @@ Public Class frmDelKaisyaData
     ''' <summary>
     ''' KAISYA_CD 列を持つテーブル(名前が PI_TableLike に合うもの)から会社の行を削除する
     ''' </summary>
-    Friend Shared Function DeleteKaisyaRows(ByVal PI_KaiCd As String, ByVal PI_TableLike As String, ByRef PO_ErrMsg As String) As Integer
+    Public Shared Function DeleteKaisyaRows(ByVal PI_KaiCd As String, ByVal PI_TableLike As String, ByRef PO_ErrMsg As String) As Integer
         Dim dstRead As New DataSet
         Dim intCnt As Integer
 

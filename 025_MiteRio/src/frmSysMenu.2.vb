@@ -706,9 +706,9 @@ Partial Public Class frmSysMenu
         Me.SetStyle(ControlStyles.UserPaint, True)
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
 
-        ' All four buttons share one panel, so their texts are kept in step. Width 0 means
-        ' collapsed.
-        If pnlDoc.Width = 0 Then
+        ' All four buttons share one panel, so their texts are kept in step. A hidden panel (or
+        ' width 0) means collapsed: a window system that cannot make a window 0 wide keeps its width.
+        If Not pnlDoc.Visible OrElse pnlDoc.Width = 0 Then
             btnRenDoc.Text = "管理帳票　《"
             btnSeqDoc.Text = "管理帳票　《"
             btnSirDoc.Text = "管理帳票　《"

@@ -1,5 +1,5 @@
 Partial Class SalesListEditForm
-    Inherits MiteRio.BaseEditForm
+    Inherits BaseEditForm
 
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
     Friend WithEvents grpJoken As System.Windows.Forms.GroupBox

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class SalesListEditForm
-    Inherits MiteRio.BaseEditForm
+    Inherits BaseEditForm
 
 #Region "コード内定数定義"
     '画面名称
@@ -18,7 +18,7 @@ Partial Public Class SalesListEditForm
     Private Sub NrmCtl_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         txtGenbaCd.GotFocus,
         txtTokskCd.GotFocus,
-        cboJigyou.GotFocus,
+        BranchCombo.GotFocus,
         txtSimeYmd.GotFocus,
         OrderNo.GotFocus,
         txtHenkYmd.GotFocus,
@@ -227,7 +227,7 @@ Partial Public Class SalesListEditForm
                                 ' The site lookup is filtered by the customer code of the record
                                 ' on the current row, so m_curRow must be a valid index into
                                 ' m_UriMei here.
-                                If CustomerMaster.FK02_Search_Genba(m_UriMei(m_curRow).UriHd.TOKSK_CD, txtEditorStr_Cd.Text, True, CustomerMaster.UsageFlag.SiyoOn) = 0 Then
+                                If CustomerMaster.FK02_Search_Genba(m_UriMei(m_curRow).UriHd.TOKSK_CD, txtEditorStr_Cd.Text, True, CustomerMaster.FK02Siyokbn.SiyoOn) = 0 Then
                                     txtEditorStr_Cd.Text = CustomerMaster.gusrFK02_Genba.GENBA_CD
                                     ' Modified is raised before the write-back to the cell and
                                     ' cleared after it. Keep CellUpdateFromEditor between the two
@@ -620,134 +620,54 @@ Partial Public Class SalesListEditForm
 
             PO_ErrMsg = ""
 
-            ' Starts at -1 so that the first visible field lands on column 0 and each later field
-            ' takes the next column.
-            Dim C_COL_SYUBETU_NO = -1
-
             '-------------------------------------------------------------------
-            'スプレッドの基本情報
+            'スプレッドの基本情報（1明細1行、1項目1列で列番号＝FieldId）
             '-------------------------------------------------------------------
             With m_SpdInfo
-                ' One grid row per record. The last visible field id (Ctrl_SIME_STATUS) bounds the
-                ' visible loop, and the last hidden id (Ctrl_HINMEI_KANA) + 1 sizes Fld, so the
-                ' FieldId order must list every visible field before Ctrl_SIME_STATUS and end with
-                ' Ctrl_HINMEI_KANA.
                 .DanSuu = 1
-                .ColCnt_Dsp = 0
-                .ColCnt_All = 0
-                .FldCnt_Dsp = FieldId.Ctrl_SIME_STATUS
-                .FldCnt_All = FieldId.Ctrl_HINMEI_KANA + 1
+                .FldCnt_Dsp = FieldId.Count_Dsp
+                .FldCnt_All = FieldId.Count_All
+                .ColCnt_Dsp = FieldId.Count_Dsp
+                .ColCnt_All = FieldId.Count_All
                 ReDim .Fld(.FldCnt_All - 1)
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
             End With
 
             '-------------------------------------------------------------------
-            'スプレッドの項目情報（明細に配置されている項目群）
+            'スプレッドの項目情報（表示項目の後に非表示項目 DATA_NO, LINE_NO）
             '-------------------------------------------------------------------
-            For i As Integer = 0 To FieldId.Ctrl_SIME_STATUS - 1
+            For i As Integer = 0 To FieldId.Count_All - 1
                 With m_SpdInfo.Fld(i)
                     .Initialize()
                     .Nm = CType(i, FieldId).ToString
                     .Dan = 0    '1段なので固定値
-                    .IsDisp = True
-                    .IsSkip = False
-                    .CanEditAsNewRow = False    '新規行にデータ入力可の場合はTrueをセット（0件時も考慮してほしい）
-
-                    C_COL_SYUBETU_NO += 1
-                    .Retu = C_COL_SYUBETU_NO
-                    .IsSkip = True
+                    .Retu = i
+                    .IsDisp = (i < FieldId.Count_Dsp)
+                    .IsSkip = True      '入力項目のスキップは運用設定（ChangeFromSettei_Skip）で決まる
+                    .CanEditAsNewRow = False
+                    .ValueAsNewRow = ""
 
                     Select Case i
-
-                        Case FieldId.GYO_BANGO : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
-                        Case FieldId.DEN_GYO : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
-                        Case FieldId.JYU_NO : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.DEN_NO : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.TOKSK_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.TOKSK_NM : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.GENBA_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.GENBA_NM : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.HINMEI_CD : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.HINMEI_NM : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.ZEI_KAZEI_KBN : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.DEN_KETA_FR : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.DEN_KETA_TO : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.SURYO : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                        Case FieldId.HAIKI_KBN_CD : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.Ctrl_KANRI_KEY : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case FieldId.DETAIL_KANRI_KEY : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.SYCD : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case FieldId.JYUCHU_SURYO : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
-                        Case FieldId.KOBETUKETA : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
-                        Case FieldId.UNIT_CD : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case FieldId.UNIT_PRICE : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case FieldId.SEIKYU_UNIT_CD : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case FieldId.SEIKYU_UNIT_PRICE : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case FieldId.SHANAI_BIKO : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case FieldId.Ctrl_DENPYO_BIKO : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case FieldId.Ctrl_TORIHIKI_KBN_NM : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case FieldId.Ctrl_GENBA_END_YMD : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.HINMEI_KANA : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case FieldId.TANTOUSYA_CD : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case FieldId.Ctrl_DENTYPE_CD : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = ""
-
-                        ' Any visible FieldId without its own Case stops the whole setup with this
-                        ' message, leaving the result at -255. Add a Case here whenever a field id
-                        ' is added.
+                        Case FieldId.DEN_NO, FieldId.JYU_NO
+                            .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                        Case FieldId.KIKAN_KARA, FieldId.HOSYO_KIKAN_KARA, FieldId.OFF_YMD_Btn
+                            .CellStyleNm = C_STYLENAME_TEXT_MID
+                        Case FieldId.DEN_YMD, FieldId.SIME_YMD, FieldId.KIKAN_FROM, FieldId.KIKAN_TO, FieldId.HOSYO_KIKAN_FROM, FieldId.HOSYO_KIKAN_TO
+                            .CellStyleNm = C_STYLENAME_YMD
+                        Case FieldId.SUR
+                            .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                        Case FieldId.TUKISU, FieldId.NISSU, FieldId.HOSYO_NISSU, FieldId.DATA_NO, FieldId.LINE_NO
+                            .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
+                        Case FieldId.TANKA, FieldId.KIHON_TANKA, FieldId.HOSYO_TANKA
+                            .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
+                        Case FieldId.KIN, FieldId.KIHON_KIN, FieldId.HOSYO_KIN
+                            .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
                         Case Else
-                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf &
-                                        "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-                            Exit Try
-
+                            .CellStyleNm = C_STYLENAME_TEXT
                     End Select
-                    ' Tracks the right edge of the visible fields. For example, if the last
-                    ' visible field sits in column 30 with a span of 1, ColCnt_Dsp and ColCnt_All
-                    ' both become 31.
-                    If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
-                        m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan         '明細に配置された列数（罫線描画や見た目キレイにするために使用）
-                        m_SpdInfo.ColCnt_All = .Retu + .ColSpan         '明細＆非表示の列数の合計（後で不可視列が追加されるので最後は「最後に定義された不可視列」+1になる）
-                    End If
-
                 End With
             Next
-
-            'スプレッドの項目情報（非表示項目）
-            Dim C_COL_SYUBETU_NO_Ctrl = m_SpdInfo.ColCnt_Dsp - 1
-
-            ' Every id from Ctrl_SIME_STATUS to Ctrl_HINMEI_KANA is visited. An id placed between
-            ' them without a Case below fails the setup.
-            For i As Integer = FieldId.Ctrl_SIME_STATUS To FieldId.Ctrl_HINMEI_KANA
-                With m_SpdInfo.Fld(i)
-                    .Initialize()
-                    .Nm = CType(i, FieldId).ToString
-                    C_COL_SYUBETU_NO_Ctrl += 1
-                    .Retu = C_COL_SYUBETU_NO_Ctrl
-                    .Dan = 0    '1段なので固定値
-                    .IsDisp = False
-                    .IsSkip = True
-                    .CanEditAsNewRow = False   '新規行にデータ入力可の場合はTrueをセット（0件時も考慮してほしい）
-
-                    Select Case i
-
-                        Case FieldId.Ctrl_SIME_STATUS : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
-                        Case FieldId.Ctrl_HINMEI_KANA : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = ""
-
-                        Case Else
-                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf &
-                                        "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-                            Exit Try
-
-                    End Select
-
-                    ' Leaves ColCnt_All as the last hidden column + 1. For example, hidden columns
-                    ' 31 and 32 give 33.
-                    If .Retu + 1 > m_SpdInfo.ColCnt_All Then
-                        m_SpdInfo.ColCnt_All = .Retu + 1
-                    End If
-
-                End With
-            Next i
 
             SetSpdInfo = 0
 

@@ -125,7 +125,7 @@ Partial Public Class SalesListEditForm
                     ' The lookup result is read from the shared CustomerMaster.gusrFK02_Genba
                     ' field just below. No other site search may run between this call and those
                     ' reads.
-                    CustomerMaster.FK02_Search_Genba(m_UriMei(m_curRow).UriHd.TOKSK_CD, curstr, False, CustomerMaster.UsageFlag.SiyoOn)
+                    CustomerMaster.FK02_Search_Genba(m_UriMei(m_curRow).UriHd.TOKSK_CD, curstr, False, CustomerMaster.FK02Siyokbn.SiyoOn)
                     'セット
                     SpdComm.SetCellValue_String(spd1_Main, intDan + SpdInfo_Dan(intEditorIdx), SpdInfo_Retu(intEditorIdx), CustomerMaster.gusrFK02_Genba.GENBA_CD, blnVarChanged)
                     ' The site names are rewritten only when the code cell actually changed, so
@@ -163,7 +163,7 @@ Partial Public Class SalesListEditForm
 
                 ' The cell shows the short name of the chosen type, taken from m_Hinsyu rather
                 ' than from the combo text.
-                Case FieldId.HIN_SYU_NM
+                Case FieldId.HIN_SYU_RM
                     '種別名称の変更
                     SpdComm.SetCellValue_String(spd1_Main, intDan + SpdInfo_Dan(intEditorIdx), SpdInfo_Retu(intEditorIdx), m_Hinsyu(curSelIdx).HIN_SYU_RM, blnVarChanged)
                     If blnVarChanged = True Then
@@ -587,7 +587,7 @@ Partial Public Class SalesListEditForm
                     Case FieldId.JYU_NO
                         lblSetumei.Text = "【受注No】売上伝票の内容を表示しています。この画面では変更できません"
 
-                    Case FieldId.TOKSK_CD, FieldId.TOKSK_NM
+                    Case FieldId.TOKSK_CD, FieldId.TOKSK_RM
                         lblSetumei.Text = "【得意先】売上伝票の内容を表示しています。この画面では変更できません"
 
                     Case FieldId.GENBA_CD, FieldId.GENBA_NM1, FieldId.GENBA_NM2
@@ -603,7 +603,7 @@ Partial Public Class SalesListEditForm
                         lblSetumei.Text = "【" & AppCommon.gstrKIKAKU_TITLE & "】売上伝票の内容を表示しています。この画面では変更できません"
 
 
-                    Case FieldId.HIN_SYU_NM
+                    Case FieldId.HIN_SYU_RM
                         lblSetumei.Text = "【種別】"  ' : 0=一般商品, 1=日極、4=月極日割, 5=月極切替, 10:リース売上, 11:月決基本料'
 
                     Case FieldId.DEN_YMD
@@ -612,7 +612,7 @@ Partial Public Class SalesListEditForm
                     Case FieldId.SIME_YMD
                         lblSetumei.Text = "【請求締日】伝票の１行目のみ変更可能です。請求確定されている期間を指定すると、この伝票は更新されません"
 
-                    Case FieldId.KAZU
+                    Case FieldId.SUR
                         lblSetumei.Text = "【売上数量】売上伝票の内容を表示しています。この画面では変更できません"
 
                     ' Range cases depend on FieldId values. Any field whose value falls between
@@ -620,10 +620,10 @@ Partial Public Class SalesListEditForm
                     Case FieldId.KIKAN_FROM To FieldId.KIKAN_TO
                         lblSetumei.Text = "【請求期間】売上伝票の内容を表示しています。種別がリース売上の場合のみ入力可能です"
 
-                    Case FieldId.KYUSI_FROM To FieldId.KYUSI_TO
+                    Case FieldId.OFF_YMD_Btn
                         lblSetumei.Text = "【休止】休止日を変更できる場合はボタンクリックで表示される画面から指定できます。日極、月極日割、月極切替、リース売上のみ休止日を指定できます。ただし、受注で保証日数が指定されている場合は休止日を指定できません"
 
-                    Case FieldId.KIKAN_SU, FieldId.NISSU
+                    Case FieldId.TUKISU, FieldId.NISSU
                         lblSetumei.Text = "【月数/日数】休止日を変更すると算出されます。種別がリース売上のみ、請求期間、休止を指定すると自動セットされますが手入力可能です"
 
                     Case FieldId.TANKA

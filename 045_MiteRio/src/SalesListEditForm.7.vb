@@ -259,7 +259,7 @@ Partial Public Class SalesListEditForm
                                         ' The master is searched only when the customer differs
                                         ' from the previous display row, so a run of slips for one
                                         ' customer costs one lookup.
-                                        CustomerMaster.FK02_Search_Toksk(stmUri.UriHd.TOKSK_CD, False, CustomerMaster.UsageFlag.SiyoAll, "")
+                                        CustomerMaster.FK02_Search_Toksk(stmUri.UriHd.TOKSK_CD, False, CustomerMaster.FK02Siyokbn.SiyoAll, "")
                                         ' The customer record is read from a shared field filled
                                         ' by the search just above, so it has to be taken right
                                         ' after that call.

@@ -477,7 +477,7 @@ Partial Class SalesListEditForm
         Me.txtGenbaCd.orgNeedTanpinFl = -1
         Me.txtGenbaCd.orgNeedValidCheck = True
         Me.txtGenbaCd.orgNeedZaikoYou = False
-        Me.txtGenbaCd.orgSiyoFlg = CustomerMaster.UsageFlag.SiyoOn
+        Me.txtGenbaCd.orgSiyoFlg = CustomerMaster.FK02Siyokbn.SiyoOn
         Me.txtGenbaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Genba
         Me.txtGenbaCd.orgTokskCdText = Me.txtTokskCd
         Me.txtGenbaCd.Size = New System.Drawing.Size(125, 19)
@@ -515,7 +515,7 @@ Partial Class SalesListEditForm
         Me.txtTokskCd.orgNeedTanpinFl = -1
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = CustomerMaster.UsageFlag.SiyoOn
+        Me.txtTokskCd.orgSiyoFlg = CustomerMaster.FK02Siyokbn.SiyoOn
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.orgTokskCdText = Nothing
         Me.txtTokskCd.Size = New System.Drawing.Size(125, 19)

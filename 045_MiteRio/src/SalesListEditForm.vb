@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class SalesListEditForm
-    Inherits MiteRio.BaseEditForm
+    Inherits BaseEditForm
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -69,8 +69,6 @@ Partial Class FRM_M52_001
         Me.Label26 = Put(New Label, "Label26", Me.grpJokenSyosai, 180, 20, 80, "商品種別")
         Me.cboFindHinSyuCd = Put(New Ctl_GcColorCombo, "cboFindHinSyuCd", Me.grpJokenSyosai, 260, 18, 150)
         Me.cboFindHinSyuCd.DropDownStyle = ComboBoxStyle.DropDownList
-        Me.cboFindHinSyuCd.SideButtons.Clear()
-        Me.cboFindHinSyuCd.SideButtons.Add(Me.DropDownButton50)
         Me.Label13 = Put(New Label, "Label13", Me.grpJokenSyosai, 180, 46, 80, "仕入先")
         Me.txtFindSirskCd = Put(New Ctl_GcCdBox With {.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk}, "txtFindSirskCd", Me.grpJokenSyosai, 260, 44, 90)
         Me.Label6 = Put(New Label, "Label6", Me.grpJokenSyosai, 430, 20, 80, "単品管理")
@@ -164,8 +162,6 @@ Partial Class FRM_M52_001
         Me.txtRm = Put(New Ctl_GcColorText, "txtRm", Me.pnlTab1, 110, 138, 200)
         Me.Label5 = Put(New Label, "Label5", Me.pnlTab1, 10, 166, 100, "商品種別")
         Me.cboHinSyuCd = Put(New Ctl_GcColorCombo, "cboHinSyuCd", Me.pnlTab1, 110, 164, 150)
-        Me.cboHinSyuCd.SideButtons.Clear()
-        Me.cboHinSyuCd.SideButtons.Add(Me.DropDownButton34)
         Me.Label8 = Put(New Label, "Label8", Me.pnlTab1, 10, 192, 100, "使用区分")
         Me.radSiyoOn = Put(New Ctl_ColorRadio, "radSiyoOn", Me.pnlTab1, 110, 190, 90, "使用する")
         Me.radSiyoOff = Put(New Ctl_ColorRadio, "radSiyoOff", Me.pnlTab1, 200, 190, 100, "使用しない")
@@ -374,6 +370,11 @@ Partial Class FRM_M52_001
         ' フォーム
         '------------------------------------------------------------------
         Me.lblFrmTitle.Text = "商品登録"
+        Me.btnF5.Text = "登録"
+        Me.btnF6.Text = "取消"
+        Me.btnF9.Text = "削除"
+        Me.btnF10.Text = "印刷・出力"
+        Me.btnF11.Text = "複写"
         Me.AutoScaleMode = AutoScaleMode.None
         Me.ClientSize = New Size(1100, 720)
         Me.KeyPreview = True

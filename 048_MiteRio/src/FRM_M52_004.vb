@@ -27,14 +27,34 @@ Public Class FRM_M52_004
         Me.Text = "商品の複写"
     End Sub
 
+    ''' <summary>複写先のコードが空でなく、まだ登録されていなければ OK で閉じる</summary>
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        txtNewHinCd.Text = Trim(txtNewHinCd.Text)
-        If txtNewHinCd.Text = "" Then
-            MessageBox.Show("複写先の商品コードを入力して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Me.ActiveControl = txtNewHinCd
-            Exit Sub
-        End If
-        Me.DialogResult = DialogResult.OK
+        Dim strErr As String = ""
+        Dim lstHin As New List(Of CLS_M52_Hin.gtypHin)
+        Try
+            txtNewHinCd.Text = Trim(txtNewHinCd.Text)
+            If txtNewHinCd.Text = "" Then
+                strErr = "複写先の商品コードを入力して下さい。"
+                Exit Try
+            End If
+            With m_clsHin.m_Joken
+                .Initialize()
+                .SiyoKbn = MstDef.defFindSiyoKbn.All
+                .Cd1 = txtNewHinCd.Text
+                .Cd2 = txtNewHinCd.Text
+            End With
+            Select Case m_clsHin.GetHin(lstHin, strErr)
+                Case 0
+                    strErr = "指定されたｺｰﾄﾞは既に登録されています。" & vbCrLf & "同じｺｰﾄﾞで登録する事は出来ません。"
+                Case 15
+                    Me.DialogResult = DialogResult.OK
+            End Select
+        Finally
+            If strErr <> "" Then
+                MessageBox.Show(strErr, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.ActiveControl = txtNewHinCd
+            End If
+        End Try
     End Sub
 
 End Class

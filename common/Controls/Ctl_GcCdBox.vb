@@ -76,7 +76,6 @@ Public Class Ctl_GcCdBox
     ''' <summary>読んだ略名・名称</summary>
     Public m_Rm As String = ""
     Public m_Nm1 As String = ""
-    Public m_Nm2 As String = ""
 
     Private m_usrHin As FK02.gtypHin_Rec
 
@@ -183,7 +182,7 @@ Public Class Ctl_GcCdBox
         Dim mst As FK02.FK02MstInfo = FK02.FK02MstInfo.Get(orgTargetMaster)
         m_Rm = ColText(PI_Row, mst.strRmCol)
         m_Nm1 = ColText(PI_Row, mst.strNm1Col)
-        m_Nm2 = ColText(PI_Row, mst.strNm2Col)
+        Dim strNm2 As String = ColText(PI_Row, mst.strNm2Col)
         If PI_Row IsNot Nothing AndAlso orgTargetMaster = CdBoxMstType.Hin Then
             m_usrHin = FK02.FK02_ToHin(PI_Row)
         Else
@@ -191,7 +190,7 @@ Public Class Ctl_GcCdBox
         End If
         If orgLabelRm IsNot Nothing Then orgLabelRm.Text = m_Rm
         If orgLabelNm1 IsNot Nothing Then orgLabelNm1.Text = m_Nm1
-        If orgLabelNm2 IsNot Nothing Then orgLabelNm2.Text = m_Nm2
+        If orgLabelNm2 IsNot Nothing Then orgLabelNm2.Text = strNm2
     End Sub
 
     Private Shared Function ColText(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String

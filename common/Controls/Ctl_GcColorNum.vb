@@ -56,6 +56,13 @@ Public Class Ctl_GcColorNum
         End Get
     End Property
 
+    ''' <summary>
+    ''' 入力桁数（整数部・小数部）と桁区切りを設定する
+    ''' </summary>
+    Public Overloads Sub SetInputFields(ByVal PI_IntKeta As Integer, ByVal PI_DecKeta As Integer, Optional ByVal PI_Separator As String = "")
+        MyBase.SetInputFields(PI_IntKeta, PI_DecKeta, PI_Separator)
+    End Sub
+
 #End Region
 
 #Region " イベント "
