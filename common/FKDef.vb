@@ -77,10 +77,11 @@ Public Module FKDef
         Ima_syori_PG_NG = 7     '処理中のため不可
     End Enum
 
-    ''' <summary>役職（権限）：他事業所のデータ操作可</summary>
-    Public Enum genmYaku As Integer
-        OtherJigyoOK = 9
-    End Enum
+    ''' <summary>役職区分 (M29_TANTO.YAKU_KBN、gstrInpYaku と文字列で比較する)</summary>
+    Public NotInheritable Class genmYaku
+        ''' <summary>他事業所のデータも操作可</summary>
+        Public Const OtherJigyoOK As String = "9"
+    End Class
 
     ''' <summary>検索初期事業所</summary>
     Public Enum genmKnskInitJigyou As Integer

@@ -15,6 +15,7 @@ Public Module SpdComm2
         Dim RowSpan As Integer          '行結合数
         Dim ColSpan As Integer          '列結合数
         Dim IsDisp As Boolean           '表示項目
+        Dim IsYuko As Boolean           '有効（運用設定で使わない項目は False）
         Dim IsSkip As Boolean           'カーソル移動でスキップ
         Dim CanEditAsNewRow As Boolean  '新規行で入力可
         Dim CellStyleNm As String       'スタイル名
@@ -27,6 +28,7 @@ Public Module SpdComm2
             RowSpan = 1
             ColSpan = 1
             IsDisp = True
+            IsYuko = True
             IsSkip = False
             CanEditAsNewRow = False
             CellStyleNm = ""
@@ -73,7 +75,7 @@ Public Module SpdComm2
     ''' <returns>0:正常 -1:該当項目なし</returns>
     ''' -----------------------------------------------------------------------------
     Public Function GetSpdFldIdx(ByRef PI_SpdInfo As gtypSpdInfo, ByVal PI_Row As Integer, ByVal PI_Col As Integer,
-                                 ByRef PO_FldIdx As Integer, ByRef PO_GyoIdx As Integer) As Integer
+                                 ByRef PO_FldIdx As Integer, Optional ByRef PO_GyoIdx As Integer = 0) As Integer
         Dim intDanSuu As Integer = Math.Max(1, PI_SpdInfo.DanSuu)
         PO_GyoIdx = PI_Row - PI_Row Mod intDanSuu
         PO_FldIdx = -1

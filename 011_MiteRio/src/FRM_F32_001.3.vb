@@ -35,12 +35,6 @@ Partial Public Class FRM_F32_001
     '実行開始時の起動元画面のウィンドウハンドル
     Private m_Yobidasimoto_Handle As Integer = 0
 
-    '画面状態
-    Private Enum MyMode
-        Joken               '検索条件
-        List                '検索結果
-        InitErr             '初期化エラー
-    End Enum
 
 #Region "コンストラクタ"
     ''' <summary>
@@ -304,12 +298,12 @@ Partial Public Class FRM_F32_001
             ret = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetSokudenKasiwatasi", strIniVal)
             ' The value is written on closing as CStr of a Boolean, so it reads back as "True" or
             ' "False".
-            If ret = 0 AndAlso CBool(strIniVal) Then
+            If ret = 0 AndAlso strIniVal <> "" AndAlso CBool(strIniVal) Then
                 chkSokudenKasiwatasi.Checked = True
             End If
             chkSokudenNouhin.Checked = False
             ret = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetSokudenNouhin", strIniVal)
-            If ret = 0 AndAlso CBool(strIniVal) Then
+            If ret = 0 AndAlso strIniVal <> "" AndAlso CBool(strIniVal) Then
                 chkSokudenNouhin.Checked = True
             End If
 

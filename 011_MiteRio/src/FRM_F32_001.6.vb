@@ -28,7 +28,7 @@ Partial Public Class FRM_F32_001
             Select Case m_JikkouResult.Result
                 ' Warikomi is handled like success: the screen returns to condition-entry
                 ' mode.
-                Case enmJikkouResult.Success, enmJikkouResult.Warikomi
+                Case enmJikkouResult.Ok, enmJikkouResult.Warikomi
                     Call SubChangeMode(MyMode.Joken)
 
                     '// 取引年月日にフォーカス 
@@ -807,27 +807,27 @@ Exit_Function:
     Public Sub SpdAddRow_Hd(ByVal PI_RowPos As Integer)
 
         Dim strAraMsg As String = ""
-        Dim intColPos As Integer = enmS1TeiseiCol.CHK
+        Dim intColPos As Integer = colChk.ColIndex
 
         Try
             With spd1_Main
                 .AddRows(PI_RowPos, 1)
-                .Cells(PI_RowPos, enmS1TeiseiCol.UnitBtn, PI_RowPos, enmS1TeiseiCol.HIMOKU_NM).StyleName = C_STYLENAME_TEXT
+                .Cells(PI_RowPos, 0, PI_RowPos, fldIdJyu.ColEnd - 1).StyleName = C_STYLENAME_TEXT
 
-                intColPos = enmS1TeiseiCol.CHK
+                intColPos = colChk.ColIndex
                 .Cells(PI_RowPos, intColPos).StyleName = C_STYLENAME_CHK
                 ' The code cell spans 2 columns and the name cell spans 7; the spanned cells
                 ' are covered by them.
-                .Cells(PI_RowPos, enmS1TeiseiCol.HINMEI_CD).ColumnSpan = 2
-                .Cells(PI_RowPos, enmS1TeiseiCol.HINMEI_NM).ColumnSpan = 7
+                .Cells(PI_RowPos, colGenbaNm.ColIndex).ColumnSpan = 2
+                .Cells(PI_RowPos, colHaiYmd.ColIndex).ColumnSpan = 7
 
-                intColPos = enmS1TeiseiCol.CHK
+                intColPos = colChk.ColIndex
                 '// イベント内で追記分によってスプレッドを参照すると時間がかかるため***
                 With spd1_Main
                     Call SpdComm.SetCellState(
                     spd1_Main, PI_RowPos, intColPos, PI_RowPos, intColPos, SpdComm.genmCellState.Editable_NoSkip)
                 End With
-                .Cells(PI_RowPos, enmS1TeiseiCol.UnitBtn, PI_RowPos, enmS1TeiseiCol.HIMOKU_NM).BackColor = gcolorLightBlue
+                .Cells(PI_RowPos, 0, PI_RowPos, fldIdJyu.ColEnd - 1).BackColor = gcolorLightBlue
 
             End With
             ' Leaving from inside the Try still runs the Finally; strAraMsg is empty here, so

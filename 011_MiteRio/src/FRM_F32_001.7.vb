@@ -81,6 +81,34 @@ Partial Public Class FRM_F32_001
         ColEnd
     End Enum
 
+    'スプレッドの列（fldIdJyu の位置）
+    Private Class clsSpdCol
+        Public ReadOnly ColIndex As Integer
+        Public Sub New(ByVal PI_Col As fldIdJyu)
+            ColIndex = PI_Col
+        End Sub
+    End Class
+    '受注の見出し行
+    Private ReadOnly colChk As New clsSpdCol(fldIdJyu.SyuukaSiji)
+    Private ReadOnly colJyuNo As New clsSpdCol(fldIdJyu.JyuNo)
+    Private ReadOnly colTokskRm As New clsSpdCol(fldIdJyu.HinCd)
+    Private ReadOnly colGenbaNm As New clsSpdCol(fldIdJyu.HinNm)
+    Private ReadOnly colHaiYmd As New clsSpdCol(fldIdJyu.SoukoRm)
+    '明細行
+    Private ReadOnly colJdataNo As New clsSpdCol(fldIdJyu.JDataNo)
+    Private ReadOnly colJmeiSeq As New clsSpdCol(fldIdJyu.JMeiSeq)
+    Private ReadOnly colHinCd As New clsSpdCol(fldIdJyu.HinCd)
+    Private ReadOnly colHinNm1 As New clsSpdCol(fldIdJyu.HinNm)
+    Private ReadOnly colKikaku As New clsSpdCol(fldIdJyu.Kikaku)
+    Private ReadOnly colSoukoRm As New clsSpdCol(fldIdJyu.SoukoRm)
+    Private ReadOnly colHinSyuRm As New clsSpdCol(fldIdJyu.HinSyuRm)
+    Private ReadOnly colSur As New clsSpdCol(fldIdJyu.JyuZanSur)
+    Private ReadOnly colTanka As New clsSpdCol(fldIdJyu.Tanka)
+    Private ReadOnly colTankaKomi8 As New clsSpdCol(fldIdJyu.KihonTanka)
+    Private ReadOnly colTankaKomi10 As New clsSpdCol(fldIdJyu.HosyoTanka)
+    Private ReadOnly colBiko As New clsSpdCol(fldIdJyu.Bikou)
+    Private ReadOnly colSirsk As New clsSpdCol(fldIdJyu.SirskRm)
+
     Private Structure typGenZaiko
         Public JituSur As Decimal
         Public SaiteiZai As Decimal
@@ -141,6 +169,13 @@ Partial Public Class FRM_F32_001
     Private Enum bgKickResult As Integer
         Ok
         Err
+    End Enum
+
+    '起動・監視・在庫チェックの結果
+    Private Enum enmKickResult As Integer
+        Complete = 0
+        Err_NotExist = 1
+        Err_Unknown = -1
     End Enum
 
     Private Enum enmSokudenType As Integer

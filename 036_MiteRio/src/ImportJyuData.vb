@@ -543,9 +543,9 @@ EndRoutine:
                                 "受注日に指定することはできません。"
                 End If
 
-                ' This error is filed under RowIdxInTxtFile, while the date checks below use
-                ' ROW_NO. Messages are grouped in the log by that number.
-                AddToImpErrLst(m_ImpErrLst, CInt(PI_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                ' Filed under ROW_NO like the date checks below. Messages are grouped in the log by
+                ' that number.
+                AddToImpErrLst(m_ImpErrLst, CInt(PI_ImpData.Item("ROW_NO")), PO_ErrMsg)
                 bln_LineErr = True
             Else
 
@@ -589,7 +589,7 @@ EndRoutine:
                 PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData.Item("TAX_PROC_FL"), DomainDefs.genmTaxProcFl)                '消費税処理区分
 
                 '担当の入力区分（運用カスタマイズで発注イ(110).INP_TAN_KBNの設定を適用する）
-                If AppContext.gunyINP_TAN_KBN = AppContext.CUS_INP_TAN_KBN.TorihikisakiTanto Then
+                If AppContext.gunyINP_TAN_KBN = DomainDefs.genmINP_TAN_KBN.Record Then
                     PO_HdStruct.TAN_CD = PI_ImpData.Item("Tok_EIG_TNT_CD").ToString
                     PO_HdStruct.BUKA_CD = PI_ImpData.Item("Tok_BUKA_CD").ToString
                     PO_HdStruct.JIGYOU_CD = PI_ImpData.Item("Tok_JIGYOU_CD").ToString
@@ -839,7 +839,7 @@ EndRoutine:
                                              PO_HdStruct.M32_KNG_HSU_FL, PO_BdStruct.KIN, PO_ErrMsg) <> 0 Then
                         ' Rental amounts are computed from quantity, price and period. Other items
                         ' keep KIN exactly as imported.
-                        AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                        AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                         bln_LineErr = True
                     End If
 
@@ -863,7 +863,7 @@ EndRoutine:
                 If FK22_AutoCalc_LineZei(PO_BdStruct.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                          PO_BdStruct.ZEIRIT, _
                                          PO_BdStruct.ZEIOFF, PO_BdStruct.ZEI, PO_ErrMsg) <> 0 Then
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 PO_BdStruct.IKKATUZEI = 0
@@ -887,7 +887,7 @@ EndRoutine:
                 If FK22_AutoCalc_Genka(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.SUR, _
                                         PO_BdStruct.GENTANKA, PO_BdStruct.TUKISU, PO_BdStruct.NISSU, decHosyonisu, _
                                         PO_BdStruct.HOSYO_NISSU, PO_BdStruct.GENKA, PO_ErrMsg) <> 0 Then
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 '原消費税（行）（計算項目）
@@ -895,7 +895,7 @@ EndRoutine:
                 If FK22_AutoCalc_LineZei(PO_BdStruct.GENKA, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                         PO_BdStruct.ZEIRIT, _
                                         PO_BdStruct.GEN_ZEIOFF, PO_BdStruct.GEN_ZEI, PO_ErrMsg) <> 0 Then
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 '未使用
@@ -930,7 +930,7 @@ EndRoutine:
                         If FK22_AutoCalc_KihonKin(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, _
                                                   PO_BdStruct.SUR, .TANKA, PO_HdStruct.M32_KNG_HSU_FL, _
                                                   .KIN, PO_ErrMsg) <> 0 Then    '計算項目
-                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                             bln_LineErr = True
                         End If
 
@@ -938,7 +938,7 @@ EndRoutine:
                         If FK22_AutoCalc_LineZei(.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                                  .ZEIRIT, _
                                                  .ZEIOFF, .ZEI, PO_ErrMsg) <> 0 Then              '計算項目
-                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                             bln_LineErr = True
                         End If
 
@@ -959,7 +959,7 @@ EndRoutine:
                         If FK22_AutoCalc_LineZei(.GENKA, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                                  .ZEIRIT, _
                                                  .GEN_ZEIOFF, .GEN_ZEI, PO_ErrMsg) <> 0 Then                     '計算項目
-                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                             bln_LineErr = True
                         End If
                         .CNTER = -1
@@ -985,7 +985,7 @@ EndRoutine:
                                 ' Hin_HOSYO_TYPE_FL = 0 means the guarantee is a rate taken from
                                 ' the line's amount. Any other value means a unit price with no
                                 ' cost.
-                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                                 bln_LineErr = True
                             End If
                             '保証原価（原単価）
@@ -993,7 +993,7 @@ EndRoutine:
                                                       CInt(PO_ImpData.Item("Hin_HOSYO_RITU")), DomainDefs.genmKngHsuFl.UpDown, .GENKA, PO_ErrMsg) <> 0 Then
                                 ' The guarantee cost is always rounded UpDown, whatever the
                                 ' customer's rounding setting.
-                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                                 bln_LineErr = True
                             End If
                         Else
@@ -1002,7 +1002,7 @@ EndRoutine:
                             .TANKA = CDec(PO_ImpData.Item("TANKA_NUKI_HOSYO"))        '保証単価
                             If FK22_AutoCalc_HosyoKin(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.SUR, _
                                                       .TANKA, PO_BdStruct.TUKISU, PO_BdStruct.NISSU, PO_HdStruct.M32_KNG_HSU_FL, .KIN, PO_ErrMsg) <> 0 Then
-                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                                AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                                 bln_LineErr = True
                             End If
 
@@ -1017,7 +1017,7 @@ EndRoutine:
                         If FK22_AutoCalc_LineZei(.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                                  .ZEIRIT, _
                                                  .ZEIOFF, .ZEI, PO_ErrMsg) <> 0 Then                '計算項目
-                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                             bln_LineErr = True
                         End If
                         '一括消費税の計算
@@ -1030,7 +1030,7 @@ EndRoutine:
                         If FK22_AutoCalc_LineZei(.GENKA, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                                  .ZEIRIT, _
                                                  .GEN_ZEIOFF, .GEN_ZEI, PO_ErrMsg) <> 0 Then                    '計算項目
-                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                            AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                             bln_LineErr = True
                         End If
 
@@ -1081,8 +1081,7 @@ EndRoutine:
                 '品種コード（BtoB運用設定の「品種コード」をセットする）
                 '存在チェックは行わない（運用データの中で存在チェックを行う)
                 PO_BdStruct.HIN_CD = CType(ds.Tables(0).Rows(0)("SORYO_HIN_CD"), String).Trim
-                ' Filed under ROW_NO, unlike the calculation errors below, which use
-                ' RowIdxInTxtFile.
+                ' Filed under ROW_NO, like the calculation errors below.
                 If CType(ds.Tables(0).Rows(0)("SORYO_HIN_CD"), String).Trim = "" Then
                     PO_ErrMsg = "ふくろう販売に登録されていない送料商品ｺｰﾄﾞです"
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
@@ -1145,7 +1144,7 @@ EndRoutine:
                     ' The shipping rate was set through CInt, which rounds to a whole number (8.5
                     ' becomes 8). It is taken from the import row, not looked up by tax code and
                     ' date.
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 PO_BdStruct.IKKATUZEI = 0
@@ -1154,14 +1153,14 @@ EndRoutine:
                 If FK22_AutoCalc_Genka(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.SUR, _
                                        PO_BdStruct.GENTANKA, PO_BdStruct.TUKISU, PO_BdStruct.NISSU, decHosyonisu, PO_BdStruct.HOSYO_NISSU, _
                                        PO_BdStruct.GENKA, PO_ErrMsg) <> 0 Then
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 '行原消費税計算処理
                 If FK22_AutoCalc_LineZei(PO_BdStruct.GENKA, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, _
                                          PO_BdStruct.ZEIRIT, PO_BdStruct.GEN_ZEIOFF, _
                                          PO_BdStruct.GEN_ZEI, PO_ErrMsg) <> 0 Then                                                 '計算項目
-                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
+                    AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("ROW_NO")), PO_ErrMsg)
                     bln_LineErr = True
                 End If
                 '未使用

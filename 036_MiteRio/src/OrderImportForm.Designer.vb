@@ -697,7 +697,7 @@ Partial Class OrderImportForm
         Me.txtTokskCdTo.orgNeedTanpinFl = -1
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
-        Me.txtTokskCdTo.orgSiyoFlg = UsageFlags.UsageFlagKind.SiyoAll
+        Me.txtTokskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCdTo.orgTokskCdText = Nothing
         Me.GcShortcut1.SetShortcuts(Me.txtTokskCdTo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.Enter Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))
@@ -733,7 +733,7 @@ Partial Class OrderImportForm
         Me.txtTokskCdFrom.orgNeedTanpinFl = -1
         Me.txtTokskCdFrom.orgNeedValidCheck = True
         Me.txtTokskCdFrom.orgNeedZaikoYou = False
-        Me.txtTokskCdFrom.orgSiyoFlg = UsageFlags.UsageFlagKind.SiyoAll
+        Me.txtTokskCdFrom.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdFrom.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCdFrom.orgTokskCdText = Nothing
         Me.GcShortcut1.SetShortcuts(Me.txtTokskCdFrom, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.Enter Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))

@@ -1638,6 +1638,7 @@ Public Class OrderImportForm
 
         Try
 
+            Call m_TorikomiResult.Initialize()      '前回の取込結果をクリア
             'エディタを隠す
             Call HideEditor(True)
 
@@ -1701,6 +1702,7 @@ Public Class OrderImportForm
 
                     rowImpJyu.Item("Tok_GENKAKE_FL") = typHidefld.Tok_GENKAKE_FL      '得意先源泉掛け区分
                     rowImpJyu.Item("Tok_SIME_YMD1") = typHidefld.Tok_SIME_YMD1       '得意先締め日１
+                    rowImpJyu.Item("Tok_SIME_TYPE") = m_ds.Tables(0).Rows(Icnt).Item("Tok_SIME_TYPE")       '得意先締区分
 
                     '得意先税処理方法
                     If typHidefld.TAX_PROC_FL.ToString = "DenSoto" Then

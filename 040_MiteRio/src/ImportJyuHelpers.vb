@@ -1,18 +1,13 @@
 Imports System.Text
 
+Namespace MiteRio
 Partial Module ImportJyuHelpers
-    Private m_OneErrMsg As MDL_C22_Main.gtypErrMsg
-    Private m_ImpErrLst As List(Of ImportCommon.typImpErr)
-
-    Private m_SyoriCnt As MDL_C22_Main.gtypSyoriCnt
-    Private _orderHeaderList As List(Of OrderData.OrderHeader)
-
     ''' <summary>
     ''' Builds a discount line from one import row. Returns 0 on success, and -50 when an amount or
     ''' tax calculation failed and was logged against the row; the struct is still filled in that
     ''' case. Returns -255 on an exception.
     ''' </summary>
-    Private Function SetJyuBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, ByRef PO_BdStruct As OrderData.OrderDetail, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetJyuBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strHenkYmd As String = ""
         Dim blnCalcError As Boolean = False
         Dim curSIRSK_CD As Decimal = CDec(0)
@@ -124,7 +119,7 @@ Partial Module ImportJyuHelpers
     ''' Builds an expense line. It follows the same rules and return codes as the discount line, but
     ''' takes SIRSK_CD from the file and never sets SOUKO_CD.
     ''' </summary>
-    Private Function SetJyuBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, ByRef PO_BdStruct As OrderData.OrderDetail, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetJyuBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strHenkYmd As String = ""
         Dim blnCalcError As Boolean = False
         Dim curSIRSK_CD As Decimal = CDec(0)
@@ -220,7 +215,7 @@ Partial Module ImportJyuHelpers
     ''' Builds a memo line that carries only text. Every amount, quantity and tax field is forced to
     ''' zero or empty, so the line adds nothing to slip totals. It never returns -50.
     ''' </summary>
-    Private Function SetJyuBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, ByRef PO_BdStruct As OrderData.OrderDetail, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetJyuBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
 
         SetJyuBdStructForAdd_Tekiyou = -255
 
@@ -282,7 +277,7 @@ Partial Module ImportJyuHelpers
     ''' Recomputes slip-level tax over the lines already in the header. It returns -255 with the
     ''' callee's message if that fails.
     ''' </summary>
-    Private Function UpdateJyuStruct(ByRef PO_HdStruct As OrderData.OrderHeader, ByVal PI_Toksk As CLS_M32_Toksk.gtypToksk, ByVal PI_MaxBodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateJyuStruct(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByVal PI_Toksk As CLS_M32_Toksk.gtypToksk, ByVal PI_MaxBodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         UpdateJyuStruct = -255
 
         Try
@@ -375,7 +370,7 @@ Partial Module ImportJyuHelpers
         Dim blnTransBegin As Boolean = False
         Dim frmSyori As ProgressDialog = Nothing
         Dim dstWk_Header As DataSet = Nothing
-        Dim lstJyuHd As List(Of OrderData.OrderHeader)
+        Dim lstJyuHd As List(Of CLS_D06_Jyu.gtypJyuHd)
 
         DataDeleteJyu = -255
 
@@ -453,7 +448,7 @@ Syuukka_Ok:
                     Exit Function
             End Select
 
-            lstJyuHd = New List(Of OrderData.OrderHeader)
+            lstJyuHd = New List(Of CLS_D06_Jyu.gtypJyuHd)
             intRtn = ImportCommon.g_clsJyu.GetDenpyoLst(lstJyuHd, PO_ErrMsg, True)
             If intRtn <> 0 Then
                 ' 15 means no slip matched the conditions. Any other nonzero result keeps the -255
@@ -603,3 +598,4 @@ Syuukka_Ok:
     End Function
 
 End Module
+End Namespace

@@ -348,14 +348,13 @@ Partial Public Class FRM_D11_001
 
                     '採番範囲チェック
                     intMaxDataNo = 0    '範囲内
-                    ' The delete path tests JDATA_NO against the numbering range, while the edit
-                    ' path tests DATA_NO.
+                    ' Like the edit path, the delete path tests DATA_NO against the numbering range.
                     If (m_Saiban.MAX_NO <> 0) Then
-                        If ((m_Saiban.MIN_NO > m_UriNew.JDATA_NO) OrElse (m_UriNew.JDATA_NO > m_Saiban.MAX_NO)) Then
+                        If ((m_Saiban.MIN_NO > m_UriNew.DATA_NO) OrElse (m_UriNew.DATA_NO > m_Saiban.MAX_NO)) Then
                             intMaxDataNo = 2
                         End If
                     Else
-                        If (m_Saiban.MIN_NO > m_UriNew.JDATA_NO) Then
+                        If (m_Saiban.MIN_NO > m_UriNew.DATA_NO) Then
                             intMaxDataNo = 2
                         End If
                     End If

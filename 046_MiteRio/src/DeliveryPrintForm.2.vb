@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 
 Partial Public Class DeliveryPrintForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits CommonBaseForm
 
     '------------------------------------------------------------------------------
     '　機能：納品書/請求書 Main処理

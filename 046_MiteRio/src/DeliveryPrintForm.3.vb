@@ -414,7 +414,7 @@ Partial Public Class DeliveryPrintForm
             ' The grid stays hidden until it is filled. It remains hidden if the search fails or
             ' finds nothing.
             spdBody.Visible = False
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1)
             End If

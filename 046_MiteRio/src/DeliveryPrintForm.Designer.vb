@@ -883,7 +883,7 @@ Partial Class DeliveryPrintForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7!, 13!)
         Me.ClientSize = New System.Drawing.Size(820, 566)
-        Me.Name = "DeliveryPrintForm"
+        Me.Name = "FRM_DL11_001"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.pnlFoot.ResumeLayout(false)
         Me.pnlTitle.ResumeLayout(false)

@@ -6,7 +6,7 @@ Imports Microsoft.WindowsAzure.Storage
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DeliveryPrintForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits CommonBaseForm
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

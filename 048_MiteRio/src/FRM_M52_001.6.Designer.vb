@@ -39,6 +39,9 @@ Partial Class FRM_M52_001
         Me.spdMaster_Sheet1 = New FarPoint.Win.Spread.SheetView()
         Me.spdMaster_Sheet1.SheetName = "Sheet1"
         Me.spdMaster.Sheets.Add(Me.spdMaster_Sheet1)
+        Me.spdMaster_Sheet1.ColumnCount = 137
+        Me.spdMaster_Sheet1.Columns(2).Label = "削除"
+        Me.spdMaster_Sheet1.Columns(2).Width = 40
         Me.pnlItiranHead = Put(New Panel, "pnlItiranHead", Me.pnlItiran, 0, 0, 1100, Nothing, 160)
         Me.pnlItiranHead.Dock = DockStyle.Top
         Me.pnlItiranJoken = Put(New Panel, "pnlItiranJoken", Me.pnlItiranHead, 0, 0, 1100, Nothing, 160)

@@ -7,7 +7,7 @@ Imports System.IO
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-Public Class D11Tests
+Partial Public Class D11Tests
     Implements IDisposable
 
     Private Const C_KAI As String = "D1"
@@ -88,25 +88,38 @@ Public Class D11Tests
 #End Region
 
 #Region "画面の操作"
-    ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
+    ''' <summary>
+    '''     画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)。
+    '''     更新のバックグラウンド処理は完了を最初に画面を作ったスレッドへ送るので、全テストで同じスレッドを使う。</summary>
+    Private Shared ReadOnly m_queUi As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private Shared m_thUi As Threading.Thread
+
     Private Sub RunUi(ByVal body As Action)
         Dim exErr As Exception = Nothing
-        Dim th As New Threading.Thread(
-            Sub()
-                Dim tmr As New Timer With {.Interval = 100}
-                AddHandler tmr.Tick, AddressOf CloseDialogs
-                tmr.Start()
-                Try
-                    body()
-                Catch ex As Exception
-                    exErr = ex
-                Finally
-                    tmr.Dispose()
-                End Try
-            End Sub)
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Assert.True(th.Join(180000), "画面の処理が終わりません")
+        Dim evtDone As New Threading.ManualResetEvent(False)
+        If m_thUi Is Nothing Then
+            m_thUi = New Threading.Thread(Sub()
+                                              For Each act As Action In m_queUi.GetConsumingEnumerable
+                                                  act()
+                                              Next
+                                          End Sub) With {.IsBackground = True}
+            m_thUi.SetApartmentState(Threading.ApartmentState.STA)
+            m_thUi.Start()
+        End If
+        m_queUi.Add(Sub()
+                        Dim tmr As New Timer With {.Interval = 100}
+                        AddHandler tmr.Tick, AddressOf CloseDialogs
+                        tmr.Start()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            exErr = ex
+                        Finally
+                            tmr.Dispose()
+                            evtDone.Set()
+                        End Try
+                    End Sub)
+        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
         If exErr IsNot Nothing Then Throw New Exception(exErr.ToString & vbCrLf & String.Join(vbCrLf, m_lstMsg))
     End Sub
 
@@ -116,7 +129,11 @@ Public Class D11Tests
                 If frm.Tag IsNot Nothing Then Continue For
                 frm.Tag = True
                 m_lstMsg.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
-                frm.DialogResult = If(frm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), m_ansYesNo, DialogResult.OK)
+                '（はい/いいえ の時は m_ansYesNo のボタンを押す）
+                Dim lstBtn As List(Of Button) = frm.Controls.OfType(Of Button).ToList
+                Dim btnAns As Button = lstBtn.FirstOrDefault(Function(b) b.Text = m_ansYesNo.ToString)
+                If btnAns Is Nothing Then btnAns = lstBtn.FirstOrDefault(Function(b) b.Text = DialogResult.OK.ToString)
+                If btnAns Is Nothing Then frm.DialogResult = DialogResult.OK Else btnAns.PerformClick()
             ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso m_onDialog IsNot Nothing Then
                 frm.Tag = True
                 Dim frmDlg As Form = frm
@@ -348,6 +365,7 @@ Public Class D11Tests
                     InputDenNo(frm, 1)
                     Fkey(frm, 5)
                     Assert.Equal("Delete_1", Mode(frm))
+                    Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
                 End Using
             End Sub)
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
@@ -472,24 +490,25 @@ Public Class D11Tests
         RunUi(
             Sub()
                 Using frm As FRM_D11_001 = NewForm()
+                    '断られると得意先の指定に戻る
                     InputToksk(frm, "K1")
                     Fkey(frm, 5)
                     Assert.Contains("明細を1行以上入力して下さい。", m_lstMsg)
+                    InputToksk(frm, "K1")
                     InputCell(frm, 0, "HIN_CD", "H1")
                     Ctl(frm, "txtSimeYmd").Text = Today.AddDays(-1).ToString("yyyyMMdd")
                     Fkey(frm, 5)
                     Assert.Contains("請求締日には売上日以降の日付を入力して下さい。", m_lstMsg)
-                    Assert.Equal("Add_2", Mode(frm))
                     Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D1'"))
                     '請求確定済み
-                    Ctl(frm, "txtSimeYmd").Text = Today.ToString("yyyyMMdd")
-                    Fkey(frm, 5)
+                    AddSlip(frm, "K1", 1D)
                     Exec("UPDATE M32_TOKSK SET SEIQ_KAKUTEI_YMD = '" & Today.AddMonths(1).ToString("yyyyMMdd") & "' WHERE KAISYA_CD = 'D1' AND TOKSK_CD = 'K1'")
                     Fkey(frm, 8)
                     InputDenNo(frm, 1)
                     Assert.Contains(m_lstMsg, Function(s) s.EndsWith("の請求確定済みのため、変更できません。"))
-                    InputCell(frm, 0, "SUR", 9D)
-                    Fkey(frm, 5)
+                    Dim typFld As SpdComm2.gtypSpdFldInfo = SpdInfo(frm).Fld(FldNo("SUR"))
+                    Assert.False(SpdComm.GetCellState_Editable(Sheet(frm), typFld.Dan, typFld.Retu))
+                    Assert.False(Ctl(frm, "btnF5").Enabled)
                 End Using
             End Sub)
         Assert.Equal(1D, ReadSlip(1).Bd.First(Function(b) b.HIN_CD = "H1").SUR)

@@ -157,7 +157,7 @@ Partial Module ImportJyuHelpers
                     ' Relies on GENKAKE_FL having been copied from the customer master above, even
                     ' when that column was mapped. A flag of 2 gives slip code 420; anything else
                     ' gives 410.
-                    If (CInt(.Item("GENKAKE_FL")) = 2) Then
+                    If (CInt(.Item("GENKAKE_FL")) = Definitions.genmGenKakeFl.Cash) Then
                         .Item("DENKU_CD") = "420"
                     Else
                         .Item("DENKU_CD") = "410"

@@ -42,7 +42,7 @@ Namespace MiteRio
                 End If
 
                 '得意先の締切形式が都度の場合、月締は指定できない。
-                If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.SIME_TYPE = Definitions.genmSimeType.Tudo Then
+                If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.SIME_TYPE = Definitions.genmSimeType.Tudo Then
                     If CInt(PO_newRow("SIME_TYPE")) = Definitions.genmSimeType.Getuji Then
                         Call AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の締切形式が「都度」の場合、締切形式「月締」は指定できません")
                     End If
@@ -56,7 +56,7 @@ Namespace MiteRio
                 If InputScreen.gstrInpYaku <> Definitions.genmYaku.OtherJigyoOK Then
                     If InputScreen.gstrInpJigyou.Trim = "" Then
                     Else
-                        If g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim = "" Then
+                        If CInt(PO_newRow("TanLstIdx")) < 0 OrElse g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim = "" Then
                         Else
                             If InputScreen.gstrInpJigyou.Trim <> g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim Then
                                 Call AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "担当者[" & g_TanLst(PO_newRow("TanLstIdx")).TanCd & "]の事業所は、ログイン担当者の事業所と異なるため、この伝票を登録／修正できません。")
@@ -362,8 +362,8 @@ Namespace MiteRio
 
             Dim rtn As Integer = -255
             Dim ret As Integer
-            Dim wJyuHd As OrderData.OrderHeader = Nothing   '伝票ヘッダ構造体
-            Dim wJyuBd As OrderData.OrderDetail = Nothing   '伝票明細構造体
+            Dim wJyuHd As CLS_D06_Jyu.gtypJyuHd = Nothing   '伝票ヘッダ構造体
+            Dim wJyuBd As CLS_D06_Jyu.gtypJyuBd = Nothing   '伝票明細構造体
 
             Dim wIMP_KEY As String = ""
             Dim wDetailNo As Integer = 1

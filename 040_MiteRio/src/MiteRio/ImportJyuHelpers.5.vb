@@ -12,14 +12,14 @@ Partial Module ImportJyuHelpers
     '取込エラー情報一覧
 
     ''' <summary>
-    ''' ファイルから読み込んだレコードをもとに、OrderData.OrderHeader structure にセットする関数
+    ''' ファイルから読み込んだレコードをもとに、CLS_D06_Jyu.gtypJyuHd structure にセットする関数
     ''' </summary>
     ''' <param name="PI_ImpData">(I,--) ファイルから読み込んだレコード</param>
     ''' <param name="PO_HdStruct">(-,I/O) 受注伝票ヘッダ structure</param>
     ''' <param name="PO_ErrMsg">(-,--) エラーメッセージ</param>
     ''' <returns>0:正常, 0以外:エラー</returns>
     ''' <remarks>データ取込（新規追加）用</remarks>
-    Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, _
+    Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                         ByRef PO_ErrMsg As String) As Integer
 
         Dim WW_JyuHdKeys As String
@@ -126,7 +126,7 @@ Partial Module ImportJyuHelpers
     End Function
 
     ''' <summary>
-    ''' ファイルから読み込んだレコードをもとに、OrderData.OrderDetail structure にセットする関数
+    ''' ファイルから読み込んだレコードをもとに、CLS_D06_Jyu.gtypJyuBd structure にセットする関数
     ''' </summary>
     ''' <param name="PO_ImpData">(I,--) ファイルから読み込んだレコード</param>
     ''' <param name="PO_HdStruct">(-,--) 受注伝票ヘッダ structure</param>
@@ -135,8 +135,8 @@ Partial Module ImportJyuHelpers
     ''' <param name="PO_ErrMsg">(-,--) エラーメッセージ</param>
     ''' <returns>0:正常, 0以外:エラー</returns>
     ''' <remarks>データ取込（新規追加）用</remarks>
-    Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, _
-                          ByRef PO_BdStruct As OrderData.OrderDetail, ByVal PI_BodySeq As Integer, _
+    Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+                          ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim WW_DenYmd As String = ""                            '伝票日付
         Dim WW_NebiLayer As Decimal                             '経過月数

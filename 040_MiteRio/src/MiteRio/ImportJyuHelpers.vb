@@ -15,7 +15,7 @@ Partial Module ImportJyuHelpers
     Private m_ImpDataErrLst_Den As List(Of ImportCommon.typImpErr_Den) = New List(Of ImportCommon.typImpErr_Den)
 
     ''' <summary>伝票データリスト</summary>
-    Private _orderHeaderList As List(Of OrderData.OrderHeader) = New List(Of OrderData.OrderHeader)
+    Private _orderHeaderList As List(Of CLS_D06_Jyu.gtypJyuHd) = New List(Of CLS_D06_Jyu.gtypJyuHd)
 
     ''' <summary>エラーログ用のエラーを格納するリスト</summary>
     Private m_ImpErrLst As List(Of ImportCommon.typImpErr) = New List(Of ImportCommon.typImpErr)

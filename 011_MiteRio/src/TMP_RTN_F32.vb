@@ -1,0 +1,6 @@
+' 一時（共通部品の RTN_OK/RTN_NG/RTN_CANCEL 待ち）
+Module TMP_RTN_F32
+    Public Const RTN_OK As Integer = 0
+    Public Const RTN_NG As Integer = -1
+    Public Const RTN_CANCEL As Integer = 100
+End Module

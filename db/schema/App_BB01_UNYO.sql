@@ -1,0 +1,5 @@
+-- BtoB 運用設定 (送料の商品コード)
+CREATE TABLE App_BB01_UNYO (
+    SORYO_HIN_CD NVARCHAR(200) NULL
+)
+GO
