@@ -84,6 +84,11 @@ Public Class Com01
             m_cnn = Nothing
         End If
     End Sub
+
+    ''' <summary>接続を閉じて破棄する</summary>
+    Public Sub Dispose()
+        Close()
+    End Sub
 #End Region
 
 #Region "SQL実行"

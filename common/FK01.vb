@@ -178,6 +178,9 @@ Public Module FK01
 
         PO_ErrMsg = ""
         Try
+            '日本の書式 (日付 yyyy/MM/dd など。Mono の既定はインバリアント)
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
+            Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
             'フォルダ
             gstrExeDirNm = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
             Com05_PathBuild(gstrExeDirNm, C_SYS_INI_NM, strSysIni)
@@ -209,11 +212,7 @@ Public Module FK01
             End If
 
             '既定のプリンタ
-            Try
-                gstrDefaultPrinterNm = New Drawing.Printing.PrinterSettings().PrinterName
-            Catch ex As Exception
-                gstrDefaultPrinterNm = ""
-            End Try
+            FK04_GetPrinter(gstrDefaultPrinterNm)
 
             If Not PI_blnDbOpen Then Return 0
 
@@ -717,7 +716,7 @@ Public Module FK01
     ''' 画面を最前面にする
     ''' </summary>
     ''' <returns>0:正常、-1:画面が無い</returns>
-    Public Function FK01_FncToTopGamen(ByRef PI_Hwnd As IntPtr, ByRef PO_ErrMsg As String) As Integer
+    Public Function FK01_FncToTopGamen(ByRef PI_Hwnd As IntPtr, Optional ByRef PO_ErrMsg As String = "") As Integer
         PO_ErrMsg = ""
         If WinCtl.ToTop(PI_Hwnd, False) Then Return 0
         PO_ErrMsg = "画面を最前面にできませんでした。"
@@ -856,6 +855,7 @@ Public Module FK01
     ''' <summary>
     ''' 伝票分類のデータNo・伝票Noを採番する (C10_SAIBAN。呼出側のトランザクション内で呼ぶ)
     ''' 採番方法が入力 (genmSaibanHou.Nyuryoku) の分類は伝票Noを進めない。年による採番の切替はしない。
+    ''' 伝票分類の行が無い時は自動採番 (genmSaibanHou.Nomal) の行を作る。
     ''' </summary>
     ''' <param name="PI_blnSaiban">True:採番する、False:現在の設定を読むだけ</param>
     ''' <param name="PI_DenBunrui">伝票分類</param>
@@ -880,7 +880,7 @@ Public Module FK01
                                " THEN DEN_NO ELSE DEN_NO + 1 END WHERE KAISYA_CD = @KAISYA_CD AND DEN_BUNRUI = @DEN_BUNRUI", intCnt, prm()) < 0 OrElse
                (intCnt = 0 AndAlso
                 gcnnMain.RunSql("INSERT INTO C10_SAIBAN (KAISYA_CD, DEN_BUNRUI, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) " &
-                                "VALUES (@KAISYA_CD, @DEN_BUNRUI, 0, 1, 1, 1, 999999999)", intCnt, prm()) < 0) Then
+                                "VALUES (@KAISYA_CD, @DEN_BUNRUI, " & CInt(genmSaibanHou.Nomal) & ", 1, 1, 1, 999999999)", intCnt, prm()) < 0) Then
                 PO_ErrMsg = "採番に失敗しました。（伝票分類：" & PI_DenBunrui & "）"
                 Return -255
             End If
@@ -975,7 +975,7 @@ Public Module FK01
     ''' <param name="PI_PrinterNm">プリンタ名 (空なら何もしない)</param>
     ''' <returns>0:正常、-1:変えられなかった</returns>
     Public Function FK01_SetDefaultPrinter(ByVal PI_PrinterNm As String) As Integer
-        If Trim(PI_PrinterNm) = "" OrElse Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return 0
+        If Trim(PI_PrinterNm) = "" OrElse PI_PrinterNm = gcstrFilePrinterNm OrElse Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return 0
         Try
             If SetDefaultPrinter(PI_PrinterNm) Then Return 0
         Catch ex As Exception

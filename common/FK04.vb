@@ -117,8 +117,11 @@ Public Module FK04
 #End Region
 
 #Region "プリンタ"
+    ''' <summary>プリンタが無い環境のプリンタ名 (印刷は出力フォルダへのファイル出力になる)</summary>
+    Friend Const gcstrFilePrinterNm As String = "ファイル出力"
+
     ''' <summary>
-    ''' インストールされているプリンタの一覧
+    ''' インストールされているプリンタの一覧 (無い時は「ファイル出力」を既定のプリンタとして返す)
     ''' </summary>
     ''' <param name="PO_DefPrinter">既定のプリンタ</param>
     Public Function FK04_GetPrinter(ByRef PO_DefPrinter As String) As String()
@@ -133,6 +136,10 @@ Public Module FK04
         Catch ex As Exception
             '印刷システムが無い環境では空
         End Try
+        If lst.Count = 0 Then
+            lst.Add(gcstrFilePrinterNm)
+            PO_DefPrinter = gcstrFilePrinterNm
+        End If
         Return lst.ToArray
     End Function
 #End Region

@@ -406,7 +406,7 @@ Public Module FKDef
         Sime = 0            '締（請求締日で集計）
         Tuki = 0
         Getuji = 0          '月次
-        Tudo = 1            '都度
+        Tudo = 2            '都度
         GetSykaData = 9     '検索条件：出荷データ指定
     End Enum
     Public Enum enmSimeType As Integer
@@ -466,6 +466,11 @@ Public Module FKDef
     End Enum
     Public Enum genGyoSyu As Integer
         Syouhin = 0
+    End Enum
+    Public Enum enmGyoSyu As Integer
+        MEISAI_DATA = 0             '明細行
+        KIHON_HOSYO_DATA = 1        '基本料行
+        ATO_HIKI_HOSYO_DATA = 2     '補償料行
     End Enum
 
     ''' <summary>出荷フラグ</summary>
@@ -588,40 +593,40 @@ Public Module FKDef
 
     ''' <summary>売上伝票入力 明細項目</summary>
     Public Enum genmNyuryokuSpdSetList As Integer
-        Denku
-        HinSyu
-        HinCd
-        SouKoCd
-        HaitKbn
-        KanriNo
-        SirsukCd
-        UriDate
-        KjytDate
-        HakSymd
-        Nissu
-        Sur
-        Tanka
-        Kin
-        Genka
-        GenTanka
-        Kazei
-        GyoZeiRit
-        GyoKihonSyohiZei
-        GyoHosyoSyohiZei
-        KihonTanka
-        KihonKin
-        KihonGenTanka
-        KihonGenka
-        HosyoTanka
-        HosyoKin
-        HosyoGenTanka
-        HosyoGenka
-        HosyoKazei
-        HosyoKjytDate
-        HosyoHakSymd
-        SyukkaFl
-        SikirMemo
-        Tekiyo
+        Denku = 1
+        HinSyu = 9
+        HinCd = 3
+        SouKoCd = 6
+        HaitKbn = 13
+        KanriNo = 5
+        SirsukCd = 29
+        UriDate = 8
+        KjytDate = 12
+        HakSymd = 10
+        Nissu = 16
+        Sur = 7
+        Tanka = 19
+        Kin = 20
+        Genka = 18
+        GenTanka = 17
+        Kazei = 33
+        GyoZeiRit = 43
+        GyoKihonSyohiZei = 44
+        GyoHosyoSyohiZei = 45
+        KihonTanka = 23
+        KihonKin = 24
+        KihonGenTanka = 21
+        KihonGenka = 22
+        HosyoTanka = 27
+        HosyoKin = 28
+        HosyoGenTanka = 25
+        HosyoGenka = 26
+        HosyoKazei = 34
+        HosyoKjytDate = 37
+        HosyoHakSymd = 35
+        SyukkaFl = 2
+        SikirMemo = 30
+        Tekiyo = 4
     End Enum
 #End Region
 

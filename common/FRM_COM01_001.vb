@@ -40,6 +40,25 @@ Public Class FRM_COM01_001
     End Sub
 #End Region
 
+#Region "表示位置"
+    ''' <summary>
+    ''' 画面の Load で位置 (前回の Top・Left) を変えた時は、その位置で表示する。
+    ''' (Mono は Load の後で StartPosition の中央表示をするため、位置を変えた時は Manual にする)
+    ''' </summary>
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        Dim ptBefore As Point = Me.Location
+        Dim hdlAfterLoad As EventHandler = Sub(sender As Object, ev As EventArgs)
+                                               If Me.Location <> ptBefore Then Me.StartPosition = FormStartPosition.Manual
+                                           End Sub
+        AddHandler Me.Load, hdlAfterLoad
+        Try
+            MyBase.OnLoad(e)
+        Finally
+            RemoveHandler Me.Load, hdlAfterLoad
+        End Try
+    End Sub
+#End Region
+
 #Region "ファンクションボタン"
     ''' <summary>ファンクションボタンを作る (位置は番号順)</summary>
     Private Function NewFuncButton(ByVal PI_No As Integer) As Button

@@ -11,6 +11,8 @@ PGDATA="${MITERIO_PGDATA:-/tmp/miterio-pg}"
 export MITERIO_SQL_PORT="${MITERIO_SQL_PORT:-1433}"
 export MITERIO_PG="Host=127.0.0.1;Port=$PGPORT;Username=postgres;Database=miterio"
 mkdir -p "$OUT"
+# pid and log of the stand-in, one pair a port
+SUF=""; [ "$MITERIO_SQL_PORT" = 1433 ] || SUF="-$MITERIO_SQL_PORT"
 
 # PostgreSQL refuses to run as root: run its tools as the postgres user then
 as_pg() { if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$@"; else "$@"; fi; }
@@ -31,21 +33,21 @@ if ! log=$(dotnet build "$ROOT/stubs/SqlServer/SqlServer.csproj" -c Release -o "
   echo "$log" >&2
   exit 1
 fi
-if [ -f "$OUT/sqlserver.pid" ]; then
-  kill "$(cat "$OUT/sqlserver.pid")" 2>/dev/null || true
-  rm -f "$OUT/sqlserver.pid"
+if [ -f "$OUT/sqlserver$SUF.pid" ]; then
+  kill "$(cat "$OUT/sqlserver$SUF.pid")" 2>/dev/null || true
+  rm -f "$OUT/sqlserver$SUF.pid"
   sleep 1
 fi
 dotnet "$OUT/sqlserver/SqlServerStandIn.dll" --db "$ROOT/db" --load
-nohup dotnet "$OUT/sqlserver/SqlServerStandIn.dll" --db "$ROOT/db" >"$OUT/sqlserver.log" 2>&1 &
-echo $! >"$OUT/sqlserver.pid"
+nohup dotnet "$OUT/sqlserver/SqlServerStandIn.dll" --db "$ROOT/db" >"$OUT/sqlserver$SUF.log" 2>&1 &
+echo $! >"$OUT/sqlserver$SUF.pid"
 
 for _ in $(seq 1 60); do
   if (exec 3<>"/dev/tcp/127.0.0.1/$MITERIO_SQL_PORT") 2>/dev/null; then
-    echo "SQL Server stand-in ready on 127.0.0.1:$MITERIO_SQL_PORT (log: out/sqlserver.log)"
+    echo "SQL Server stand-in ready on 127.0.0.1:$MITERIO_SQL_PORT (log: out/sqlserver$SUF.log)"
     exit 0
   fi
   sleep 0.5
 done
-echo "SQL Server stand-in did not start; see $OUT/sqlserver.log" >&2
+echo "SQL Server stand-in did not start; see $OUT/sqlserver$SUF.log" >&2
 exit 1

@@ -1,4 +1,4 @@
-' 一時（共通部品の RTN_OK/RTN_NG/RTN_CANCEL 待ち）
+' 処理結果（戻り値）
 Module TMP_RTN_F32
     Public Const RTN_OK As Integer = 0
     Public Const RTN_NG As Integer = -1

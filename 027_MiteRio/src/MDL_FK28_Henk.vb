@@ -598,7 +598,7 @@ Module MDL_FK28_Henk
             '継続フラグ
             Select Case CInt(PI_drD08("HIN_SYU_BNR"))
                 Case genmHinSyuBnr.Rent_Ikkatu, genmHinSyuBnr.Rent_HigimeIkkatu
-                    PO_UriHd.KEIZOKU_FL = 1
+                    PO_UriHd.KEIZOKU_FL = CType(1, genmKeizokuFl)
                 Case Else
                     If PO_UriHd.SIME_TYPE = genmSimeType.Tudo Then
                         '都度
@@ -607,7 +607,7 @@ Module MDL_FK28_Henk
                         If PI_preSimeYmd99 < PO_UriHd.START_YMD Then
                             PO_UriHd.KEIZOKU_FL = 0
                         Else
-                            PO_UriHd.KEIZOKU_FL = 1
+                            PO_UriHd.KEIZOKU_FL = CType(1, genmKeizokuFl)
                         End If
                     End If
             End Select
@@ -1206,14 +1206,14 @@ Module MDL_FK28_Henk
                     Next
                     '今回期間で再計算する
                     If PO_UriBd.KEIZOKU_FL = 0 Then
-                        wkRtn = SetNissuTanka_Kirikae_Syukka(1, wkstr, PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, m_tokskInfo.HOSYO_SEIQ_FL,
+                        wkRtn = SetNissuTanka_Kirikae_Syukka(1, wkstr, PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, CType(m_tokskInfo.HOSYO_SEIQ_FL, genmHosyoSeiqFl),
                             PO_UriBd.JyuKirikaeNissu, PO_UriBd.JyuHosyoNissu, PO_UriBd.TANKA, CDec(PI_drD08("D07_TANKA_HIWARI")),
                             PO_UriBd, PO_ErrMsg)
                         If wkRtn < 0 Then Return RtnCode
 
                     Else
                         wkRtn = SetNissuTanka_Kirikae_Keizoku(1, wkstr, PI_UriHd.START_YMD, PO_UriBd.KIKAN_FROM, PO_UriBd.KIKAN_TO, PO_UriBd.OFF_YMD_Lst,
-            m_tokskInfo.HOSYO_SEIQ_FL, PO_UriBd.JyuKirikaeNissu, PO_UriBd.JyuHosyoNissu, PO_UriBd.TANKA, CDec(PI_drD08("D07_TANKA_HIWARI")), PO_UriBd, PO_ErrMsg)
+            CType(m_tokskInfo.HOSYO_SEIQ_FL, genmHosyoSeiqFl), PO_UriBd.JyuKirikaeNissu, PO_UriBd.JyuHosyoNissu, PO_UriBd.TANKA, CDec(PI_drD08("D07_TANKA_HIWARI")), PO_UriBd, PO_ErrMsg)
                         If wkRtn < 0 Then Return RtnCode
 
                         PO_UriBd.NISSU_HOSYO_NASI = PO_UriBd.NISSU
@@ -1344,7 +1344,7 @@ Module MDL_FK28_Henk
                 Case genmHinSyuBnr.Rent_TukigimeKirikae
 
                     '月数、日数、単価の算出
-                    If SetNissuTanka_Kirikae_Tudo(PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, PO_UriBd.OFF_YMD, m_tokskInfo.HOSYO_SEIQ_FL,
+                    If SetNissuTanka_Kirikae_Tudo(PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, PO_UriBd.OFF_YMD, CType(m_tokskInfo.HOSYO_SEIQ_FL, genmHosyoSeiqFl),
                         PO_UriBd.JyuKirikaeNissu, PO_UriBd.JyuHosyoNissu, PO_UriBd.JyuTanka, PO_UriBd.JyuTankaHiwari,
                         PO_UriBd, PO_ErrMsg) < 0 Then Return RtnCode
 
@@ -1579,7 +1579,7 @@ Module MDL_FK28_Henk
                 If .HIN_SYU_BNR < genmHinSyuBnr.Rb_Hosyo Then
                     PO_UriBd.HIN_SYU_CD = .HIN_SYU_CD
                     PO_UriBd.HIN_SYU_RM = .HIN_SYU_RM
-                    PO_UriBd.HIN_SYU_BNR = .HIN_SYU_BNR
+                    PO_UriBd.HIN_SYU_BNR = CType(.HIN_SYU_BNR, genmHinSyuBnr)
                 Else
                     PO_UriBd.HIN_SYU_CD = "001"
                     PO_UriBd.HIN_SYU_RM = "販売"

@@ -49,8 +49,10 @@ Public Class FRM_C22_001
             New Label With {.Text = "一括削除：取込日", .Location = New Point(24, 403), .AutoSize = True}, dtpTrkYmdFr,
             New Label With {.Text = "～", .Location = New Point(228, 403), .AutoSize = True}, dtpTrkYmdTo,
             New Label With {.Text = "受注No", .Location = New Point(400, 403), .AutoSize = True}, txtJyuNo, lblCnt})
-        lstKoumoku.DisplayMember = "labelText"
-        lstFileKoumoku.DisplayMember = "labelText"
+        For Each lst As ListBox In {lstKoumoku, lstFileKoumoku}
+            lst.FormattingEnabled = True
+            AddHandler lst.Format, Sub(sender As Object, e As ListControlConvertEventArgs) e.Value = CType(e.ListItem, ImportCommon.KoumokuLabel).labelText
+        Next
 
         lblFrmTitle.Text = C_MSGBOX_TITLE
         Me.Text = C_MSGBOX_TITLE

@@ -109,7 +109,7 @@ Partial Public Class FRM_D11_001
             Case Keys.Enter
                 e.Handled = True
                 ' Shift+Enter moves focus backwards.
-                SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop)
+                SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
         End Select
     End Sub
 
@@ -278,7 +278,7 @@ Partial Public Class FRM_D11_001
                     ' In every other mode, Enter only moves focus and no lookup happens.
                     Case Else
                         e.Handled = True
-                        Call SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop)
+                        Call SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End Select
         End Select
     End Sub
@@ -485,7 +485,7 @@ Partial Public Class FRM_D11_001
                 ' focus.
                 If Not e.Handled Then
                     e.Handled = True
-                    SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop)
+                    SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
         End Select
     End Sub
@@ -620,7 +620,7 @@ Partial Public Class FRM_D11_001
 
                     'コントロール自身のValidatingを起こす
                     Call txtGenbaCd_Validating(sender, Nothing)
-                    SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop)
+                    SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
         End Select
     End Sub

@@ -83,6 +83,8 @@ Partial Public Class FRM_D11_001
                 Exit Try
             End If
 
+            '原価のみ変更は請求確定後でも登録できる（明細の原価だけ入力可）
+            If PI_GenkaOnly Then m_GamenKyoka.DbKousin = m_Kengen.Edit
             '削除は表示のみ
             If PI_Mode = MyMode.Delete_2 Then
                 With m_GamenKyoka

@@ -44,6 +44,7 @@ Public Class FRM_D11_005
         Me.Controls.Add(flpMain)
     End Sub
 
+#Region "イベント"
     ''' <summary>OK：チェックの状態を g_Settei に戻す（保存は呼び出し元）</summary>
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
         For intIdx As Integer = 0 To chkHyoji.Count - 1
@@ -55,5 +56,6 @@ Public Class FRM_D11_005
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
+#End Region
 
 End Class

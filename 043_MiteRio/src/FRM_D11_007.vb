@@ -6,16 +6,16 @@ Public Class FRM_D11_007
 
     Private Const C_GAMEN_NAME As String = "売上入力－税率別消費税"
 
-    Friend WithEvents dgvZei As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
+    Friend dgvZei As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
                                                       .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.CellSelect}
     Friend WithEvents btnOk As New Button With {.Text = "OK", .Dock = DockStyle.Right}
     Friend WithEvents btnCancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel, .Dock = DockStyle.Right}
 
-    ''' <param name="PI_TaxProcFl">税処理区分（伝票毎外税の時のみ消費税を訂正できる）</param>
+    ''' <param name="PI_TaxProcFl">税処理区分（画面名に表示）</param>
     Public Sub New(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl)
         Dim pnlFoot As New Panel With {.Dock = DockStyle.Bottom, .Height = 30}
 
-        Me.Text = C_GAMEN_NAME
+        Me.Text = C_GAMEN_NAME & If(PI_TaxProcFl = FKDef.genmTaxProcFl.DenSoto, "（伝票毎外税）", "")
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.CenterParent
         Me.MaximizeBox = False
@@ -30,7 +30,7 @@ Public Class FRM_D11_007
             .Columns.Add("ZEIOFF", "税抜金額")
             .Columns.Add("IKKATUZEI", "消費税")
             For Each col As DataGridViewColumn In .Columns
-                col.ReadOnly = (col.Name <> "IKKATUZEI" OrElse PI_TaxProcFl <> FKDef.genmTaxProcFl.DenSoto)
+                col.ReadOnly = (col.Name <> "IKKATUZEI")
                 col.SortMode = DataGridViewColumnSortMode.NotSortable
                 If col.Index > 0 Then col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             Next
@@ -46,6 +46,7 @@ Public Class FRM_D11_007
         Me.Controls.Add(pnlFoot)
     End Sub
 
+#Region "イベント"
     ''' <summary>OK：訂正した消費税を g_TotalByZeirit に戻す</summary>
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
         Dim decZei As Decimal
@@ -62,5 +63,6 @@ Public Class FRM_D11_007
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
+#End Region
 
 End Class

@@ -6,7 +6,7 @@ Public Module FK21
 
     ''' <summary>日付文字列を日付にする（空や不正は Nothing）</summary>
     Public Function FK21_ToDate(ByVal PI_Ymd As String) As Date?
-        Dim strYmd As String = Replace(If(PI_Ymd, ""), "/", "").Trim
+        Dim strYmd As String = If(Replace(If(PI_Ymd, ""), "/", ""), "").Trim
         Dim dtm As Date
         If Date.TryParseExact(strYmd, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtm) Then Return dtm
         Return Nothing

@@ -195,7 +195,7 @@ Public Module FK23Uri
 
     ''' <summary>yyyyMMdd・yyyyMM99（月末）を日付にする</summary>
     Private Function FK23_99ToDate(ByVal PI_Ymd99 As String) As Date?
-        Dim strYmd As String = Replace(If(PI_Ymd99, ""), "/", "").Trim
+        Dim strYmd As String = If(Replace(If(PI_Ymd99, ""), "/", ""), "").Trim
         If strYmd.Length = 8 AndAlso strYmd.EndsWith("99") Then
             Dim dtm As Date? = FK21.FK21_ToDate(strYmd.Substring(0, 6) & "01")
             If dtm.HasValue Then Return dtm.Value.AddMonths(1).AddDays(-1)

@@ -75,7 +75,7 @@ Public Module MDL_FK14
         Dim intZeirit As Integer = 0
         Dim strTekiyo As String = ""
         If PI_Kazei Is Nothing OrElse PI_KazeiCd Is Nothing Then Return 0
-        Dim strYmd As String = Replace(If(PI_KjnYmd, ""), "/", "").Trim
+        Dim strYmd As String = If(Replace(If(PI_KjnYmd, ""), "/", ""), "").Trim
 
         For i As Integer = 0 To PI_Kazei.Length - 1
             With PI_Kazei(i)

@@ -71,7 +71,7 @@ namespace MiteRio
             public string GENBA_CD, GENBA_NM1, GENBA_NM2, GOTANTOU, TELNO;
             public int SIYO_KBN;
 
-            public void Initialize() { this = new gtypGenba_Rec(); FK02_InitStr(ref this); }
+            public void Initialize() { this = new gtypGenba_Rec(); FK02_InitStr(ref this); SIYO_KBN = 1; }
         }
 
         /// <summary>担当者マスタ参照結果</summary>

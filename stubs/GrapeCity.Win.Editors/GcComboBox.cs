@@ -39,6 +39,7 @@ namespace GrapeCity.Win.Editors
 
         public SubItemCollection SubItems { get; } = new SubItemCollection();
         public object Tag { get; set; }
+        public bool Visible { get; set; } = true;
 
         /// <summary>The first sub item's value as text.</summary>
         public string Text

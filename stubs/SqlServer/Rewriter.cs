@@ -391,7 +391,8 @@ static class Rewriter
             string r = null;
             switch (w)
             {
-                case "ISNULL": r = $"COALESCE({A(a[0])}, {A(a[1])})"; break;
+                // ISNULL takes the type of its first argument; a text default can only meet a column read as text
+                case "ISNULL": r = A(a[1]).TrimStart(' ', '(').StartsWith("'") ? $"COALESCE(CAST({A(a[0])} AS text), {A(a[1])})" : $"COALESCE({A(a[0])}, {A(a[1])})"; break;
                 case "LEN": r = $"length(rtrim(CAST({A(a[0])} AS text)))"; break;
                 case "GETDATE": r = "CAST(clock_timestamp() AS timestamp(3))"; break;
                 case "IIF": r = $"(CASE WHEN {Level(a[0].Item1, a[0].Item2)} THEN {A(a[1])} ELSE {A(a[2])} END)"; break;

@@ -35,6 +35,14 @@ Public Class RentalCalcTests
     End Sub
 
     <Fact>
+    Public Sub YoteiNissu_NoReturnDate_IsZero()
+        Dim decTuki As Decimal = 9D, decNissu As Decimal = 9D, decNobe As Decimal = 9D
+        FK21.CalcYoteiNissu(FKDef.genmHinSyuBnr.Rent_Higime, "20240101", "", decTuki, decNissu, decNobe, 0)
+        Assert.Equal(0D, decNissu)
+        Assert.Equal(0D, decNobe)
+    End Sub
+
+    <Fact>
     Public Sub OutouYmd_MovedByOffDays()
         Assert.Equal("20240217", FK23Uri.Calc_OutouYmd_addOffYmd("20240120 20240121", "20240115"))
         Assert.Equal(3, FK21.Get_OffNissu("20240101 20240105 20240110 20240201", "20240101", "20240110"))

@@ -129,6 +129,17 @@ Public Class UriDenpyoTests
     End Sub
 
     <Fact>
+    Public Sub Saiban_NoRow_NumbersAutomatically()
+        Dim enmHou As FKDef.genmSaibanHou, intDataNo As Integer, intDenNo As Integer, intMin As Integer, intMax As Integer
+        Dim strErr As String = ""
+        For i As Integer = 1 To 2
+            Assert.True(FK01.FK01_GetSaiban(True, "5", "20240215", enmHou, intDataNo, intDenNo, strErr, intMin, intMax) = 0, strErr)
+            Assert.Equal(FKDef.genmSaibanHou.Nomal, enmHou)
+            Assert.Equal(i, intDenNo)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Toksk_ReadsCustomerAndBillingCustomer()
         Dim cls As New CLS_M32_Toksk(m_cnn)
         Dim strErr As String = ""

@@ -57,7 +57,7 @@ Partial Public Class D11Tests
         Next
     End Sub
 
-    ''' <summary>得意先 K1・K2（請求先は自身）、商品 H1（売価 1,000・原価 600）・H2（在庫管理・最低在庫 5）、倉庫 01 に H2 の在庫 8</summary>
+    ''' <summary>得意先 K1（伝票毎外税）・K2（請求時外税）（請求先は自身）、商品 H1（売価 1,000・原価 600）・H2（在庫管理・最低在庫 5）、倉庫 01 に H2 の在庫 8</summary>
     Private Shared Sub Seed()
         Exec("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, SIYO_KBN) VALUES ('D1', '9999', N'管理者', N'管理者', 1)")
         Exec("INSERT INTO C10_SAIBAN (KAISYA_CD, DEN_BUNRUI, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('D1', '5', 1, 0, 0, 1, 999999999)")
@@ -69,7 +69,7 @@ Partial Public Class D11Tests
         Exec("INSERT INTO M38_TANI (KAISYA_CD, TANI_CD, TANI_NM) VALUES ('D1', '01', N'個')")
         Exec("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM) VALUES ('D1', '01', N'本社')")
         Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SEQSK_CD, SIME_TYPE, SIME_YMD1, TAX_PROC_FL, TAX_HSU_FL, KNG_HSU_FL, SIYO_KBN, CNTER) VALUES " &
-             "('D1', 'K1', N'A商事', N'', N'A商事', 'K1', 0, '99', 0, 0, 0, 1, 1), ('D1', 'K2', N'B建設', N'', N'B建設', 'K2', 0, '99', 0, 0, 0, 1, 1)")
+             "('D1', 'K1', N'A商事', N'', N'A商事', 'K1', 0, '99', 3, 0, 0, 1, 1), ('D1', 'K2', N'B建設', N'', N'B建設', 'K2', 0, '99', 1, 0, 0, 1, 1)")
         Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM1, HIN_RM, HIN_SYU_CD, KAZEI_URICD, TANI_NM, HURI_TNK_NUKI, URI_TNK1_NUKI, HGEN_TNK_NUKI, GENKA_HOU, SIYO_KBN, ZAIKO_YOUHI, SAITEI_ZAI, SAIDAI_ZAI) VALUES " &
              "('D1', 'H1', N'テスト商品', N'テスト商品', N'テスト', '001', '11', N'個', 1000, 1000, 600, 0, 1, 0, 0, 0), " &
              "('D1', 'H2', N'在庫商品', N'在庫商品', N'在庫', '001', '11', N'個', 500, 500, 300, 0, 1, 1, 5, 0)")
@@ -305,6 +305,8 @@ Partial Public Class D11Tests
         Dim typBd As CLS_D11_Uri.gtypUriBd = typHd.Bd.First(Function(b) b.HIN_CD = "H1")
         Assert.Equal(3D, typBd.SUR)
         Assert.Equal(3000D, typBd.KIN)
+        '伝票毎外税の消費税行
+        Assert.Equal(300D, typHd.Bd.First(Function(b) b.HIN_CD = "ZEI").IKKATUZEI)
     End Sub
 #End Region
 

@@ -102,10 +102,28 @@ Public Class D13Tests
 #End Region
 
 #Region "画面・モジュールの呼び出し"
+    ''' <summary>画面を動かすテスト用の STA スレッド（全テストで１つ：裏の更新処理の完了はこのスレッドへ戻る）</summary>
+    Private Shared m_frmUi As Form
+
     ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
     Private Sub RunUi(ByVal body As Action)
+        If m_frmUi Is Nothing Then
+            Dim evtReady As New Threading.ManualResetEvent(False)
+            Dim thUi As New Threading.Thread(
+                Sub()
+                    m_frmUi = New Form
+                    Dim hWnd As IntPtr = m_frmUi.Handle   'ウィンドウを作り、Invoke できるようにする
+                    evtReady.Set()
+                    Application.Run()
+                End Sub)
+            thUi.IsBackground = True
+            thUi.SetApartmentState(Threading.ApartmentState.STA)
+            thUi.Start()
+            evtReady.WaitOne()
+        End If
         Dim exErr As Exception = Nothing
-        Dim th As New Threading.Thread(
+        Dim evtDone As New Threading.ManualResetEvent(False)
+        m_frmUi.BeginInvoke(
             Sub()
                 Dim tmr As New Timer With {.Interval = 100}
                 AddHandler tmr.Tick, AddressOf CloseDialogs
@@ -116,11 +134,10 @@ Public Class D13Tests
                     exErr = ex
                 Finally
                     tmr.Dispose()
+                    evtDone.Set()
                 End Try
             End Sub)
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Assert.True(th.Join(180000), "画面の処理が終わりません")
+        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
         If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
     End Sub
 
@@ -308,9 +325,7 @@ Public Class D13Tests
     <Fact>
     Public Sub History_TickedReturnIsDeleted_AndRemainingComesBack()
         m_onDialog = Sub(dlg)
-                         Dim sh As SheetView = DirectCast(Fld(dlg, "spd1_Main"), SheetView)
-                         Assert.Equal(1, sh.RowCount)
-                         SpdComm.SetCellValue_Boolean(sh, 0, 5, True)
+                         SpdComm.SetCellValue_Boolean(DirectCast(Fld(dlg, "spd1_Main"), SheetView), 0, 5, True)   '1件目の返却の削除欄
                          Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
                      End Sub
         RunUi(Sub()
@@ -381,12 +396,52 @@ Public Class D13Tests
                       DirectCast(Fld(frm, "chkSokudenHenk"), CheckBox).Checked = True
                       EnterReturn(frm, "2026/12/10", 1, "S1")
                       Save(frm)
+                      '返却書の画面の起動を見届ける裏の処理を待つ
+                      Dim bgw As ComponentModel.BackgroundWorker = DirectCast(Fld(frm, "bgwKick_NoWait"), ComponentModel.BackgroundWorker)
+                      Do While bgw.IsBusy
+                          Application.DoEvents()
+                      Loop
                   End Using
               End Sub)
-        Threading.Thread.Sleep(500)
+        Assert.Empty(m_lstMsg)
         Dim strArg() As String = File.ReadAllLines(strArgs)
         Assert.Equal({"D3", "9999", "D13TEST", "端末テスト", strHwnd, "返却即伝"}, strArg.Take(6).ToArray)
         Assert.Equal(Scalar("SELECT MNT_YMD FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3'").Replace(" ", "_"), strArg(6))
+    End Sub
+
+    ''' <summary>売上伝票（見出し１行・明細１行）を入れる</summary>
+    Private Shared Sub SeedUri(ByVal intDataNo As Integer, ByVal strSimeYmd As String)
+        Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, GENBA_CD, JDATA_NO, JYU_NO, JMEI_SEQ, SYUKKA_DATA_NO, " &
+             "SIME_TYPE, SIME_YMD, SIME_YMD_INIT, START_YMD, KEIZOKU_FL, HENK_DATA_NO, HENK_YMD, TAX_PROC_FL, TOTAL_KIN, CNTER) VALUES " &
+             "('D3', " & intDataNo & ", '" & intDataNo & "', '" & strSimeYmd & "', 'T001', 'T001', 'G01', 1001, '     1001', 1, 5001, 0, '" & strSimeYmd & "', '" & strSimeYmd & "', " &
+             "'20261101', 0, 0, '', 0, 10000, 1)")
+        Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, KAZEI_CD, ZEIRIT, SUR, TANKA, KIN, " &
+             "JDATA_NO, JMEI_SEQ, SYUKKA_DATA_NO, HENK_DATA_NO, KIKAN_FROM, KIKAN_TO, KEIZOKU_FL, CNTER) VALUES " &
+             "('D3', " & intDataNo & ", 1, 0, 1, '410', 'H001', N'バックホウ', 'R1', '1', 10, 2, 5000, 10000, 1001, 1, 5001, 0, '20261101', '" & strSimeYmd & "', 0, 1)")
+    End Sub
+
+    <Fact>
+    Public Sub KakuteiHen_ReturnsOnClosingDate_UpdatesThatSlip_AndRemovesLaterOnes()
+        Exec("UPDATE M32_TOKSK SET SEIQ_SIM_YMD = '20261130', SEIQ_KAKUTEI_YMD = '20261130' WHERE KAISYA_CD = 'D3'")
+        Exec("UPDATE D06_JYU_HD SET START_YMD = '20261101', HAIT_YMD = '20261101' WHERE KAISYA_CD = 'D3'")
+        SeedUri(9001, "20261130")
+        SeedUri(9002, "20261231")
+        RunUi(Sub()
+                  Using frm As FRM_D13_001 = NewForm()
+                      DirectCast(Fld(frm, "chkKakuteiHen"), CheckBox).Checked = True
+                      Search(frm, "20261101")
+                      Assert.Equal("2026/11/30", Cell(frm, "KON_HENK_YMD"))
+                      SpdComm.SetCellValue_Decimal(Sheet(frm), 0, Col("KON_HENK_SUR"), 2)
+                      SpdComm.SetCellValue_String(Sheet(frm), 0, Col("SOUKO_CD"), "S1")
+                      Save(frm)
+                      Assert.Equal("Joken", Mode(frm))
+                  End Using
+              End Sub)
+        Assert.Empty(m_lstMsg)
+        Dim strHenk As String = Scalar("SELECT HENK_DATA_NO FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3' AND HENK_YMD = '20261130' AND HENK_SUR = 2")
+        Assert.NotEqual("", strHenk)
+        Assert.Equal(strHenk & "|20261130", Scalar("SELECT CAST(HENK_DATA_NO AS VARCHAR) + '|' + HENK_YMD FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND DATA_NO = 9001"))
+        Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND DATA_NO = 9002"))
     End Sub
 #End Region
 

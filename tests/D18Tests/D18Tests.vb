@@ -74,9 +74,47 @@ Public Class D18Tests
 #End Region
 
 #Region "画面の操作"
+    '更新の裏処理 (BackgroundWorker) の完了は最初に画面を作ったスレッドへ送られるので、画面は全テストで同じ STA スレッドで動かす
+    Private Shared ReadOnly m_queUi As New Concurrent.BlockingCollection(Of Action)
+    Private Shared ReadOnly m_thUi As Threading.Thread = StartUiThread()
+
+    Private Shared Function StartUiThread() As Threading.Thread
+        Dim th As New Threading.Thread(Sub()
+                                           For Each act As Action In m_queUi.GetConsumingEnumerable
+                                               act()
+                                           Next
+                                       End Sub) With {.IsBackground = True}
+        th.SetApartmentState(Threading.ApartmentState.STA)
+        th.Start()
+        Return th
+    End Function
+
+    ''' <summary>画面の処理を UI スレッドで動かす (メッセージボックスは TestUi と同じく記録して閉じる)</summary>
+    Private Shared Sub RunUi(ByVal body As Action)
+        Dim exErr As Exception = Nothing
+        Dim evtDone As New Threading.ManualResetEvent(False)
+        m_queUi.Add(Sub()
+                        Dim tmr As New Timer With {.Interval = 100}
+                        AddHandler tmr.Tick, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), GetType(TestUi).GetMethod("CloseDialogs", C_FLAGS)), EventHandler)
+                        tmr.Start()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            exErr = ex
+                        Finally
+                            tmr.Dispose()
+                            evtDone.Set()
+                        End Try
+                    End Sub)
+        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
+        If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
+    End Sub
+
     Private Shared Function NewForm() As SalesListEditForm
         '裏の更新処理の完了を画面のスレッドで受ける (本番は Application.Run が用意する)
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        If Not TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        End If
         Dim frm As New SalesListEditForm
         frm.Show()
         Application.DoEvents()
@@ -256,7 +294,7 @@ Public Class D18Tests
                   End Using
               End Sub)
         Assert.Single(Messages)
-        Assert.StartsWith("K2 : Ｂ建設株式会社　は　" & Com06_DayFmt(m_ym & "10") & "　の請求確定済みです。", Messages(0))
+        Assert.StartsWith("K2 : Ｂ建設　は　" & Com06_DayFmt(m_ym & "10") & "　の請求確定済みです。", Messages(0))
         Assert.Equal("0", Cnter(106))
     End Sub
 
@@ -344,6 +382,11 @@ Public Class D18Tests
                       Assert.False(Sheet(frm).Columns(Col("GENBA_CD")).Visible)
                       Assert.True(info.Fld(Col("HIN_NM")).IsSkip)
                       Assert.False(info.Fld(Col("TANKA")).IsSkip)
+                      'Enter は現場名2 から品名を飛ばして種別へ
+                      Search(frm, "K1")
+                      Invoke(frm, "ShowEditor", 0, Col("GENBA_NM2"), True)
+                      Invoke(frm, "FncItiranKeyDown", Fld(frm, "m_curEditor"), New KeyEventArgs(Keys.Enter))
+                      Assert.Equal(Col("HIN_SYU_RM"), CInt(Fld(frm, "m_curCol")))
                   End Using
               End Sub)
         Assert.Equal({"0", "1", "0"}, {Unyo("9999", "Hyoji_GENBA_CD"), Unyo("9999", "Skip_HIN_NM"), Unyo("9999", "Skip_TANKA")})

@@ -3,8 +3,6 @@
 '   テスト用の会社コード NH の行だけを使う。画面はテスト用の STA スレッドで動かし (TestUi.RunUi)、
 '   出たメッセージボックスは文言を記録して閉じる。帳票は作業フォルダに書かれたブックを読み返す。
 '------------------------------------------------------------------------------------------------------------
-Imports System.IO
-Imports ClosedXML.Excel
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 

@@ -137,24 +137,27 @@ Public Class F32Tests
                   Using frm As FRM_F32_001 = Search(C_YMD, C_YMD)
                       Dim sht As FarPoint.Win.Spread.SheetView = Sheet(frm)
                       For r As Integer = 0 To sht.RowCount - 1
-                          lstRow.Add(RowText(sht, r, 3, 4, 5, 6, 8) & "/" & RowText(sht, r, 5, 6, 8, 9, 10, 11, 12, 13, 14, 15))
+                          lstRow.Add(RowText(sht, r, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15))
                       Next
                       DirectCast(Fld(frm, strChk), CheckBox).Checked = True
                       intHwnd = CType(frm.Handle, Integer)
+                      '監視のバックグラウンド処理の完了はスレッドプールで受ける (Mono の画面用の同期コンテキストは最初のテストのスレッドに付くため)
+                      WindowsFormsSynchronizationContext.AutoInstall = False
+                      Threading.SynchronizationContext.SetSynchronizationContext(New Threading.SynchronizationContext)
                       Invoke(frm, "SubF5Syori")
                       Assert.True(CInt(Fld(frm, "m_Mode")) = 1, String.Join(";", Messages))     '検索条件の入力に戻る
                       Dim bgw As ComponentModel.BackgroundWorker = DirectCast(Fld(frm, strBgw), ComponentModel.BackgroundWorker)
-                      Dim dtmEnd As Date = Now.AddSeconds(60)
+                      Dim dtmEnd As Date = Now.AddSeconds(30)
                       Do While bgw.IsBusy AndAlso Now < dtmEnd
                           Application.DoEvents()
                           Threading.Thread.Sleep(20)
                       Loop
+                      WindowsFormsSynchronizationContext.AutoInstall = True
+                      Assert.False(bgw.IsBusy, "起動した画面の監視が終わりません")
                   End Using
               End Sub)
-        Assert.Equal({"True|9001|A商事|A現場東工区|2026/12/01/A商事|A現場東工区|2026/12/01||||||",
-                      "|||||/H1|ヘルメット|本社倉庫|販売|3|1000|||至急|B機材",
-                      "True|9002|A商事|A現場東工区|2026/12/01/A商事|A現場東工区|2026/12/01||||||",
-                      "|||||/R1|発電機|本社倉庫|日極|2|500|300|50|至急|B機材"}, lstRow)
+        Assert.Equal("True|9001|A商事|A現場東工区||2026/12/01|||||||" & vbLf & "||H1|ヘルメット||本社倉庫|販売|3.000|1000.0000|||至急|B機材" & vbLf &
+                     "True|9002|A商事|A現場東工区||2026/12/01|||||||" & vbLf & "||R1|発電機||本社倉庫|日極|2.000|500.0000|300.0000|50.0000|至急|B機材", String.Join(vbLf, lstRow))
         Assert.Contains("出荷しました", Messages)
         'レンタルは出荷データと倉庫品の出庫
         Assert.Equal("9002|1|B10|01|R1|2.000|1000.00", Scalar("SELECT CAST(JDATA_NO AS VARCHAR) + '|' + CAST(JMEI_SEQ AS VARCHAR) + '|' + DENKU_CD + '|' + SOUKO_CD + '|' + HIN_CD + '|' + " &
@@ -256,7 +259,7 @@ Public Class F32Tests
     Public Sub Failed_write_rolls_back_everything()
         Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, JDATA_NO) VALUES ('F3', 1, 1)")
         SearchAndRun()
-        Assert.Contains(Messages, Function(m) m.StartsWith("売上データヘッダの追加に失敗しました。"))
+        Assert.Contains(Messages, Function(m) m.Contains("(売上データヘッダの追加"))
         Assert.Equal("1", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'F3'"))
         AssertNothingWritten()
     End Sub

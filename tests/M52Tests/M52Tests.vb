@@ -167,7 +167,7 @@ Public Class M52Tests
 
     ''' <summary>裏の処理 (一覧表示・登録) が終わるまで待つ</summary>
     Private Shared Sub WaitWorker(ByVal frm As FRM_M52_001)
-        Dim dtEnd As Date = Now.AddSeconds(60)
+        Dim dtEnd As Date = Now.AddSeconds(20)
         Do
             Application.DoEvents()
             Threading.Thread.Sleep(20)

@@ -92,12 +92,12 @@ Public Class MenuTests
     <Fact>
     Public Sub Launch_ProgramNotInFolder_EndsInMessageAndReleasesEntry()
         WithMenu(Sub(frm)
-                     Assert.Equal(15, PgHandle("D11"))
-                     Invoke(frm, "btnSyori_Click", CtlByTag(frm, "D11"), EventArgs.Empty)
+                     Assert.Equal(15, PgHandle("D61"))
+                     Invoke(frm, "btnSyori_Click", CtlByTag(frm, "D61"), EventArgs.Empty)
                      Application.DoEvents()
                  End Sub)
         Assert.NotEmpty(Messages)
-        Assert.Null(Scalar("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'MT' AND PG_ID = 'D11'"))
+        Assert.Null(Scalar("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'MT' AND PG_ID = 'D61'"))
     End Sub
 
     <Fact>

@@ -176,6 +176,7 @@ namespace MiteRio
 			spdMain_Sheet1.Columns[C_COL_VAL].Locked = false;
 			foreach (Control ctl in new Control[] { txtItiranDate, cboItiranCombo, txtItiranStr, txtItiranNum, txtItiranMstCd }) ctl.Visible = false;
 			RadioButton3.Visible = (FK01.gstrInpMan == "9999");
+			lblFAQ_Url.Text = "";
 
 			RadioButton1.CheckedChanged += RadioButton_CheckedChanged;
 			RadioButton2.CheckedChanged += RadioButton_CheckedChanged;

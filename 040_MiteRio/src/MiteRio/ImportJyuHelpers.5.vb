@@ -12,7 +12,7 @@ Partial Module ImportJyuHelpers
     '取込エラー情報一覧
 
     ''' <summary>
-    ''' ファイルから読み込んだレコードをもとに、CLS_D06_Jyu.gtypJyuHd structure にセットする関数
+    ''' ファイルから読み込んだレコードをもとに、OrderData.OrderHeader structure にセットする関数
     ''' </summary>
     ''' <param name="PI_ImpData">(I,--) ファイルから読み込んだレコード</param>
     ''' <param name="PO_HdStruct">(-,I/O) 受注伝票ヘッダ structure</param>
@@ -126,7 +126,7 @@ Partial Module ImportJyuHelpers
     End Function
 
     ''' <summary>
-    ''' ファイルから読み込んだレコードをもとに、CLS_D06_Jyu.gtypJyuBd structure にセットする関数
+    ''' ファイルから読み込んだレコードをもとに、OrderData.OrderDetail structure にセットする関数
     ''' </summary>
     ''' <param name="PO_ImpData">(I,--) ファイルから読み込んだレコード</param>
     ''' <param name="PO_HdStruct">(-,--) 受注伝票ヘッダ structure</param>
