@@ -152,7 +152,7 @@ Public Class Com01
     ''' <summary>
     ''' サーバーの現在日時
     ''' </summary>
-    ''' <param name="PI_DateOnly">True:yyyy/MM/dd、False:yyyy/MM/dd HH:mm:ss</param>
+    ''' <param name="PI_DateOnly">True:yyyyMMdd (伝票日付と同じ形)、False:yyyy/MM/dd HH:mm:ss</param>
     Public Function GetSvrTime(Optional ByVal PI_DateOnly As Boolean = False) As String
         Dim dtmNow As Date = Now
 
@@ -164,7 +164,7 @@ Public Class Com01
             '取得できない時は端末の日時
             SqlError(ex, "SELECT GETDATE()")
         End Try
-        If PI_DateOnly Then Return dtmNow.ToString("yyyy/MM/dd")
+        If PI_DateOnly Then Return dtmNow.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         Return dtmNow.ToString("yyyy/MM/dd HH:mm:ss")
     End Function
 

@@ -241,6 +241,14 @@ Public Module Com06
         If Not Decimal.TryParse(strInt, Globalization.NumberStyles.AllowLeadingSign, Globalization.CultureInfo.InvariantCulture, decInt) Then Return PI_Value
         Return If(strInt.StartsWith("-") AndAlso decInt = 0, "-", "") & decInt.ToString("#,##0", Globalization.CultureInfo.InvariantCulture) & strDec
     End Function
+
+    ''' <summary>
+    ''' 金額を3桁区切りの整数にする (小数桁を表示する値は ToEffectiveDigit で文字列にしてから渡す)
+    ''' 例) 13801.0000 → "13,801"
+    ''' </summary>
+    Public Function ToCurrency(ByVal PI_Value As Decimal) As String
+        Return PI_Value.ToString("#,##0", Globalization.CultureInfo.InvariantCulture)
+    End Function
 #End Region
 
 End Module

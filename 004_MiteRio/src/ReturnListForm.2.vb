@@ -63,7 +63,7 @@ Partial Public Class ReturnListForm
             MDL_LU05_Main.m_Joken.Initialize()
 
             'エクセル出力
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & SessionContext.gstrPgID & "_" & SessionContext.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & SessionContext.gstrPgID & "_" & SessionContext.gstrPgNm & ".xlsx"
 
             ' Docking is laid out from the back of the z-order, so this order has the title and
             ' footer panels placed before the fill-docked panels take the remaining space.

@@ -282,7 +282,7 @@ FncErrCheck_exit:
             '-------------------------------------------------
             m_Joken.HenkStatus = radHenkSumi.Checked
             ' The combo item order must match the ReportKind order.
-            m_Joken.Tyohyo = CType(cboTyohyo.SelectedIndex, ReturnListQueries.ReportKind)
+            m_Joken.Report = CType(cboTyohyo.SelectedIndex, ReturnListQueries.ReportKind)
 
             ' Returned mode filters by return date and return warehouse. Outstanding mode uses the
             ' same date boxes as the delivery date range and ignores the return warehouse. The
@@ -303,10 +303,10 @@ FncErrCheck_exit:
             End If
 
             ' Not trimmed, so the 9-character padding from FncErrCheck is kept.
-            m_Joken.JyuNo = txtJyuNo.Text
+            m_Joken.OrderNo = txtJyuNo.Text
 
             m_Joken.TokskCd = Trim(txtTokskCd.Text)
-            m_Joken.HinCd = Trim(txtHinCd.Text)
+            m_Joken.ProductCode = Trim(txtHinCd.Text)
             m_Joken.GenbaNm_Like = Trim(txtGenbaNm.Text)
             m_Joken.SoukoCd_Syukka = Trim(txtSoukoCd_Syukka.Text)
 

@@ -63,12 +63,12 @@ Partial Public Class ReturnListForm
     'Form_ID(画面ID)
     Private Const C_URI_PGID As String = "D11"
     'EXEファイル名
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
 
     'Form_ID(画面ID)
     Private Const C_JYU_PGID As String = "D06"
     'EXEファイル名
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
 
     '' Const 出力Excelフィイル見出し（cfSpreadを利用しsheet名を取得するための定数）
     Private Const C_XLS_SHEET_NM_HEN_SUMI As String = "返却一覧表_返却日順_返却済"

@@ -583,7 +583,7 @@ Partial Public Class InspectionScheduleForm
                 For i As Integer = 0 To dt.Rows.Count - 1
                     Design_Row = m_Design_StartRow + m_xlsOutRowCount - 1
                     '出力行のカウント
-                    If i <> 0 And i <> dt.Rows.Count - 1 Then
+                    If i <> 0 Then
                         If Design_PrintCnt >= m_Design_MeiCnt Then
                             PageCtr += 1
                             '新しいページを印刷()

@@ -20,9 +20,9 @@ Public Class FRM_LG01_001
     Private Const C_COLWIDTH_KIN As Integer = 105
 
     Private Const C_JYU_PGID As String = "D06"         '見積・受注入力のPGID
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"   '見積・受注入力の実行モジュール名
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"   '見積・受注入力の実行モジュール名
     Private Const C_URI_PGID As String = "D11"         '売上入力のPGID
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"   '売上入力の実行モジュール名
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"   '売上入力の実行モジュール名
 
     ''' <summary>
     ''' Number of footer rows after the detail rows: rental, sales, total, repair, other and
@@ -151,7 +151,7 @@ Public Class FRM_LG01_001
 
             ' The template must exist in gstrXlsDirNm under this name. SubF10Syori checks for it
             ' before export.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
             MDL_LG01_Main.m_Joken.Initialize()
             ReadIni()
 

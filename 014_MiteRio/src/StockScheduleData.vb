@@ -253,12 +253,12 @@ Module StockScheduleData
                         Dat_Add.Initialize(dte_, DateDiff(DateInterval.Day,
                                                           dte_,
                                                           NextMonth,
-                                                          firstdayofweek:=FirstDayOfWeek.Sunday, firstweekofyear:=FirstWeekOfYear.Jan1) + 1)
+                                                          DayOfWeek:=FirstDayOfWeek.Sunday, WeekOfYear:=FirstWeekOfYear.Jan1) + 1)
                     Else
                         Dat_Add.Initialize(dte_, DateDiff(DateInterval.Day,
                                                           dte_,
                                                           MDL_LG01_Main.m_Joken.dateKikanTo,
-                                                          firstdayofweek:=FirstDayOfWeek.Sunday, firstweekofyear:=FirstWeekOfYear.Jan1))
+                                                          DayOfWeek:=FirstDayOfWeek.Sunday, WeekOfYear:=FirstWeekOfYear.Jan1))
                     End If
                     sv_month = dte_.Month
                 Else

@@ -97,11 +97,11 @@ Module MDL_LG03_Main
                 gstrPgID = C_PG_ID
                 ' Exit Sub inside Try still runs Finally, so a message left in strExMsg is shown
                 ' and the mutex is released.
-                If AppGlobals_Initialize(True, strExMsg) <> 0 Then
+                If FK01_Initialize(True, strExMsg) <> 0 Then
                     Exit Sub
                 End If
 
-                AppGlobals_WriteOpeLog("起動", "")
+                FK01_WriteOpeLog("起動", "")
 
                 Using oFrmBase As RentalEquipmentCheckForm = New RentalEquipmentCheckForm
 
@@ -116,7 +116,7 @@ Module MDL_LG03_Main
                 '---------------------------------------------------------------------------
                 '   終了処理
                 '---------------------------------------------------------------------------
-                AppGlobals_Finalize()
+                FK01_Finalize()
             End If
 
 

@@ -1,5 +1,5 @@
 Partial Public Class RentalEquipmentCheckForm
-    Inherits MiteRio.BaseCheckForm
+    Inherits BaseCheckForm
 
 #Region " メンバ変数 "
 
@@ -419,13 +419,13 @@ ErrMsg:
             '取得情報の設定
             m_Joken.SetKikanFr(txtKikanFr.Text.Trim)
             m_Joken.SetKikanTo(txtKikanTo.Text.Trim)
-            m_Joken.HinCd = Trim(txtHinCd.Text)
-            m_Joken.HinBnrCd1 = Trim(txtHinBnrCd1.Text)
-            m_Joken.HinBnrCd2 = Trim(txtHinBnrCd2.Text)
+            m_Joken.ProductCode = Trim(txtHinCd.Text)
+            m_Joken.ProductBannerCode1 = Trim(txtHinBnrCd1.Text)
+            m_Joken.ProductBannerCode2 = Trim(txtHinBnrCd2.Text)
             m_Joken.SoukoCd_Zaiseki = Trim(txtSoukoCd.Text)
-            m_Joken.JyuNoFr = OrderNoFromBox.Text
-            m_Joken.JyuNoTo = OrderNoToBox.Text
-            m_Joken.blnHyoji = HiddenDisplayCheck.Checked
+            m_Joken.OrderNoFrom = OrderNoFromBox.Text
+            m_Joken.OrderNoTo = OrderNoToBox.Text
+            m_Joken.IsDisplayed = HiddenDisplayCheck.Checked
             m_Joken.blnKihonKin = chkKihonKin.Checked
             m_Joken.blnHosyoKin = chkHosyoKin.Checked
 
@@ -487,7 +487,7 @@ ErrMsg:
                 ' column 8 to 7 + day count; for 31 days that is columns 8 to 38, each 30 wide.
                 .Columns(8, intShisanCnt).Width = 30
 
-                If m_Joken.blnHyoji Then
+                If m_Joken.IsDisplayed Then
                     .Columns(4, 7).Visible = True
 
                 Else
@@ -548,7 +548,7 @@ ErrMsg:
 
                     ' The m_dtUriKin lookup runs only when hidden columns are shown; otherwise
                     ' SpdAddRow receives Nothing for drUriKin.
-                    If m_Joken.blnHyoji Then
+                    If m_Joken.IsDisplayed Then
                         drUriKin = m_dtUriKin.Select("HIN_CD = '" & HIN_CD.Replace("'", "''") & "' AND KIKAKU = '" & KIKAKU.Replace("'", "''") & "'", "HIN_CD ASC ")
 
                     Else

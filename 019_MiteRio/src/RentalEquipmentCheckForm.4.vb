@@ -68,8 +68,8 @@ Partial Public Class RentalEquipmentCheckForm
                 _itemSheet.Cells(nsIdx, 3).BackColor = Color.FromArgb(CInt(strColors(0)), CInt(strColors(1)), CInt(strColors(2)))
             End If
 
-            ' Columns 4–7 are filled only when m_Joken.blnHyoji is set. Otherwise they stay empty.
-            If m_Joken.blnHyoji = True Then
+            ' Columns 4–7 are filled only when m_Joken.IsDisplayed is set. Otherwise they stay empty.
+            If m_Joken.IsDisplayed = True Then
                 '商品情報の詳細
                 If CType(PI_rowHin.Item("SYUTOKU_YMD"), String).Trim <> "" Then
                     _itemSheet.Cells(nsIdx, 4).Text = CommonDateUtil.Com06_DayFmt(PI_rowHin.Item("SYUTOKU_YMD"))

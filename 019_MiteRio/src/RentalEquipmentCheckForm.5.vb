@@ -127,7 +127,7 @@ Partial Public Class RentalEquipmentCheckForm
 
                 ' The two template sheets differ in whether the figure columns (sheet columns
                 ' 5 to 8) exist. The offsets 9 and 5 used below depend on this choice.
-                If m_Joken.blnHyoji = True Then
+                If m_Joken.IsDisplayed = True Then
                     .Page.Start(C_XLS_SHEET_NM_ARI, "1")
                 Else
                     .Page.Start(C_XLS_SHEET_NM_NASHI, "1")
@@ -140,10 +140,10 @@ Partial Public Class RentalEquipmentCheckForm
                 .Cell("**会社略名").Value = gstrKaiRyk
                 .Cell("**条件").Value = "期間：" & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) & " " &
                                     gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & ItemBanner1NameLabel.Text & gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & ItemBanner2NameLabel.Text &
-                                    "商品コード：" & m_Joken.HinCd & "受注No：" & m_Joken.JyuNoFr & "～" & m_Joken.JyuNoTo & " "
+                                    "商品コード：" & m_Joken.ProductCode & "受注No：" & m_Joken.OrderNoFrom & "～" & m_Joken.OrderNoTo & " "
 
                 For i As Integer = 0 To m_kikanList.Count - 1
-                    If m_Joken.blnHyoji = True Then
+                    If m_Joken.IsDisplayed = True Then
                         ' Copies the template's first day column once per day in the period.
                         ' The first pass pastes it onto itself.
                         .ColumnCopy(9)
@@ -161,7 +161,7 @@ Partial Public Class RentalEquipmentCheckForm
                     If m_kikanList(i).ColSpan <> -1 Then
                         '年月のセルは2日以上の場合があるので横に結合する
                         If m_kikanList(i).ColSpan > 1 Then
-                            If m_Joken.blnHyoji = True Then
+                            If m_Joken.IsDisplayed = True Then
                                 .Pos(9 + i, 6, 9 + i + CInt(m_kikanList(i).ColSpan) - 1, 6).Attr.MergeCells = True
                             Else
                                 .Pos(5 + i, 6, 5 + i + CInt(m_kikanList(i).ColSpan) - 1, 6).Attr.MergeCells = True
@@ -195,7 +195,7 @@ Partial Public Class RentalEquipmentCheckForm
                 Dim WW_ColCount As Integer
 
                 '列数調整
-                If m_Joken.blnHyoji = True Then
+                If m_Joken.IsDisplayed = True Then
                     ' Day columns start at sheet column 9 when the acquisition and recovery
                     ' figures are shown and at 5 when they are not. For example, 31 days with
                     ' figures gives a last column of 9 + 31 - 1 = 39.
@@ -225,7 +225,7 @@ Partial Public Class RentalEquipmentCheckForm
                         .Cell("**商品名１", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 1).Text
                         .Cell("**単品管理番号", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 2).Text
                         .Cell("**倉庫", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 3).Text
-                        If m_Joken.blnHyoji = True Then
+                        If m_Joken.IsDisplayed = True Then
                             .Cell("**取得日", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 4).Text
                             .Cell("**取得価格", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 5).Text
                             .Cell("**回収額", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 6).Text
@@ -235,7 +235,7 @@ Partial Public Class RentalEquipmentCheckForm
                         .Pos(2, 9 + WW_YColorBarCol, 2, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
                         .Pos(3, 9 + WW_YColorBarCol, 3, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
                         .Pos(4, 9 + WW_YColorBarCol, 4, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
-                        If m_Joken.blnHyoji = True Then
+                        If m_Joken.IsDisplayed = True Then
                             .Pos(5, 9 + WW_YColorBarCol, 5, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
                             .Pos(6, 9 + WW_YColorBarCol, 6, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
                             .Pos(7, 9 + WW_YColorBarCol, 7, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True

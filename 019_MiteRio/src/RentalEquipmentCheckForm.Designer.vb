@@ -190,7 +190,7 @@ Partial Class RentalEquipmentCheckForm
         Me.txtSoukoCd.orgNeedTanpinFl = CType(-1, Short)
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = UsageCodeDefinitions.UsageKind.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.orgTokskCdText = Nothing
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
@@ -396,7 +396,7 @@ Partial Class RentalEquipmentCheckForm
         Me.txtHinCd.orgNeedTanpinFl = CType(-1, Short)
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = True
-        Me.txtHinCd.orgSiyoFlg = UsageCodeDefinitions.UsageKind.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.orgTokskCdText = Nothing
         Me.txtHinCd.Size = New System.Drawing.Size(126, 19)
@@ -432,7 +432,7 @@ Partial Class RentalEquipmentCheckForm
         Me.txtHinBnrCd2.orgNeedTanpinFl = CType(-1, Short)
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = UsageCodeDefinitions.UsageKind.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.orgTokskCdText = Nothing
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(57, 19)
@@ -468,7 +468,7 @@ Partial Class RentalEquipmentCheckForm
         Me.txtHinBnrCd1.orgNeedTanpinFl = CType(-1, Short)
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = UsageCodeDefinitions.UsageKind.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.orgTokskCdText = Nothing
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(57, 19)

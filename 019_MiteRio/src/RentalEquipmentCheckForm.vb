@@ -79,15 +79,12 @@ Partial Public Class RentalEquipmentCheckForm
     ''' The program ID and the executable name of each target screen belong together; change
     ''' them as a pair.
     ''' </summary>
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe" '遷移時の実行ファイル名
 
     '--売上一覧用
     Private Const C_URI_PGID As String = "D11"          '遷移時のPGID
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe" '遷移時の実行ファイル名
 
     '--出荷一覧用
     Private Const C_SYU_PGID As String = "D61"          '遷移時のPGID
-    Private Const C_SYU_EXENAME As String = "SeldaFen_D61.exe" '遷移時の実行ファイル名
 
     ''' <summary>
     ''' The two sheet names must match the sheet names in the Excel template exactly, one for

@@ -92,18 +92,18 @@ Module UnitReportData
     ''' spans. It is filled only on the first entry of each month and is -1 on every other day.
     ''' </summary>
     Public Structure typKikan
-        Public DateText As String
+        Public Ymd As String
         Public dateYmd As Date
         Public WeekdayName As String
         Public ColSpan As Long
 
         ''' <summary>
-        ''' DateText uses the invariant culture so it has the same yyyyMMdd shape as the date
+        ''' Ymd uses the invariant culture so it has the same yyyyMMdd shape as the date
         ''' columns, whatever the machine locale.
         ''' </summary>
         Public Sub Initialize(ByVal PI_date As Date, Optional ByVal PI_ColSpan As Long = -1)
             dateYmd = PI_date
-            DateText = PI_date.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo)
+            Ymd = PI_date.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo)
             Select Case PI_date.DayOfWeek
                 Case DayOfWeek.Monday
                     WeekdayName = "月"

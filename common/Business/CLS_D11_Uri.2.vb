@@ -255,7 +255,8 @@ Partial Public Class CLS_D11_Uri
             End If
         End If
 
-        If PI_ChkSeiqKakutei AndAlso PI_Hd.SEQSK_CD.Trim <> "" AndAlso PI_Hd.SIME_YMD.Trim <> "" Then
+        '原価のみ変更は請求確定後でも登録できる
+        If PI_ChkSeiqKakutei AndAlso Not PI_Hd.IsGenkaOnlyEdit AndAlso PI_Hd.SEQSK_CD.Trim <> "" AndAlso PI_Hd.SIME_YMD.Trim <> "" Then
             Dim ds As DataSet = Nothing
             Try
                 Select Case BizSql_Select(m_Com01, "SELECT ISNULL(SEIQ_KAKUTEI_YMD, '') AS SEIQ_KAKUTEI_YMD FROM M32_TOKSK " _

@@ -75,7 +75,7 @@ Partial Public Class CLS_D11_Uri
         Dim CHECK_FL As Integer                 'チェックフラグ
         Dim DEN_FL As Integer                   '伝票フラグ(1:伝票印刷済み)
         Dim KEIJO_FL As FKDef.genmKeijoFl       '計上フラグ
-        Dim KEIZOKU_FL As FKDef.genmKeizokuFl   '継続フラグ
+        Dim KEIZOKU_FL As Integer                '継続フラグ (genmKeizokuFl)
         Dim TENSO_FL As FKDef.genmTensoFl       '転送フラグ
         Dim RENTAL_FL As Integer                'レンタルフラグ
         Dim SEIQ_FL As FKDef.genmSeiqFl         '請求済フラグ
@@ -194,7 +194,7 @@ Partial Public Class CLS_D11_Uri
         Dim JLINE_NO As Integer                 '受注行番号
         Dim SYUKKA_DATA_NO As Integer           '出荷データNo
         Dim HENK_DATA_NO As Integer             '返却データNo
-        Dim KEIZOKU_FL As FKDef.genmKeizokuFl   '継続フラグ
+        Dim KEIZOKU_FL As Integer                '継続フラグ (genmKeizokuFl)
         Dim RENTAL_FL As Integer                'レンタルフラグ
         Dim RENT_MEIS_TYPE As FKDef.genmRentMeisType    'レンタル明細種別
         Dim TUKITANKA_KOTEI_FL As Integer       '月単価固定

@@ -33,7 +33,8 @@ namespace MiteRio
         public struct gtypHin_Rec
         {
             public string HIN_CD, HIN_NM, HIN_RM, HIN_SYU_CD, HIN_SYU_RM, JIGYOU_CD, KAZEI_URICD, KAZEI_URICD_HOSYO, SIRSK_CD, SIRSK_RM, TANI_NM;
-            public int HIN_SYU_BNR, SYOKEIHI_FL, ZAIKO_YOUHI;
+            public int SYOKEIHI_FL, ZAIKO_YOUHI;
+            public FKDef.genmHinSyuBnr HIN_SYU_BNR;
             public bool TANPIN_FL;
             public FKDef.genmGenkaHou GENKA_HOU;
             public FKDef.genmHosyoTypeFl HOSYO_TYPE_FL;
@@ -57,7 +58,8 @@ namespace MiteRio
         public struct gtypToksk_Rec
         {
             public string TOKSK_CD, TOKSK_RM, SEQSK_CD, KAISYU_CD_TUDO, SEIQ_SIM_YMD, SEIQ_KAKUTEI_YMD, SIME_YMD1, SIME_YMD1_DD, CHUKET_MD, HONKET_MD;
-            public int HOSYO_SEIQ_FL, TKA_KAKE_RATE, TKA_KAKE_RATE_RENT;
+            public int TKA_KAKE_RATE, TKA_KAKE_RATE_RENT;
+            public FKDef.genmHosyoSeiqFl HOSYO_SEIQ_FL;
             public FKDef.genmTokskTkaSyurui TKA_SYURUI, TKA_SYURUI_RENT;
             public FKDef.genmKngHsuFl KNG_HSU_FL;
             public FKDef.genmTaxHsuFl TAX_HSU_FL;

@@ -303,8 +303,11 @@ namespace FarPoint.Win.Spread
             var s = ActiveSheet;
             if (row >= s.FrozenRowCount && row < s.RowCount - s.FrozenTrailingRowCount)
             {
-                int visible = RowBands(s).Count(b => b.Index >= s.FrozenRowCount && b.Index < s.RowCount - s.FrozenTrailingRowCount);
-                bool inView = row >= s.topRow && row < s.topRow + Math.Max(1, visible - 1);
+                var bands = RowBands(s);
+                int visible = bands.Count(b => b.Index >= s.FrozenRowCount && b.Index < s.RowCount - s.FrozenTrailingRowCount);
+                // In view: the row's band ends above the trailing frozen rows (a part-shown last row is not in view)
+                int bottom = DataRect.Bottom - bands.Where(b => b.Index >= s.RowCount - s.FrozenTrailingRowCount).Sum(b => b.Size);
+                bool inView = row >= s.topRow && bands.Any(b => b.Index == row && b.Pos + b.Size <= bottom);
                 if (vertical == VerticalPosition.Top || vertical == VerticalPosition.Nearest && !inView && row < s.topRow) SetTop(row - s.FrozenRowCount);
                 else if (vertical == VerticalPosition.Bottom || !inView) SetTop(row - s.FrozenRowCount - Math.Max(0, visible - 2));
             }

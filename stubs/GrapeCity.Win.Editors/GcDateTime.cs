@@ -164,6 +164,14 @@ namespace GrapeCity.Win.Editors
             e.Handled = true;
         }
 
+        /// <summary>A click into an empty box puts the caret on the first digit slot.</summary>
+        protected override void OnMouseUp(MouseEventArgs e)
+        {
+            base.OnMouseUp(e);
+            if (m_editing && SelectionLength == 0 && base.Text == Fields.Render(null, PromptChar))
+                SelectionStart = Math.Max(0, Array.IndexOf(Slots(), true));
+        }
+
         private char[] Buffer()
         {
             string s = base.Text;

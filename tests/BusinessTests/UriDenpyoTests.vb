@@ -126,6 +126,13 @@ Public Class UriDenpyoTests
         Assert.Equal(-255, cls.InsertOneDenpyo(typHd, "2024/02/15 10:00:00", True, strErr, strWrn, True, True, 0D, True))
         Assert.Contains("請求確定済", strErr)
         Assert.Equal(0, cls.InsertOneDenpyo(typHd, "2024/02/15 10:00:00", True, strErr, strWrn, True, False, 0D, True))
+
+        '原価のみ変更は請求確定後でも登録できる
+        Dim typUpd As CLS_D11_Uri.gtypUriHd = Nothing
+        Assert.True(cls.GetOneDenpyo(typHd.DATA_NO, typUpd, strErr) = 0, strErr)
+        Assert.Equal(-255, cls.UpdateOneDenpyo(typUpd, "2024/02/16 10:00:00", True, strErr, True, True, False, False))
+        typUpd.IsGenkaOnlyEdit = True
+        Assert.True(cls.UpdateOneDenpyo(typUpd, "2024/02/16 10:00:00", True, strErr, True, True, False, False) = 0, strErr)
     End Sub
 
     <Fact>
@@ -137,6 +144,16 @@ Public Class UriDenpyoTests
             Assert.Equal(FKDef.genmSaibanHou.Nomal, enmHou)
             Assert.Equal(i, intDenNo)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Nengo_SeirekiToWareki()
+        Dim lst As List(Of CLS_C21_Nengo.gtypNengo) = Nothing
+        Dim strErr As String = ""
+        Assert.True(New CLS_C21_Nengo(m_cnn).GetNengoLst(lst, strErr) = 0, strErr)
+        Assert.Equal("令和6", Com10.Com10_SeirekiToNengo(lst, "20240401", True))
+        Assert.Equal("令和元", Com10.Com10_SeirekiToNengo(lst, "2019/05/01", True))
+        Assert.Equal("平成31", Com10.Com10_SeirekiToNengo(lst, "20190430", True))
     End Sub
 
     <Fact>

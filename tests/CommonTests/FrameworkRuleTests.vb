@@ -49,6 +49,7 @@ Public Class FrameworkRuleTests
     <Xunit.Fact>
     Public Sub NumberAndByteFormats()
         Xunit.Assert.Equal("-1,234,567.50", Com06.ToCurrency("-1234567.50"))
+        Xunit.Assert.Equal("13,801", Com06.ToCurrency(13801.0000D))
         Xunit.Assert.Equal("12.30", Com06.ToEffectiveDigit_Zero("12.3", 2))
         Xunit.Assert.Equal("12.35", Com06.ToEffectiveDigit_Zero("12.345", 2))
         Xunit.Assert.Equal("5", Com06.ToEffectiveDigit("5.00", 2))
@@ -142,6 +143,17 @@ Public Class FrameworkRuleTests
         '担当者 9999 は全て可 (データベースを見ない)
         Xunit.Assert.Equal(0, FK01.FK01_GetKengen("LG02", "9999", intKengen, strMsg))
         Xunit.Assert.Equal(1, intKengen)
+    End Sub
+#End Region
+
+#Region "プリンタ"
+    <Xunit.Fact>
+    Public Sub Printer_DefaultIsAlwaysInList()
+        'プリンタが無い環境でも既定 (ファイル出力) を選べる
+        Dim strDef As String = ""
+        Dim strLst() As String = FK04.FK04_GetPrinter(strDef)
+        Xunit.Assert.Contains(strDef, strLst)
+        Xunit.Assert.Equal(strDef, Com02.Com02_CheckWanPrinter(strDef, "", False))
     End Sub
 #End Region
 

@@ -5,6 +5,7 @@
 '------------------------------------------------------------------------------------------------------------
 Imports System.IO
 Imports FarPoint.Win.Spread
+Imports MiteRio.Tests.TestUi
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -12,31 +13,18 @@ Public Class D13Tests
     Implements IDisposable
 
     Private Const C_KAI As String = "D3"
-    Private Const C_FLAGS As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly m_asm As Assembly = GetType(FRM_D13_001).Assembly
-
-    Private ReadOnly m_lstMsg As New List(Of String)
-    Private m_onDialog As Action(Of Form) = Nothing
     Private ReadOnly m_strWork As String = Path.Combine(Path.GetTempPath(), "D13Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
     Public Sub New()
         Dim strErr As String = ""
-        gstrPgID = "D13"
-        Assert.True(FK01_Initialize(False, strErr) = 0, strErr)
-        gstrKaiCd = C_KAI
-        gstrInpMan = "9999"
-        gstrTanmatu = "D13TEST"
-        gstrTanmatuName = "端末テスト"
+        InitProgram("D13", C_KAI)
         gstrAddParam = New String() {gstrTanmatuName}
         Directory.CreateDirectory(m_strWork)
         gstrMyPgIniFullPath = Path.Combine(m_strWork, "FkHb_D13.ini")
         File.WriteAllText(gstrMyPgIniFullPath, "[FRM_D13_001]" & vbCrLf & "LetSokuden=False" & vbCrLf)
         gstrMyTmpDirNm = m_strWork
-        If gcnnMain Is Nothing Then
-            gcnnMain = New Com01
-            Assert.True(gcnnMain.Open(If(Environment.GetEnvironmentVariable("MITERIO_SQL_SERVER"), "127.0.0.1"), "MiteRio", "sa", "MiteRio", strErr) = 0, strErr)
-        End If
         Clean()
         Seed()
         Assert.True(FK01_GetUnyoInfoComm(strErr) = 0, strErr)
@@ -51,10 +39,8 @@ Public Class D13Tests
     End Sub
 
     Private Shared Sub Clean()
-        For Each strTbl As String In {"D06_JYU_HD", "D07_JYU_BD", "D08_JYU_SYUKKA", "D09_TANPIN_KOKAN", "D11_URI_HD", "D12_URI_BD", "D13_URI_HENKYAK", "R31_SOUKO_HIN",
-                                      "M20_JIGYOUSYO", "M32_TOKSK", "M33_GENBA", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU", "C06_DENKU", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG"}
-            gcnnMain.RunSql("DELETE FROM " & strTbl & " WHERE KAISYA_CD = '" & C_KAI & "'")
-        Next
+        CleanKaisya(C_KAI, "D06_JYU_HD", "D07_JYU_BD", "D08_JYU_SYUKKA", "D09_TANPIN_KOKAN", "D11_URI_HD", "D12_URI_BD", "D13_URI_HENKYAK", "R31_SOUKO_HIN",
+                    "M20_JIGYOUSYO", "M32_TOKSK", "M33_GENBA", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU", "C06_DENKU", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG")
     End Sub
 
     ''' <summary>
@@ -90,23 +76,14 @@ Public Class D13Tests
              "('D3', 5001, 1001, '     1001', 1, 2, 'T001', 'G01', 'S1', 'H001', N'バックホウ', N'0.1m3', 'R1', '', 0, 0, 0, '20261201', 5000, 1)")
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String)
-        Assert.True(gcnnMain.RunSql(strSql) = 0, gcnnMain.ErrMsg & vbCrLf & strSql)
-    End Sub
-
-    Private Shared Function Scalar(ByVal strSql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(strSql, ds, "W") <> 0 Then Return ""
-        Return ds.Tables("W").Rows(0)(0).ToString
-    End Function
 #End Region
 
 #Region "画面・モジュールの呼び出し"
-    ''' <summary>画面を動かすテスト用の STA スレッド（全テストで１つ：裏の更新処理の完了はこのスレッドへ戻る）</summary>
+    ''' <summary>画面を動かす STA スレッド：全テストで１つ（Mono では裏の更新処理の完了は最初の画面のスレッドにしか戻らない）</summary>
     Private Shared m_frmUi As Form
 
     ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
-    Private Sub RunUi(ByVal body As Action)
+    Private Shared Sub RunScreen(ByVal body As Action)
         If m_frmUi Is Nothing Then
             Dim evtReady As New Threading.ManualResetEvent(False)
             Dim thUi As New Threading.Thread(
@@ -141,17 +118,17 @@ Public Class D13Tests
         If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
     End Sub
 
-    Private Sub CloseDialogs(sender As Object, e As EventArgs)
+    Private Shared Sub CloseDialogs(sender As Object, e As EventArgs)
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
             If frm.GetType.Name = "MessageBoxForm" Then
                 If frm.Tag IsNot Nothing Then Continue For
                 frm.Tag = True
-                m_lstMsg.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
+                Messages.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
                 frm.DialogResult = If(frm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
-            ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso m_onDialog IsNot Nothing Then
+            ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso OnDialog IsNot Nothing Then
                 frm.Tag = True
                 Dim frmDlg As Form = frm
-                frm.BeginInvoke(Sub() m_onDialog(frmDlg))
+                frm.BeginInvoke(Sub() OnDialog(frmDlg))
             End If
         Next
     End Sub
@@ -162,20 +139,6 @@ Public Class D13Tests
         frm.Show()
         Application.DoEvents()
         Return frm
-    End Function
-
-    Private Shared Function Fld(ByVal obj As Object, ByVal strNm As String) As Object
-        Dim t As Type = obj.GetType
-        Do Until t Is Nothing
-            Dim fi As FieldInfo = If(t.GetField(strNm, C_FLAGS Or BindingFlags.DeclaredOnly), t.GetField("_" & strNm, C_FLAGS Or BindingFlags.DeclaredOnly))
-            If fi IsNot Nothing Then Return fi.GetValue(obj)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(strNm)
-    End Function
-
-    Private Shared Function Invoke(ByVal obj As Object, ByVal strNm As String, ParamArray args() As Object) As Object
-        Return obj.GetType.GetMethod(strNm, C_FLAGS).Invoke(obj, args)
     End Function
 
     Private Shared Function Sheet(ByVal frm As FRM_D13_001) As SheetView
@@ -193,11 +156,6 @@ Public Class D13Tests
 
     Private Shared Function Dec(ByVal frm As FRM_D13_001, ByVal strFld As String, Optional ByVal intRow As Integer = 0) As Decimal
         Return SpdComm.GetCellValue_Decimal(Sheet(frm), intRow, Col(strFld))
-    End Function
-
-    ''' <summary>MDL_D13_001 の出荷データ一覧</summary>
-    Private Shared Function SyukkaData() As IList
-        Return DirectCast(m_asm.GetType("MiteRio.MDL_D13_001").GetField("g_SyukkaData", C_FLAGS).GetValue(Nothing), IList)
     End Function
 
     ''' <summary>得意先・現場・商品などを指定して検索する</summary>
@@ -239,7 +197,7 @@ Public Class D13Tests
 #Region "検索・更新"
     <Fact>
     Public Sub SearchAndSave_WritesSlipReturnAndStock_AndReducesRemaining()
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       Assert.Equal("Kekka", Mode(frm))
@@ -255,7 +213,7 @@ Public Class D13Tests
                       Assert.Equal(1D, Dec(frm, "HENK_ZAN_SUR"))
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("1.000", Scalar("SELECT HENK_SUR FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3' AND SYUKKA_DATA_NO = 5001"))
         Assert.Equal("20261210", Scalar("SELECT HENK_YMD FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND SYUKKA_DATA_NO = 5001"))
         Assert.Equal("H001", Scalar("SELECT B.HIN_CD FROM D12_URI_BD AS B INNER JOIN D11_URI_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.DATA_NO = B.DATA_NO " &
@@ -266,7 +224,7 @@ Public Class D13Tests
 
     <Fact>
     Public Sub Columns_FollowFldId_AndEditorsServeTheirColumns()
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       Assert.Equal({"H001", "バックホウ", "0.1m3", "1001", "A建設", "A現場 ", "日極", "5001", "T001", "G01"},
@@ -281,12 +239,12 @@ Public Class D13Tests
                       Next
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
     Public Sub AllReturn_FillsRemaining_Clear_EmptiesAgain()
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       DirectCast(Fld(frm, "txtHenEndYmd"), Control).Text = "20261210"
@@ -298,13 +256,13 @@ Public Class D13Tests
                       Assert.Equal(0D, Dec(frm, "KON_HENK_SUR"))
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
     Public Sub Checks_RefuseBadRangeDatesWarehouseOverReturnAndExchange()
         Exec("INSERT INTO D09_TANPIN_KOKAN (KAISYA_CD, SYUKKA_DATA_NO, LINE_NO, KOKAN_YMD_MAE, KOKAN_YMD_ATO, HIN_CD) VALUES ('D3', 5001, 1, '20261205', '20261205', 'H001')")
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm, "20261231", "20261201")
                       Assert.Equal("Joken", Mode(frm))
@@ -318,17 +276,17 @@ Public Class D13Tests
               End Sub)
         Assert.Equal({"開始日の範囲指定が不正です。", "終了日には開始日(2026/12/01)以降の日付を入力して下さい。", "在庫管理必要商品のため今回返却倉庫を入力して下さい。",
                       "返却残数を超える返却（過返却）はできません。",
-                      "この商品は交換入力されています。交換日以前の日付を返却日に指定することはできません。" & vbCrLf & "入力された日付で返却する場合は先に交換データを削除してください"}, m_lstMsg.ToArray)
+                      "この商品は交換入力されています。交換日以前の日付を返却日に指定することはできません。" & vbCrLf & "入力された日付で返却する場合は先に交換データを削除してください"}, Messages.ToArray)
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3'"))
     End Sub
 
     <Fact>
     Public Sub History_TickedReturnIsDeleted_AndRemainingComesBack()
-        m_onDialog = Sub(dlg)
+        OnDialog = Sub(dlg)
                          SpdComm.SetCellValue_Boolean(DirectCast(Fld(dlg, "spd1_Main"), SheetView), 0, 5, True)   '1件目の返却の削除欄
                          Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
                      End Sub
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       EnterReturn(frm, "2026/12/10", 2, "S1")
@@ -344,7 +302,7 @@ Public Class D13Tests
                       Assert.Equal(2D, Dec(frm, "HENK_ZAN_SUR"))
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3'"))
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND HENK_DATA_NO <> 0"))
     End Sub
@@ -352,7 +310,7 @@ Public Class D13Tests
     <Fact>
     Public Sub QuickEdit_OpensOnTheShipmentLine()
         gstrAddParam = New String() {gstrTanmatuName, "0", "即時修正", "5001"}
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Assert.Equal("Kekka", Mode(frm))
                       Assert.Equal(1, Sheet(frm).RowCount)
@@ -360,16 +318,16 @@ Public Class D13Tests
                       Assert.False(DirectCast(Fld(frm, "chkHenkZanOnly"), CheckBox).Checked)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
     Public Sub Syosai_SavesAddOnItemCodes_ForTheNextStart()
-        m_onDialog = Sub(dlg)
+        OnDialog = Sub(dlg)
                          DirectCast(Fld(dlg, "txtHinCd_AddLine1"), Control).Text = "N001"
                          Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
                      End Sub
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Invoke(frm, "btnSyosai_Click", Nothing, EventArgs.Empty)
                   End Using
@@ -378,7 +336,7 @@ Public Class D13Tests
                       Assert.Equal("N001", DirectCast(m_asm.GetType("MiteRio.MDL_D13_001").GetField("g_sAddLineHinCdDef", C_FLAGS).GetValue(Nothing), String())(1))
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("N001", Scalar("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = 'D3' AND PG_ID = 'D13' AND UNYO_KEY = 'NENRYO_HIN_1'"))
     End Sub
 
@@ -389,7 +347,7 @@ Public Class D13Tests
         Process.Start("chmod", "+x """ & Path.Combine(m_strWork, "FkHb_DL12.exe") & """").WaitForExit()
         gstrExeDirNm = m_strWork
         Dim strHwnd As String = ""
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       strHwnd = CInt(frm.Handle).ToString
                       Search(frm)
@@ -403,9 +361,9 @@ Public Class D13Tests
                       Loop
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Dim strArg() As String = File.ReadAllLines(strArgs)
-        Assert.Equal({"D3", "9999", "D13TEST", "端末テスト", strHwnd, "返却即伝"}, strArg.Take(6).ToArray)
+        Assert.Equal({"D3", "9999", "TEST_D13", "テスト端末", strHwnd, "返却即伝"}, strArg.Take(6).ToArray)
         Assert.Equal(Scalar("SELECT MNT_YMD FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3'").Replace(" ", "_"), strArg(6))
     End Sub
 
@@ -426,7 +384,7 @@ Public Class D13Tests
         Exec("UPDATE D06_JYU_HD SET START_YMD = '20261101', HAIT_YMD = '20261101' WHERE KAISYA_CD = 'D3'")
         SeedUri(9001, "20261130")
         SeedUri(9002, "20261231")
-        RunUi(Sub()
+        RunScreen(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       DirectCast(Fld(frm, "chkKakuteiHen"), CheckBox).Checked = True
                       Search(frm, "20261101")
@@ -437,9 +395,9 @@ Public Class D13Tests
                       Assert.Equal("Joken", Mode(frm))
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Dim strHenk As String = Scalar("SELECT HENK_DATA_NO FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3' AND HENK_YMD = '20261130' AND HENK_SUR = 2")
-        Assert.NotEqual("", strHenk)
+        Assert.NotNull(strHenk)
         Assert.Equal(strHenk & "|20261130", Scalar("SELECT CAST(HENK_DATA_NO AS VARCHAR) + '|' + HENK_YMD FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND DATA_NO = 9001"))
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D3' AND DATA_NO = 9002"))
     End Sub

@@ -134,7 +134,7 @@ Public Class Com01Tests
         Dim strNow As String = m_cnn.GetSvrTime(False)
         Assert.Matches("^\d{4}/\d{2}/\d{2} \d{2}:\d{2}:\d{2}$", strNow)
         Assert.InRange(Math.Abs((CDate(strNow) - Now).TotalMinutes), 0, 1)
-        Assert.Equal(Today.ToString("yyyy/MM/dd"), m_cnn.GetSvrTime(True))
+        Assert.Equal(Today.ToString("yyyyMMdd"), m_cnn.GetSvrTime(True))
     End Sub
 
 #Region "T-SQL の書き換え"

@@ -473,7 +473,7 @@ Public Class M52Tests
     <Fact>
     Public Sub TextOutput_WritesChosenColumns_WithSeparatorAndQuotes()
         Dim strFile As String = Path.Combine(m_strWork, "hin.csv")
-        gstrXlsDirNm = Path.Combine(Path.GetDirectoryName(GetType(M52Tests).Assembly.Location), "templates")
+        gstrXlsDirNm = Path.Combine(Path.GetDirectoryName(New Uri(GetType(M52Tests).Assembly.CodeBase).LocalPath), "templates")
         m_onDialog = Sub(frm)
                          Dim lst As CheckedListBox = Ctl(Of CheckedListBox)(frm, "lstKoumoku")
                          For i As Integer = 0 To lst.Items.Count - 1

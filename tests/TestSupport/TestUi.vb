@@ -53,25 +53,40 @@ Public Module TestUi
         Next
     End Sub
 
+    '裏処理 (BackgroundWorker) の完了は最初に画面を作ったスレッドへ送られるので、画面は全テストで同じ STA スレッドで動かす
+    Private ReadOnly m_queUi As New Concurrent.BlockingCollection(Of Action)
+    Private m_thUi As Threading.Thread
+
     ''' <summary>画面をテスト用の STA スレッドで動かす</summary>
     Public Sub RunUi(ByVal body As Action)
         Dim exErr As Exception = Nothing
-        Dim th As New Threading.Thread(
-            Sub()
-                Dim tmr As New Timer With {.Interval = 100}
-                AddHandler tmr.Tick, AddressOf CloseDialogs
-                tmr.Start()
-                Try
-                    body()
-                Catch ex As Exception
-                    exErr = ex
-                Finally
-                    tmr.Dispose()
-                End Try
-            End Sub)
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Assert.True(th.Join(180000), "画面の処理が終わりません")
+        Dim evtDone As New Threading.ManualResetEvent(False)
+        SyncLock m_queUi
+            If m_thUi Is Nothing Then
+                m_thUi = New Threading.Thread(Sub()
+                                                  Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                                                  For Each act As Action In m_queUi.GetConsumingEnumerable
+                                                      act()
+                                                  Next
+                                              End Sub) With {.IsBackground = True}
+                m_thUi.SetApartmentState(Threading.ApartmentState.STA)
+                m_thUi.Start()
+            End If
+        End SyncLock
+        m_queUi.Add(Sub()
+                        Dim tmr As New Timer With {.Interval = 100}
+                        AddHandler tmr.Tick, AddressOf CloseDialogs
+                        tmr.Start()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            exErr = ex
+                        Finally
+                            tmr.Dispose()
+                            evtDone.Set()
+                        End Try
+                    End Sub)
+        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
         If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
     End Sub
 
