@@ -106,7 +106,8 @@ namespace FarPoint.Win.Spread
     {
         public object Value;
         public NamedStyle Style;
-        public string StyleName, Note;
+        public string StyleName, Note, ParseFormatString;
+        public IFormatProvider ParseFormatInfo;
         public int RowSpan = 1, ColumnSpan = 1;
         public object Tag;
         public NamedStyle GetStyle() { return Style ?? (Style = new NamedStyle()); }

@@ -64,8 +64,13 @@ namespace FarPoint.Win.Spread
         public bool Locked { get { return Shown.Locked; } set { Each(d => d.GetStyle().Locked = value); } }
         public CellHorizontalAlignment HorizontalAlignment { get { return Shown.H; } set { Each(d => d.GetStyle().HorizontalAlignment = value); } }
         public CellVerticalAlignment VerticalAlignment { get { return Shown.V; } set { Each(d => d.GetStyle().VerticalAlignment = value); } }
-        public string ParseFormatString { get; set; }
-        public IFormatProvider ParseFormatInfo { get; set; }
+        public string ParseFormatString { get { return First?.ParseFormatString; } set { Each(d => d.ParseFormatString = value); } }
+        // Kept per cell; a cell without its own gets one on first use, as the designers change it in place
+        public IFormatProvider ParseFormatInfo
+        {
+            get { var d = g.Get(r1, c1, true); return d.ParseFormatInfo ?? (d.ParseFormatInfo = (System.Globalization.NumberFormatInfo)System.Globalization.NumberFormatInfo.CurrentInfo.Clone()); }
+            set { Each(d => d.ParseFormatInfo = value); }
+        }
     }
 
     /// <summary>The cells of an area, by row and column.</summary>
