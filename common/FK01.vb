@@ -178,9 +178,11 @@ Public Module FK01
 
         PO_ErrMsg = ""
         Try
-            '日本の書式 (日付 yyyy/MM/dd など。Mono の既定はインバリアント)
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
-            Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
+            '日本の書式 (日付 yyyy/MM/dd など。Mono の既定はインバリアント)。BackgroundWorker などの別スレッドも同じ
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("ja-JP")
+            Globalization.CultureInfo.DefaultThreadCurrentUICulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
+            Threading.Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
             'フォルダ
             gstrExeDirNm = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
             Com05_PathBuild(gstrExeDirNm, C_SYS_INI_NM, strSysIni)
@@ -293,7 +295,7 @@ Public Module FK01
             PO_ErrMsg = If(intRet = Com01Err.Inv, "会社が登録されていません。", "会社の読込に失敗しました。") & "（会社コード：" & gstrKaiCd & "）"
             Return -1
         End If
-        gstrKaiRyk = DrStr(ds.Tables("M02").Rows(0), "KAISYA_RYK")
+        gstrKaiRyk = DrStr(ds.Tables("M02").Rows(0), "KAISYA_RM")
         If gstrKaiRyk = "" Then gstrKaiRyk = DrStr(ds.Tables("M02").Rows(0), "KAISYA_NM")
         gstrFormCaption = gstrKaiCd & " " & DrStr(ds.Tables("M02").Rows(0), "KAISYA_NM")
 

@@ -542,7 +542,7 @@ Public Class ReturnSlipListForm
             spdBody.Visible = False
 
             'フォーカスを移す(すぐ下でメッセージを表示せずに待機メッセージを表示する)
-            If Not m_frmSyori Is Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", _
                                                           "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0)

@@ -1360,7 +1360,7 @@ Public Class FRM_D13_002
                 For WW_I As Integer = 0 To .FldCnt_All - 1
                     ' Applies each field's base cell state to every row, the total row included.
                     ' The total row cells are overridden further down.
-                    SpdComm.SetCellState(spd1_Main, 0, .Fld(WW_I).Retu, spd1_Main.RowCount - 1, .Fld(WW_I).Retu, (CInt(.Fld(WW_I).CanEditAsNewRow) * SpdComm.genmCellState.UnEditable) Or (CInt(Not .Fld(WW_I).IsSkip) * SpdComm.genmCellState.SkipOnly))
+                    SpdComm.SetCellState(spd1_Main, 0, .Fld(WW_I).Retu, spd1_Main.RowCount - 1, .Fld(WW_I).Retu, (CInt(.Fld(WW_I).CanEditAsNewRow) * SpdComm.genmCellState.Editable) Or (CInt(Not .Fld(WW_I).IsSkip) * SpdComm.genmCellState.SkipOnly))
                 Next
             End With
 

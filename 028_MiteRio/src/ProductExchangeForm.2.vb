@@ -11,12 +11,11 @@ Partial Public Class ProductExchangeForm
     Inherits CommonBaseForm
 
 #Region "コントロール定義"
-    Friend WithEvents orderDataGroupBox As System.Windows.Forms.GroupBox
 #End Region
 
 #Region "変数定義"
-    Dim _orderHeader As OrderData.OrderHeader = New OrderData.OrderHeader
-    Dim _orderDetail As OrderData.OrderDetail = New OrderData.OrderDetail
+    Dim _orderHeader As CLS_D06_Jyu.gtypJyuHd = New CLS_D06_Jyu.gtypJyuHd
+    Dim _orderDetail As CLS_D06_Jyu.gtypJyuBd = New CLS_D06_Jyu.gtypJyuBd
     Dim m_SpdMouseDownFlg As Boolean = False
     Dim m_SumiBackColor As Color = Color.LightGray
 #End Region
@@ -111,7 +110,7 @@ Partial Public Class ProductExchangeForm
 
             '体系のすべてのコントロールにドロンドロップイベントをセット
             InitChildCtrlAllowDrop(New Control() {Panel1})
-            InitChildCtrlAllowDrop(New Control() {orderDataGroupBox})
+            InitChildCtrlAllowDrop(New Control() {grpJyuData})
             InitChildCtrlAllowDrop(New Control() {grpKokan})
 
             'タイトルメニューの編集権限による表示・非表示

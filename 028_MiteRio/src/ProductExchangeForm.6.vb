@@ -185,7 +185,7 @@ Partial Public Class ProductExchangeForm
             PO_col = -1
 
             '在庫4_11_10追加
-            If PI_KokanList(PI_KokanList.Count - 1).StockRequirementAfter = SalesDefinitions.StockRequirementMode.Need AndAlso
+            If PI_KokanList(PI_KokanList.Count - 1).StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.Need AndAlso
                 Not PI_KokanList(PI_KokanList.Count - 1).DeleteFl Then
                 If ZaikoCheck(PI_KokanList(PI_KokanList.Count - 1), strMsg) < 0 Then
                     ' The check mode decides the outcome. Err blocks and focuses the spec column.

@@ -241,8 +241,8 @@ Module ProductExchangeModule
         Public SAISIN_FL As Integer
         Public JDATA_NO As Integer
         Public JMEI_SEQ As Integer
-        Public StockRequirementBefore As SalesDefinitions.StockRequirementMode      '在庫要否(交換前商品)
-        Public StockRequirementAfter As SalesDefinitions.StockRequirementMode       '在庫要否(交換後商品)
+        Public StockRequirementBefore As SalesDefinitions.genmZaikoYouhi      '在庫要否(交換前商品)
+        Public StockRequirementAfter As SalesDefinitions.genmZaikoYouhi       '在庫要否(交換後商品)
         Public TANPIN_FL_MAE As Boolean     '単品管理するかどうか区分(交換前商品)
         Public TANPIN_FL_ATO As Boolean     '単品管理するかどうか区分(交換後商品)
 
@@ -270,8 +270,8 @@ Module ProductExchangeModule
             SAISIN_FL = 0
             JDATA_NO = 0
             JMEI_SEQ = 0
-            StockRequirementBefore = SalesDefinitions.StockRequirementMode.Need
-            StockRequirementAfter = SalesDefinitions.StockRequirementMode.Need
+            StockRequirementBefore = SalesDefinitions.genmZaikoYouhi.Need
+            StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.Need
             TANPIN_FL_MAE = True
             TANPIN_FL_ATO = True
         End Sub
@@ -285,8 +285,8 @@ Module ProductExchangeModule
     ''' <param name="PI_KokanList">交換データ</param>
     ''' <param name="PO_ErrMsg">(エラー時)エラーメッセージ</param>
     ''' <returns>0:正常終了、0以外:エラー、警告</returns>
-    Public Function TanpinKokanProc(ByRef PI_JyuHd As OrderData.OrderHeader, _
-                                    ByRef PI_JyuBd As OrderData.OrderDetail, _
+    Public Function TanpinKokanProc(ByRef PI_JyuHd As CLS_D06_Jyu.gtypJyuHd, _
+                                    ByRef PI_JyuBd As CLS_D06_Jyu.gtypJyuBd, _
                                     ByRef PI_KokanList As List(Of ProductExchangeModule.typHinKokan), _
                                     ByRef PO_ErrMsg As String) As Integer
         ' Returns 0, -100 (counter changed), -150 (order deleted) or -255. All writes happen in
@@ -838,9 +838,9 @@ Module ProductExchangeModule
             ' Loop 0 books the item before exchange back in (+1, B11) at SOUKO_CD_MAE_NYUKO. Loop
             ' 1 books the item after exchange out (-1, B10) at SOUKO_CD_ATO_SYUKKO.
             For intLp As Integer = 0 To 1 '交換した入庫と後で交換で出庫するものの２種類について行う
-                If intLp = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.StockRequirementMode.NoNeed Then
+                If intLp = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.genmZaikoYouhi.NotNeed Then
                     Continue For    '交換前商品が在庫不要の場合、帳簿を作らない
-                ElseIf intLp = 1 AndAlso PI_KokanData.StockRequirementAfter = SalesDefinitions.StockRequirementMode.NoNeed Then
+                ElseIf intLp = 1 AndAlso PI_KokanData.StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.NotNeed Then
                     Continue For    '交換後商品が在庫不要の場合、帳簿を作らない
                 End If
 
@@ -1072,9 +1072,9 @@ Module ProductExchangeModule
             ' Loop 0 removes the rows of the item before exchange, and loop 1 removes the B10 row
             ' of the item after it.
             For iloop As Integer = 0 To 1
-                If iloop = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.StockRequirementMode.NoNeed Then
+                If iloop = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.genmZaikoYouhi.NotNeed Then
                     Continue For    '交換前商品が在庫不要の場合、帳簿は作られていない
-                ElseIf iloop = 1 AndAlso PI_KokanData.StockRequirementAfter = SalesDefinitions.StockRequirementMode.NoNeed Then
+                ElseIf iloop = 1 AndAlso PI_KokanData.StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.NotNeed Then
                     Continue For    '交換後商品が在庫不要の場合、帳簿は作られていない
                 End If
 

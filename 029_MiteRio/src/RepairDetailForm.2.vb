@@ -311,6 +311,7 @@ Partial Public Class RepairDetailForm
                     .SyukeiGokei = False
                 End If
                 .GokeiOn(0) = chkSouGokeiOn.Checked
+                .LineCount = Me.spdOutputItem.ActiveSheetIndex + 1
 
                 ' ★ 出力項目設定
                 Dim sv = Me.spdOutputItem.ActiveSheet

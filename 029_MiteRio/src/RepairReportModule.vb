@@ -316,7 +316,7 @@ Module RepairReportModule
             strSQL.AppendLine("SELECT ")
             strSQL.AppendLine(" H.*, ")
             ' Any state value other than the three named ones is shown as 修理済.
-            strSQL.AppendLine(" (CASE H.SYURI_STATE WHEN " & MDL_LZ03_Main.genmSyuriState.Yoyaku & " THEN '予約' WHEN " & MDL_LZ03_Main.genmSyuriState.Syuseichu & " THEN '修理中' WHEN " & MDL_LZ03_Main.genmSyuriState.Maintenance & " THEN 'ﾒﾝﾃ中' ELSE '修理済' END) AS SYURI_STATE_NM, ")
+            strSQL.AppendLine(" (CASE H.SYURI_STATE WHEN " & FKDef.genmSyuriState.Yoyaku & " THEN '予約' WHEN " & FKDef.genmSyuriState.Syuseichu & " THEN '修理中' WHEN " & FKDef.genmSyuriState.Maintenance & " THEN 'ﾒﾝﾃ中' ELSE '修理済' END) AS SYURI_STATE_NM, ")
             strSQL.AppendLine(" ISNULL(JG.JIGYOU_RM, ' ') AS JIGYOU_RM, ")
             strSQL.AppendLine(" ISNULL(TN.TAN_RM, ' ') AS TAN_RM, ")
             strSQL.AppendLine(" ISNULL(SO.SOUKO_RM, ' ') AS SOUKO_RM, ")
@@ -515,25 +515,25 @@ Module RepairReportModule
                 Dim strSql_Syuri As New StringBuilder
                 strSql_Syuri.Length = 0
                 If .SyuriState_Yoyaku = True Then
-                    strSql_Syuri.Append(" H.SYURI_STATE = " & MDL_LZ03_Main.genmSyuriState.Yoyaku & "")
+                    strSql_Syuri.Append(" H.SYURI_STATE = " & FKDef.genmSyuriState.Yoyaku & "")
                 End If
                 If .SyuriState_Syuri = True Then
                     If strSql_Syuri.Length <> 0 Then
                         strSql_Syuri.Append(" OR ")
                     End If
-                    strSql_Syuri.Append(" H.SYURI_STATE = " & MDL_LZ03_Main.genmSyuriState.Syuseichu & "")
+                    strSql_Syuri.Append(" H.SYURI_STATE = " & FKDef.genmSyuriState.Syuseichu & "")
                 End If
                 If .SyuriState_Maintenance = True Then
                     If strSql_Syuri.Length <> 0 Then
                         strSql_Syuri.Append(" OR ")
                     End If
-                    strSql_Syuri.Append(" H.SYURI_STATE = " & MDL_LZ03_Main.genmSyuriState.Maintenance & "")
+                    strSql_Syuri.Append(" H.SYURI_STATE = " & FKDef.genmSyuriState.Maintenance & "")
                 End If
                 If .SyuriState_Sumi = True Then
                     If strSql_Syuri.Length <> 0 Then
                         strSql_Syuri.Append(" OR ")
                     End If
-                    strSql_Syuri.Append(" H.SYURI_STATE = " & MDL_LZ03_Main.genmSyuriState.Sumi & "")
+                    strSql_Syuri.Append(" H.SYURI_STATE = " & FKDef.genmSyuriState.Sumi & "")
                 End If
 
                 strSQL.AppendLine("( " & strSql_Syuri.ToString & ") AND ")
@@ -772,9 +772,9 @@ Module RepairReportModule
                         strName = ""
                     Case "状況"
                         strCode = "CAST(H.SYURI_STATE AS varchar)"
-                        strName = " (CASE H.SYURI_STATE WHEN " & MDL_LZ03_Main.genmSyuriState.Yoyaku & " " _
-                            & "THEN '予約' WHEN " & MDL_LZ03_Main.genmSyuriState.Syuseichu & " " _
-                            & "THEN '修理中' WHEN " & MDL_LZ03_Main.genmSyuriState.Maintenance & " " _
+                        strName = " (CASE H.SYURI_STATE WHEN " & FKDef.genmSyuriState.Yoyaku & " " _
+                            & "THEN '予約' WHEN " & FKDef.genmSyuriState.Syuseichu & " " _
+                            & "THEN '修理中' WHEN " & FKDef.genmSyuriState.Maintenance & " " _
                             & "THEN 'ﾒﾝﾃ中' ELSE '修理済' END)  "
                     Case "修理開始日"
                         strCode = "H.START_YMD"

@@ -712,7 +712,7 @@ Public Class OrderImportForm
             Case enmCol.Syori    '処理
 
                 ' Greyed continuation rows get no editor, so 処理 is chosen once per order.
-                If Me.spdMain.ActiveSheet.Cells(Me.m_curRow, Me.m_curCol).BackColor <> Color.White Then
+                If Me.spdMain.ActiveSheet.Cells(Me.m_curRow, Me.m_curCol).BackColor = Color.LightGray Then
                     Exit Select
                 End If
                 'エディターを表示する
@@ -721,7 +721,7 @@ Public Class OrderImportForm
 
             Case enmCol.HaitYmd  '配達日
 
-                If Me.spdMain.ActiveSheet.Cells(Me.m_curRow, Me.m_curCol).BackColor <> Color.White Then
+                If Me.spdMain.ActiveSheet.Cells(Me.m_curRow, Me.m_curCol).BackColor = Color.LightGray Then
                     Exit Select
                 End If
                 'エディターを表示する
@@ -1500,8 +1500,8 @@ Public Class OrderImportForm
 
                         ' A row whose customer, order date and full order number equal the
                         ' previous row's is a further line of the same order. Its header cells are
-                        ' greyed, with the text in the same grey. SetEditor opens editors only on
-                        ' white cells, so 処理 and the delivery date can be changed only on the
+                        ' greyed, with the text in the same grey. SetEditor opens no editor on greyed
+                        ' cells, so 処理 and the delivery date can be changed only on the
                         ' order's first line. This relies on the query returning an order's lines
                         ' next to each other.
                         If CStr(m_ds.Tables(0).Rows(i).Item("TOKSK_CD")) = strBefTokskCd And

@@ -80,7 +80,7 @@ Public Class FRM_M52_002
             chkSiyoKbn.Checked = True
 
             ' 帳票設定
-            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SheetName", strTmp) = 0 Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SheetName", strTmp) = 0 AndAlso strTmp <> "" Then
                 m_DesignSheetNm = strTmp
             Else
                 m_DesignSheetNm = C_XLS_SHEET_NM

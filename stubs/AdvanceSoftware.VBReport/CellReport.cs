@@ -287,6 +287,7 @@ namespace AdvanceSoftware.VBReport
                 IXLCell cell = m_rg.FirstCell();
                 if (value == null || value is DBNull) cell.Clear(XLClearOptions.Contents);
                 else if (value is string str) cell.SetValue(str);
+                else if (value is System.Text.StringBuilder sb) cell.SetValue(sb.ToString());
                 else cell.SetValue(value);
                 m_rpt.MarkWritten(cell);
             }

@@ -279,19 +279,22 @@ namespace GrapeCity.Win.Editors
             };
             int intWidth = Math.Max(Width, 60) - SystemInformation.VerticalScrollBarWidth - 4;
             for (int c = 0; c < intCols; c++) lv.Columns.Add(ListDefaultColumn.Header?.Text ?? "", intWidth / intCols);
+            int intHot = -1;
             for (int i = 0; i < Items.Count; i++)
             {
-                var row = new ListViewItem(Items[i].Text);
+                if (!Items[i].Visible) continue;
+                if (i == m_index) intHot = lv.Items.Count;
+                var row = new ListViewItem(Items[i].Text) { Tag = i };
                 for (int c = 1; c < Items[i].SubItems.Count; c++) row.SubItems.Add(Convert.ToString(Items[i].SubItems[c].Value));
                 if (ListItemTemplates.Count > 0) row.BackColor = ListItemTemplates[i % ListItemTemplates.Count].BackColor;
                 lv.Items.Add(row);
             }
             int intRow = Font.Height + 6;
-            lv.Size = new Size(Math.Max(Width, 60), Math.Min(Math.Max(Items.Count, 1), C_MAX_ROWS) * intRow + (ListHeaderPane.Visible ? ListHeaderPane.Height : 0) + 6);
-            if (m_index >= 0) { lv.Items[m_index].Selected = true; lv.Items[m_index].Focused = true; lv.EnsureVisible(m_index); }
-            lv.MouseClick += (s, e) => { ListViewItem hit = lv.GetItemAt(e.X, e.Y); if (hit != null) Choose(hit.Index); };
+            lv.Size = new Size(Math.Max(Width, 60), Math.Min(Math.Max(lv.Items.Count, 1), C_MAX_ROWS) * intRow + (ListHeaderPane.Visible ? ListHeaderPane.Height : 0) + 6);
+            if (intHot >= 0) { lv.Items[intHot].Selected = true; lv.Items[intHot].Focused = true; lv.EnsureVisible(intHot); }
+            lv.MouseClick += (s, e) => { ListViewItem hit = lv.GetItemAt(e.X, e.Y); if (hit != null) Choose((int)hit.Tag); };
             m_list = lv;
-            m_hot = m_index;
+            m_hot = intHot;
             return lv;
         }
 
@@ -304,7 +307,7 @@ namespace GrapeCity.Win.Editors
             {
                 case Keys.Up: i = Math.Max(0, i - 1); break;
                 case Keys.Down: i = Math.Min(m_list.Items.Count - 1, i + 1); break;
-                case Keys.Enter: if (i >= 0) Choose(i); return true;
+                case Keys.Enter: if (i >= 0) Choose((int)m_list.Items[i].Tag); return true;
                 default: return false;
             }
             m_hot = i;

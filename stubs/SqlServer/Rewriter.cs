@@ -277,7 +277,7 @@ static class Rewriter
                     case TK.Ws: sb.Append(' '); continue;
                     case TK.Str: sb.Append('\'').Append(k.T.Replace("'", "''")).Append('\''); continue;
                     case TK.QName: sb.Append(Name(k.T)); continue;
-                    case TK.Num: sb.Append(k.T); continue;
+                    case TK.Num: sb.Append(k.T); if (i + 1 < to && t[i + 1].K == TK.Word) sb.Append(' '); continue;
                     case TK.Param:
                         sb.Append(prms.Ref(k.T)); continue;
                 }

@@ -79,60 +79,6 @@ Public Class D13Tests
 #End Region
 
 #Region "画面・モジュールの呼び出し"
-    ''' <summary>画面を動かす STA スレッド：全テストで１つ（Mono では裏の更新処理の完了は最初の画面のスレッドにしか戻らない）</summary>
-    Private Shared m_frmUi As Form
-
-    ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
-    Private Shared Sub RunScreen(ByVal body As Action)
-        If m_frmUi Is Nothing Then
-            Dim evtReady As New Threading.ManualResetEvent(False)
-            Dim thUi As New Threading.Thread(
-                Sub()
-                    m_frmUi = New Form
-                    Dim hWnd As IntPtr = m_frmUi.Handle   'ウィンドウを作り、Invoke できるようにする
-                    evtReady.Set()
-                    Application.Run()
-                End Sub)
-            thUi.IsBackground = True
-            thUi.SetApartmentState(Threading.ApartmentState.STA)
-            thUi.Start()
-            evtReady.WaitOne()
-        End If
-        Dim exErr As Exception = Nothing
-        Dim evtDone As New Threading.ManualResetEvent(False)
-        m_frmUi.BeginInvoke(
-            Sub()
-                Dim tmr As New Timer With {.Interval = 100}
-                AddHandler tmr.Tick, AddressOf CloseDialogs
-                tmr.Start()
-                Try
-                    body()
-                Catch ex As Exception
-                    exErr = ex
-                Finally
-                    tmr.Dispose()
-                    evtDone.Set()
-                End Try
-            End Sub)
-        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
-        If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
-    End Sub
-
-    Private Shared Sub CloseDialogs(sender As Object, e As EventArgs)
-        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If frm.GetType.Name = "MessageBoxForm" Then
-                If frm.Tag IsNot Nothing Then Continue For
-                frm.Tag = True
-                Messages.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
-                frm.DialogResult = If(frm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), DialogResult.Yes, DialogResult.OK)
-            ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso OnDialog IsNot Nothing Then
-                frm.Tag = True
-                Dim frmDlg As Form = frm
-                frm.BeginInvoke(Sub() OnDialog(frmDlg))
-            End If
-        Next
-    End Sub
-
     ''' <summary>画面を作って表示する</summary>
     Private Shared Function NewForm() As FRM_D13_001
         Dim frm As New FRM_D13_001
@@ -197,7 +143,7 @@ Public Class D13Tests
 #Region "検索・更新"
     <Fact>
     Public Sub SearchAndSave_WritesSlipReturnAndStock_AndReducesRemaining()
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       Assert.Equal("Kekka", Mode(frm))
@@ -224,7 +170,7 @@ Public Class D13Tests
 
     <Fact>
     Public Sub Columns_FollowFldId_AndEditorsServeTheirColumns()
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       Assert.Equal({"H001", "バックホウ", "0.1m3", "1001", "A建設", "A現場 ", "日極", "5001", "T001", "G01"},
@@ -244,7 +190,7 @@ Public Class D13Tests
 
     <Fact>
     Public Sub AllReturn_FillsRemaining_Clear_EmptiesAgain()
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       DirectCast(Fld(frm, "txtHenEndYmd"), Control).Text = "20261210"
@@ -262,7 +208,7 @@ Public Class D13Tests
     <Fact>
     Public Sub Checks_RefuseBadRangeDatesWarehouseOverReturnAndExchange()
         Exec("INSERT INTO D09_TANPIN_KOKAN (KAISYA_CD, SYUKKA_DATA_NO, LINE_NO, KOKAN_YMD_MAE, KOKAN_YMD_ATO, HIN_CD) VALUES ('D3', 5001, 1, '20261205', '20261205', 'H001')")
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm, "20261231", "20261201")
                       Assert.Equal("Joken", Mode(frm))
@@ -286,7 +232,7 @@ Public Class D13Tests
                          SpdComm.SetCellValue_Boolean(DirectCast(Fld(dlg, "spd1_Main"), SheetView), 0, 5, True)   '1件目の返却の削除欄
                          Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
                      End Sub
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Search(frm)
                       EnterReturn(frm, "2026/12/10", 2, "S1")
@@ -310,7 +256,7 @@ Public Class D13Tests
     <Fact>
     Public Sub QuickEdit_OpensOnTheShipmentLine()
         gstrAddParam = New String() {gstrTanmatuName, "0", "即時修正", "5001"}
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Assert.Equal("Kekka", Mode(frm))
                       Assert.Equal(1, Sheet(frm).RowCount)
@@ -327,7 +273,7 @@ Public Class D13Tests
                          DirectCast(Fld(dlg, "txtHinCd_AddLine1"), Control).Text = "N001"
                          Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
                      End Sub
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       Invoke(frm, "btnSyosai_Click", Nothing, EventArgs.Empty)
                   End Using
@@ -347,7 +293,7 @@ Public Class D13Tests
         Process.Start("chmod", "+x """ & Path.Combine(m_strWork, "FkHb_DL12.exe") & """").WaitForExit()
         gstrExeDirNm = m_strWork
         Dim strHwnd As String = ""
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       strHwnd = CInt(frm.Handle).ToString
                       Search(frm)
@@ -384,7 +330,7 @@ Public Class D13Tests
         Exec("UPDATE D06_JYU_HD SET START_YMD = '20261101', HAIT_YMD = '20261101' WHERE KAISYA_CD = 'D3'")
         SeedUri(9001, "20261130")
         SeedUri(9002, "20261231")
-        RunScreen(Sub()
+        RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()
                       DirectCast(Fld(frm, "chkKakuteiHen"), CheckBox).Checked = True
                       Search(frm, "20261101")

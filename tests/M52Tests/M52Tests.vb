@@ -1,9 +1,8 @@
 '------------------------------------------------------------------------------------------------------------
 ' M52 商品登録 のテスト : SQL Server の代わり (scripts/start-db.sh で起動) に接続して行う。
 '   テスト用の会社コード M5 の行だけを使う。画面はテスト用の STA スレッドで動かし、
-'   出たメッセージボックスは文言を記録して閉じる (Yes/No は m_ansYesNo で答える)。
+'   出たメッセージボックスは文言を記録して閉じる (Yes/No は AnswerYesNo で答える)。
 '------------------------------------------------------------------------------------------------------------
-Imports System.IO
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -11,33 +10,20 @@ Public Class M52Tests
     Implements IDisposable
 
     Private Const C_KAI As String = "M5"
-    Private Const C_FLAGS As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
-
-    Private ReadOnly m_lstMsg As New List(Of String)
-    Private m_ansYesNo As DialogResult = DialogResult.Yes
-    Private m_onDialog As Action(Of Form) = Nothing
     Private ReadOnly m_strWork As String = Path.Combine(Path.GetTempPath(), "M52Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
     Public Sub New()
-        Dim strErr As String = ""
-        gstrPgID = "M52"
-        Assert.True(FK01_Initialize(False, strErr) = 0, strErr)
+        InitProgram("M52", C_KAI)
         gstrPgNm = "商品登録"
-        gstrKaiCd = C_KAI
-        gstrInpMan = "9999"
-        gstrTanmatu = "M52TEST"
-        gstrTanmatuName = "端末テスト"
         gstrAddParam = New String() {gstrTanmatuName}
+        gunyKAZEI_URI_CD = "11"
+        gunyKAZEI_SIR_CD = "21"
         GetType(FK01).GetField("m_intMyKengen", C_FLAGS).SetValue(Nothing, 1)
         Directory.CreateDirectory(m_strWork)
         gstrMyPgIniFullPath = Path.Combine(m_strWork, "FkHb_M52.ini")
         gstrMyTmpDirNm = m_strWork
         gstrMyRegDirNm = m_strWork
-        If gcnnMain Is Nothing Then
-            gcnnMain = New Com01
-            Assert.True(gcnnMain.Open(If(Environment.GetEnvironmentVariable("MITERIO_SQL_SERVER"), "127.0.0.1"), "MiteRio", "sa", "MiteRio", strErr) = 0, strErr)
-        End If
         Clean()
         Seed()
     End Sub
@@ -51,9 +37,7 @@ Public Class M52Tests
     End Sub
 
     Private Shared Sub Clean()
-        For Each strTbl As String In {"M52_HIN", "M51_HIN_BNR", "M62_HIN_SYU", "D08_JYU_SYUKKA", "C14_ACTIVE_PG", "C16_OPELOG"}
-            gcnnMain.RunSql("DELETE FROM " & strTbl & " WHERE KAISYA_CD = '" & C_KAI & "'")
-        Next
+        CleanKaisya(C_KAI, "M52_HIN", "M51_HIN_BNR", "M62_HIN_SYU", "D08_JYU_SYUKKA", "C14_ACTIVE_PG", "C16_OPELOG")
     End Sub
 
     ''' <summary>
@@ -80,17 +64,6 @@ Public Class M52Tests
         Assert.True(New CLS_M52_Hin(gcnnMain).FncInsert(typHin, True, strErr) = 0, strErr)
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String)
-        Assert.True(gcnnMain.RunSql(strSql) = 0, gcnnMain.ErrMsg & vbCrLf & strSql)
-    End Sub
-
-    Private Shared Function Scalar(ByVal strSql As String) As String
-        Dim ds As New DataSet
-        Assert.True(gcnnMain.ExecuteAdapter(strSql, ds, "W") >= 0, gcnnMain.ErrMsg & vbCrLf & strSql)
-        If ds.Tables("W").Rows.Count = 0 Then Return Nothing
-        Return ds.Tables("W").Rows(0)(0).ToString
-    End Function
-
     ''' <summary>商品マスタの1項目 (無ければ Nothing)</summary>
     Private Shared Function Hin(ByVal strCd As String, ByVal strCol As String) As String
         Return Scalar("SELECT " & strCol & " FROM M52_HIN WHERE KAISYA_CD = 'M5' AND HIN_CD = '" & strCd & "'")
@@ -98,43 +71,6 @@ Public Class M52Tests
 #End Region
 
 #Region "画面の呼び出し"
-    ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
-    Private Sub RunUi(ByVal body As Action)
-        Dim exErr As Exception = Nothing
-        Dim th As New Threading.Thread(
-            Sub()
-                Dim tmr As New Timer With {.Interval = 100}
-                AddHandler tmr.Tick, AddressOf CloseDialogs
-                tmr.Start()
-                Try
-                    body()
-                Catch ex As Exception
-                    exErr = ex
-                Finally
-                    tmr.Dispose()
-                End Try
-            End Sub)
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Assert.True(th.Join(180000), "画面の処理が終わりません")
-        If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
-    End Sub
-
-    Private Sub CloseDialogs(sender As Object, e As EventArgs)
-        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If frm.GetType.Name = "MessageBoxForm" Then
-                If frm.Tag IsNot Nothing Then Continue For
-                frm.Tag = True
-                m_lstMsg.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
-                frm.DialogResult = If(frm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), m_ansYesNo, DialogResult.OK)
-            ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso m_onDialog IsNot Nothing Then
-                frm.Tag = True
-                Dim frmDlg As Form = frm
-                frm.BeginInvoke(Sub() m_onDialog(frmDlg))
-            End If
-        Next
-    End Sub
-
     ''' <summary>画面を作って表示する</summary>
     Private Shared Function NewForm() As FRM_M52_001
         Dim frm As New FRM_M52_001
@@ -143,22 +79,8 @@ Public Class M52Tests
         Return frm
     End Function
 
-    Private Shared Function Fld(ByVal obj As Object, ByVal strNm As String) As Object
-        Dim t As Type = obj.GetType
-        Do Until t Is Nothing
-            Dim fi As FieldInfo = If(t.GetField(strNm, C_FLAGS Or BindingFlags.DeclaredOnly), t.GetField("_" & strNm, C_FLAGS Or BindingFlags.DeclaredOnly))
-            If fi IsNot Nothing Then Return fi.GetValue(obj)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(strNm)
-    End Function
-
     Private Shared Function Ctl(Of T)(ByVal obj As Object, ByVal strNm As String) As T
         Return DirectCast(Fld(obj, strNm), T)
-    End Function
-
-    Private Shared Function Invoke(ByVal obj As Object, ByVal strNm As String, ParamArray args() As Object) As Object
-        Return obj.GetType.GetMethod(strNm, C_FLAGS).Invoke(obj, args)
     End Function
 
     Private Shared Function Sheet(ByVal frm As FRM_M52_001) As FarPoint.Win.Spread.SheetView
@@ -187,6 +109,18 @@ Public Class M52Tests
         Invoke(frm, "ShowItiranPanel")
         Invoke(frm, "FncShowItiran")
         WaitWorker(frm)
+    End Sub
+
+    ''' <summary>一覧のセルを画面のエディタで書き換える (コンボは項目の値で選ぶ)</summary>
+    Private Shared Sub EditCell(ByVal frm As FRM_M52_001, ByVal intRow As Integer, ByVal intCol As Integer, ByVal strVal As String)
+        Invoke(frm, "ShowEditor", intRow, intCol)
+        Dim ctlEd As Control = DirectCast(Fld(frm, "m_curEditor"), Control)
+        If TypeOf ctlEd Is Ctl_GcColorCombo AndAlso ctlEd.Name = "cboItiranCombo" Then
+            FK04_GetComboSelectIndex(ctlEd, strVal, True, -1, 0)
+        Else
+            ctlEd.Text = strVal
+        End If
+        Invoke(frm, "HideEditor", True)
     End Sub
 
     Private Shared Sub F(ByVal frm As FRM_M52_001, ByVal intNo As Integer)
@@ -221,7 +155,7 @@ Public Class M52Tests
                       Assert.Equal("1回", Ctl(Of Label)(frm, "lblCnter").Text)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("発電機5kVA|ﾊﾂﾃﾞﾝｷ|式|1500|30000|0|10|T002|2|点検済み|1",
                      Scalar("SELECT HIN_NM + '|' + HIN_KM + '|' + TANI_NM + '|' + CAST(CAST(URI_TNK1_NUKI AS INT) AS VARCHAR) + '|' + " &
                             "CAST(CAST(URI_TNK2_NUKI_TUKI AS INT) AS VARCHAR) + '|' + CAST(HOSYO_TYPE_FL AS VARCHAR) + '|' + CAST(HOSYO_RITU AS VARCHAR) + '|' + " &
@@ -243,13 +177,13 @@ Public Class M52Tests
                       F(frm, 5)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("足場板|B1", Scalar("SELECT HIN_NM + '|' + HIN_BNR_CD1 FROM M52_HIN WHERE KAISYA_CD = 'M5' AND HIN_CD = 'N001'"))
     End Sub
 
     <Fact>
     Public Sub Kobetu_F9Deletes_F6Clears_F11CopiesToNewCode()
-        m_onDialog = Sub(frm)
+        OnDialog = Sub(frm)
                          For Each strCd As String In {"T002", "C001"}
                              Ctl(Of Control)(frm, "txtNewHinCd").Text = strCd
                              Invoke(frm, "btnOK_Click", Nothing, EventArgs.Empty)
@@ -277,7 +211,7 @@ Public Class M52Tests
                   End Using
               End Sub)
         Assert.Equal({"指定されたｺｰﾄﾞは既に登録されています。" & vbCrLf & "同じｺｰﾄﾞで登録する事は出来ません。",
-                      "表示内容を破棄してよろしいですか？", "表示中の商品を削除してもよろしいですか？"}, m_lstMsg.ToArray)
+                      "表示内容を破棄してよろしいですか？", "表示中の商品を削除してもよろしいですか？"}, Messages.ToArray)
         Assert.Equal("発電機", Hin("C001", "HIN_NM"))
         Assert.Null(Hin("T002", "HIN_CD"))
     End Sub
@@ -292,7 +226,7 @@ Public Class M52Tests
                       Assert.Equal("投光器", Ctl(Of Control)(frm, "txtNm1").Text)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 #End Region
 
@@ -321,9 +255,9 @@ Public Class M52Tests
                   End Using
               End Sub)
         Assert.Equal({-255, -255, -255, -255}, lstRet.ToArray)
-        Assert.StartsWith("指定されたｺｰﾄﾞは既に登録されています。", m_lstMsg(0))
+        Assert.StartsWith("指定されたｺｰﾄﾞは既に登録されています。", Messages(0))
         Assert.Equal({"大文字・小文字違いの同じコードが登録済みのため、このコードは登録できません", "品名を入力して下さい。",
-                      "貸出中のデータが存在する商品は在庫管理要否を変更できません"}, m_lstMsg.Skip(1).ToArray)
+                      "貸出中のデータが存在する商品は在庫管理要否を変更できません"}, Messages.Skip(1).ToArray)
     End Sub
 
     <Fact>
@@ -333,27 +267,25 @@ Public Class M52Tests
         RunUi(Sub()
                   Using frm As FRM_M52_001 = NewForm()
                       ShowList(frm)
-                      Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
-                      Dim intNew As Integer = sh.RowCount - 1
-                      For Each strCd As String In {"T001", "T00１".Replace("１", "1").ToLower}
-                          sh.Cells(intNew, 3).Text = strCd
-                          sh.Cells(intNew, 6).Text = "名称"
-                          sh.Cells(intNew, 8).Text = "名称"
+                      Dim intNew As Integer = Sheet(frm).RowCount - 1
+                      EditCell(frm, intNew, 6, "名称")
+                      EditCell(frm, intNew, 8, "名称")
+                      For Each strCd As String In {"T001", "t001"}
+                          EditCell(frm, intNew, 3, strCd)
                           lstRet.Add(CInt(Invoke(frm, "FncErrCheckItiran")))
                       Next
-                      sh.Cells(intNew, 3).Text = "N002"
-                      sh.Cells(intNew, 6).Text = ""
+                      EditCell(frm, intNew, 3, "N002")
+                      EditCell(frm, intNew, 6, "")
                       lstRet.Add(CInt(Invoke(frm, "FncErrCheckItiran")))
-                      sh.Cells(intNew, 6).Text = "名称"
-                      sh.Cells(1, 0).Value = 1
-                      sh.Cells(1, 14).Value = 0
+                      EditCell(frm, intNew, 6, "名称")
+                      EditCell(frm, 1, 15, "0")
                       lstRet.Add(CInt(Invoke(frm, "FncErrCheckItiran")))
                   End Using
               End Sub)
         Assert.Equal({-255, -255, -255, -255}, lstRet.ToArray)
-        Assert.StartsWith("指定されたｺｰﾄﾞは既に登録されています。", m_lstMsg(0))
+        Assert.StartsWith("指定されたｺｰﾄﾞは既に登録されています。", Messages(0))
         Assert.Equal({"大文字・小文字違いの同じコードが登録済みのため、このコードは登録できません", "品名を入力して下さい。",
-                      "貸出中のデータが存在する商品は在庫管理要否を変更できません"}, m_lstMsg.Skip(1).ToArray)
+                      "貸出中のデータが存在する商品は在庫管理要否を変更できません"}, Messages.Skip(1).ToArray)
     End Sub
 #End Region
 
@@ -383,7 +315,7 @@ Public Class M52Tests
                       Assert.Equal("T002|", sh.Cells(0, 3).Text & "|" & sh.Cells(1, 3).Text)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
@@ -392,19 +324,19 @@ Public Class M52Tests
                   Using frm As FRM_M52_001 = NewForm()
                       ShowList(frm)
                       Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
-                      sh.Cells(0, 6).Text = "発電機(改)"
-                      sh.Cells(0, 0).Value = 1
+                      EditCell(frm, 0, 6, "発電機(改)")
                       sh.Cells(1, 2).Value = True
                       sh.SetActiveCell(0, 3)
                       Invoke(frm, "SubF11Syori")
                       Dim intNew As Integer = sh.RowCount - 2
                       Assert.Equal("発電機(改)", sh.Cells(intNew, 6).Text)
-                      sh.Cells(intNew, 3).Text = "N003"
+                      EditCell(frm, intNew, 3, "N003")
                       F(frm, 5)
-                      Assert.Equal("N003|T001|", sh.Cells(0, 3).Text & "|" & sh.Cells(1, 3).Text & "|" & sh.Cells(2, 3).Text)
+                      Assert.Equal(1, sh.RowCount)
+                      Assert.False(Ctl(Of Button)(frm, "btnF5").Enabled)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("発電機(改)", Hin("T001", "HIN_NM"))
         Assert.Equal("発電機(改)", Hin("N003", "HIN_NM"))
         Assert.Null(Hin("T002", "HIN_CD"))
@@ -441,7 +373,7 @@ Public Class M52Tests
 
     <Fact>
     Public Sub ItiranCol_HiddenColumns_AreKeptForNextStart()
-        m_onDialog = Sub(frm)
+        OnDialog = Sub(frm)
                          Dim lst As CheckedListBox = Ctl(Of CheckedListBox)(frm, "lstCol")
                          For i As Integer = 0 To lst.Items.Count - 1
                              lst.SetItemChecked(i, lst.Items(i).ToString = "カナ" OrElse lst.Items(i).ToString = "略名")
@@ -474,7 +406,7 @@ Public Class M52Tests
     Public Sub TextOutput_WritesChosenColumns_WithSeparatorAndQuotes()
         Dim strFile As String = Path.Combine(m_strWork, "hin.csv")
         gstrXlsDirNm = Path.Combine(Path.GetDirectoryName(New Uri(GetType(M52Tests).Assembly.CodeBase).LocalPath), "templates")
-        m_onDialog = Sub(frm)
+        OnDialog = Sub(frm)
                          Dim lst As CheckedListBox = Ctl(Of CheckedListBox)(frm, "lstKoumoku")
                          For i As Integer = 0 To lst.Items.Count - 1
                              lst.SetItemChecked(i, {"商品コード", "品名"}.Contains(lst.Items(i).ToString))
@@ -492,7 +424,7 @@ Public Class M52Tests
                       Invoke(frm, "btnExcel_Click", Ctl(Of Button)(frm, "btnText"), EventArgs.Empty)
                   End Using
               End Sub)
-        Assert.Equal({"出力しました"}, m_lstMsg.ToArray)
+        Assert.Equal({"出力しました"}, Messages.ToArray)
         Assert.Equal({"商品コード	品名", """T001"",""発電機""", """T002"",""投光器"""}, File.ReadAllLines(strFile, Text.Encoding.GetEncoding("shift_jis")))
     End Sub
 
