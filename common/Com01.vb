@@ -17,6 +17,7 @@ Public Class Com01
     Private m_trn As SqlClient.SqlTransaction
     Private m_strDatabaseNm As String = ""
     Private m_strErrMsg As String = ""
+    Private ReadOnly m_objLock As New Object        '接続は１本のため、別スレッドからの実行を１つずつにする
 #End Region
 
 #Region "プロパティ"
@@ -93,6 +94,13 @@ Public Class Com01
 
 #Region "SQL実行"
     ''' <summary>
+    ''' SELECT の結果を DataSet に読み込む (テーブル名は既定)
+    ''' </summary>
+    Public Function ExecuteAdapter(ByVal PI_Sql As String, ByRef PIO_Ds As DataSet) As Com01Err
+        Return ExecuteAdapter(PI_Sql, PIO_Ds, "")
+    End Function
+
+    ''' <summary>
     ''' SELECT の結果を DataSet の指定テーブルに読み込む
     ''' </summary>
     ''' <param name="PI_Sql">SQL文</param>
@@ -106,14 +114,16 @@ Public Class Com01
 
         Try
             If PIO_Ds Is Nothing Then PIO_Ds = New DataSet
-            Using cmd As SqlClient.SqlCommand = NewCommand(PI_Sql, PI_Params),
-                  da As New SqlClient.SqlDataAdapter(cmd)
-                If PI_TableNm = "" Then
-                    intCnt = da.Fill(PIO_Ds)
-                Else
-                    intCnt = da.Fill(PIO_Ds, PI_TableNm)
-                End If
-            End Using
+            SyncLock m_objLock
+                Using cmd As SqlClient.SqlCommand = NewCommand(PI_Sql, PI_Params),
+                      da As New SqlClient.SqlDataAdapter(cmd)
+                    If PI_TableNm = "" Then
+                        intCnt = da.Fill(PIO_Ds)
+                    Else
+                        intCnt = da.Fill(PIO_Ds, PI_TableNm)
+                    End If
+                End Using
+            End SyncLock
             If intCnt = 0 Then Return Com01Err.Inv
             Return Com01Err.Ok
 
@@ -139,9 +149,11 @@ Public Class Com01
                            ByVal ParamArray PI_Params() As SqlClient.SqlParameter) As Com01Err
         PO_Cnt = 0
         Try
-            Using cmd As SqlClient.SqlCommand = NewCommand(PI_Sql, PI_Params)
-                PO_Cnt = cmd.ExecuteNonQuery()
-            End Using
+            SyncLock m_objLock
+                Using cmd As SqlClient.SqlCommand = NewCommand(PI_Sql, PI_Params)
+                    PO_Cnt = cmd.ExecuteNonQuery()
+                End Using
+            End SyncLock
             Return Com01Err.Ok
 
         Catch ex As Exception
@@ -157,9 +169,11 @@ Public Class Com01
         Dim dtmNow As Date = Now
 
         Try
-            Using cmd As SqlClient.SqlCommand = NewCommand("SELECT GETDATE()", Nothing)
-                dtmNow = CDate(cmd.ExecuteScalar())
-            End Using
+            SyncLock m_objLock
+                Using cmd As SqlClient.SqlCommand = NewCommand("SELECT GETDATE()", Nothing)
+                    dtmNow = CDate(cmd.ExecuteScalar())
+                End Using
+            End SyncLock
         Catch ex As Exception
             '取得できない時は端末の日時
             SqlError(ex, "SELECT GETDATE()")
@@ -195,7 +209,9 @@ Public Class Com01
     ''' <summary>トランザクションを開始する</summary>
     Public Function BeginTrans() As Com01Err
         Try
-            m_trn = m_cnn.BeginTransaction()
+            SyncLock m_objLock
+                m_trn = m_cnn.BeginTransaction()
+            End SyncLock
             Return Com01Err.Ok
         Catch ex As Exception
             Return SqlError(ex, "BEGIN TRANSACTION")
@@ -205,24 +221,32 @@ Public Class Com01
     ''' <summary>トランザクションを確定する</summary>
     Public Function Commit() As Com01Err
         Try
-            If m_trn IsNot Nothing Then m_trn.Commit()
+            SyncLock m_objLock
+                Try
+                    If m_trn IsNot Nothing Then m_trn.Commit()
+                Finally
+                    m_trn = Nothing
+                End Try
+            End SyncLock
             Return Com01Err.Ok
         Catch ex As Exception
             Return SqlError(ex, "COMMIT")
-        Finally
-            m_trn = Nothing
         End Try
     End Function
 
     ''' <summary>トランザクションを取り消す</summary>
     Public Function RollBack() As Com01Err
         Try
-            If m_trn IsNot Nothing Then m_trn.Rollback()
+            SyncLock m_objLock
+                Try
+                    If m_trn IsNot Nothing Then m_trn.Rollback()
+                Finally
+                    m_trn = Nothing
+                End Try
+            End SyncLock
             Return Com01Err.Ok
         Catch ex As Exception
             Return SqlError(ex, "ROLLBACK")
-        Finally
-            m_trn = Nothing
         End Try
     End Function
 #End Region

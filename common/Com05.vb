@@ -15,7 +15,7 @@ Public Module Com05
     ''' <param name="PI_Section">セクション名</param>
     ''' <param name="PI_Key">キー名</param>
     ''' <param name="PO_Value">値 (ファイル・セクション・キーが無い時は空文字)</param>
-    ''' <returns>0:正常、-1:エラー</returns>
+    ''' <returns>0:正常、1:ファイル・セクション・キーが無い、-1:エラー</returns>
     Public Function Com05_IniGet(ByVal PI_IniPath As String, ByVal PI_Section As String,
                                  ByVal PI_Key As String, ByRef PO_Value As String) As Integer
         Dim lstLine As List(Of String)
@@ -31,8 +31,9 @@ Public Module Com05
                 If PO_Value.Length >= 2 AndAlso PO_Value.StartsWith("""") AndAlso PO_Value.EndsWith("""") Then
                     PO_Value = PO_Value.Substring(1, PO_Value.Length - 2)
                 End If
+                Return 0
             End If
-            Return 0
+            Return 1
         Catch ex As Exception
             Return -1
         End Try

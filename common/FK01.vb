@@ -761,6 +761,8 @@ Public Module FK01
         End Function
         <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XRaiseWindow(ByVal PI_Display As IntPtr, ByVal PI_Win As IntPtr) As Integer
         End Function
+        <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XSetInputFocus(ByVal PI_Display As IntPtr, ByVal PI_Win As IntPtr, ByVal PI_RevertTo As Integer, ByVal PI_Time As IntPtr) As Integer
+        End Function
         <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XFree(ByVal PI_Data As IntPtr) As Integer
         End Function
         <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XSync(ByVal PI_Display As IntPtr, ByVal PI_Discard As Boolean) As Integer
@@ -834,6 +836,11 @@ Public Module FK01
                             If PI_blnRaise Then XRaiseWindow(ptrDisp, ptrWin)
                             XSync(ptrDisp, False)
                             blnRet = Not m_blnXErr
+                            'キー入力も移す（RevertToParent、CurrentTime。表示されていない時のエラーは無視）
+                            If blnRet AndAlso PI_blnRaise Then
+                                XSetInputFocus(ptrDisp, ptrWin, 2, IntPtr.Zero)
+                                XSync(ptrDisp, False)
+                            End If
                             Exit Do
                         End If
                         ptrWin = ptrParent

@@ -20,6 +20,9 @@ Public Module FKDef
     Public Const gc_intRtnErr As Integer = -255
     Public Const gintRetCd_Normal As Integer = 0
     Public Const gintRetCd_AbnmlEnd As Integer = -1
+    Public Const RTN_OK As Integer = 0
+    Public Const RTN_NG As Integer = -1
+    Public Const RTN_CANCEL As Integer = 100        'ユーザーにより中止
 
     ''' <summary>修理状態(SYURI_STATE)：予約・修理中・メンテナンス中</summary>
     Public Const gusySYURI_STATE0 As Byte = 0

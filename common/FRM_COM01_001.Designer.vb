@@ -64,6 +64,7 @@ Partial Class FRM_COM01_001
         '
         Me.titleMenu.BackColor = System.Drawing.Color.SteelBlue
         Me.titleMenu.Dock = System.Windows.Forms.DockStyle.Right
+        Me.titleMenu.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.HorizontalStackWithOverflow
         Me.titleMenu.Location = New System.Drawing.Point(592, 0)
         Me.titleMenu.Name = "titleMenu"
         Me.titleMenu.Size = New System.Drawing.Size(200, 34)

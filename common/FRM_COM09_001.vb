@@ -50,6 +50,12 @@ Public Class FRM_COM09_001
         Me.Text = "処理中"
         Me.Name = "FRM_COM09_001"
     End Sub
+
+    '閉じた時は親画面をアクティブに戻す（ウィンドウマネージャの無い環境ではキー入力が親に戻らないため）
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        MyBase.OnFormClosed(e)
+        If Me.Owner IsNot Nothing AndAlso Not Me.Owner.IsDisposed AndAlso Me.Owner.Visible Then Me.Owner.Activate()
+    End Sub
 #End Region
 
 #Region "プロパティ"

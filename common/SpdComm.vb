@@ -316,10 +316,12 @@ Public Module SpdComm
         SetState(PI_Sheet.Cells(PI_Row, PI_Col, PI_Row2, PI_Col2), PI_State, True, False)
     End Sub
 
-    ''' <summary>編集可否を設定します（可：編集可・停止、不可：編集不可・スキップ）。ロックは変更しない。</summary>
+    ''' <summary>編集可否だけを設定します（停止の有無はそのまま）。ロックは変更しない。</summary>
     Public Sub SetCellState_Editable(ByRef PI_Sheet As FarPoint.Win.Spread.SheetView, ByVal PI_Row As Integer, ByVal PI_Col As Integer,
                                      ByVal Editable As Boolean)
-        SetState(PI_Sheet.Cells(PI_Row, PI_Col), If(Editable, genmCellState.Editable_NoSkip, genmCellState.UnEditable_Skip), False, True)
+        Dim intState As Integer = GetState(PI_Sheet, PI_Row, PI_Col) And C_BIT_STOP
+        If Editable Then intState = intState Or C_BIT_EDIT
+        SetState(PI_Sheet.Cells(PI_Row, PI_Col), intState, False, True)
     End Sub
 
     ''' <summary>スキップの有無だけを設定します（編集可否はそのまま）。</summary>

@@ -298,12 +298,12 @@ Partial Public Class FRM_F32_001
             ret = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetSokudenKasiwatasi", strIniVal)
             ' The value is written on closing as CStr of a Boolean, so it reads back as "True" or
             ' "False".
-            If ret = 0 AndAlso strIniVal <> "" AndAlso CBool(strIniVal) Then
+            If ret = 0 AndAlso CBool(strIniVal) Then
                 chkSokudenKasiwatasi.Checked = True
             End If
             chkSokudenNouhin.Checked = False
             ret = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "LetSokudenNouhin", strIniVal)
-            If ret = 0 AndAlso strIniVal <> "" AndAlso CBool(strIniVal) Then
+            If ret = 0 AndAlso CBool(strIniVal) Then
                 chkSokudenNouhin.Checked = True
             End If
 

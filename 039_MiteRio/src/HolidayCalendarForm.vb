@@ -8,7 +8,7 @@ Public Class HolidayCalendarForm
 
     Private Const C_STYLENAME_TEXT_CENTER = "styTextCenter" '中央表示
     Private Const C_STYLENAME_TEXT_CENTER_SELECTED = "styTextSelected" '中央表示
-    Private Const C_STYLENAME_TEXT_CENTER_SELECTED_OUTOFRANGE = "styTextCEnter" '中央表示
+    Private Const C_STYLENAME_TEXT_CENTER_SELECTED_OUTOFRANGE = "styTextSelectedOutOfRange" '中央表示
     Private Const C_STYLENAME_YOUBI = "styYoubi" '曜日
 
     Private Const C_STYLENAME_TEXT_DAY = "styDay"

@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.Editors
-
 Partial Class FRM_M52_001
     Inherits MiteRio.FRM_COM01_001
 
@@ -13,15 +11,15 @@ Partial Class FRM_M52_001
         Me.components = New System.ComponentModel.Container()
         Me.SuspendLayout()
 
-        Me.ImeComp = New GcIme()
-        Me.GcShortcut1 = New GcShortcut(Me.components)
+        Me.ImeComp = New GrapeCity.Win.Editors.GcIme()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
         Me.bgWorkerHyoji = New System.ComponentModel.BackgroundWorker()
         Me.bgWorkerKousin = New System.ComponentModel.BackgroundWorker()
-        Me.DropDownButton34 = New DropDownButton()
-        Me.DropDownButton50 = New DropDownButton()
-        Me.SpinButton2 = New SpinButton()
-        Me.SpinButton3 = New SpinButton()
-        Me.SpinButton4 = New SpinButton()
+        Me.DropDownButton34 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.DropDownButton50 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.SpinButton2 = New GrapeCity.Win.Editors.SpinButton()
+        Me.SpinButton3 = New GrapeCity.Win.Editors.SpinButton()
+        Me.SpinButton4 = New GrapeCity.Win.Editors.SpinButton()
 
         '------------------------------------------------------------------
         ' 説明欄（画面下）

@@ -37,7 +37,7 @@ Partial Public Class CLS_D11_Uri
                 blnTran = True
             End If
 
-            intRtn = LockRelation(PI_HdStruct, PO_ErrMsg)
+            intRtn = LockRelation(PI_HdStruct, True, PO_ErrMsg)
             If intRtn <> 0 Then Exit Try
             intRtn = -255
 
@@ -90,12 +90,12 @@ Partial Public Class CLS_D11_Uri
     ''' <summary>
     ''' 売上伝票１件を更新する（明細は KousinSiji に従って追加・更新・削除）
     ''' </summary>
-    ''' <param name="PI_IgnoreCnter">Trueの時は読込後の更新有無（CNTER）を確かめない</param>
+    ''' <param name="PI_IgnoreJyuCnter">Trueの時は受注ヘッダの読込後の更新有無（CNTER）を確かめない（呼出側でロック済・一括更新）</param>
     ''' <returns>0:正常 -150:他で削除済 -100:他で更新済 -255:エラー</returns>
     Public Function UpdateOneDenpyo(ByRef PI_HdStruct As gtypUriHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean _
                                   , ByRef PO_ErrMsg As String _
                                   , ByVal PI_ChkInpYmd As Boolean, ByVal PI_ChkSeiqKakutei As Boolean _
-                                  , ByVal PI_IgnoreCnter As Boolean, ByVal PI_SetSimeYmdInit As Boolean) As Integer
+                                  , ByVal PI_IgnoreJyuCnter As Boolean, ByVal PI_SetSimeYmdInit As Boolean) As Integer
         Dim blnTran As Boolean = False
         Dim intRtn As Integer = -255
 
@@ -111,8 +111,8 @@ Partial Public Class CLS_D11_Uri
                 blnTran = True
             End If
 
-            intRtn = Lock_D11_URI_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, If(PI_IgnoreCnter, -1, PI_HdStruct.CNTER), PO_ErrMsg)
-            If intRtn = 0 Then intRtn = LockRelation(PI_HdStruct, PO_ErrMsg)
+            intRtn = Lock_D11_URI_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.CNTER, PO_ErrMsg)
+            If intRtn = 0 Then intRtn = LockRelation(PI_HdStruct, Not PI_IgnoreJyuCnter, PO_ErrMsg)
             If intRtn <> 0 Then Exit Try
             intRtn = -255
 
@@ -212,7 +212,8 @@ Partial Public Class CLS_D11_Uri
 
             For Each typHd As gtypUriHd In lstDel
                 intRtn = Lock_D11_URI_HD(typHd.KAISYA_CD, typHd.DATA_NO, typHd.CNTER, PO_ErrMsg)
-                If intRtn = 0 Then intRtn = LockRelation(typHd, PO_ErrMsg)
+                '受注ヘッダは削除元で先にロック・更新していることがあるため、レコード№は比べない
+                If intRtn = 0 Then intRtn = LockRelation(typHd, False, PO_ErrMsg)
                 If intRtn <> 0 Then Exit Try
                 intRtn = -255
                 If Delete_D11_D12(typHd.KAISYA_CD, typHd.DATA_NO, PO_ErrMsg) <> 0 Then Exit Try
@@ -283,14 +284,15 @@ Partial Public Class CLS_D11_Uri
     ''' <summary>
     ''' 関連する得意先・受注ヘッダのロック（CNTER が -1 の時はロックしない）
     ''' </summary>
-    Private Function LockRelation(ByRef PI_Hd As gtypUriHd, ByRef PO_ErrMsg As String) As Integer
+    ''' <param name="PI_ChkJyuCnter">Trueの時は受注ヘッダの読込時のレコード№と比べる</param>
+    Private Function LockRelation(ByRef PI_Hd As gtypUriHd, ByVal PI_ChkJyuCnter As Boolean, ByRef PO_ErrMsg As String) As Integer
         Dim intRtn As Integer
         If PI_Hd.M32_CNTER <> -1 Then
             intRtn = Lock_M32_TOKSK(PI_Hd.KAISYA_CD, PI_Hd.TOKSK_CD, False, PI_Hd.SIME_TYPE, PO_ErrMsg, PI_Hd.M32_CNTER, "")
             If intRtn <> 0 Then Return intRtn
         End If
         If PI_Hd.CNTER_Jyu <> -1 AndAlso PI_Hd.JDATA_NO <> 0 Then
-            intRtn = Lock_D06_JYU_HD(PI_Hd.KAISYA_CD, PI_Hd.JDATA_NO, PO_ErrMsg, PI_Hd.CNTER_Jyu)
+            intRtn = Lock_D06_JYU_HD(PI_Hd.KAISYA_CD, PI_Hd.JDATA_NO, PO_ErrMsg, If(PI_ChkJyuCnter, PI_Hd.CNTER_Jyu, -1))
             If intRtn <> 0 Then Return intRtn
             intRtn = Update_D06_JYU_HD(PI_Hd.KAISYA_CD, PI_Hd.JDATA_NO, PO_ErrMsg)
             If intRtn <> 0 Then Return intRtn

@@ -84,7 +84,7 @@ Public Module FK21
     ''' </summary>
     ''' <returns>0:確定 1:取消 -255:期間が正しくない</returns>
     Public Function ShowSansyo(ByVal PI_Owner As IWin32Window, ByVal PI_HinSyuBnr As FKDef.genmHinSyuBnr, ByVal PI_FromYmd As String _
-                             , ByVal PI_ToYmd As String, ByRef PIO_OffYmdLst As List(Of String), ByRef PO_OffNissu As Decimal) As Integer
+                             , ByVal PI_ToYmd As String, ByRef PIO_OffYmdLst As List(Of String), Optional ByRef PO_OffNissu As Decimal = 0) As Integer
         Dim dtmFr As Date? = FK21_ToDate(PI_FromYmd)
         Dim dtmTo As Date? = FK21_ToDate(PI_ToYmd)
         If Not dtmFr.HasValue OrElse Not dtmTo.HasValue OrElse dtmTo.Value < dtmFr.Value Then

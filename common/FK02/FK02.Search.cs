@@ -259,7 +259,7 @@ namespace MiteRio
 
             if (!blnDisp)
             {
-                if (dt.Rows.Count == 0) return C_RTN_NOTFOUND;
+                if (string.IsNullOrEmpty(strCd) || dt.Rows.Count == 0) return C_RTN_NOTFOUND;
                 lstRow = new List<DataRow> { dt.Rows[0] };
                 return C_RTN_NORMAL;
             }
@@ -278,7 +278,16 @@ namespace MiteRio
             List<DataRow> lstRow;
             gtypFK02_SearchCondHin usrCond = new gtypFK02_SearchCondHin { JigyouCd = strJigyouCd };
             int intRet = FK02_SearchMst(enmMode, strCd, blnDisp, enmSiyo, strKeys, usrCond, strTopCd, false, out lstRow);
-            if (intRet == C_RTN_NORMAL) usrRec = FK02_ToRec<T>(lstRow[0]);
+            if (intRet != C_RTN_NORMAL) return intRet;
+            usrRec = FK02_ToRec<T>(lstRow[0]);
+            //締日（99:月末）を２桁の日で持つ
+            if (usrRec is gtypToksk_Rec)
+            {
+                gtypToksk_Rec usrToksk = (gtypToksk_Rec)(object)usrRec;
+                int intDD;
+                usrToksk.SIME_YMD1_DD = int.TryParse(usrToksk.SIME_YMD1.Trim(), out intDD) ? intDD.ToString("00") : "";
+                usrRec = (T)(object)usrToksk;
+            }
             return intRet;
         }
 

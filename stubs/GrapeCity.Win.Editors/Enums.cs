@@ -29,7 +29,7 @@ namespace GrapeCity.Win.Editors
     }
 
     /// <summary>Which signs a GcNumber accepts.</summary>
-    public enum ValueSignControl { Default = 0, Both = 0, Positive = 1, Negative = 2 }
+    public enum ValueSignControl { Default = 0, Both = 0, Undefined = 0, Positive = 1, Negative = 2 }
 
     public enum ButtonVisibility { NotShown = 0, Never = 0, ShowAlways = 1, Focused = 2 }
 

@@ -161,7 +161,7 @@ Public Class M52Tests
                             "CAST(CAST(URI_TNK2_NUKI_TUKI AS INT) AS VARCHAR) + '|' + CAST(HOSYO_TYPE_FL AS VARCHAR) + '|' + CAST(HOSYO_RITU AS VARCHAR) + '|' + " &
                             "HIN_CD_ACCESSORY_1 + '|' + CAST(CAST(SUR_ACCESSORY_1 AS INT) AS VARCHAR) + '|' + COMMENT + '|' + CAST(CNTER AS VARCHAR) " &
                             "FROM M52_HIN WHERE KAISYA_CD = 'M5' AND HIN_CD = 'T001'"))
-        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM C16_OPELOG WHERE KAISYA_CD = 'M5' AND SYORI LIKE '%T001%' AND SYORI LIKE '%更新%'"))
+        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM C16_OPELOG WHERE KAISYA_CD = 'M5' AND SYORI = '修正：商品コード: T001'"))
     End Sub
 
     <Fact>
