@@ -797,6 +797,8 @@ Public Module FK01
                 If PI_blnRestore AndAlso frm.WindowState = FormWindowState.Minimized Then frm.WindowState = FormWindowState.Normal
                 frm.BringToFront()
                 frm.Activate()
+                'ウィンドウマネージャの無い X11 では Activate だけではキー入力が移らない
+                If Not IsWindowsOS Then XTopWindow(PI_Hwnd, True)
                 Return True
             End If
             If IsWindowsOS Then
@@ -966,6 +968,10 @@ Public Module FK01
                            " SELECT H.SOUKO_CD, H.HENK_YMD AS YMD, 1 AS KBN FROM D13_URI_HENKYAK AS H" &
                            "  INNER JOIN D08_JYU_SYUKKA AS S ON S.KAISYA_CD = H.KAISYA_CD AND S.SYUKKA_DATA_NO = H.SYUKKA_DATA_NO" &
                            "  WHERE H.KAISYA_CD = M57_TANPIN.KAISYA_CD AND S.HIN_CD = M57_TANPIN.HIN_CD AND S.KIKAKU = M57_TANPIN.KANRI_NO" &
+                           " UNION ALL SELECT K.SOUKO_CD_MAE_NYUKO, K.KOKAN_YMD_ATO, 3 FROM D09_TANPIN_KOKAN AS K" &
+                           "  WHERE K.KAISYA_CD = M57_TANPIN.KAISYA_CD AND K.HIN_CD_MAE = M57_TANPIN.HIN_CD AND K.KIKAKU_MAE = M57_TANPIN.KANRI_NO" &
+                           " UNION ALL SELECT K.SOUKO_CD_ATO_SYUKKO, K.KOKAN_YMD_ATO, 2 FROM D09_TANPIN_KOKAN AS K" &
+                           "  WHERE K.KAISYA_CD = M57_TANPIN.KAISYA_CD AND K.HIN_CD_ATO = M57_TANPIN.HIN_CD AND K.KIKAKU_ATO = M57_TANPIN.KANRI_NO" &
                            ") AS X ORDER BY X.YMD DESC, X.KBN DESC), SOUKO_CD_NOW)" &
                            " WHERE KAISYA_CD = @KAISYA_CD" & PI_Where, 0, lstPrm.ToArray) < 0 Then
             PO_ErrMsg = "単品マスタの現在倉庫の更新に失敗しました。"

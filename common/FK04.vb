@@ -106,6 +106,12 @@ Public Module FK04
         End If
         For Each objCombo As Object In PI_Combo
             If objCombo Is Nothing Then Continue For
+            If PI_Title = "管理番号" Then
+                Dim dtK As DataTable = ds.Tables(0).Copy
+                dtK.PrimaryKey = New DataColumn() {dtK.Columns("CD")}
+                objCombo.DataSource = dtK
+                Continue For
+            End If
             objCombo.Items.Clear()
             If PI_blnBlank Then objCombo.AddList("", "")
             For Each dr As DataRow In ds.Tables(0).Rows

@@ -95,6 +95,7 @@ Partial Class FRM_COM01_001
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(792, 566)
+        Me.Font = New System.Drawing.Font("MS UI Gothic", 9.75!)
         Me.Controls.Add(Me.pnl1)
         Me.Controls.Add(Me.pnlFoot)
         Me.Controls.Add(Me.pnlTitle)

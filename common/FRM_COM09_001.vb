@@ -54,7 +54,7 @@ Public Class FRM_COM09_001
     '閉じた時は親画面をアクティブに戻す（ウィンドウマネージャの無い環境ではキー入力が親に戻らないため）
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
         MyBase.OnFormClosed(e)
-        If Me.Owner IsNot Nothing AndAlso Not Me.Owner.IsDisposed AndAlso Me.Owner.Visible Then Me.Owner.Activate()
+        If Me.Owner IsNot Nothing AndAlso Not Me.Owner.IsDisposed AndAlso Me.Owner.Visible Then FK01_FncToTopGamen(Me.Owner.Handle)
     End Sub
 #End Region
 

@@ -71,6 +71,7 @@ Partial Public Class FRM_LZ12_001
     Private WithEvents Label6 As Label
 
 #Region "Constants"
+    Private Const CLS_NAME As String = "FRM_LZ12_001."      'クラス名
     'スプレッド上の列インデックス定数（固定）
     Private Const C_SPD_ROWS As Integer = 1                     'スプレッド用データ行数(X行データ表示)
 
@@ -88,35 +89,27 @@ Partial Public Class FRM_LZ12_001
     ''' Each exe name carries the same code as its program ID constant above it, so change both
     ''' together.
     ''' </summary>
-    Private Const C_JYUINP_EXENAME As String = "SeldaFen_D06.exe"
 
     '売上入力
     Private Const C_URIINP_PGID As String = "D11"             '呼出先のプログラムID
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
 
     '仕入入力
     Private Const C_SIRINP_PGID As String = "D31"             '呼出先のプログラムID
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"
 
     '出荷入力
     Private Const C_NSKINP_PGID As String = "D41"             '呼出先のプログラムID
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe"
 
     '集荷入力
     Private Const C_SYUINP_PGID As String = "D61"             '呼出先のプログラムID
-    Private Const C_SYUINP_EXENAME As String = "SeldaFen_D61.exe"
 
     '返品入力
     Private Const C_HENINP_PGID As String = "D13"             '呼出先のプログラムID
-    Private Const C_HENINP_EXENAME As String = "SeldaFen_D13.exe"
 
     '先出庫入力
     Private Const C_SHEINP_PGID As String = "D33"             '呼出先のプログラムID
-    Private Const C_SHEINP_EXENAME As String = "SeldaFen_D33.exe"
 
     '港湾分類予定入力
     Private Const C_KOKINP_PGID As String = "D09"             '呼出先のプログラムID
-    Private Const C_KOKINP_EXENAME As String = "SeldaFen_D09.exe"
 
     'XLSシート 営業在庫
     Private Const C_XLS_SHEET_NM_EIGYO As String = "商品台帳_営業在庫"

@@ -52,11 +52,11 @@ Module MDL_F01_GenbaTnk
 
     Private m_clsToksk As CLS_M32_Toksk = Nothing                   '得意先クラス
     Private m_clsGenba As CLS_M33_Genba = Nothing                   '現場クラス
-    Private m_clsHin As ProductStore = Nothing                      '商品クラス
+    Private m_clsHin As CLS_M52_Hin = Nothing                      '商品クラス
 
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)      '得意先ﾘｽﾄ
     Private m_lstGenba As New List(Of CLS_M33_Genba.gtypGenba)      '現場ﾘｽﾄ
-    Private m_lstHin As New List(Of ProductStore.ProductRecord)     '商品ﾘｽﾄ
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)     '商品ﾘｽﾄ
 
     Private m_existIdNuki As Boolean
 
@@ -304,7 +304,7 @@ Module MDL_F01_GenbaTnk
             '---------------------------------------------------------------------------
             ' 商品クラス
             '---------------------------------------------------------------------------
-            m_clsHin = New ProductStore(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
 
             '商品マスタ取得
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then

@@ -190,7 +190,7 @@ exit_:
                 GoTo exit_
             End If
 
-            m_clsHin = New ProductStore(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then GoTo exit_
 
             m_frmSyori.CountUp(1)
@@ -251,7 +251,7 @@ exit_:
 
             ' Product master is loaded again here even though GetMasterList_NeedAlways already
             ' filled m_lstHin.
-            m_clsHin = New ProductStore(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then GoTo exit_
 
             ' Warehouse and office lists are reloaded only when their column is among the selected
@@ -339,11 +339,11 @@ exit_:
     Private m_initSoukoCd As String        ''インポート時、新規登録なら初期値設定する倉庫コード
 
     Private m_clsTanpin As CLS_M57_Tanpin = Nothing
-    Private m_clsHin As ProductStore = Nothing
+    Private m_clsHin As CLS_M52_Hin = Nothing
     Private m_clsJigyou As OfficeStore = Nothing
     Private m_clsSouko As CLS_M50_Souko = Nothing
 
-    Private m_lstHin As New List(Of ProductStore.ProductRecord)
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)
     Private m_lstJigyou As New List(Of OfficeStore.OfficeRecord)
     Private m_lstSouko As New List(Of CLS_M50_Souko.gtypSouko)
 

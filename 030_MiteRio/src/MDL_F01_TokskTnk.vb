@@ -10,9 +10,9 @@ Module MDL_F01_TokskTnk
 
     Private m_clsTokskTnk As CLS_M54_TokskTnk = Nothing
     Private m_clsToksk As CLS_M32_Toksk = Nothing
-    Private m_clsHin As ProductStore = Nothing
+    Private m_clsHin As CLS_M52_Hin = Nothing
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)
-    Private m_lstHin As New List(Of ProductStore.ProductRecord)
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)
     Private m_zeiritA2 As Integer
 
     ''' <summary>
@@ -236,7 +236,7 @@ Module MDL_F01_TokskTnk
             '----------------------------------------------
             '品名マスタ
             '----------------------------------------------
-            m_clsHin = New ProductStore(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
             If m_clsHin.GetHin(m_lstHin, PO_ErrMsg) < 0 Then
                 Exit Try
             End If

@@ -134,7 +134,7 @@ Module ProductImportModule
     ''' These instances live at module level and persist between Import_Hin calls. Each load routine
     ''' decides whether to create a new one.
     ''' </summary>
-    Private m_clsHin As ProductStore = Nothing                  '商品マスタ クラス
+    Private m_clsHin As CLS_M52_Hin = Nothing                  '商品マスタ クラス
     Private m_clsJigyou As OfficeStore = Nothing                '事業所マスタ クラス
     Private m_clsSouko As CLS_M50_Souko = Nothing               '倉庫マスタ クラス
     Private m_clsHinBnr As ProductClassStore = Nothing          '商品分類マスタ クラス
@@ -145,13 +145,13 @@ Module ProductImportModule
 
     Private m_lstJigyou As New List(Of OfficeStore.OfficeRecord)          '事業所マスタ構造体リスト
     Private m_lstSouko As New List(Of CLS_M50_Souko.gtypSouko)            '倉庫マスタ構造体リスト
-    Private m_lstHinBnr1 As New List(Of MasterDefinitions.ProductClassRecord) '商品分類マスタ構造体リスト
+    Private m_lstHinBnr1 As New List(Of gtypBnr) '商品分類マスタ構造体リスト
     Private m_defaultHinBnrCd1 As String                                  'デフォルトの商品分類コード
     Private m_lstHinSyu As New List(Of ProductTypeStore.ProductTypeRecord) '商品種別マスタ構造体リスト
-    Private m_lstKazei As New List(Of TaxClassStore.TaxClassRecord)       '課税区分マスタ構造体リスト　インボイス対応課税区分変更に伴い追加
+    Private m_lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)       '課税区分マスタ構造体リスト　インボイス対応課税区分変更に伴い追加
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)            '得意先マスタ構造体リスト
     Private m_lstSirsk As New List(Of CLS_M42_Sirsk.gtypSirsk)            '仕入先マスタ構造体リスト
-    Private m_lstHin As New List(Of ProductStore.ProductRecord)           '商品マスタ構造体リスト
+    Private m_lstHin As New List(Of CLS_M52_Hin.gtypHin)           '商品マスタ構造体リスト
     ''' <summary>
     ''' These defaults are reset by GetMasterList_NeedAlways, which also stops the import unless the
     ''' master has these codes. The guarantee covers m_defaultKazeiUriHosyo only while it holds the
@@ -266,7 +266,7 @@ Module ProductImportModule
             For ii As Integer = PI_IdLineNo To strReadLine.Length - 1
                 ' A new structure per line ensures no field carries over from the previous
                 ' product.
-                Dim strHin As New ProductStore.ProductRecord
+                Dim strHin As New CLS_M52_Hin.gtypHin
                 If CheckDataLine(strReadLine(ii), strHin, PO_ErrMsg) <> 0 Then
                     PO_ErrMsg = (ii + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
@@ -339,7 +339,7 @@ Module ProductImportModule
 
             ' The product store is created first because later lookups, locks, inserts and updates
             ' all go through m_clsHin.
-            m_clsHin = New ProductStore(gcnnMain)
+            m_clsHin = New CLS_M52_Hin(gcnnMain)
             m_frmSyori.CountUp(1)
             Application.DoEvents()       '処理報告
             If m_frmSyori.CancelClicked = True Then
@@ -360,7 +360,7 @@ Module ProductImportModule
             End If
 
             m_clsHinBnr = New ProductClassStore(gcnnMain)
-            intResult = m_clsHinBnr.GetHinBnr("1", m_lstHinBnr1, PO_ErrMsg, "", "")
+            intResult = m_clsHinBnr.GetHinBnr("1", m_lstHinBnr1, "", "", PO_ErrMsg)
             If intResult < 0 Then
                 Exit Try
             End If
@@ -524,7 +524,7 @@ Module ProductImportModule
     ''' <param name="PO_Struct">[OUT]商品マスタ構造体</param>
     ''' <param name="PO_ErrMsg">[OUT]エラーメッセージ</param>
     ''' <returns></returns>
-    Private Function CheckDataLine(ByVal PI_Line As String, ByRef PO_Struct As ProductStore.ProductRecord, ByRef PO_ErrMsg As String) As Integer
+    Private Function CheckDataLine(ByVal PI_Line As String, ByRef PO_Struct As CLS_M52_Hin.gtypHin, ByRef PO_ErrMsg As String) As Integer
         ' Parses one file line into PO_Struct. It applies defaults and validates each mapped
         ' column in file order. Cross-column rules (class hierarchy, single-item stock valuation,
         ' accounting fields) are checked after the loop, because their inputs may come in any
@@ -1617,7 +1617,7 @@ Module ProductImportModule
     ''' <param name="PO_ErrMsg">[OUT]エラーメッセージ</param>
     ''' <returns>0=正常終了／0以外=エラー</returns>
     ''' <remarks></remarks>
-    Private Function Kousin(ByRef PI_Struct As ProductStore.ProductRecord,
+    Private Function Kousin(ByRef PI_Struct As CLS_M52_Hin.gtypHin,
                             ByRef PO_ErrMsg As String) As Integer
         ' Inserts or updates one validated record according to m_existMyRec, as set by the
         ' CheckDataLine call just before. The write is part of the caller's transaction. Counters

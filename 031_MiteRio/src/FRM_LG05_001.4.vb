@@ -191,6 +191,7 @@ Partial Public Class FRM_LG05_001
         Dim nRet As Integer
         Dim strErrMsg As String = ""
         Dim hWnd As IntPtr
+        Dim blnEntry As Boolean = False    '起動登録済みで未起動
 
         Try
 
@@ -241,6 +242,7 @@ Partial Public Class FRM_LG05_001
                 Exit Sub
             End If
 
+            blnEntry = True
             Dim ps As System.Diagnostics.Process
 
             ' Process.Start returns Nothing when no new process is started, and that case is
@@ -252,6 +254,7 @@ Partial Public Class FRM_LG05_001
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Sub
             End If
+            blnEntry = False
 
             '受注入力画面が開くまで待機
             Dim nLoopCnt As Integer = 0
@@ -290,6 +293,7 @@ Partial Public Class FRM_LG05_001
         Finally
             Me.Enabled = True
             Me.Cursor = Cursors.Default
+            If blnEntry Then FK01_FncClear_PGID(strPgId, "")   '起動できなかった登録を消す
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If

@@ -64,7 +64,7 @@ Partial Public Class FRM_LG05_001
 
                 .Cell("**会社コード").Value = FK01.gstrKaiCd
                 .Cell("**会社略名").Value = FK01.gstrKaiRyk
-                .Cell("**条件").Value = m_prtJoken
+                .Cell("**条件").Value = m_prtJoken.ToString()
                 ' InvariantInfo keeps the "/" separators whatever the user's locale is.
                 .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
                 ' After the reset, the next row is written at m_Design_StartRow on the new page.
@@ -97,14 +97,14 @@ Partial Public Class FRM_LG05_001
                 ' A bold top replaces the thin top line, and the inner vertical lines are then
                 ' skipped.
                 If PI_topBold Then
-                    .Pos(C_StartCol, StartRow, EndCol, StartRow).Attr.LineTop(topStyle) = AdvanceSoftware.VBReport.xlColor.Black
+                    .Pos(C_StartCol, StartRow, EndCol, StartRow).Attr.LineTop(topStyle, AdvanceSoftware.VBReport.xlColor.Black)
                 Else
-                    .Pos(C_StartCol, StartRow, EndCol, EndRow).Attr.LineRight(insideVert) = AdvanceSoftware.VBReport.xlColor.Black
-                    .Pos(C_StartCol, StartRow, EndCol, StartRow).Attr.LineTop(insideHorz) = AdvanceSoftware.VBReport.xlColor.Black
+                    .Pos(C_StartCol, StartRow, EndCol, EndRow).Attr.LineRight(insideVert, AdvanceSoftware.VBReport.xlColor.Black)
+                    .Pos(C_StartCol, StartRow, EndCol, StartRow).Attr.LineTop(insideHorz, AdvanceSoftware.VBReport.xlColor.Black)
                 End If
-                .Pos(C_StartCol, EndRow, EndCol, EndRow).Attr.LineBottom(insideHorz) = AdvanceSoftware.VBReport.xlColor.Black
-                .Pos(C_StartCol, StartRow, C_StartCol, EndRow).Attr.LineLeft(insideVert) = AdvanceSoftware.VBReport.xlColor.Black
-                .Pos(EndCol, StartRow, EndCol, EndRow).Attr.LineRight(insideVert) = AdvanceSoftware.VBReport.xlColor.Black
+                .Pos(C_StartCol, EndRow, EndCol, EndRow).Attr.LineBottom(insideHorz, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(C_StartCol, StartRow, C_StartCol, EndRow).Attr.LineLeft(insideVert, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(EndCol, StartRow, EndCol, EndRow).Attr.LineRight(insideVert, AdvanceSoftware.VBReport.xlColor.Black)
             End With
             PrintKeisen = 0
         Catch ex As Exception

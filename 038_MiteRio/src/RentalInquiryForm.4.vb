@@ -1,5 +1,5 @@
 Partial Public Class RentalInquiryForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
 
 
@@ -326,7 +326,7 @@ Partial Public Class RentalInquiryForm
             End If
 
             'ＰＧを起動
-            Dim strPgm As String = strExeName
+            Dim strPgm As String = m_exePath_Jyu
             Dim objPG As System.Diagnostics.Process = Nothing
 
             ' Process.Start can return Nothing when no new process is started.

@@ -9,7 +9,7 @@ Imports AdvanceSoftware.VBReport
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class RentalInquiryForm
-    Inherits MiteRio.BaseForm
+    Inherits BaseForm
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -66,9 +66,8 @@ Partial Public Class RentalInquiryForm
     ''' together, as must the two sales-slip constants below.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
 
     Private Const C_DSN_START_ROW As Integer = 10
     Private Const C_DSN_KIKAN_START_COL As Integer = 14

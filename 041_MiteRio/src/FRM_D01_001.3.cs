@@ -1,10 +1,10 @@
-using FK02 = FK02_Library.FK02_Library;
-using FK01 = FK01_Library.FK01_Library;
-using FK11 = FK11_Library.FK11_Library;
-using FK05 = FK05_Library.FK05_Library;
-using FK08 = FK08_Library.FK08_Library;
-using FK21 = FK21_Library.FK21_Library;
-using FK22 = FK22_Library.FK22_Library;
+using FK02 = MiteRio.FK02;
+using FK01 = MiteRio.FK01;
+using FK11 = MiteRio.FK11;
+using FK05 = MiteRio.FK05;
+using FK08 = MiteRio.FK08;
+using FK21 = MiteRio.FK21;
+using FK22 = MiteRio.FK22;
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
@@ -37,7 +37,7 @@ namespace MiteRio
                 hd.M32_TAX_HSU_FL = m_Toksk.TAX_HSU_FL;
                 // Under the login setting the person in charge is the logged-in user; otherwise it
                 // is the customer's sales contact.
-                if (FK01.gunyINP_TAN_KBN == FKDef.genmInpTanKbn.Login)
+                if ((FKDef.genmInpTanKbn)FK01.gunyINP_TAN_KBN == FKDef.genmInpTanKbn.Login)
                 {
                     hd.TAN_CD = FK01.gstrInpMan;
                 }

@@ -1,3 +1,4 @@
+using MDL_D01 = MiteRio.MDL_Main;
 using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.Collections.Generic;

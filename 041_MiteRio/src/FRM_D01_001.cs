@@ -208,7 +208,7 @@ namespace MiteRio
 									// it is the one already set on this line. A type that is no
 									// longer in use stays selectable on lines that already hold
 									// it.
-									if (m_Hinsyu[wk_Idx].SIYO_KBN == FKDef.genmHinSyuSiyo.SiyoOn)
+									if ((int)m_Hinsyu[wk_Idx].SIYO_KBN == (int)FKDef.genmHinSyuSiyo.SiyoOn)
 									{
 										wk_ListItem.Visible = true;
 									}

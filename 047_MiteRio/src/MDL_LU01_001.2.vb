@@ -11,8 +11,8 @@ Partial Module MDL_LU01_001
         ' the first match.
         m_Joken.NeedJoinM57 = False
         ' A match on the search keys is enough, so the display lists are not scanned.
-        If m_Joken.Key(1) = "車種" OrElse m_Joken.Key(2) = "車種" OrElse m_Joken.Key(2) = "車種" _
-        OrElse m_Joken.Key(1) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" Then
+        If m_Joken.Key(1) = "車種" OrElse m_Joken.Key(2) = "車種" OrElse m_Joken.Key(3) = "車種" _
+        OrElse m_Joken.Key(1) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" OrElse m_Joken.Key(3) = "軽自動車" Then
             m_Joken.NeedJoinM57 = True
             Exit Sub
         End If

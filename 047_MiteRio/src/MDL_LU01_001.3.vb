@@ -19,7 +19,7 @@ Partial Module MDL_LU01_001
         ' JB is limited to Meisai rows, so each sales line matches at most its own order line.
         ' HenkKB below refers to JB, so JB must be joined first.
         sbSQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON ")
-        sbSQL.AppendLine(" JB.GYO_SYU_FL = " & MeisaiKbn.Meisai & "AND ")
+        sbSQL.AppendLine(" JB.GYO_SYU_FL = " & genmGyoSyuFl.NrmLine & "AND ")
         sbSQL.AppendLine(" JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
         ' This is an INNER JOIN, so a sales slip whose customer is missing from M32 drops out of
         ' the totals.
@@ -44,10 +44,10 @@ Partial Module MDL_LU01_001
         sbSQL.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
         sbSQL.AppendLine("LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = H.JIGYOU_CD AND JG.KAISYA_CD = '" & gstrKaiCd & "' ")
         sbSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " _
-        & " HaitKB.HAIHEN_FL =  " & HenKbn.HaiBase & " AND " _
+        & " HaitKB.HAIHEN_FL =  " & genmHaihenFl.Haitatu & " AND " _
         & " HaitKB.HAIHEN_CD = B.HAIT_KBN AND HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
         sbSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HenkKB ON " _
-        & " HenkKB.HAIHEN_FL =  " & HenKbn.Henkou & " AND " _
+        & " HenkKB.HAIHEN_FL =  " & genmHaihenFl.Henkyaku & " AND " _
         & " HenkKB.HAIHEN_CD = JB.HENK_KBN AND HenkKB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         sbSQL.AppendLine("LEFT JOIN M01_KAZEI_HD AS KZ ON " _
@@ -132,15 +132,15 @@ Partial Module MDL_LU01_001
         sbSQL.AppendLine(" FROM ")
         ' Only Meisai rows drive B. Kihon and Hosyo rows with the same DATA_NO and MEI_SEQ are
         ' attached, and IsNull turns a missing one into 0.
-        sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & MeisaiKbn.Meisai & ") AS Normal ")
+        sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.NrmLine & ") AS Normal ")
         If m_Joken.ReadKihon Then
             sbSQL.AppendLine(" LEFT JOIN ")
-            sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & MeisaiKbn.Kihon & ") AS Kihon ON ")
+            sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.KihonLine & ") AS Kihon ON ")
             sbSQL.AppendLine("  Kihon.DATA_NO = Normal.DATA_NO And Kihon.MEI_SEQ = Normal.MEI_SEQ AND Kihon.KAISYA_CD = '" & gstrKaiCd & "'")
         End If
         If m_Joken.ReadHosyo Then
             sbSQL.AppendLine(" LEFT JOIN ")
-            sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & MeisaiKbn.Hosyo & ") AS Hosyo ON ")
+            sbSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.HosyoLine & ") AS Hosyo ON ")
             sbSQL.AppendLine("  Hosyo.DATA_NO = Normal.DATA_NO And Hosyo.MEI_SEQ = Normal.MEI_SEQ AND Hosyo.KAISYA_CD = '" & gstrKaiCd & "'")
         End If
         sbSQL.AppendLine(") AS B ON " _
@@ -205,7 +205,7 @@ Partial Module MDL_LU01_001
             ' With per-line tax (TaxKbn.Zeigaku) the tax-included KIN is summed, otherwise ZEIOFF
             ' plus IKKATUZEI. H.TAX_PROC_FL is in the GROUP BY because the CASE reads it outside
             ' an aggregate.
-            sbSQL.AppendLine(" (CASE H.TAX_PROC_FL WHEN " & TaxKbn.Zeigaku & " THEN SUM(B.KIN) ELSE (SUM(B.ZEIOFF)+SUM(B.IKKATUZEI)) END) AS KIN ")
+            sbSQL.AppendLine(" (CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN SUM(B.KIN) ELSE (SUM(B.ZEIOFF)+SUM(B.IKKATUZEI)) END) AS KIN ")
             sbSQL.AppendLine("FROM ")
             sbSQL.AppendLine("D12_URI_BD AS B ")
             sbSQL.AppendLine("INNER JOIN D11_URI_HD AS H ON " _
@@ -274,8 +274,8 @@ Exit_Function:
             ' Single-item data (M57) is joined only when a key needs vehicle type or light-car
             ' information.
             m_Joken.NeedJoinM57 = False
-            If m_Joken.Key(1) = "車種" OrElse m_Joken.Key(2) = "車種" OrElse m_Joken.Key(2) = "車種" _
-               OrElse m_Joken.Key(1) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" Then
+            If m_Joken.Key(1) = "車種" OrElse m_Joken.Key(2) = "車種" OrElse m_Joken.Key(3) = "車種" _
+               OrElse m_Joken.Key(1) = "軽自動車" OrElse m_Joken.Key(2) = "軽自動車" OrElse m_Joken.Key(3) = "軽自動車" Then
                 m_Joken.NeedJoinM57 = True
             End If
 

@@ -253,7 +253,7 @@ Partial Module MDL_LU01_001
             Next
             key_List.Add(ctlName & "SyukeiGokei") : name_List.Add("集計タイプ") : val_List.Add(PI_Joken.SyukeiGokei)
             key_List.Add(ctlName & "LineCount") : name_List.Add("出力形式") : val_List.Add(PI_Joken.LineCount.ToString)
-            key_List.Add(ctlName & "kesiAll") : name_List.Add("消込_全額消込済") : If PI_Joken.KesiAll Then val_List.Add("1") Else val_List.Add("0")
+            key_List.Add(ctlName & "KesiAll") : name_List.Add("消込_全額消込済") : If PI_Joken.KesiAll Then val_List.Add("1") Else val_List.Add("0")
             key_List.Add(ctlName & "KesiZan") : name_List.Add("消込_未消込") : If PI_Joken.KesiZan Then val_List.Add("1") Else val_List.Add("0")
             key_List.Add(ctlName & "ZeiKomi") : name_List.Add("税込み") : If PI_Joken.ZeiKomi Then val_List.Add("1") Else val_List.Add("0")
             key_List.Add(ctlName & "ZeiSyutuHou") : name_List.Add("請求時一括税出力法") : val_List.Add(PI_Joken.ZeiSyutuHou)

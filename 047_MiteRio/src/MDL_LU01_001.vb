@@ -128,13 +128,13 @@ Partial Module MDL_LU01_001
             If m_Joken.ZeiKomi = True Then                      '金額
                 If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Gyou Then
                     L_colList.Add(" (B.ZEIOFF + B.ZEI) AS KIN") '行計算の場合、金額:B.ZEIOFF(税抜金額)+B.ZEI（消費税額）
-                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFLKBN.TaxKomityu & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_ZEI) END AS KIHON_KIN")
-                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFLKBN.TaxKomityu & " THEN B.HOSYO_KIN ELSE (B.HOSYO_ZEIOFF+B.HOSYO_ZEI) END AS HOSYO_KIN")
+                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_ZEI) END AS KIHON_KIN")
+                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN B.HOSYO_KIN ELSE (B.HOSYO_ZEIOFF+B.HOSYO_ZEI) END AS HOSYO_KIN")
                 Else
                     '内税の場合、金額:B.KIN(税込金額)、内税税抜金額+一括税計算税額で消費税額を加える
-                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFLKBN.TaxKomityu & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS KIN")
-                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFLKBN.TaxKomityu & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN")
-                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFLKBN.TaxKomityu & " THEN B.HOSYO_KIN ELSE (B.HOSYO_ZEIOFF+B.HOSYO_IKKATUZEI) END AS HOSYO_KIN")
+                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS KIN")
+                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN")
+                    L_colList.Add("CASE H.TAX_PROC_FL WHEN " & genmTaxProcFl.DenUti & " THEN B.HOSYO_KIN ELSE (B.HOSYO_ZEIOFF+B.HOSYO_IKKATUZEI) END AS HOSYO_KIN")
                 End If
             Else
                 ' Without ZeiKomi every amount column is the tax-exclusive value.

@@ -78,6 +78,15 @@ Public Class Ctl_GcCdBox
     Public m_Nm1 As String = ""
 
     Private m_usrHin As FK02.gtypHin_Rec
+    Public ReadOnly Property usrSouko As FK02.gtypSouko_Rec
+        Get
+            Dim usr As New FK02.gtypSouko_Rec
+            usr.Initialize()
+            usr.SOUKO_CD = Me.Text.Trim
+            usr.SOUKO_RM = m_Rm
+            Return usr
+        End Get
+    End Property
 
 #End Region
 

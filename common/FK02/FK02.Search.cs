@@ -228,8 +228,9 @@ namespace MiteRio
             return FK02_Search(FK02Mode.HinBnr3, strCd3, blnDisp, FK02Siyokbn.SiyoAll, new[] { strCd1, strCd2 }, "", "", ref gusrFK02_HinBnr);
         }
 
-        public static int FK02_Search_Tanpin(string strKanriNo, string strHinCd, bool blnDisp)
+        public static int FK02_Search_Tanpin(string strHinCd, string strKanriNo, bool blnDisp)
         {
+            gusrFK02_Tanpin.KANRI_NO = "";
             return FK02_Search(FK02Mode.Tanpin, strKanriNo, blnDisp, FK02Siyokbn.SiyoAll, new[] { strHinCd }, "", "", ref gusrFK02_Tanpin);
         }
 

@@ -115,10 +115,10 @@ Public Class FrameworkRuleTests
             Xunit.Assert.Equal("600", strVal)
             Com05.Com05_IniGet(strPath, "FRM_B", "Preview", strVal)
             Xunit.Assert.Equal("1", strVal)
-            '無いキー・無いファイルは空
-            Xunit.Assert.Equal(0, Com05.Com05_IniGet(strPath, "FRM_B", "None", strVal))
+            '無いキー・無いファイルは 0 以外で空（呼出側は 0 の時だけ値を使う）
+            Xunit.Assert.Equal(1, Com05.Com05_IniGet(strPath, "FRM_B", "None", strVal))
             Xunit.Assert.Equal("", strVal)
-            Xunit.Assert.Equal(0, Com05.Com05_IniGet(strPath & ".none", "FRM_A", "GamenWidth", strVal))
+            Xunit.Assert.Equal(1, Com05.Com05_IniGet(strPath & ".none", "FRM_A", "GamenWidth", strVal))
             Xunit.Assert.Equal("", strVal)
             Xunit.Assert.Equal(New String() {"[FRM_A]", "GamenWidth=1024", "GamenHeight=600", "[FRM_B]", "Preview=1"}, IO.File.ReadAllLines(strPath))
         Finally

@@ -53,6 +53,11 @@ Public Class SpdCommTests
         SpdComm.SetCellState(sht, 0, 2, CInt(True) * SpdComm.genmCellState.Editable Or CInt(True) * SpdComm.genmCellState.UnEditable)
         Xunit.Assert.Equal(SpdComm.genmCellState.Editable_NoSkip, CType(sht.Cells(0, 2).Tag, SpdComm.genmCellState))
 
+        '編集可否だけを変更し、停止の有無はそのまま
+        SpdComm.SetCellState_Editable(sht, 0, 1, False)
+        SpdComm.SetCellState_Editable(sht, 0, 1, True)
+        Xunit.Assert.Equal(SpdComm.genmCellState.Editable_Skip, CType(sht.Cells(0, 1).Tag, SpdComm.genmCellState))
+
         'スキップだけを変更
         SpdComm.SetCellState_Skip(sht, 0, 1, False)
         Xunit.Assert.Equal(SpdComm.genmCellState.Editable_NoSkip, CType(sht.Cells(0, 1).Tag, SpdComm.genmCellState))

@@ -17,7 +17,7 @@ Public Class FK02Tests
         Assert.True(FK01.gcnnMain.Open(strServer, "MiteRio", "sa", "", strErr) = Com01Err.Ok, strErr)
         FK01.gstrKaiCd = C_KAI
         DeleteRows()
-        RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, TKA_KAKE_RATE) VALUES ('ZX', '000100', N'山田建設', N'山田', 1, 80)")
+        RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, TKA_KAKE_RATE, SIME_YMD1) VALUES ('ZX', '000100', N'山田建設', N'山田', 1, 80, '5')")
         RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN) VALUES ('ZX', '000200', N'旧鈴木工務店', N'鈴木', 0)")
         RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM) VALUES ('ZX', '01', N'本社倉庫')")
         RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM) VALUES ('ZX', '02', N'東倉庫')")
@@ -63,6 +63,9 @@ Public Class FK02Tests
         Assert.Equal("000100", FK02.gusrFK02_Toksk.TOKSK_CD)
         Assert.Equal("山田", FK02.gusrFK02_Toksk.TOKSK_RM)
         Assert.Equal(80, FK02.gusrFK02_Toksk.TKA_KAKE_RATE)
+        Assert.Equal("05", FK02.gusrFK02_Toksk.SIME_YMD1_DD)       '締日は２桁
+        '画面を出さない検索で空のコードは該当なし
+        Assert.Equal(15, FK02.FK02_Search_Toksk("", False, FK02.FK02Siyokbn.SiyoAll, ""))
     End Sub
 
     <Fact>

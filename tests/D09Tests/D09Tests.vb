@@ -20,7 +20,7 @@ Public Class D09Tests
 #Region "準備・後始末"
     ''' <summary>
     ''' 受注 9001 (得意先 K1・B現場) : 1行目 発電機 R100 の単品 A-1 を倉庫 01 から出荷 (出荷 901)、2行目 車両 (902)、
-    ''' 3行目 販売 (903)、4行目 返却済 (904)。倉庫 02 に単品 A-2 の在庫 1
+    ''' 3行目 販売 (903)、4行目 返却済 (904)。倉庫 02 に単品 A-2・A-3 の在庫 1
     ''' </summary>
     Public Sub New()
         InitProgram("D09", C_KAI)
@@ -42,7 +42,7 @@ Public Class D09Tests
                       "KIKAKU", objLines(i, 1), "HIN_SYU_CD", objLines(i, 2), "SOUKO_CD", "01", "HAIT_YMD", m_strHait, "URI_SUR", 1, "HEN_SUMI_SUR", objLines(i, 3), "CNTER", 1)
         Next
         Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, SOUKO_CD, HIN_CD, KANRI_NO, SUR) VALUES " &
-             "('D9', '3', 1, 1, '20000101', '20000101', '02', 'R100', 'A-2', 1)")
+             "('D9', '3', 1, 1, '20000101', '20000101', '02', 'R100', 'A-2', 1), ('D9', '3', 1, 2, '20000101', '20000101', '02', 'R100', 'A-3', 1)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -57,7 +57,7 @@ Public Class D09Tests
         For Each col As DataColumn In ds.Tables("W").Columns
             Dim i As Integer = Array.IndexOf(kv, col.ColumnName)
             Dim objVal As Object = If(i >= 0, kv(i + 1), If(col.ColumnName = "KAISYA_CD", C_KAI, If(col.DataType IsNot GetType(String), CObj(0),
-                                                            If(col.ColumnName Like "*_YMD" AndAlso col.MaxLength > 10, Now.ToString("yyyy/MM/dd HH:mm:ss"), ""))))
+                                                            If({"TRK_YMD", "MNT_YMD", "CHG_YMD"}.Contains(col.ColumnName), Now.ToString("yyyy/MM/dd HH:mm:ss"), ""))))
             lstPrm.Add(New SqlClient.SqlParameter("@" & col.ColumnName, objVal))
         Next
         Assert.True(gcnnMain.RunSql("INSERT INTO " & strTable & " (" & String.Join(", ", lstPrm.Select(Function(p) p.ParameterName.Substring(1))) & ") VALUES (" &
@@ -264,18 +264,14 @@ Public Class D09Tests
     <InlineData(1, False, False)>
     <InlineData(1, True, True)>
     <InlineData(0, True, True)>
-    Public Sub 在庫がマイナスになる出庫は運用設定に従い断るか尋ねる(ByVal intMode As Integer, ByVal blnYes As Boolean, ByVal blnSaved As Boolean)
+    Public Sub 在庫がマイナスになる出庫は知らせ運用設定に従い断るか尋ねる(ByVal intMode As Integer, ByVal blnYes As Boolean, ByVal blnSaved As Boolean)
         Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('D9', '', '', 'CHECK_ZAIKO', '" & intMode & "')")
         AnswerYesNo = If(blnYes, DialogResult.Yes, DialogResult.No)
         WithForm(901, Sub(frm)
                           Fill(frm, 0, m_strKokan, "01", "R100", "A-2", "01")
                           Invoke(frm, "SubF5Syori")
-                          If intMode = 0 Then
-                              Assert.Empty(Messages)
-                          Else
-                              Assert.StartsWith("倉庫＝ 01の 商品ｺｰﾄﾞ＝R100、規格＝ A-2 の在庫がマイナスになります", Assert.Single(Messages))
-                              If intMode = 2 Then Assert.EndsWith("登録できません", Messages(0))
-                          End If
+                          Assert.StartsWith("倉庫＝ 01の 商品ｺｰﾄﾞ＝R100、規格＝ A-2 の在庫がマイナスになります", Assert.Single(Messages))
+                          If intMode = 2 Then Assert.EndsWith("登録できません", Messages(0))
                           Assert.Equal(If(blnSaved, "1", "0"), Scalar("SELECT COUNT(*) FROM D09_TANPIN_KOKAN WHERE KAISYA_CD = 'D9'"))
                       End Sub)
     End Sub
@@ -300,18 +296,31 @@ Public Class D09Tests
     End Sub
 
     <Fact>
-    Public Sub 画面の大きさと位置とフォントサイズは次に開いた時に戻る()
+    Public Sub 画面の大きさと位置は次に開いた時に戻る()
         RunUi(Sub()
                   Using frm As New ProductExchangeForm
                       frm.Show()
                       frm.SetBounds(30, 40, 900, 650)
-                      Invoke(frm, "TitleMenuItem_Click", New ToolStripMenuItem("フォントサイズ大(&B)"), EventArgs.Empty)
-                      Assert.Equal(10.75!, frm.Font.Size)
                       frm.Close()
                   End Using
                   Using frm As New ProductExchangeForm
                       frm.Show()
                       Assert.Equal(New Rectangle(30, 40, 900, 650), frm.Bounds)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub タイトルメニューのフォントサイズは担当者ごとに次に開いた時に戻る()
+        RunUi(Sub()
+                  Using frm As New ProductExchangeForm
+                      frm.Show()
+                      Invoke(frm, "TitleMenuItem_Click", New ToolStripMenuItem("フォントサイズ大(&B)"), EventArgs.Empty)
+                      Assert.Equal(10.75!, frm.Font.Size)
+                  End Using
+                  Using frm As New ProductExchangeForm
+                      frm.Show()
                       Assert.Equal(10.75!, frm.Font.Size)
                   End Using
                   gstrInpMan = "0001"
