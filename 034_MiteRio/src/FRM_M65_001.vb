@@ -1435,9 +1435,6 @@ Public Class FRM_M65_001
             'ユーザーへの操作メッセージを表示するタイミングはSubF5Syori()内部をご参照下さい
             SubF5Syori()
 
-            ' SubF5Syori returns as soon as the background save has started, before it finishes.
-            MessageBox.Show("コピーしました", "現場別商品単価登録")
-
         Catch ex As Exception
             Dim errSt As StackFrame = New StackTrace().GetFrame(0)
             strErrdMsg = ex.Message & vbNewLine & vbNewLine &
@@ -1830,8 +1827,10 @@ Public Class FRM_M65_001
 
         Try
             ' After a copy, this puts back the source site code that SubF9Syori swapped out.
+            Dim blnCopy As Boolean = (m_genbaCd_bakup <> "" AndAlso m_genbaCd <> m_genbaCd_bakup)
             If m_genbaCd_bakup <> "" Then
                 m_genbaCd = m_genbaCd_bakup
+                m_genbaCd_bakup = ""
             End If
 
             'エラー値の判定
@@ -1840,6 +1839,7 @@ Public Class FRM_M65_001
             Else
                 InitControl(strErrdMsg)
                 SubChangeMode(MyMode.Init)
+                If blnCopy Then MessageBox.Show("コピーしました", "現場別商品単価登録")
             End If
 
 

@@ -52,6 +52,10 @@ namespace MiteRio
                 }
                 foreach (FKDef.genmTaxProcFl fl in new[] { FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenUti, FKDef.genmTaxProcFl.GyoSoto, FKDef.genmTaxProcFl.DenMeisaiSoto })
                     cboTaxProcFl.Items.Add(new GrapeCity.Win.Editors.ListItem(new GrapeCity.Win.Editors.SubItem { Value = fl.ToString() }) { Tag = fl });
+                if (m_DenkuMit != null && m_DenkuMit.Length > 0) m_SpdInfo.Fld[(int)eSpdFld.DENKU_CD].ValueAsNewRow = m_DenkuMit[0].DENKU_CD;
+                // 基準日は起動日（見積日・開始日を入れると ResetKjnDate で置き換わる）
+                string strYmd = FK01.gcnnMain.GetSvrTime(true);
+                m_KjnDate = new typKjnDate { StartUpSysYmd = strYmd, DefaultDenYmd = strYmd, TaxKjnYmd = strYmd, GenkaKjnYmd = strYmd, ZaikoKjnYmd = strYmd, HosyoKjnYmd = strYmd };
                 ReadUnyo_Settei();
                 SetMyTitleMenu();
                 ChangeFromSettei_Hyoji();
@@ -80,10 +84,18 @@ namespace MiteRio
             spd1_Main.ColumnCount = m_SpdInfo.ColCnt_All;
             spd1_Main.ColumnHeader.RowCount = C_SPD_DANSUU_ONELINE;
             spd1_Main.RowCount = 0;
+            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styText") { CellType = new FarPoint.Win.Spread.CellType.TextCellType() });
+            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styKin") { CellType = new FarPoint.Win.Spread.CellType.CurrencyCellType() });
+            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styYmd") { CellType = new FarPoint.Win.Spread.CellType.DateTimeCellType() });
+            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styChk") { CellType = new FarPoint.Win.Spread.CellType.CheckBoxCellType() });
             for (int i = 0; i < intAll; i++)
             {
+                string strNm = ((eSpdFld)i).ToString();
+                string strSty = i == (int)eSpdFld.LOSS_CHK ? "styChk" : strNm.EndsWith("_YMD") || strNm.EndsWith("_DT") || strNm.EndsWith("_FROM") ? "styYmd"
+                    : strNm.EndsWith("_CD") || strNm.EndsWith("_NM") || strNm.EndsWith("_CD_HOSYO") || strNm.EndsWith("_NM_HOSYO") || strNm.EndsWith("_OLD") || strNm == "KIKAKU" || strNm == "BIKOU" ? "styText" : "styKin";
                 m_SpdInfo.Fld[i].Initialize();
-                m_SpdInfo.Fld[i].Nm = ((eSpdFld)i).ToString();
+                m_SpdInfo.Fld[i].Nm = strNm;
+                m_SpdInfo.Fld[i].CellStyleNm = strSty;
                 m_SpdInfo.Fld[i].IsDisp = i < intDsp;
                 m_SpdInfo.Fld[i].CanEditAsNewRow = i < intDsp;
                 m_SpdInfo.Fld[i].Dan = i < intDsp ? i % C_SPD_DANSUU_ONELINE : 0;
@@ -94,10 +106,10 @@ namespace MiteRio
             m_SpdInfo.Fld[(int)eSpdFld.DSP_NO].IsSkip = true;
         }
 
-        private static readonly string[] C_FLD_TITLE = { "No", "ロス", "伝区", "品目コード", "品名", "規格", "倉庫", "数量", "単位", "品種", "着納日", "倉庫名",
+        private static readonly string[] C_FLD_TITLE = { "No", "ロス", "課税", "品名", "品目コード", "規格", "倉庫", "数量", "単位", "品種", "着納日", "倉庫名",
             "返却日", "原単価", "保証単価", "月数", "日数", "日割単価", "原価", "単価", "金額", "基本原単価", "基本原価", "基本単価", "基本金額",
-            "保証原単価", "保証原価", "保証税込", "保証金額", "仕入先", "仕入先名", "配達", "配達名", "保証数", "返却", "課税", "課税名", "税率",
-            "保証課税", "保証課税入力", "保証課税名", "保証税率", "消費税", "保証消費税", "原価消費税", "備考" };
+            "保証原単価", "保証原価", "保証税込", "保証金額", "仕入先", "仕入先名", "配達", "配達名", "保証数", "返却", "伝区", "課税名", "保証課税",
+            "税率", "保証課税入力", "保証課税名", "保証税率", "消費税", "保証消費税", "原価消費税", "備考" };
         #endregion
 
         #region "モード"
@@ -256,7 +268,7 @@ namespace MiteRio
             }
             FK22.FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, ref MDL_Main.g_TotalByZeirit, false);
             decimal decZei = 0, decZeiOff = 0;
-            foreach (var t in MDL_Main.g_TotalByZeirit) { decZei += t.ZEI; decZeiOff += t.ZEIOFF; }
+            foreach (var t in MDL_Main.g_TotalByZeirit) { decZei += t.IKKATUZEI; decZeiOff += t.ZEIOFF; }
             m_MitNew.KIN_TOTAL = decZeiOff;
             m_MitNew.ZEI_TOTAL = decZei;
             SetNumericLabelText(lblJurSum, decZeiOff);
@@ -283,15 +295,15 @@ namespace MiteRio
                     HIN_NM = GetStr(r, eSpdFld.HIN_NM), KIKAKU = GetStr(r, eSpdFld.KIKAKU), HIN_SYU_BNR = (FKDef.genmHinSyuBnr)(int)GetDec(r, eSpdFld.HIN_SYU_BNR),
                     TANI_NM = GetStr(r, eSpdFld.TANI_NM), KAZEI_CD = GetStr(r, eSpdFld.KAZEI_URICD), KAZEI_RM = GetStr(r, eSpdFld.KAZEI_URINM), ZEIRIT = (int)GetDec(r, eSpdFld.KAZEI_URIRITU),
                     SUR = GetDec(r, eSpdFld.SURYOU), TANKA = GetDec(r, eSpdFld.TANKA), TANKA_HIWARI = GetDec(r, eSpdFld.HI_TANKA), KIN = GetDec(r, eSpdFld.KINGAKU),
-                    ZEIOFF = GetDec(r, eSpdFld.KIN_NUKI), ZEI = GetDec(r, eSpdFld.ZEI_GAKU), GENTANKA = GetDec(r, eSpdFld.GEN_TANKA), GENKA = GetDec(r, eSpdFld.GEN_KINGAKU),
+                    GENTANKA = GetDec(r, eSpdFld.GEN_TANKA), GENKA = GetDec(r, eSpdFld.GEN_KINGAKU),
                     HENK_YMD = GetStr(r, eSpdFld.HENK_YMD), TUKISU = GetDec(r, eSpdFld.TUKI_SU), NISSU = GetDec(r, eSpdFld.NISSU), HOSYO_NISSU = GetDec(r, eSpdFld.HOSYO_NISSU)
                 };
                 bd.KihonLine.KIN = GetDec(r, eSpdFld.KIHON_KINGAKU); bd.KihonLine.GENKA = GetDec(r, eSpdFld.KIHON_GEN_KINGAKU); bd.KihonLine.ZEIRIT = bd.ZEIRIT;
                 bd.HosyoLine.KIN = GetDec(r, eSpdFld.HOSYO_KINGAKU); bd.HosyoLine.GENKA = GetDec(r, eSpdFld.HOSYO_GEN_KINGAKU); bd.HosyoLine.ZEIRIT = bd.ZEIRIT;
-                bd.HosyoLine.ZEI = GetDec(r, eSpdFld.HOSYO_ZEI_GAKU); bd.HosyoLine.ZEIOFF = GetDec(r, eSpdFld.HOSYO_KIN_NUKI);
-                if (bd.ZEIOFF == 0 && bd.ZEI == 0) bd.ZEIOFF = bd.KIN;
-                if (bd.KihonLine.ZEIOFF == 0) bd.KihonLine.ZEIOFF = bd.KihonLine.KIN;
-                if (bd.HosyoLine.ZEIOFF == 0) bd.HosyoLine.ZEIOFF = bd.HosyoLine.KIN;
+                string strErr = "";
+                FK22.FK22_AutoCalc_LineZei(bd.KIN, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, bd.ZEIRIT, ref bd.ZEIOFF, ref bd.ZEI, ref strErr);
+                FK22.FK22_AutoCalc_LineZei(bd.KihonLine.KIN, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, bd.ZEIRIT, ref bd.KihonLine.ZEIOFF, ref bd.KihonLine.ZEI, ref strErr);
+                FK22.FK22_AutoCalc_LineZei(bd.HosyoLine.KIN, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, bd.ZEIRIT, ref bd.HosyoLine.ZEIOFF, ref bd.HosyoLine.ZEI, ref strErr);
                 m_MitNew.Bd.Add(bd);
             }
         }
@@ -363,6 +375,10 @@ namespace MiteRio
             if (ReplaceHdFields_ForTokskChanging(ref msg) != 0) return;
             m_Target.TAX_PROC_FL = m_Toksk.TAX_PROC_FL;
             m_MitNew.TAX_PROC_FL = m_Toksk.TAX_PROC_FL;
+            m_FK08UriTnkArg.TOKSK_CD = m_Toksk.CD; m_FK08UriTnkArg.TOKSK_RM = m_Toksk.RM;
+            m_FK08UriTnkArg.TKA_SYURUI = (int)m_Toksk.TKA_SYURUI; m_FK08UriTnkArg.TKA_KAKE_RATE = m_Toksk.TKA_KAKE_RATE;
+            m_FK08UriTnkArg.TKA_SYURUI_RENT = (int)m_Toksk.TKA_SYURUI_RENT; m_FK08UriTnkArg.TKA_KAKE_RATE_RENT = m_Toksk.TKA_KAKE_RATE_RENT;
+            m_FK08UriTnkArg.TAX_HSU_FL = m_Toksk.TAX_HSU_FL; m_FK08UriTnkArg.KNG_HSU_FL = m_Toksk.KNG_HSU_FL;
             txtTokskNm1.Text = m_MitNew.TOKSK_NM1; txtTokskNm2.Text = m_MitNew.TOKSK_NM2; txtTelNo.Text = m_MitNew.TELNO;
             txtGotantou.Text = m_MitNew.GOTANTOU; txtTanCd.Text = m_MitNew.TAN_CD; txtGenbaCd.Text = m_MitNew.GENBA_CD;
             SetSelectedIndex_CboTaxProcFl(m_Toksk.TAX_PROC_FL);
@@ -404,10 +420,10 @@ namespace MiteRio
                 return ret;
             }
             if (lst.Count > 1 && ShowSansyoForMitNo(lst, ref intIdx) != 0) return 1;
-            return LoadMit(lst[intIdx].MDATA_NO);
+            return ReadMit(lst[intIdx].MDATA_NO);
         }
 
-        private int LoadMit(int PI_MdataNo)
+        private int ReadMit(int PI_MdataNo)
         {
             string msg = "";
             CLS_D01_Mit.gtypMitHd hd = new CLS_D01_Mit.gtypMitHd();
@@ -446,6 +462,15 @@ namespace MiteRio
             if (!CheckInput(ref PO_ErrMsg)) return 1;
             bool blnNew = m_Mode == MyMode.Add_1 || m_Mode == MyMode.Add_2;
             FK01.gcnnMain.BeginTrans();
+            if (blnNew)
+            {
+                // 新規は登録の時に番号を取る（入力採番は画面の見積No）
+                if (FK01.FK01_GetSaiban(true, "C", m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO,
+                                        ref PO_ErrMsg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != 0) { FK01.gcnnMain.RollBack(); return -255; }
+                m_MitNew.MDATA_NO = m_Saiban.DATA_NO;
+                if (m_Saiban.SAIBANHOU != FKDef.genmSaibanHou.Nyuryoku) m_MitNew.MIT_NO = m_Saiban.DEN_NO.ToString();
+                m_MitNew.CNTER = 0;
+            }
             int ret = m_clsMit.Write_Mit(ref m_MitNew, blnNew, ref PO_ErrMsg);
             if (ret != 0) { FK01.gcnnMain.RollBack(); return ret; }
             FK01.gcnnMain.Commit();
@@ -497,7 +522,7 @@ namespace MiteRio
                 return;
             }
             m_Mode = MyMode.Edit_1;
-            LoadMit(Convert.ToInt32(ds.Tables[0].Rows[0][0]));
+            ReadMit(Convert.ToInt32(ds.Tables[0].Rows[0][0]));
         }
 
         /// <summary>得意先の債権を計算して表示する</summary>

@@ -8,9 +8,9 @@ namespace MiteRio
         {
             DSP_NO = 0, // 行番号
             LOSS_CHK = 1, // ロス
-            DENKU_CD = 2, // 伝区
-            HIN_CD = 3, // 品目コード
-            HIN_NM = 4, // 品名
+            KAZEI_URICD = 2, // 課税区分
+            HIN_NM = 3, // 品名
+            HIN_CD = 4, // 品目コード
             KIKAKU = 5, // 規格
             SOUKO_CD = 6, // 倉庫
             SURYOU = 7, // 数量
@@ -41,10 +41,10 @@ namespace MiteRio
             HAIT_NM = 32, // 配達区分名
             HOSYO_SU = 33, // 保証数
             HENK_CD = 34, // 返却区分
-            KAZEI_URICD = 35, // 課税区分
+            DENKU_CD = 35, // 伝区
             KAZEI_URINM = 36, // 課税区分名
-            KAZEI_URIRITU = 37, // 税率
-            HOSYO_KAZEI_URICD = 38, // 保証課税区分
+            HOSYO_KAZEI_URICD = 37, // 保証課税区分
+            KAZEI_URIRITU = 38, // 税率
             KAZEI_URICD_HOSYO = 39, // 保証課税区分（入力）
             KAZEI_URINM_HOSYO = 40, // 保証課税区分名
             KAZEI_URIRITU_HOSYO = 41, // 保証税率
@@ -162,15 +162,15 @@ namespace MiteRio
             HINSYU_BNR = eSpdFld.HIN_SYU_BNR,
             TUKISU = eSpdFld.TUKI_SU,
             NISSU = eSpdFld.NISSU,
-            MEISAI_NO = eSpdFld.MEISAI_NO,
+            MEISAI_NO = eSpdFld.DENKU_CD,
             HENK_YMD = eSpdFld.HENK_YMD,
-            TANKA_KIH = eSpdFld.KIHON_TANKA,
+            TANKA_KIH = eSpdFld.SURYOU,
             KIHON_GEN_TANKA = eSpdFld.KIHON_GEN_TANKA,
             SURYOU = eSpdFld.SURYOU,
-            RENTAL_DAYS = eSpdFld.NISSU,
-            KADOU_RITSU = eSpdFld.KADOU_RITSU,
+            RENTAL_DAYS = eSpdFld.TANKA,
+            KADOU_RITSU = eSpdFld.HI_TANKA,
             HOSYOTYPE_FL = eSpdFld.HOSYO_TYPE_FL,
-            GENKA_KIN = eSpdFld.GEN_KINGAKU,
+            GENKA_KIN = eSpdFld.KINGAKU,
             ZEI_RITSU = eSpdFld.KAZEI_URIRITU,
             HOSYO_RITU = eSpdFld.HOSYO_RITU,
             GENKA_ZEI_KINGK_LINE = eSpdFld.GEN_ZEI_GAKU,

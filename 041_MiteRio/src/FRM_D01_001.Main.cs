@@ -157,7 +157,7 @@ namespace MiteRio
         {
             components = new System.ComponentModel.Container();
             SuspendLayout();
-            grpHd = new GroupBox { Name = "grpHd", Location = new Point(4, 60), Size = new Size(1250, 180) };
+            grpHd = new GroupBox { Name = "grpHd", Location = new Point(4, 4), Size = new Size(1250, 180) };
             int x = 8, y = 16;
             // 項目名、部品、幅、改行
             Control Hd(Control ctl, string name, string title, string lblName, int width, bool newLine = false)
@@ -216,7 +216,7 @@ namespace MiteRio
             pnlMitState = new Panel { Name = "pnlMitState", Location = new Point(1100, 16), Size = new Size(140, 22) };
             grpHd.Controls.Add(pnlMitState);
 
-            spd1 = new FarPoint.Win.Spread.FpSpread { Name = "spd1", Location = new Point(4, 244), Size = new Size(1250, 380) };
+            spd1 = new FarPoint.Win.Spread.FpSpread { Name = "spd1", Location = new Point(4, 188), Size = new Size(1250, 360) };
             spd1_Main = new FarPoint.Win.Spread.SheetView();
             spd1.Sheets.Add(spd1_Main);
             mnuRowIns = new ToolStripMenuItem("行挿入");
@@ -237,17 +237,20 @@ namespace MiteRio
             cboEditor_HaitKbn = new Ctl_GcColorCombo { Name = "cboEditor_HaitKbn", Visible = false };
             cboEditor_HenkKbn = new Ctl_GcColorCombo { Name = "cboEditor_HenkKbn", Visible = false };
             cboEditor_Kazei = new Ctl_GcColorCombo { Name = "cboEditor_Kazei", Visible = false };
+            // 入力部品の右ボタン（品目コードは検索、他は非表示で使う）
+            foreach (var ed in new GrapeCity.Win.Editors.EditBase[] { txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd })
+                ed.SideButtons.Add(new GrapeCity.Win.Editors.DropDownButton());
             spd1.Controls.AddRange(new Control[] { txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd, cboEditor_Hinsyu, cboEditor_Denku, cboEditor_Tani, cboEditor_HaitKbn, cboEditor_HenkKbn, cboEditor_Kazei });
 
-            pnlKey = new Panel { Name = "pnlKey", Location = new Point(4, 628), Size = new Size(1250, 28) };
+            pnlKey = new Panel { Name = "pnlKey", Location = new Point(4, 552), Size = new Size(1250, 28) };
             txtZeiSum = new Ctl_GcColorNum { Name = "txtZeiSum", Location = new Point(900, 2), Size = new Size(120, 22), ReadOnly = true };
             lblJurSum = new Label { Name = "lblJurSum", Location = new Point(600, 5), Size = new Size(150, 20), TextAlign = ContentAlignment.MiddleRight };
             lblArariRitu = new Label { Name = "lblArariRitu", Location = new Point(1040, 5), Size = new Size(80, 20), TextAlign = ContentAlignment.MiddleRight };
             pnlKey.Controls.AddRange(new Control[] { new Label { Text = "金額計", Location = new Point(540, 5), AutoSize = true }, lblJurSum,
                 new Label { Text = "消費税", Location = new Point(850, 5), AutoSize = true }, txtZeiSum, lblArariRitu });
-            lblSetumei = new Label { Name = "lblSetumei", Location = new Point(4, 660), Size = new Size(1250, 20), BorderStyle = BorderStyle.FixedSingle };
+            lblSetumei = new Label { Name = "lblSetumei", Location = new Point(4, 584), Size = new Size(1250, 20), BorderStyle = BorderStyle.FixedSingle };
 
-            Controls.AddRange(new Control[] { grpHd, spd1, pnlKey, lblSetumei });
+            pnl1.Controls.AddRange(new Control[] { grpHd, spd1, pnlKey, lblSetumei });
             ClientSize = new Size(1260, 740);
             Text = C_GAMEN_NAME;
             ResumeLayout(false);

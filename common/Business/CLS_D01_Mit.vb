@@ -189,10 +189,10 @@ Public Class CLS_D01_Mit
     ''' 列名と同じ名前のメンバーに値を移す（NULLは既定値）
     ''' </summary>
     Private Shared Function ToStruct(Of T As Structure)(ByVal dr As DataRow, ByVal PI_Cols As String) As T
-        Dim objRec As Object = New T
+        Dim objRec As ValueType = New T     'Object に入れると渡す度に複製されるため ValueType で持つ
         For Each strCol As String In PI_Cols.Split(","c)
             Dim fi As Reflection.FieldInfo = GetType(T).GetField(strCol.Trim)
-            If IsDBNull(dr(strCol.Trim)) Then Continue For
+            If fi Is Nothing OrElse IsDBNull(dr(strCol.Trim)) Then Continue For
             If fi.FieldType.IsEnum Then
                 fi.SetValue(objRec, [Enum].ToObject(fi.FieldType, CInt(dr(strCol.Trim))))
             Else

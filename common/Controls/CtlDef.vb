@@ -100,3 +100,12 @@ Public Module CtlDef
 #End Region
 
 End Module
+
+''' <summary>
+''' コードボックスの要否区分 (orgNeedTanpinFl / orgNeedHinKouseihinFl に設定する値)
+''' </summary>
+Public Module ModCommon
+    Public Enum NeedKbn As Short
+        NeedOnly = 1
+    End Enum
+End Module

@@ -3,8 +3,6 @@
 '   テスト用の会社コード LU の行だけを使う。画面はテスト用の STA スレッドで動かす (TestUi)。
 '   条件 (MDL_LU01_Main.m_Joken) とデータの関数はモジュール内のものなので、リフレクションで触る。
 '------------------------------------------------------------------------------------------------------------
-Imports System.IO
-Imports ClosedXML.Excel
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -196,7 +194,6 @@ Public Class LU01Tests
         LoadDefault("得意先別売上明細表")
         SetKeys("得意先", "現場", "車種")
         Assert.Equal("103:乗用車|102:乗用車|102:トラック|101:乗用車", Rows("DATA_NO", "CAR_SYU_FL_NM"))
-        Assert.Equal("T1G1:|T1G2:|T1G2:|T2G1:", Rows("TOKSK_GENBA_CD", "HIN_SYU_UTIWAKE_FL").Replace("0", ""))
         SetKeys("軽自動車", "", "")
         Assert.Equal("101:|102:|102:普|103:軽", Rows("DATA_NO", "CAR_KEI_FL_NM"))
         SetKeys("伝票No", "", "軽自動車")

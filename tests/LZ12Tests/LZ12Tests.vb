@@ -12,8 +12,6 @@ Public Class LZ12Tests
     Private Const C_KAI As String = "LQ"
     Private Shared ReadOnly m_strTables() As String = {"R31_SOUKO_HIN", "M50_SOUKO", "M52_HIN", "C06_DENKU", "M42_SIRSK", "D31_SIR_HD", "D32_SIR_BD",
                                                        "D41_NYUSYU_HD", "D42_NYUSYU_BD", "M57_TANPIN", "C13_KENGEN", "C14_ACTIVE_PG", "C16_OPELOG"}
-    Private Shared ReadOnly m_asm As Assembly = GetType(FRM_LZ12_001).Assembly
-    Private Shared ReadOnly m_fiJoken As FieldInfo = m_asm.GetType("MiteRio.MDL_LZ12_Main").GetField("m_Joken", C_FLAGS)
     Private ReadOnly m_strWork As String = Path.Combine(Path.GetTempPath(), "LZ12Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
@@ -82,22 +80,6 @@ Public Class LZ12Tests
               End Sub)
     End Sub
 
-    ''' <summary>シートの中身 (シート名: 行ごとに列を "," でつなぎ "|" 区切り)</summary>
-    Private Shared Function Dump(ByVal frm As FRM_LZ12_001) As String
-        Dim spd As FarPoint.Win.Spread.FpSpread = DirectCast(Fld(frm, "spdMain"), FarPoint.Win.Spread.FpSpread)
-        Dim lst As New List(Of String)
-        For i As Integer = 0 To spd.Sheets.Count - 1
-            Dim sh As FarPoint.Win.Spread.SheetView = spd.Sheets(i)
-            Dim rows As New List(Of String)
-            For r As Integer = 0 To sh.RowCount - 1
-                rows.Add(String.Join(",", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(r, c).Text.Trim)))
-            Next
-            lst.Add(sh.SheetName & ": " & String.Join("|", rows))
-        Next
-        Return String.Join(vbLf, lst)
-    End Function
-#End Region
-
     ''' <summary>シートの列の値</summary>
     Private Shared Function Cols(ByVal frm As FRM_LZ12_001, ByVal strSheet As String, ParamArray intCols() As Integer) As String
         Dim spd As FarPoint.Win.Spread.FpSpread = DirectCast(Fld(frm, "spdMain"), FarPoint.Win.Spread.FpSpread)
@@ -113,6 +95,7 @@ Public Class LZ12Tests
         Dim spd As FarPoint.Win.Spread.FpSpread = DirectCast(Fld(frm, "spdMain"), FarPoint.Win.Spread.FpSpread)
         Return String.Join(",", Enumerable.Range(1, spd.Sheets.Count - 1).Select(Function(i) spd.Sheets(i).SheetName))
     End Function
+#End Region
 
     <Theory>
     <InlineData(False)>
@@ -184,20 +167,26 @@ Public Class LZ12Tests
         Assert.Equal({strMsg}, Messages.ToArray)
     End Sub
 
-    <Fact>
-    Public Sub Job4_Syosai_ExcludesNoMovementAndKeepsIni()
+    <Theory>
+    <InlineData("chkJogaiHassei0", "本社倉庫_ドリル")>
+    <InlineData("chkJogaiEndZan0", "本社倉庫_ドリル,本社倉庫_発電機")>
+    <InlineData("chkJogaiAll0", "本社倉庫_ドリル,本社倉庫_発電機")>
+    Public Sub Job4_Syosai_ExcludesZeroRowsAndKeepsIni(ByVal strChk As String, ByVal strSheets As String)
+        '残も発生も 0 の H3
+        Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN) VALUES ('LQ', 'H3', N'投光器', N'投光器', N'ｳﾄｳｺｳｷ', 1, 1)")
+        AddR31(0, "", "", "20251201", "H3", 91, 0)
         OnDialog = Sub(dlg)
-                       DirectCast(FindCtl(dlg, "chkJogaiHassei0"), CheckBox).Checked = True
+                       DirectCast(FindCtl(dlg, strChk), CheckBox).Checked = True
                        DirectCast(FindCtl(dlg, "btnOk"), Button).PerformClick()
                    End Sub
         Search("20260101", "20260131", False, 0,
                Sub(frm)
-                   Assert.Equal("本社倉庫_ドリル,本社倉庫_発電機", SheetNames(frm))
+                   Assert.Equal("本社倉庫_ドリル,本社倉庫_発電機,本社倉庫_投光器", SheetNames(frm))
                    Invoke(frm, "btnSyosai_Click", Nothing, EventArgs.Empty)
-                   Assert.Equal("本社倉庫_ドリル", SheetNames(frm))
+                   Assert.Equal(strSheets, SheetNames(frm))
                End Sub)
         Dim strVal As String = ""
-        Com05_IniGet(gstrMyPgIniFullPath, "FRM_LZ12_001", "Jogai_Hassei0", strVal)
+        Com05_IniGet(gstrMyPgIniFullPath, "FRM_LZ12_001", "Jogai_" & strChk.Substring(8), strVal)
         Assert.Equal("1", strVal)
     End Sub
 
@@ -267,7 +256,7 @@ Public Class LZ12Tests
 
     <Fact>
     Public Sub Job7_F11_WritesGrid()
-        OnDialog = Sub(dlg) TestUiAll(dlg).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
+        OnDialog = Sub(dlg) AllControls(dlg).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
         Search("20260101", "20260131", False, 0, Sub(frm) Invoke(frm, "SubF11Syori"))
         Dim strBook As String = Book(Path.Combine(m_strWork, "商品台帳.xlsx"))
         Assert.StartsWith("商品台帳: 商品台帳|期間: 2026/01/01～2026/01/31|在庫表示: 帳簿在庫|", strBook)
@@ -276,10 +265,10 @@ Public Class LZ12Tests
         Assert.EndsWith(",（出庫）,201,1,出庫,0,2,11|＊　ドリル計　＊,0,3,0,2,11", strBook)
     End Sub
 
-    Private Shared Iterator Function TestUiAll(ByVal ctl As Control) As IEnumerable(Of Control)
+    Private Shared Iterator Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
         For Each c As Control In ctl.Controls
             Yield c
-            For Each c2 As Control In TestUiAll(c)
+            For Each c2 As Control In AllControls(c)
                 Yield c2
             Next
         Next

@@ -1,0 +1,56 @@
+Option Explicit On
+
+Module MasterCommonM65
+    Public Const C_MSGBOX_TITLE As String = "現場別商品単価登録"
+    Public Const C_PG_ID As String = "M65"
+
+    Public m_clsGenbaTnk As CLS_M65_GenbaTnk = Nothing     '現場別商品単価マスタ
+    Public m_clsToksk As CLS_M32_Toksk = Nothing           '得意先マスタ
+    Public m_clsGenba As CLS_M33_Genba = Nothing           '現場マスタ
+
+    Private m_mutex As Threading.Mutex
+
+#Region " メインモジュール"
+    <STAThread()> _
+    Public Sub Main()
+        Dim strErrMsg As String = ""
+        Dim blnInstance As Boolean = False
+
+        Try
+            '多重起動のチェック
+            m_mutex = New Threading.Mutex(False, Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", ""))
+            If m_mutex.WaitOne(0, False) = False Then
+                Call MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Try
+            End If
+            blnInstance = True
+            Call Application.EnableVisualStyles()
+            Call Application.SetCompatibleTextRenderingDefault(False)
+            '初期処理
+            gstrPgID = C_PG_ID
+            If FK01_Initialize(True, strErrMsg) <> 0 Then
+                Exit Try
+            End If
+            Call FK01_WriteOpeLog("起動", "")
+            Using frmMst As New FRM_M65_001
+                If frmMst.DialogResult <> DialogResult.Abort Then
+                    Call Application.Run(frmMst)
+                End If
+            End Using
+            Call FK01_Finalize()
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ToString
+        Finally
+            If strErrMsg <> "" Then
+                Call MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+            If blnInstance Then
+                Call m_mutex.ReleaseMutex()
+            End If
+        End Try
+    End Sub
+#End Region
+
+End Module
