@@ -117,6 +117,8 @@ Public Module FK04
             For Each dr As DataRow In ds.Tables(0).Rows
                 objCombo.AddList(dr("NM").ToString.Trim, dr("CD").ToString.Trim)
             Next
+            '先頭 (空白行があれば空白) を選んでおく
+            If objCombo.Items.Count > 0 Then objCombo.SelectedIndex = 0
         Next
         Return 0
     End Function
