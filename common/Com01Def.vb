@@ -16,7 +16,7 @@ Public Module Com01Def
         Normal = 0
         Nml = 0
         None = 0
-        Inv = 100           '該当データなし
+        Inv = 15            '該当データなし
         SqlErr = -1         'SQLエラー
         LockErr = -100      'ロック待ちタイムアウト・デッドロック
         PrKeyErr = -200     '主キー重複

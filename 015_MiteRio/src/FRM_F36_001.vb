@@ -93,6 +93,7 @@ Public Class FRM_F36_001
 
             MDL_F36_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
             MDL_F36_Main.m_kengenUpd = FK01.FK01_Kengen_CanExecute(-1)
+            If FK01.FK01_GetKengen(C_JYU_PGID, FK01.gstrInpMan, m_nKyokaKbn_Jyu, strErr) <> 0 Then Exit Sub
 
             'フォームの位置、サイズを復元
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "" & Me.Name, "WindowState", strOut) = 0 And strOut <> "" Then

@@ -108,7 +108,7 @@ Public Class FRM_MR32_001
             End If
 
             'ショートカットキー設定（共通部分はFRM_COM01_001.Designerで設定)
-            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtGenbaCd"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtCd"}, True)
 
             '★ウィンドウサイズ読込
             If Com05_IniGet(FK01.gstrMyPgIniFullPath,
@@ -817,7 +817,7 @@ ExitProc:
     '   機能説明  : 
     '   備考      :
     '-----------------------------------------------------------------------------------
-    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCd.KeyDown
         If e.KeyCode = Keys.Enter Then
             e.Handled = True
             ' Enter is swallowed even when the box is empty, but a search runs only when a code is
@@ -834,7 +834,7 @@ ExitProc:
     '   機能説明  : 
     '   備考      :
     '-----------------------------------------------------------------------------------
-    Private Sub txtCd_SansyoSelected(ByRef sender As Object, Cd As String)
+    Private Sub txtCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtCd.SansyoSelected
         If txtCd.Text <> "" Then
             Me.ShowData()
         End If
