@@ -109,7 +109,7 @@ namespace FarPoint.Win.Spread.CellType
         public DateTimeFormat DateTimeFormat { get; set; } = DateTimeFormat.ShortDate;
         public DateTime DateDefault { get; set; } = DateTime.Today;
         public DateTime TimeDefault { get; set; }
-        public DateTime MaximumTime { get; set; }
+        public TimeSpan MaximumTime { get; set; }
         public Calendar Calendar { get; set; } = CultureInfo.CurrentCulture.Calendar;
         public Color CalendarSurroundingDaysColor { get; set; }
 
