@@ -74,42 +74,6 @@ Public Class D18Tests
 #End Region
 
 #Region "画面の操作"
-    '更新の裏処理 (BackgroundWorker) の完了は最初に画面を作ったスレッドへ送られるので、画面は全テストで同じ STA スレッドで動かす
-    Private Shared ReadOnly m_queUi As New Concurrent.BlockingCollection(Of Action)
-    Private Shared ReadOnly m_thUi As Threading.Thread = StartUiThread()
-
-    Private Shared Function StartUiThread() As Threading.Thread
-        Dim th As New Threading.Thread(Sub()
-                                           For Each act As Action In m_queUi.GetConsumingEnumerable
-                                               act()
-                                           Next
-                                       End Sub) With {.IsBackground = True}
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Return th
-    End Function
-
-    ''' <summary>画面の処理を UI スレッドで動かす (メッセージボックスは TestUi と同じく記録して閉じる)</summary>
-    Private Shared Sub RunUi(ByVal body As Action)
-        Dim exErr As Exception = Nothing
-        Dim evtDone As New Threading.ManualResetEvent(False)
-        m_queUi.Add(Sub()
-                        Dim tmr As New Timer With {.Interval = 100}
-                        AddHandler tmr.Tick, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), GetType(TestUi).GetMethod("CloseDialogs", C_FLAGS)), EventHandler)
-                        tmr.Start()
-                        Try
-                            body()
-                        Catch ex As Exception
-                            exErr = ex
-                        Finally
-                            tmr.Dispose()
-                            evtDone.Set()
-                        End Try
-                    End Sub)
-        Assert.True(evtDone.WaitOne(180000), "画面の処理が終わりません")
-        If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
-    End Sub
-
     Private Shared Function NewForm() As SalesListEditForm
         '裏の更新処理の完了を画面のスレッドで受ける (本番は Application.Run が用意する)
         If Not TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
