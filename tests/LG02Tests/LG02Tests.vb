@@ -1,7 +1,7 @@
 '------------------------------------------------------------------------------------------------------------
 ' LG02 入出荷予定表 のテスト : SQL Server の代わり (scripts/start-db.sh で起動) に接続して行う。
 '   テスト用の会社コード L2 の行だけを使う。画面はテスト用の STA スレッドで動かし、
-'   出たメッセージボックスは文言を記録して閉じる (Yes/No は m_ansYesNo で答える)。
+'   出たメッセージボックスは文言を記録して閉じる (Yes/No は AnswerYesNo で答える)。
 '------------------------------------------------------------------------------------------------------------
 Imports System.IO
 Imports ClosedXML.Excel
@@ -12,14 +12,10 @@ Public Class LG02Tests
     Implements IDisposable
 
     Private Const C_KAI As String = "L2"
-    Private Const C_FLAGS As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly m_asm As Assembly = GetType(FRM_LG02_001).Assembly
     Private Shared ReadOnly m_d1 As String = Today.AddDays(1).ToString("yyyyMMdd")
     Private Shared ReadOnly m_d2 As String = Today.AddDays(2).ToString("yyyyMMdd")
 
-    Private ReadOnly m_lstMsg As New List(Of String)
-    Private m_ansYesNo As DialogResult = DialogResult.Yes
-    Private m_onDialog As Action(Of Form) = Nothing
     Private ReadOnly m_strWork As String = Path.Combine(Path.GetTempPath(), "LG02Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
@@ -27,6 +23,9 @@ Public Class LG02Tests
         Dim strErr As String = ""
         gstrPgID = "LG02"
         Assert.True(FK01_Initialize(False, strErr) = 0, strErr)
+        Messages.Clear()
+        OnDialog = Nothing
+        AnswerYesNo = DialogResult.Yes
         gstrPgNm = "入出荷予定表"
         gstrKaiCd = C_KAI
         gstrInpMan = "9999"
@@ -81,9 +80,6 @@ Public Class LG02Tests
              "('L2', 9003, 1, 0, 1, '410', N'発電機', N'5kVA', 1, 'H1', '', N'', 0, '2000', '', 'S1', '', '', N'', '', N'', '')")
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String)
-        Assert.True(gcnnMain.RunSql(strSql) = 0, gcnnMain.ErrMsg & vbCrLf & strSql)
-    End Sub
 
     Private Shared Function Scalar(ByVal strSql As String) As String
         Dim ds As New DataSet
@@ -93,63 +89,12 @@ Public Class LG02Tests
 #End Region
 
 #Region "画面・モジュールの呼び出し"
-    ''' <summary>画面をテスト用の STA スレッドで動かす (メッセージボックスは記録して閉じる)</summary>
-    Private Sub RunUi(ByVal body As Action)
-        Dim exErr As Exception = Nothing
-        Dim th As New Threading.Thread(
-            Sub()
-                Dim tmr As New Timer With {.Interval = 100}
-                AddHandler tmr.Tick, AddressOf CloseDialogs
-                tmr.Start()
-                Try
-                    body()
-                Catch ex As Exception
-                    exErr = ex
-                Finally
-                    tmr.Dispose()
-                End Try
-            End Sub)
-        th.SetApartmentState(Threading.ApartmentState.STA)
-        th.Start()
-        Assert.True(th.Join(180000), "画面の処理が終わりません")
-        If exErr IsNot Nothing Then Throw New Exception(exErr.ToString)
-    End Sub
-
-    Private Sub CloseDialogs(sender As Object, e As EventArgs)
-        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If frm.GetType.Name = "MessageBoxForm" Then
-                If frm.Tag IsNot Nothing Then Continue For
-                frm.Tag = True
-                m_lstMsg.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
-                frm.DialogResult = If(frm.Controls.OfType(Of Button).Any(Function(b) b.DialogResult = DialogResult.Yes), m_ansYesNo, DialogResult.OK)
-            ElseIf frm.Modal AndAlso frm.Tag Is Nothing AndAlso m_onDialog IsNot Nothing Then
-                frm.Tag = True
-                Dim frmDlg As Form = frm
-                frm.BeginInvoke(Sub() m_onDialog(frmDlg))
-            End If
-        Next
-    End Sub
-
     ''' <summary>画面を作って表示する</summary>
     Private Shared Function NewList() As FRM_LG02_001
         Dim frm As New FRM_LG02_001
         frm.Show()
         Application.DoEvents()
         Return frm
-    End Function
-
-    Private Shared Function Fld(ByVal obj As Object, ByVal strNm As String) As Object
-        Dim t As Type = obj.GetType
-        Do Until t Is Nothing
-            Dim fi As FieldInfo = If(t.GetField(strNm, C_FLAGS Or BindingFlags.DeclaredOnly), t.GetField("_" & strNm, C_FLAGS Or BindingFlags.DeclaredOnly))
-            If fi IsNot Nothing Then Return fi.GetValue(obj)
-            t = t.BaseType
-        Loop
-        Throw New MissingFieldException(strNm)
-    End Function
-
-    Private Shared Function Invoke(ByVal obj As Object, ByVal strNm As String, ParamArray args() As Object) As Object
-        Return obj.GetType.GetMethod(strNm, C_FLAGS).Invoke(obj, args)
     End Function
 
     Private Shared Function Sheet(ByVal frm As FRM_LG02_001) As FarPoint.Win.Spread.SheetView
@@ -207,7 +152,7 @@ Public Class LG02Tests
         RunUi(Sub()
                   Using frm As FRM_LG02_001 = NewList()
                       Search(frm)
-                      Assert.Empty(m_lstMsg)
+                      Assert.Empty(Messages)
                       Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
                       Dim lst As New List(Of String)
                       For intRow As Integer = 0 To sh.RowCount - 1
@@ -218,7 +163,7 @@ Public Class LG02Tests
                       Assert.Equal("16:00", sh.Cells(5, 7).Text)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
@@ -254,13 +199,13 @@ Public Class LG02Tests
                       Assert.Equal(intRows, Sheet(frm).RowCount)
                   End Using
               End Sub)
-        Assert.Equal({"期間の範囲指定が不正です", "出庫と入庫はどちらか１つ以上チェックを付けてください"}, m_lstMsg.ToArray)
+        Assert.Equal({"期間の範囲指定が不正です", "出庫と入庫はどちらか１つ以上チェックを付けてください"}, Messages.ToArray)
     End Sub
 
     <Fact>
     Public Sub Syosai_OkSavesPrintersAndSearches_CancelChangesNothing()
         Dim blnOk As Boolean = False
-        m_onDialog = Sub(frm)
+        OnDialog = Sub(frm)
                          For Each strCbo As String In {"cboPrinter0", "cboPrinter1"}
                              Dim cbo As Ctl_GcColorCombo = DirectCast(Fld(frm, strCbo), Ctl_GcColorCombo)
                              cbo.AddList("Printer" & strCbo.Last, "Printer" & strCbo.Last)
@@ -319,7 +264,7 @@ Public Class LG02Tests
                       Invoke(frm, "btnTizu_Click", Nothing, EventArgs.Empty)
                   End Using
               End Sub)
-        Assert.Equal("現在選択されている行は現場住所、現場名が空白のため表示できません", m_lstMsg(0))
+        Assert.Equal("現在選択されている行は現場住所、現場名が空白のため表示できません", Messages(0))
         Dim ds As New DataSet
         gcnnMain.ExecuteAdapter("SELECT SYORI FROM C16_OPELOG WHERE KAISYA_CD = 'L2' AND SYORI LIKE '地図表示%' ORDER BY LOG_YMD", ds, "W")
         Assert.Equal({"http://maps.google.co.jp/maps?hl=ja&q=" & Web.HttpUtility.UrlEncode("東京都港区1-2-3") & "&lr=lang_ja&um=1&ie=UTF-8&sa=N&tab=wl&z=15",
@@ -420,7 +365,7 @@ Public Class LG02Tests
                       Assert.Equal("午前着", Sheet(frm).Cells(1, 10).Text)
                   End Using
               End Sub)
-        Assert.Empty(m_lstMsg)
+        Assert.Empty(Messages)
         Assert.Equal("T01|午前着||||LG02|9999", Bd(9001, 1))
     End Sub
 #End Region
@@ -435,7 +380,7 @@ Public Class LG02Tests
 
     <Fact>
     Public Sub F10_WritesOutgoingAndIncomingLists_APagePerDriverAndDate()
-        m_onDialog = Sub(frm) Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
+        OnDialog = Sub(frm) Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
         RunUi(Sub()
                   Using frm As FRM_LG02_001 = NewList()
                       DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = True
@@ -463,7 +408,7 @@ Public Class LG02Tests
 
     <Fact>
     Public Sub F11_WritesChosenFile_AndRemembersFolder()
-        m_onDialog = Sub(frm) AllControls(frm).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
+        OnDialog = Sub(frm) AllControls(frm).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
         RunUi(Sub()
                   Using frm As FRM_LG02_001 = NewList()
                       Search(frm)
