@@ -1,5 +1,5 @@
 using System.Windows.Forms;
-using SharedUController;
+using MiteRio;
 
 namespace MiteRio
 {
