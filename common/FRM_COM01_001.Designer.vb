@@ -32,6 +32,8 @@ Partial Class FRM_COM01_001
         Me.btnF10 = NewFuncButton(10) : Me.lblF10 = NewFuncLabel(10)
         Me.btnF11 = NewFuncButton(11) : Me.lblF11 = NewFuncLabel(11)
         Me.btnF12 = NewFuncButton(12) : Me.lblF12 = NewFuncLabel(12)
+        Me.btnF5.Text = "登録"
+        Me.btnF6.Text = "取消"
         Me.btnF12.Text = "終了"
         Me.pnlTitle.SuspendLayout()
         Me.pnlFoot.SuspendLayout()

@@ -71,6 +71,16 @@ Public Class FRM_COM01_001
         Return btn
     End Function
 
+    ''' <summary>ボタンが下部パネルに収まらない・重なる時 (フォントによる拡大など) は、パネルの幅に詰めて並べる</summary>
+    Private Sub FitFuncButtons() Handles pnlFoot.Resize, Me.Shown
+        If btnF12 Is Nothing OrElse (btnF12.Right <= pnlFoot.ClientSize.Width AndAlso btnF12.Left >= btnF11.Right) Then Exit Sub
+        Dim intPitch As Integer = (pnlFoot.ClientSize.Width - 6) \ 8
+        For intNo As Integer = 5 To 12
+            pnlFoot.Controls("btnF" & intNo).SetBounds(6 + (intNo - 5) * intPitch, 0, intPitch - 7, 0, BoundsSpecified.X Or BoundsSpecified.Width)
+            pnlFoot.Controls("lblF" & intNo).Left = 9 + (intNo - 5) * intPitch
+        Next
+    End Sub
+
     ''' <summary>ボタン左上のキー名ラベルを作る</summary>
     Private Function NewFuncLabel(ByVal PI_No As Integer) As Label
         Dim lbl As New Label

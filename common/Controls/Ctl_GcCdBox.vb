@@ -102,7 +102,7 @@ Public Class Ctl_GcCdBox
 
         If Me.Text.Trim <> "" Then
             intRet = FK02.FK02_SearchMst(orgTargetMaster, Me.Text.Trim, False, orgSiyoFlg, GetKeys(), Nothing, "", False, lstRow)
-            If intRet = 0 AndAlso Not IsHinOk(lstRow(0)) Then intRet = FK02.C_RTN_NOTFOUND
+            If intRet = 0 AndAlso Not IsHinOk(lstRow(0), False) Then intRet = FK02.C_RTN_NOTFOUND
         End If
 
         If intRet = 0 AndAlso lstRow IsNot Nothing Then
@@ -176,11 +176,11 @@ Public Class Ctl_GcCdBox
         Return PI_Ctl.Text.Trim
     End Function
 
-    ''' <summary>商品の条件（単品管理・消耗品・在庫要）を満たすか</summary>
-    Private Function IsHinOk(ByVal PI_Row As DataRow) As Boolean
+    ''' <summary>商品の条件（単品管理・消耗品・在庫要）を満たすか（単品管理は参照画面でのみ絞り、コード入力は呼出し側が確かめる）</summary>
+    Private Function IsHinOk(ByVal PI_Row As DataRow, Optional ByVal PI_Sansyo As Boolean = True) As Boolean
         If orgTargetMaster <> CdBoxMstType.Hin Then Return True
         Dim usrHin As FK02.gtypHin_Rec = FK02.FK02_ToHin(PI_Row)
-        If orgNeedTanpinFl <> C_NEED_NONE AndAlso usrHin.TANPIN_FL <> (orgNeedTanpinFl <> 0) Then Return False
+        If PI_Sansyo AndAlso orgNeedTanpinFl <> C_NEED_NONE AndAlso usrHin.TANPIN_FL <> (orgNeedTanpinFl <> 0) Then Return False
         If orgNeedHinSyokeihiFl <> C_NEED_NONE AndAlso usrHin.SYOKEIHI_FL <> orgNeedHinSyokeihiFl Then Return False
         If orgNeedZaikoYou AndAlso usrHin.ZAIKO_YOUHI <> FKDef.genmZaikoYouhi.Need Then Return False
         Return True

@@ -220,8 +220,7 @@ Public Class M57Tests
                       Assert.Equal("", DirectCast(Fld(frm, "txtHinCd"), Control).Text)
                   End Using
               End Sub)
-        ' 単品管理しない商品はコード欄 (orgNeedTanpinFl = 1) が受け付けず、商品検索が開く
-        Assert.Equal({"FRM_FK02_001"}, Messages.ToArray)
+        Assert.Equal({"単品管理する商品を指定してください"}, Messages.ToArray)
     End Sub
 
     <Fact>
