@@ -741,17 +741,17 @@ Public Module FKDef
 
 #Region "旧定義"
     Public Enum C_SIYO_KBN As Integer
-        C_SIYO_SIYO = 1
+        C_SIYO_SIYO = genmSiyouKbn.Siyou
     End Enum
     Public Enum C_ZAIKO_YOUHI As Integer
-        c_ZAIKO_ON = 1
+        c_ZAIKO_ON = genmZaikoYouhi.Need
     End Enum
     Public Enum C_GYO_SYU_FL As Integer
-        GYO = 0
-        KIHON = 1
+        GYO = genmGyoSyuFl.NrmLine
+        KIHON = genmGyoSyuFl.KihonLine
     End Enum
     Public Enum C_KEIJO_FL As Integer
-        KEIJO = 1
+        KEIJO = genmKeijoFl.Sumi
     End Enum
 #End Region
 

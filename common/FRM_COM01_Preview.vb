@@ -63,7 +63,13 @@ Public Class FRM_COM01_Preview
     Public Sub ExcelOutDirect()
         If m_doc Is Nothing Then Throw New InvalidOperationException("帳票が設定されていません。")
         m_doc.SaveAs(m_strFilePath)
+        ' Mono は実行属性のない文書をシェル (xdg-open) へ渡さないので、保存したブックに付けておく
+        If Environment.OSVersion.Platform = PlatformID.Unix Then chmod(Com05_NormPath(m_strFilePath), &O755)
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function chmod(ByVal path As String, ByVal mode As Integer) As Integer
+    End Function
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         PrintDirect()

@@ -130,7 +130,7 @@ Module MDL_LG08_001
                     ' The same rwYmd array drives the Kikan rows, the ymd_ column definitions and
                     ' the fill loop. Column ymd_Upper_N and ymd_Lower_N therefore belong to Kikan
                     ' row N, and the report relies on that index match.
-                    Dim rwYmd() As DataRow = dtYmd_Bn.Select("YMD <> '繰越'", "")
+                    Dim rwYmd() As DataRow = dtYmd_Bn.Select("YMD <> '繰越'", "YMD")
 
                     '------------------------------------------------------------------------------------------------
                     ' 日付印字データ作成

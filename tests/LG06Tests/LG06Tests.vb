@@ -30,13 +30,6 @@ Public Class LG06Tests
         OnDialog = Sub(frm) AllCtl(frm).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
     End Sub
 
-    ''' <summary>
-    ''' 出たメッセージ。Mono では文書をシェルへ渡す Process.Start が Win32Exception (Access denied) になるので、それは除く
-    ''' </summary>
-    Private Shared Function Msgs() As List(Of String)
-        Return Messages.Where(Function(m) Not m.StartsWith("Access denied" & vbCrLf)).ToList
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
         CleanKaisya(C_KAI, m_strTables)
         Try
@@ -133,18 +126,18 @@ Public Class LG06Tests
                       Assert.Equal("2019/03/31", DirectCast(Fld(frm, "lblKikanYmdTo"), Control).Text)
                   End Using
               End Sub)
-        Assert.Empty(Msgs())
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
     Public Sub F11_Jisseki_WritesReportCells()
         RunUi(Sub()
                   Using frm As FRM_LG06_001 = NewForm()
-                      F11(frm, "2024", True, False)
+                      F11(frm, "2024", True, True)
                   End Using
               End Sub)
-        Assert.Empty(Msgs())
-        Assert.False(File.Exists(Path.Combine(m_strWork, "事務所別車種別配置車両一覧表.xlsx")))
+        Assert.Empty(Messages)
+        Assert.True(File.Exists(Path.Combine(m_strWork, "事務所別車種別配置車両一覧表.xlsx")))
         Using wb As New XLWorkbook(Path.Combine(m_strWork, "貸渡実績報告書.xlsx"))
             Dim ws As IXLWorksheet = wb.Worksheet("貸渡実績報告書")
             Assert.Equal("令和6年度", ws.Cell("E1").GetString)
@@ -174,7 +167,7 @@ Public Class LG06Tests
                       Assert.True(Chk(frm, "chkHaitiItiran").Checked)
                   End Using
               End Sub)
-        Assert.Empty(Msgs())
+        Assert.Empty(Messages)
         Assert.False(File.Exists(Path.Combine(m_strWork, "貸渡実績報告書.xlsx")))
         Dim strFile As String = Path.Combine(m_strWork, "事務所別車種別配置車両一覧表.xlsx")
         Using wb As New XLWorkbook(strFile)
@@ -205,7 +198,7 @@ Public Class LG06Tests
                       F11(frm, "2024", False, True)
                   End Using
               End Sub)
-        Assert.Empty(Msgs())
+        Assert.Empty(Messages)
         Using wb As New XLWorkbook(Path.Combine(m_strWork, "事務所別車種別配置車両一覧表.xlsx"))
             Dim ws As IXLWorksheet = wb.Worksheet("事務所別車種別配置車両一覧表")
             Assert.Equal("営業所16", ws.Cell("A19").GetString)
@@ -230,7 +223,7 @@ Public Class LG06Tests
                       tmr.Dispose()
                   End Using
               End Sub)
-        Assert.Equal("処理を中止しました。", Msgs().Single)
+        Assert.Equal("処理を中止しました。", Messages.Single)
         Assert.False(File.Exists(Path.Combine(m_strWork, "事務所別車種別配置車両一覧表.xlsx")))
     End Sub
 
@@ -243,7 +236,7 @@ Public Class LG06Tests
                       F11(frm, "2024", True, True)
                   End Using
               End Sub)
-        Assert.Equal(2, Msgs().Count)
+        Assert.Equal(2, Messages.Count)
         Assert.Equal("出力する帳票が１つも指定されていません。出力する帳票のチェックをONにしてください", Messages(0))
         Assert.Equal("デザインファイルがありません" & vbCrLf & "(" & m_strWork & "\FkHb_ListFmtLG06_貸渡実績報告書.xlsx)", Messages(1))
         Assert.Empty(Directory.GetFiles(m_strWork, "*.xlsx"))

@@ -336,8 +336,7 @@ Public Class LG07Tests
                       Invoke(frm, "SubF10Syori")
                   End Using
               End Sub)
-        '.xlsx を開くプログラムが無い環境では、保存の後の Process.Start の失敗だけが出る
-        Assert.True(Messages.All(Function(m) m.StartsWith("Access denied")), String.Join(vbLf, Messages))
+        Assert.Empty(Messages)
         Using wb As New XLWorkbook(strFile)
             Dim ws As IXLWorksheet = wb.Worksheet("貸出照会")
             Assert.Equal("L7", ws.Cell("K1").GetString)
