@@ -271,7 +271,7 @@ namespace MiteRio
                 // debit-account columns are hidden. Hidden columns 64 and 70 were already hidden
                 // above. Hiding does not lock the cells; SetSpdCellLock_ByLine still sets their
                 // state.
-                if (FK01.gunyFB_HIKI_NYUKIN_OPTION == ADDITION_OPTION.ADDITION_OPT_NONE)
+                if (FK01.gunyFB_HIKI_NYUKIN_OPTION == FKDef.genmHikiNyuOption.Nashi)
                 {
                     sheet.Columns[62].Visible = false;
                     sheet.Columns[63].Visible = false;

@@ -61,6 +61,8 @@ Public Class CLS_M32_Toksk
         Dim YSN_T_GAK As Decimal            '与信（通常）金額
         Dim SIYO_KBN As FKDef.genmSiyoKbn   '使用区分
         Dim CNTER As Integer
+        Dim KEISYO_NM As String             '敬称
+        Dim TAX_GENBA_BETU As Integer       '現場別請求時外税
 
         ''' <param name="PI_KeepCd">Trueの時は得意先コードを残す</param>
         Sub Initialize(Optional ByVal PI_KeepCd As Boolean = False)
@@ -76,6 +78,7 @@ Public Class CLS_M32_Toksk
             SEIQ_FL = FKDef.genmSeiqFl.Mi : SEIQ_SIM_YMD = "" : SEIQ_KAKUTEI_YMD = "" : SEK_PRN_FL = FKDef.genmSekPrnFl.Common
             SOUSAI_SIRSK_CD = "" : YSN_R_DAY = 0 : YSN_R_GAK = 0 : YSN_T_DAY = 0 : YSN_T_GAK = 0
             SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn : CNTER = -1
+            KEISYO_NM = "御中" : TAX_GENBA_BETU = 0
         End Sub
     End Structure
 #End Region

@@ -40,6 +40,15 @@ namespace FarPoint.Win.Spread
     }
     public delegate void EditorNotifyEventHandler(object sender, EditorNotifyEventArgs e);
 
+    /// <summary>A cell's text was changed by editing it.</summary>
+    public class ChangeEventArgs : EventArgs
+    {
+        internal ChangeEventArgs(int row, int column) { Row = row; Column = column; }
+        public int Row { get; }
+        public int Column { get; }
+    }
+    public delegate void ChangeEventHandler(object sender, ChangeEventArgs e);
+
     public class LeftChangeEventArgs : EventArgs { }
     public delegate void LeftChangeEventHandler(object sender, LeftChangeEventArgs e);
 

@@ -859,7 +859,7 @@ namespace FarPoint.Win.Spread
             if (commit && s != null && row < s.RowCount && col < s.ColumnCount)
             {
                 var cell = s.Cells[row, col];
-                if (tb.Text != cell.Text) cell.Text = tb.Text;
+                if (tb.Text != cell.Text) { cell.Text = tb.Text; Change?.Invoke(this, new ChangeEventArgs(row, col)); }
             }
             bool focus = tb.Focused;
             Controls.Remove(tb);
@@ -875,6 +875,7 @@ namespace FarPoint.Win.Spread
         public event EnterCellEventHandler EnterCell;
         public event LeaveCellEventHandler LeaveCell;
         public event EditorNotifyEventHandler ButtonClicked;
+        public event ChangeEventHandler Change;
         public event LeftChangeEventHandler LeftChange;
         public event TopChangeEventHandler TopChange;
         public event ColumnWidthChangedEventHandler ColumnWidthChanged;
