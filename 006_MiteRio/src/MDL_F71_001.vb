@@ -166,7 +166,7 @@ Public Module MDL_F71_001
             End If
 
             ''決算前の売上伝票作成（売上伝票）
-            intRet = MakeKessan_Uriden(LockTime, strMaxYouDataNo, PO_ErrMsg)
+            intRet = MakeKessan_Uriden(LockTime, PO_SaiWrnMsg, PO_ErrMsg)
             If intRet < RTN_OK Then
                 GoTo PROC_EXIT
             End If
@@ -801,7 +801,7 @@ PROC_EXIT:
                         Else
                             .TUKITANKA_KOTEI_FL = 1                  '月単価固定区分
                             .TUKISU = 0                               '平均月数
-                            .NISSU = DateDiff(DateInterval.Day, Com06_DayFmt(.KIKAN_FROM), Com06_DayFmt(.KIKAN_TO)) + 1
+                            .NISSU = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(.KIKAN_FROM)), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                             .TANKA = PI_SyukkaDr("TANKA")
                             ' NISSU is an inclusive calendar count. For example, the 16th to the
                             ' 31st is 16 days, and SUR 1 with TANKA 3000 gives 1×16×3000/30 =
@@ -863,7 +863,7 @@ PROC_EXIT:
                     ' When TUKISU is not zero, NISSU holds only the leftover days, so the note
                     ' shows the full inclusive day span instead. KIKAN_FROM and KIKAN_TO must be
                     ' 8-character yyyyMMdd strings for the Substring calls.
-                    .BIKOU = "決算調整 " & .KIKAN_FROM.Substring(4, 2) & "/" & .KIKAN_FROM.Substring(6, 2) & "-" & .KIKAN_TO.Substring(4, 2) & "/" & .KIKAN_TO.Substring(6, 2) & " " & (DateDiff(DateInterval.Day, Com06_DayFmt(.KIKAN_FROM), Com06_DayFmt(.KIKAN_TO)) + 1) & "日分"
+                    .BIKOU = "決算調整 " & .KIKAN_FROM.Substring(4, 2) & "/" & .KIKAN_FROM.Substring(6, 2) & "-" & .KIKAN_TO.Substring(4, 2) & "/" & .KIKAN_TO.Substring(6, 2) & " " & (DateDiff(DateInterval.Day, CDate(Com06_DayFmt(.KIKAN_FROM)), CDate(Com06_DayFmt(.KIKAN_TO))) + 1) & "日分"
                 Else
                     .BIKOU = "決算調整 " & .KIKAN_FROM.Substring(4, 2) & "/" & .KIKAN_FROM.Substring(6, 2) & "-" & .KIKAN_TO.Substring(4, 2) & "/" & .KIKAN_TO.Substring(6, 2) & " " & .NISSU & "日分"
                 End If
@@ -927,33 +927,33 @@ PROC_EXIT:
                     If PO_UriDen.SIME_TYPE = genmSimeType.Tudo Then
                         ' Inclusive count from the shipment start. For example, a start on the 5th
                         ' and KIKAN_TO on the 31st give 27 days.
-                        btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD"))), Com06_DayFmt(.KIKAN_TO)) + 1
+                        btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                     Else    '月次決算のケース
                         If strMonPreTangetu < CStr(PI_SyukkaDr("START_YMD")) Then
                             'd06_jyalitの作成日付があっても始まりはd06.開始日付からにする
-                            btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD"))), Com06_DayFmt(.KIKAN_TO)) + 1
+                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                         Else
                             ' No +1 here, because the period runs from the day after the previous
                             ' close through KIKAN_TO inclusive. For example, a previous close on
                             ' the 20th and KIKAN_TO on the 31st give 11 days, the 21st to the
                             ' 31st.
-                            btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(strMonPreTangetu), Com06_DayFmt(.KIKAN_TO))
+                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
                         End If
                     End If
                 Else
                     '入荷日付で期間計算
                     '随時決算のケース
                     If PO_UriDen.SIME_TYPE = genmSimeType.Tudo Then
-                        btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD"))), Com06_DayFmt(.KIKAN_TO)) + 1
+                        btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                     Else '月次決算のケース
                         If strMonPreTangetu < CStr(PI_SyukkaDr("HAIT_YMD")) Then
                             ' The item arrived after the previous close, so the count starts on
                             ' HAIT_YMD inclusive.
-                            btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD"))), Com06_DayFmt(.KIKAN_TO)) + 1
+                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                         Else
                             ' The item arrived on or before the previous close, so only the days
                             ' after the previous close are counted.
-                            btunagiDay = DateDiff(DateInterval.Day, Com06_DayFmt(strMonPreTangetu), Com06_DayFmt(.KIKAN_TO))
+                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
                         End If
                     End If
                 End If
