@@ -316,9 +316,6 @@ Public Module FKDef
         TeiGaku = 1         '定額
         eKihon = 2
     End Enum
-    Public Enum genmHosyo_Type_Fl As Integer
-        Eigyobi = 2
-    End Enum
     Public Enum genmHosyoType As Integer
         Rate = 0
     End Enum
@@ -333,9 +330,6 @@ Public Module FKDef
     Public Enum genmHosyoFromFl As Integer
         Haitatu_Bi = 0      '入荷(配達)日付
         Kaishi_Bi = 1       '開始日付
-    End Enum
-    Public Enum genmHosyo_From_Fl As Integer
-        Hait_Ymd = 0
     End Enum
 
     ''' <summary>補償期間終了日取得方法</summary>

@@ -276,7 +276,7 @@ rtnError:
         sb.AppendLine(" ISNULL(M52.KAZEI_URICD, '') AS M52_KAZEI_URICD, ")
         sb.AppendLine(" ISNULL(M52.KAZEI_SIRCD, '') AS M52_KAZEI_SIRCD, ")
         sb.AppendLine(" ISNULL(M52.KAZEI_URICD_HOSYO, '') AS M52_KAZEI_URICD_HOSYO, ")
-        sb.AppendLine(" ISNULL(M52.HOSYO_TYPE_FL, " & CInt(FKDef.genmHosyo_Type_Fl.Eigyobi) & ") AS M52_HOSYO_TYPE_FL, ")
+        sb.AppendLine(" ISNULL(M52.HOSYO_TYPE_FL, " & CInt(FKDef.genmHosyoTypeFl.TeiRitu) & ") AS M52_HOSYO_TYPE_FL, ")
         sb.AppendLine(" ISNULL(M52.HOSYO_RITU, 0) AS M52_HOSYO_RITU, ")
         sb.AppendLine(" ISNULL(M52.HGEN_TNK_NUKI, 0) AS M52_HGEN_TNK_NUKI, ")
         sb.AppendLine(" ISNULL(M52.HGEN_TNK_NUKI_RENT, 0) AS M52_HGEN_TNK_NUKI_RENT, ")
@@ -717,7 +717,7 @@ rtnError:
                 ' Rate-type warranty is a percentage of the main line. For example, amount 12,000
                 ' at rate 10 gives 1,200, rounded to whole units by the customer's flag. Price and
                 ' cost price are zeroed.
-                If CInt(PI_dr("M52_HOSYO_TYPE_FL")) = FKDef.genmHosyo_Type_Fl.Eigyobi Then
+                If CInt(PI_dr("M52_HOSYO_TYPE_FL")) = FKDef.genmHosyoTypeFl.TeiRitu Then
                     .KIKAN_FROM = PO_UriBd.KIKAN_FROM
                     .KIKAN_TO = PO_UriBd.KIKAN_TO
                     .NISSU = PO_UriBd.NISSU
@@ -734,7 +734,7 @@ rtnError:
                     ' Day-type warranty counts days from the delivery date or the start date,
                     ' depending on HOSYO_FROM_FL, up to the return date. For example, 2 units × 10
                     ' days × 300 gives 6,000.
-                    If CInt(PI_dr("HOSYO_FROM_FL")) = FKDef.genmHosyo_From_Fl.Hait_Ymd Then
+                    If CInt(PI_dr("HOSYO_FROM_FL")) = FKDef.genmHosyoFromFl.Haitatu_Bi Then
                         .KIKAN_FROM = PI_dr("HAIT_YMD")
                     Else
                         .KIKAN_FROM = PI_dr("START_YMD")
@@ -848,9 +848,9 @@ rtnError:
                 Dim dr As DataRow = PI_dtJyuZan.Rows(i)
                 Dim strDenkuCd As String = CStr(dr("DENKU_CD")).Trim
                 Dim enmHinSyuBnr As FKDef.genmHinSyuBnr = CInt(dr("M62_HIN_SYU_BNR"))
-                ' System-use classes and every class from Rent_Ikkatu upward are skipped.
-                ' GYO_SYU_FL is not checked here.
-                If enmHinSyuBnr < FKDef.genmHinSyuBnr.Rent_Ikkatu AndAlso _
+                ' System-use classes and every class from Rent_Higime upward are skipped,
+                ' as are sub-lines (their base and warranty rows come with the main line).
+                If CInt(dr("GYO_SYU_FL")) = 0 AndAlso enmHinSyuBnr < FKDef.genmHinSyuBnr.Rent_Higime AndAlso _
                         enmHinSyuBnr <> FKDef.genmHinSyuBnr.SystemUse AndAlso _
                         enmHinSyuBnr <> FKDef.genmHinSyuBnr.SystemUse_KaisiZai AndAlso _
                         enmHinSyuBnr <> FKDef.genmHinSyuBnr.SystemUse_Jokyaku Then
@@ -1044,8 +1044,8 @@ rtnError:
 
         Try
 
-            ' Any class at or above Rent_Ikkatu returns 0 and shows a warning instead of failing.
-            If PI_HinSyuBnr >= FKDef.genmHinSyuBnr.Rent_Ikkatu Then
+            ' Any class at or above Rent_Higime returns 0 and shows a warning instead of failing.
+            If PI_HinSyuBnr >= FKDef.genmHinSyuBnr.Rent_Higime Then
                 decResult = 0
                 strMsg = "一括ではないレンタルの商品種別分類が指定されています"
                 Exit Try
@@ -1114,7 +1114,7 @@ rtnError:
 
         Try
             'Modify 20150901
-            If PI_HinSyuBnr >= FKDef.genmHinSyuBnr.Rent_Ikkatu Then
+            If PI_HinSyuBnr >= FKDef.genmHinSyuBnr.Rent_Higime Then
                 decResult = 0
                 strMsg = "一括ではないレンタルの商品種別分類が指定されています"
                 Exit Try

@@ -18,7 +18,12 @@ Partial Public Class CLS_D11_Uri
     ''' <summary>受注データヘッダの全数出荷フラグを明細から更新する</summary>
     Public Function Update_D06_JYU_HD_SyukkaAllFl(ByVal PI_KaisyaCd As String, ByVal PI_JDataNo As Integer, ByVal PI_MntYmd As String _
                                                 , ByRef PO_ErrMsg As String) As Integer
-        Return m_clsJyu.Update_D06_JYU_HD_SyukkaAllFl(PI_KaisyaCd, PI_JDataNo, PI_MntYmd, PO_ErrMsg)
+        PO_ErrMsg = ""
+        Return RunWrite("UPDATE D06_JYU_HD SET SYUKKA_ALL_FL = CASE WHEN EXISTS (SELECT 1 FROM D07_JYU_BD WHERE KAISYA_CD = @p0 " _
+                      & "AND JDATA_NO = @p1 AND GYO_SYU_FL = 0 AND SYUKKA_FL <> @p2) THEN 0 ELSE 1 END, MNT_YMD = @p3, INPMAN = @p4 " _
+                      & "WHERE KAISYA_CD = @p0 AND JDATA_NO = @p1" _
+                      , New Object() {PI_KaisyaCd, PI_JDataNo, FKDef.genmSyukkaFl.All, PI_MntYmd, FK01.gstrInpMan} _
+                      , "受注データヘッダの更新", "受注データNo[" & PI_JDataNo & "]", PO_ErrMsg)
     End Function
 
     ''' <summary>受注明細（通常行）の出荷フラグを更新する</summary>
