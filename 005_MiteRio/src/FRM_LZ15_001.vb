@@ -40,6 +40,8 @@ Public Class FRM_LZ15_001
         Me.Name = "FRM_LZ15_001"
         Me.Text = C_MSGBOX_TITLE
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
+        Me.btnF5.Text = ""
+        Me.btnF6.Text = ""
         Me.ClientSize = New Size(1000, 640)
 
         lblHinRm = New Label With {.AutoSize = True, .Location = New Point(200, 15)}

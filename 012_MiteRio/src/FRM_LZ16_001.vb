@@ -90,6 +90,7 @@ Public Class FRM_LZ16_001
         Me.Name = "FRM_LZ16_001"
         Me.Text = C_MSGBOX_TITLE
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
+        Me.btnF6.Text = ""
         Me.ClientSize = New Size(1000, 640)
 
         txtKikanFr = New Ctl_GcColorDate With {.Name = "txtKikanFr", .Location = New Point(90, 10), .Size = New Size(100, 20), .TabIndex = 0, .PromptChar = " "c}

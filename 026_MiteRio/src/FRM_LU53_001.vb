@@ -56,6 +56,7 @@ Public Class FRM_LU53_001
         Me.Name = "FRM_LU53_001"
         Me.Text = C_MSGBOX_TITLE
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
+        Me.btnF6.Text = ""
         Me.ClientSize = New Size(1000, 640)
 
         rdoCode = New Ctl_ColorRadio With {.Name = "rdoCode", .Text = "コード順", .Size = New Size(90, 20), .Location = New Point(110, 12), .TabIndex = 0, .Checked = True}

@@ -53,6 +53,8 @@ Public Class FRM_LZ03_001
         Me.Name = "FRM_LZ03_001"
         Me.Text = C_MSGBOX_TITLE
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
+        Me.btnF5.Text = ""
+        Me.btnF6.Text = ""
         Me.KeyPreview = True
 
         cboJoken = New ComboBox With {.Name = "cboJoken", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(130, 30), .Size = New Size(260, 20), .TabIndex = 0}

@@ -47,6 +47,7 @@ Public Class FRM_LG08_001
         Me.Name = "FRM_LG08_001"
         Me.Text = C_MSGBOX_TITLE
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
+        Me.btnF6.Text = ""
         Me.ClientSize = New Size(1000, 640)
 
         Dim lblTokskRm As Label = NewLabel("", 190, 15)

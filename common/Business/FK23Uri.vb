@@ -23,8 +23,11 @@ Public Module FK23Uri
                 Return PI_Tanka * PI_Nissu
             Case FKDef.genmHinSyuBnr.Rent_TukigimeOnly
                 Return PI_Tanka * PI_Tukisu
-            Case FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew, FKDef.genmHinSyuBnr.Rent_TukigimeKirikae
+            Case FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
                 Return PI_Tanka * PI_Tukisu + PI_Tanka * PI_Nissu / 30D
+            Case FKDef.genmHinSyuBnr.Rent_TukigimeKirikae
+                '切替前は日割単価×日数、切替後は月単価×月数（Kirikae 参照）
+                Return PI_Tanka * (PI_Tukisu + PI_Nissu)
             Case Else
                 Return PI_Tanka
         End Select

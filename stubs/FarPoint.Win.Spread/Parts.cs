@@ -56,12 +56,13 @@ namespace FarPoint.Win.Spread
         public int ColumnSpan { get { return First?.ColumnSpan ?? 1; } set { Each(d => d.ColumnSpan = Math.Max(1, value)); } }
         // Reading gives what the cell shows (its own setting, else its style, row, column or sheet default).
         Look Shown { get { return sheet.LookAt(g, r1, c1); } }
-        // A cell gives back its own colour, else its row's or column's; the sheet's default counts as none (Empty)
+        // A cell gives back its own colour, else its named style's, row's or column's; the sheet's default counts as none (Empty)
         public Color BackColor
         {
             get
             {
                 Color own = First?.Style?.BackColor ?? Color.Empty;
+                if (own.IsEmpty && First?.StyleName != null) own = sheet.Owner?.NamedStyles.Find(First.StyleName)?.BackColor ?? Color.Empty;
                 if (own.IsEmpty && r1 >= 0 && r1 < g.Rows.Count) own = g.Rows[r1].StyleOf(g.SharedRows, false)?.BackColor ?? Color.Empty;
                 if (own.IsEmpty && c1 >= 0 && c1 < g.Cols.Count) own = g.Cols[c1].StyleOf(g.SharedCols, false)?.BackColor ?? Color.Empty;
                 return own;

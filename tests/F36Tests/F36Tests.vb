@@ -23,7 +23,7 @@ Public Class F36Tests
         CleanKaisya(C_KAI, m_strTables)
         InvokeModule(GetType(FK01).Assembly, "FK01", "ReadProgram", {""})
         Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, KEY_NM) VALUES ('F3', '', '', 'TAX_LAST_LINE_NO', '900', N'消費税行の行番号')")
-        Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEIQ_KAKUTEI_YMD) VALUES ('F3', 'T001', N'得意先A', N'得意先A', '')")
+        Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('F3', 'T001', N'得意先A', N'得意先A')")     '請求確定日は既定値
         Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_RM) VALUES ('F3', 'S41', 141, N'月極日割')")
         Seed(101, 1, "J0001", "01", "東京現場", "20240405 ")
         Seed(102, 2, "J0002", "02", "大阪現場", "")
@@ -262,6 +262,54 @@ Public Class F36Tests
 #End Region
 
 #Region "規則"
+    <Fact>
+    Public Sub F5_WritesOffDaysOfAShipmentWithoutSalesSlip()
+        RunUi(Sub()
+                  Exec("DELETE FROM D12_URI_BD WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
+                  Exec("DELETE FROM D11_URI_HD WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
+                  Using frm As FRM_F36_001 = NewForm()
+                      Search(frm)
+                      Click(frm, 1, C_COL_DAY1 + 2)
+                      F5(frm)
+                      Assert.Empty(Messages)
+                      Assert.Equal("20240403", OffYmd(102))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub F5_RecomputesASwitchRateSlipAtTheDailyRate()
+        RunUi(Sub()
+                  Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_RM) VALUES ('F3', 'S51', 151, N'月極切替')")
+                  Exec("UPDATE D08_JYU_SYUKKA SET HIN_SYU_CD = 'S51' WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
+                  Exec("UPDATE D07_JYU_BD SET KIRIKAE_NISSU = 40 WHERE KAISYA_CD = 'F3' AND JDATA_NO = 2")
+                  Exec("UPDATE D12_URI_BD SET HIN_SYU_CD = 'S51', JDATA_NO = 2, JMEI_SEQ = 1, KIKAN_FROM = '20240401' WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
+                  Using frm As FRM_F36_001 = NewForm()
+                      Search(frm)
+                      Click(frm, 1, C_COL_DAY1 + 14)          '20240415 を休止 (切替日数40日以内なので日割単価100円×29日)
+                      F5(frm)
+                      Assert.Empty(Messages)
+                      Assert.Equal(2900D, CDec(Scalar("SELECT KIN FROM D12_URI_BD WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102 AND GYO_SYU_FL = 0")))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HeaderAndCellClick_LeaveGrayDaysAsTheyAre()
+        RunUi(Sub()
+                  Exec("UPDATE D08_JYU_SYUKKA SET START_YMD = '20240410' WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
+                  Using frm As FRM_F36_001 = NewForm()
+                      Search(frm)
+                      Click(frm, 1, C_COL_DAY1 + 2, True)     '20240403 は出荷102の開始日より前 (灰色)
+                      Click(frm, 1, C_COL_DAY1 + 3)
+                      Assert.True(IsOff(frm, 0, C_COL_DAY1 + 2))
+                      Assert.False(IsOff(frm, 1, C_COL_DAY1 + 2))
+                      Assert.False(IsOff(frm, 1, C_COL_DAY1 + 3))
+                      Assert.Equal(0, CInt(Sheet(frm).Cells(1, 2).Value))
+                  End Using
+              End Sub)
+    End Sub
+
     <Fact>
     Public Sub Kousin_RollsBackWhenALockedRowIsGone()
         RunUi(Sub()
