@@ -138,6 +138,7 @@ Public Module SpdComm2
             PI_Sheet.Cells(PI_RowPos, 0, PI_RowPos, PI_SpdInfo.ColCnt_Dsp - 1).Border = New FarPoint.Win.ComplexBorder(Nothing, objTop, Nothing, Nothing)
         End If
 
+        PI_Sheet.RowHeader.Cells(PI_RowPos, 0).RowSpan = intDanSuu
         PI_Sheet.RowHeader.Cells(PI_RowPos, 0).Value = PI_RowHeader
     End Sub
 #End Region

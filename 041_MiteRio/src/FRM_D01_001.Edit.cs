@@ -17,10 +17,14 @@ namespace MiteRio
             m_clsMit = new CLS_D01_Mit(ref cnn);
             m_clsToksk = new CLS_M32_Toksk(ref cnn);
             SetSpdInfo();
-            spd1.KeyDown += (s, e) => { if (FncItiranKeyDown(s, e)) e.Handled = true; };
+            foreach (Control c in new Control[] { spd1, txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd, cboEditor_Hinsyu, cboEditor_Denku, cboEditor_Tani, cboEditor_HaitKbn, cboEditor_HenkKbn, cboEditor_Kazei })
+                c.KeyDown += (s, e) => { if (FncItiranKeyDown(s, e)) e.Handled = true; };
             spd1.CellClick += (s, e) => { m_curRow = e.Row; m_curCol = e.Column; ShowSetumei(spd1.Name, e.Row, e.Column); };
             spd1.EnterCell += (s, e) => { m_curRow = e.Row; m_curCol = e.Column; ShowEditor(e.Row, e.Column, true, false); };
             foreach (Control c in grpHd.Controls) c.Enter += (s, e) => ShowSetumei(((Control)s).Name);
+            // ヘッダは Enter で次の項目へ（見積No は読込、ボタンは押下）
+            foreach (Control c in grpHd.Controls)
+                if (c != txtMitNo && !(c is Button)) c.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter && !CtlDef.GetCustomControlIsDroppedDown(s)) { e.Handled = true; Com09.SetFocusToNextControl(this, (Control)s, !e.Shift, true, true); } };
             txtTokskCd.Validated += (s, e) => OnTokskCdChanged();
             txtMitNo.KeyDown += (s, e) => { if (e.KeyCode == Keys.Enter && (m_Mode == MyMode.Edit_1 || m_Mode == MyMode.Delete_1)) LoadMit(txtMitNo.Text.Trim()); };
             txtDenYmd.Validated += (s, e) => OnKjnDateChanged();
@@ -38,7 +42,7 @@ namespace MiteRio
             try
             {
                 base.OnLoad(e);
-                lblF5.Text = "登録"; lblF6.Text = "新規"; lblF7.Text = "修正"; lblF8.Text = "削除"; lblF9.Text = "複写"; lblF12.Text = "取消";
+                btnF5.Text = "登録"; btnF6.Text = "新規"; btnF7.Text = "修正"; btnF8.Text = "削除"; btnF9.Text = "複写"; btnF12.Text = "取消";
                 m_GamenKyoka = new typGamenKyoka { EditValue = true, RowAdd = true, RowDel = true, RowMov = true, DbKousin = true };
                 if (FK07.FK07_SetDenkuLst("C", ref m_DenkuMit, null, ref msg, 1, "", false) < 0 ||
                     FK07.FK07_SetHinsyuLst(true, ref m_Hinsyu, cboEditor_Hinsyu, ref msg, false, false) < 0 ||
@@ -50,8 +54,8 @@ namespace MiteRio
                     DialogResult = DialogResult.Abort;
                     return;
                 }
-                foreach (FKDef.genmTaxProcFl fl in new[] { FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenUti, FKDef.genmTaxProcFl.GyoSoto, FKDef.genmTaxProcFl.DenMeisaiSoto })
-                    cboTaxProcFl.Items.Add(new GrapeCity.Win.Editors.ListItem(new GrapeCity.Win.Editors.SubItem { Value = fl.ToString() }) { Tag = fl });
+                cboTaxProcFl.AddList("請求時外税", FKDef.genmTaxProcFl.SeiqSoto); cboTaxProcFl.AddList("伝票毎外税", FKDef.genmTaxProcFl.DenSoto); cboTaxProcFl.AddList("内税", FKDef.genmTaxProcFl.DenUti);
+                cboTaxProcFl.AddList("行毎外税", FKDef.genmTaxProcFl.GyoSoto); cboTaxProcFl.AddList("伝票明細毎外税", FKDef.genmTaxProcFl.DenMeisaiSoto);
                 if (m_DenkuMit != null && m_DenkuMit.Length > 0) m_SpdInfo.Fld[(int)eSpdFld.DENKU_CD].ValueAsNewRow = m_DenkuMit[0].DENKU_CD;
                 // 基準日は起動日（見積日・開始日を入れると ResetKjnDate で置き換わる）
                 string strYmd = FK01.gcnnMain.GetSvrTime(true);
@@ -85,7 +89,7 @@ namespace MiteRio
             spd1_Main.ColumnHeader.RowCount = C_SPD_DANSUU_ONELINE;
             spd1_Main.RowCount = 0;
             spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styText") { CellType = new FarPoint.Win.Spread.CellType.TextCellType() });
-            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styKin") { CellType = new FarPoint.Win.Spread.CellType.CurrencyCellType() });
+            spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styKin") { CellType = new FarPoint.Win.Spread.CellType.CurrencyCellType { ShowCurrencySymbol = false, ShowSeparator = true } });
             spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styYmd") { CellType = new FarPoint.Win.Spread.CellType.DateTimeCellType() });
             spd1.NamedStyles.Add(new FarPoint.Win.Spread.NamedStyle("styChk") { CellType = new FarPoint.Win.Spread.CellType.CheckBoxCellType() });
             for (int i = 0; i < intAll; i++)
@@ -124,7 +128,9 @@ namespace MiteRio
                 PI_Mode == MyMode.Delete_1 || PI_Mode == MyMode.Delete_2 ? "削除" : "修正");
             if (PI_Mode == MyMode.Add_1 || PI_Mode == MyMode.Add_2)
             {
-                if (spd1_Main.RowCount == 0) SpdAddNewRow(0);
+                // 新規の始めは前の見積の明細・電話を残さない
+                if (PI_Mode == MyMode.Add_1) { spd1_Main.RowCount = 0; txtTelNo.Text = ""; }
+                if (spd1_Main.RowCount == 0) { SpdAddNewRow(0); RefreshTotal(-1); }
             }
             if (txtMitNo.Enabled) txtMitNo.Focus(); else if (blnInput) txtTokskCd.Focus();
         }
@@ -213,7 +219,7 @@ namespace MiteRio
         #endregion
 
         #region "明細入力後の再計算"
-        private void SpdInput_On_Sur(int PI_FirstRow, bool PI_RefreshTotal) { SpdInput_On_Kin(PI_FirstRow, PI_RefreshTotal); }
+        private void SpdInput_On_Sur(int PI_FirstRow, bool PI_RefreshTotal) { SpdInput_On_GenTanka(PI_FirstRow, false); SpdInput_On_Tanka(PI_FirstRow, PI_RefreshTotal); }
 
         private void SpdInput_On_HosyoKin(int PI_FirstRow, bool PI_RefreshTotal) { if (PI_RefreshTotal) RefreshTotal(PI_FirstRow); }
 

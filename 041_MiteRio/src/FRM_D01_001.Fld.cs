@@ -165,8 +165,8 @@ namespace MiteRio
             MEISAI_NO = eSpdFld.DENKU_CD,
             HENK_YMD = eSpdFld.HENK_YMD,
             TANKA_KIH = eSpdFld.SURYOU,
-            KIHON_GEN_TANKA = eSpdFld.KIHON_GEN_TANKA,
-            SURYOU = eSpdFld.SURYOU,
+            KIHON_GEN_TANKA = eSpdFld.GEN_KINGAKU,
+            SURYOU = eSpdFld.GEN_TANKA,
             RENTAL_DAYS = eSpdFld.TANKA,
             KADOU_RITSU = eSpdFld.HI_TANKA,
             HOSYOTYPE_FL = eSpdFld.HOSYO_TYPE_FL,
@@ -181,7 +181,7 @@ namespace MiteRio
         /// <summary>明細の項目（別名）</summary>
         public enum enmMeisaiRetuList : int
         {
-            Enm_Keisiki_Kbn = eSpdFld.SYANAI_CD,
+            Enm_Keisiki_Kbn = eSpdFld.DENKU_CD,
             Enm_Togeyaku_Hinsyu_Cd = eSpdFld.HIN_ZEI_CD,
             Enm_Keiyaku_Taka_Keiyaku = eSpdFld.TANKA,
             Enm_Keiyaku_Sur_D = eSpdFld.SURYOU,

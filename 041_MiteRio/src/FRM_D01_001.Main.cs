@@ -240,7 +240,7 @@ namespace MiteRio
             // 入力部品の右ボタン（品目コードは検索、他は非表示で使う）
             foreach (var ed in new GrapeCity.Win.Editors.EditBase[] { txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd })
                 ed.SideButtons.Add(new GrapeCity.Win.Editors.DropDownButton());
-            spd1.Controls.AddRange(new Control[] { txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd, cboEditor_Hinsyu, cboEditor_Denku, cboEditor_Tani, cboEditor_HaitKbn, cboEditor_HenkKbn, cboEditor_Kazei });
+            pnl1.Controls.AddRange(new Control[] { txtEditorStr_Cd, txtEditorStr_Nm, txtEditorNum, txtEditorYmd, cboEditor_Hinsyu, cboEditor_Denku, cboEditor_Tani, cboEditor_HaitKbn, cboEditor_HenkKbn, cboEditor_Kazei });
 
             pnlKey = new Panel { Name = "pnlKey", Location = new Point(4, 552), Size = new Size(1250, 28) };
             txtZeiSum = new Ctl_GcColorNum { Name = "txtZeiSum", Location = new Point(900, 2), Size = new Size(120, 22), ReadOnly = true };

@@ -100,8 +100,8 @@ Partial Public Class FRM_D11_001
                 m_Mode = typOldMode
                 Exit Try
             End If
-            RefreshTotal(-1)
             Hyoji_ZeiSum(False)
+            RefreshTotal(-1)
 
             SubChangeMode(PI_Mode)
             InitChildCtrlModified(New Control() {pnlHd, pnlBd_Total})
@@ -186,8 +186,8 @@ Partial Public Class FRM_D11_001
             SetHdControls(m_UriNew)
             CalcSimeYmdToControl()
             If SetSpdFromList(m_UriNew.Bd, strErrMsg) <> 0 Then Exit Try
-            RefreshTotal(-1)
             Hyoji_ZeiSum(True)
+            RefreshTotal(-1)
 
             SubChangeMode(MyMode.Add_2)
             objFocus = txtDenYmd

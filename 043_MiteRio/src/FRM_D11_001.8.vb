@@ -389,6 +389,7 @@ Partial Public Class FRM_D11_001
             ' m_Mode is assigned last, so during the body it still holds the previous mode. If an
             ' exception is thrown above, it keeps that previous mode.
             m_Mode = PI_Mode
+            If PI_Mode = MyMode.Add_1 OrElse PI_Mode = MyMode.Edit_1 Then SetPrintCheck()
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is the current method, so the message names this

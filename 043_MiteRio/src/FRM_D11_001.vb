@@ -155,7 +155,9 @@ Partial Public Class FRM_D11_001
     '===================================================================================
     '  【プロトタイプ宣言】
     '===================================================================================
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
+        Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' Private events can be raised and handled only inside this class. These are named to match

@@ -5,6 +5,7 @@ using System;
 using System.Collections.ObjectModel;
 using System.ComponentModel;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 
 namespace GrapeCity.Win.Editors
@@ -216,6 +217,12 @@ namespace GrapeCity.Win.Editors
             base.OnLostFocus(e);
         }
 
+        protected override void OnBorderStyleChanged(EventArgs e)
+        {
+            SideButtons.UpdateHosts();
+            base.OnBorderStyleChanged(e);
+        }
+
         protected override void OnEnabledChanged(EventArgs e)
         {
             if (!Enabled && !m_colorsSwapped)
@@ -349,11 +356,20 @@ namespace GrapeCity.Win.Editors
 
         internal void UpdateHosts()
         {
+            int intWidth = 0;
             foreach (SideButtonBase b in this)
             {
                 b.Host.Visible = b.Visible == ButtonVisibility.ShowAlways || b.Visible == ButtonVisibility.Focused && m_owner.ContainsFocus;
                 b.Host.Enabled = b.Enabled;
+                if (b.Host.Visible) intWidth += b.Host.Width;
             }
+            // Mono's text box lays out its own text: keep right-aligned text left of the buttons
+            object doc = typeof(TextBoxBase).GetField("document", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(m_owner);
+            FieldInfo fld = doc?.GetType().GetField("right_margin", BindingFlags.NonPublic | BindingFlags.Instance);
+            if (fld == null) return;
+            fld.SetValue(doc, (m_owner.BorderStyle == BorderStyle.None ? 1 : m_owner.BorderStyle == BorderStyle.FixedSingle ? 3 : 2) + intWidth);
+            doc.GetType().GetMethod("RecalculateAlignments", BindingFlags.NonPublic | BindingFlags.Instance)?.Invoke(doc, null);
+            m_owner.Invalidate();
         }
     }
 

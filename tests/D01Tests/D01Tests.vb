@@ -92,6 +92,29 @@ Public Class D01Tests
     End Sub
 
     <Fact>
+    Public Sub 明細の入力部品で品目コードを打ちEnterで行が埋まる()
+        RunUi(Sub()
+                  Using frm As New FRM_D01_001
+                      frm.Show()
+                      Application.DoEvents()
+                      CType(Fld(frm, "txtTokskCd"), Control).Text = "K1"
+                      Invoke(frm, "OnTokskCdChanged")
+                      Dim info As SpdComm2.gtypSpdInfo = CType(Fld(frm, "m_SpdInfo"), SpdComm2.gtypSpdInfo)
+                      Dim intIdx As Integer = CInt([Enum].Parse(frm.GetType.GetNestedType("eSpdFld", C_FLAGS), "HIN_CD"))
+                      Invoke(frm, "ShowEditor", info.Fld(intIdx).Dan, info.Fld(intIdx).Retu, True, False)
+                      Dim ed As TextBox = CType(Fld(frm, "txtEditorStr_Cd"), TextBox)
+                      Assert.True(ed.Visible)
+                      ed.Text = "H1"
+                      ed.Modified = True
+                      Invoke(ed, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                      Assert.Equal("テスト商品", CStr(Cell(frm, "HIN_NM")))
+                      Assert.Equal(1000D, CDec(Cell(frm, "TANKA")))
+                      Assert.Equal(600D, CDec(Cell(frm, "GEN_KINGAKU")))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub 得意先なしや品目不明の見積は登録されない()
         RunUi(Sub()
                   Using frm As FRM_D01_001 = OpenAndInput("", "XX", 1)

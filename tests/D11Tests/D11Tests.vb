@@ -286,6 +286,7 @@ Partial Public Class D11Tests
             Sub()
                 Using frm As FRM_D11_001 = NewForm()
                     Assert.Equal("Add_1", Mode(frm))
+                    Assert.True(Ctl(frm, "chkSokudenNhn").Visible)     '納品書同時発行
                     InputToksk(frm, "K1")
                     Assert.Equal("Add_2", Mode(frm))
                     Assert.Equal("1", Ctl(frm, "txtDenNo").Text)
@@ -324,6 +325,7 @@ Partial Public Class D11Tests
                     Assert.Equal("Edit_2", Mode(frm))
                     Assert.Equal("K1", Ctl(frm, "txtTokskCd").Text)
                     Assert.Equal(3D, CDec(Cell(frm, 0, "SUR")))
+                    Assert.Equal(300D, DirectCast(Ctl(frm, "txtZeiSum"), Ctl_GcColorNum).Value)     '外税計
                     InputCell(frm, 0, "SUR", 5D)
                     InputCell(frm, 1, "HIN_CD", "H1")
                     InputCell(frm, 1, "SUR", 2D)
