@@ -85,10 +85,10 @@ namespace MiteRio
 				// through ref.
 				bool blnDummy = false;
 				// 税抜
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[39].Dan, m_SpdInfo.Fld[39].Retu, decZeinuki, ref blnDummy);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIN_NUKI].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIN_NUKI].Retu, decZeinuki, ref blnDummy);
 				blnDummy = false;
 				// 消費税額
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[40].Dan, m_SpdInfo.Fld[40].Retu, decZeigaku, ref blnDummy);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.ZEI_GAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.ZEI_GAKU].Retu, decZeigaku, ref blnDummy);
 				spd1_Main = spread;
 				// ===================================================
 				// 保証契約終了日の時に、保証金額の再計算
@@ -271,10 +271,10 @@ namespace MiteRio
 				spread = spd1_Main;
 				bool blnDummy = false;
 				// 税抜
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[45].Dan, m_SpdInfo.Fld[45].Retu, decZeinuki, ref blnDummy);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.GEN_KIN_NUKI].Dan, m_SpdInfo.Fld[(int)eSpdFld.GEN_KIN_NUKI].Retu, decZeinuki, ref blnDummy);
 				blnDummy = false;
 				// 消費税額
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[46].Dan, m_SpdInfo.Fld[46].Retu, decZeigaku, ref blnDummy);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.GEN_ZEI_GAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.GEN_ZEI_GAKU].Retu, decZeigaku, ref blnDummy);
 				spd1_Main = spread;
 				// ===================================================
 				// 合計
@@ -379,9 +379,9 @@ namespace MiteRio
 				// 数量
 				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
 				// 保証料金
-				decimal decG_c = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[13].Dan, m_SpdInfo.Fld[13].Retu);
+				decimal decG_c = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
-				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
+				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
 				string strHosyoEndYmd = (string)SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
 				// 保証契約日数
@@ -455,15 +455,15 @@ namespace MiteRio
 				// 数量
 				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
 				// 保証料金
-				decimal decG_u = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[13].Dan, m_SpdInfo.Fld[13].Retu);
+				decimal decG_u = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
-				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu);
+				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
 				string strHosyoEndYmd = (string)SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
 				// 保証契約日数
 				int intHosyoKeiNissu = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[62].Dan, m_SpdInfo.Fld[62].Retu);
 				// 保険額
-				decimal decHosyoKin = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[27].Dan, m_SpdInfo.Fld[27].Retu);
+				decimal decHosyoKin = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HOSYO_TANKA].Dan, m_SpdInfo.Fld[(int)eSpdFld.HOSYO_TANKA].Retu);
 				spd1_Main = spread;
 
 				string strErrMode;

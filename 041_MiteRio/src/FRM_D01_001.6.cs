@@ -38,7 +38,7 @@ namespace MiteRio
 				string strHinmeiCodeColValue = SpdComm.GetCellValue_String(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[4].Dan, m_SpdInfo.Fld[4].Retu);
 				FKDef.genmHinSyuBnr tHINMOKU_SYUBETSU = (FKDef.genmHinSyuBnr)(SpdComm.GetCellValue_Integer(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu));
 				decimal decKANKAKU_MI = SpdComm.GetCellValue_Decimal(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
-				FKDef.genmZaikoYouhi sZAIKO_YOUHI = (FKDef.genmZaikoYouhi)(SpdComm.GetCellValue_Integer(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[72].Dan, m_SpdInfo.Fld[72].Retu));
+				FKDef.genmZaikoYouhi sZAIKO_YOUHI = (FKDef.genmZaikoYouhi)(SpdComm.GetCellValue_Integer(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.ZAIKO_YOHI].Dan, m_SpdInfo.Fld[(int)eSpdFld.ZAIKO_YOHI].Retu));
 				bool blnmKAKSAGAKU_SURYO_ARI = SpdComm.GetCellValue_Boolean(ref objSpd, PI_FirstRow + m_SpdInfo.Fld[73].Dan, m_SpdInfo.Fld[73].Retu);
 				// Used only in the C10 branch with an item code, to gate the guarantee-fee and
 				// deduction cells on the TeiGaku guarantee type.

@@ -302,6 +302,7 @@ namespace MiteRio
 					return;
 			}
 			SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref intFldIdx, ref intColIdx);
+			intFldIdx = PI_Row >= 0 && intFldIdx >= 0 && intFldIdx < C_SETUMEI_IDX.Length ? C_SETUMEI_IDX[intFldIdx] : -1;
 			switch (intFldIdx) {
 				case 0:
 					lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい";
@@ -440,7 +441,7 @@ namespace MiteRio
 						denpNo = "";
 						ctlRet = txtMitNo;
 					} else {
-						denpNo = Conversions.ToString(m_Saiban.DEN_NO);
+						denpNo = Conversions.ToString(m_Saiban.DEN_NO + 1);
 						//得意先コードボックスにフォーカスを移す
 						ctlRet = txtTokskCd;
 					}

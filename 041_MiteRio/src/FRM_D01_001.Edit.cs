@@ -34,6 +34,12 @@ namespace MiteRio
             mnuRowIns.Click += mnuRowIns_Click;
             mnuRowUp.Click += mnuRowUp_Click;
             mnuRowDown.Click += mnuRowDown_Click;
+            // 明細の倉庫コードは入力のたびにマスタを引いておく（確定時に倉庫名・現在庫を出す）
+            txtEditorStr_Cd.TextChanged += (s, e) =>
+            {
+                if (!Equals(txtEditorStr_Cd.Tag, (int)eSpdFld.SOUKO_CD)) return;
+                if (FK02.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim(), false, FK02.FK02Siyokbn.SiyoOn) == 0) m_MeisaiInput_Souko = FK02.gusrFK02_Souko; else m_MeisaiInput_Souko.Initialize();
+            };
         }
 
         protected override void OnLoad(EventArgs e)
@@ -61,7 +67,17 @@ namespace MiteRio
                 string strYmd = FK01.gcnnMain.GetSvrTime(true);
                 m_KjnDate = new typKjnDate { StartUpSysYmd = strYmd, DefaultDenYmd = strYmd, TaxKjnYmd = strYmd, GenkaKjnYmd = strYmd, ZaikoKjnYmd = strYmd, HosyoKjnYmd = strYmd };
                 ReadUnyo_Settei();
+                if (MDL_Main.g_Settei.FromFontSize > 0) Font = new Font(Font.Name, MDL_Main.g_Settei.FromFontSize);
                 SetMyTitleMenu();
+                titleMenu.Visible = true;
+                // 明細の列幅を復元（列幅クリアの後は初期値）
+                string strWidths = "";
+                if (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Name, "spdWidth", ref strWidths) == 0)
+                {
+                    string[] arrWidth = strWidths.Split(',');
+                    for (int i = 0; i < spd1_Main.ColumnCount && i < arrWidth.Length; i++)
+                        if (int.TryParse(arrWidth[i], out int intWidth)) spd1_Main.Columns[i].Width = intWidth;
+                }
                 ChangeFromSettei_Hyoji();
                 SubModeAdd_1();
             }
@@ -73,6 +89,16 @@ namespace MiteRio
             {
                 if (msg != "") MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning);
             }
+        }
+
+        /// <summary>閉じる時に明細の列幅を保存する（列幅クリアの後は保存しない）</summary>
+        protected override void OnFormClosing(FormClosingEventArgs e)
+        {
+            base.OnFormClosing(e);
+            if (e.Cancel || !m_saveSpdWidth || DialogResult == DialogResult.Abort) return;
+            string strWidths = "";
+            for (int i = 0; i < spd1_Main.ColumnCount; i++) strWidths += spd1_Main.Columns[i].Width + ",";
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Name, "spdWidth", strWidths);
         }
 
         /// <summary>明細の項目位置（2段、表示項目の後ろに非表示項目）</summary>
@@ -129,7 +155,7 @@ namespace MiteRio
             if (PI_Mode == MyMode.Add_1 || PI_Mode == MyMode.Add_2)
             {
                 // 新規の始めは前の見積の明細・電話を残さない
-                if (PI_Mode == MyMode.Add_1) { spd1_Main.RowCount = 0; txtTelNo.Text = ""; }
+                if (PI_Mode == MyMode.Add_1) { spd1_Main.RowCount = 0; txtTelNo.Text = ""; txtDenYmd.Value = ToDt(m_KjnDate.DefaultDenYmd); chkSokuden_Mit.Checked = MDL_Main.g_Settei.Kinou_ItemValue[0]; lblGenZaiko.Text = ""; }
                 if (spd1_Main.RowCount == 0) { SpdAddNewRow(0); RefreshTotal(-1); }
             }
             if (txtMitNo.Enabled) txtMitNo.Focus(); else if (blnInput) txtTokskCd.Focus();
@@ -208,8 +234,14 @@ namespace MiteRio
             HideEditor(false);
             m_curRow = PI_Row;
             m_curCol = PI_Col;
+            // 移った項目の説明と、その明細の現在庫を出す
+            ShowSetumei(spd1.Name, PI_Row, PI_Col);
+            if (PI_Row >= 0) ShowGenZaiko(PI_Row - PI_Row % m_SpdInfo.DanSuu);
             if (!spd1.Enabled || PI_Row < 0 || !SpdComm.GetCellState_Editable(ref spd1_Main, PI_Row, PI_Col)) return;
             SetEditor();
+            // 倉庫は品目コードと同じ入力部品で入れる
+            if (m_curEditor == null && PI_Col == m_SpdInfo.Fld[(int)eSpdFld.SOUKO_CD].Retu && PI_Row % m_SpdInfo.DanSuu == m_SpdInfo.Fld[(int)eSpdFld.SOUKO_CD].Dan)
+                (m_curEditor = txtEditorStr_Cd).Tag = (int)eSpdFld.SOUKO_CD;
             if (m_curEditor == null) return;
             EditorUpdateFromCell();
             ResizeEditor();
@@ -247,14 +279,14 @@ namespace MiteRio
             if (PI_RefreshTotal) RefreshTotal(PI_FirstRow);
         }
 
-        /// <summary>明細の倉庫・品目の現在庫を説明欄に出す</summary>
+        /// <summary>明細の倉庫・品目の現在庫を合計欄に出す</summary>
         private void ShowGenZaiko(int PI_FirstRow)
         {
             string msg = "";
             var zaiko = new typGenZaiko();
             string strSouko = GetStr(PI_FirstRow, eSpdFld.SOUKO_CD), strHin = GetStr(PI_FirstRow, eSpdFld.HIN_CD);
-            if (CalcGenZaiko(strSouko, strHin, m_KjnDate.ZaikoKjnYmd, ref zaiko, ref msg) == 0)
-                lblSetumei.Text = "現在庫 " + strSouko + " " + strHin + "：" + zaiko.JituSur.ToString("#,##0.##");
+            lblGenZaiko.Text = CalcGenZaiko(strSouko, strHin, m_KjnDate.ZaikoKjnYmd, ref zaiko, ref msg) == 0
+                ? "現在庫 " + strSouko + " " + strHin + "：" + zaiko.JituSur.ToString("#,##0.##") : "";
         }
 
         /// <summary>税率ごとの合計と伝票の合計を出し直す</summary>
@@ -560,7 +592,7 @@ namespace MiteRio
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                 return;
             }
-            if (m_Mode != MyMode.Delete_2 && MDL_Main.g_Settei.Kinou_ItemValue[0]) Sokuden_Mit();
+            if (m_Mode != MyMode.Delete_2 && chkSokuden_Mit.Checked) Sokuden_Mit();
             SubModeAdd_1();
         }
 

@@ -218,27 +218,27 @@ namespace MiteRio
             Enm_Haitiatu_Km = eSpdFld.HAIT_NM,
             Enm_Haitiatu_Cd = eSpdFld.HAIT_CD,
             Enm_Bairitu_Ruritu = eSpdFld.KADOU_RITSU,
-            Enm_Keiyaku_HiniyPP = eSpdFld.CHAKUNOU_DT
+            Enm_Keiyaku_HiniyPP = eSpdFld.HENK_YMD
         }
 
         /// <summary>明細の項目（別名、添字）</summary>
         private static class col
         {
-            public const int Lin_No = (int)eSpdFld.DSP_NO;
-            public const int Hin_Knb = (int)eSpdFld.HIN_SYU_CD;
+            public const int Lin_No = (int)eSpdFld.LOSS_CHK;
+            public const int Hin_Knb = (int)eSpdFld.DENKU_CD;
             public const int Hin_Cd = (int)eSpdFld.HIN_CD;
-            public const int Syk_Kb = (int)eSpdFld.DENKU_CD;
+            public const int Syk_Kb = (int)eSpdFld.HIN_SYU_BNR;
             public const int Ykkosi_Yd = (int)eSpdFld.HENK_YMD;
-            public const int Ykkosi = (int)eSpdFld.NISSU;
-            public const int Ykkosi_Kage = (int)eSpdFld.TUKI_SU;
+            public const int Ykkosi = (int)eSpdFld.TUKI_SU;
+            public const int Ykkosi_Kage = (int)eSpdFld.NISSU;
             public const int Kazei_Cd = (int)eSpdFld.KAZEI_URICD;
             public const int H_Kb_Cd = (int)eSpdFld.KAZEI_URICD_HOSYO;
             public const int Zeirit = (int)eSpdFld.KAZEI_URIRITU;
             public const int Sok_Cd = (int)eSpdFld.SOUKO_CD;
             public const int Hosyo_TypeFl = (int)eSpdFld.HOSYO_TYPE_FL;
-            public const int Hosyo_Keisi = (int)eSpdFld.HOSYO_GEN_KINGAKU;
+            public const int Hosyo_Keisi = (int)eSpdFld.KAZEI_URIRITU_HOSYO;
             public const int Gen_Tnk = (int)eSpdFld.GEN_TANKA;
-            public const int Gen_Tnk_Kh = (int)eSpdFld.KIHON_GEN_TANKA;
+            public const int Gen_Tnk_Kh = (int)eSpdFld.GENKA_SYUTOKU_HOHO;
             public const int Gen_Tnk_LSir = (int)eSpdFld.LAST_SIRETU;
             public const int Gen_Tnk_Nuki = (int)eSpdFld.HGEN_TNK_NUKI;
             public const int Gen_Tnk_Sok = (int)eSpdFld.SOUKO_TNK_IDO_HEIKIN_TNK;
@@ -284,9 +284,13 @@ namespace MiteRio
                 HIN_CD = eSpdFld.HIN_CD,
                 HINSYU_KBN = eSpdFld.HIN_SYU_BNR,
                 HIGIME_SHIIRE_TANKA = eSpdFld.HIGIME_SHIIRE_TANKA,
-                GENKA_KBN = eSpdFld.GENKA_KBN
+                GENKA_KBN = eSpdFld.GENKA_SYUTOKU_HOHO
             }
         }
+
+        /// <summary>明細の項目ごとの説明（ShowSetumei）の番号。-1 は説明なし</summary>
+        private static readonly int[] C_SETUMEI_IDX = { -1, 1, 32, 5, 4, -1, 6, 7, 8, 9, -1, -1, 10, 16, 27, 13, 14, 18, 17, 19, 20, 21, 22, 23,
+            24, 25, 26, 27, 28, 29, -1, 11, -1, -1, 12, 2, -1, 33, -1, 33, -1, -1, -1, -1, -1, 30 };
 
         // 明細の項目（別名、添字）
         private const int gC_COL_BIKOU = (int)eSpdFld.BIKOU;

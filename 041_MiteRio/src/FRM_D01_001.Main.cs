@@ -135,7 +135,7 @@ namespace MiteRio
         private GroupBox grpHd;
         private Panel pnlKey;
         private Panel pnlMitState;
-        private Label lblSetumei, lblJurSum, lblArariRitu, lblJyuRelayFl, lblMemo, lblGotantou_Sama;
+        private Label lblSetumei, lblGenZaiko, lblJurSum, lblArariRitu, lblJyuRelayFl, lblMemo, lblGotantou_Sama;
         private Label lblHosyoFromFl_Title, lblTokskTno_Title, lblGotantou_Title, lblKenmei_Title, lblTekiyou_Title, lblTorihiki_Title, lblYukoKigen_Title, lblNounyuKigen_Title;
         private Button btnMemo;
         private Ctl_GcColorText txtMitNo, txtTokskCd, txtTokskNm1, txtTokskNm2, txtTokskTno, txtTelNo, txtGotantou, txtGenbaCd, txtGenbaNm1, txtGenbaNm2, txtKenmei, txtTanCd,
@@ -245,13 +245,15 @@ namespace MiteRio
             pnlKey = new Panel { Name = "pnlKey", Location = new Point(4, 552), Size = new Size(1250, 28) };
             txtZeiSum = new Ctl_GcColorNum { Name = "txtZeiSum", Location = new Point(900, 2), Size = new Size(120, 22), ReadOnly = true };
             lblJurSum = new Label { Name = "lblJurSum", Location = new Point(600, 5), Size = new Size(150, 20), TextAlign = ContentAlignment.MiddleRight };
+            lblGenZaiko = new Label { Name = "lblGenZaiko", Location = new Point(4, 5), Size = new Size(500, 20) };
             lblArariRitu = new Label { Name = "lblArariRitu", Location = new Point(1040, 5), Size = new Size(80, 20), TextAlign = ContentAlignment.MiddleRight };
             pnlKey.Controls.AddRange(new Control[] { new Label { Text = "金額計", Location = new Point(540, 5), AutoSize = true }, lblJurSum,
-                new Label { Text = "消費税", Location = new Point(850, 5), AutoSize = true }, txtZeiSum, lblArariRitu });
+                new Label { Text = "消費税", Location = new Point(850, 5), AutoSize = true }, txtZeiSum, lblArariRitu, lblGenZaiko });
             lblSetumei = new Label { Name = "lblSetumei", Location = new Point(4, 584), Size = new Size(1250, 20), BorderStyle = BorderStyle.FixedSingle };
 
             pnl1.Controls.AddRange(new Control[] { grpHd, spd1, pnlKey, lblSetumei });
             ClientSize = new Size(1260, 740);
+            Name = "FRM_D01_001";
             Text = C_GAMEN_NAME;
             ResumeLayout(false);
         }

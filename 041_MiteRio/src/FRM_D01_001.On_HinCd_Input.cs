@@ -60,7 +60,7 @@ namespace MiteRio
                     // for rental lines and the end date for C12 days. On the first line,
                     // PI_FirstRow is 0 and the default stays empty.
                     dt = PI_FirstRow - with_1.DanSuu;
-                    prevChakunouDt = SpdComm.GetCellValue_Date(ref sheet, dt + with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Dan, with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Retu);
+                    prevChakunouDt = SpdComm.GetCellValue_Date(ref sheet, dt + with_1.Fld[(int)eSpdFld.HENK_YMD].Dan, with_1.Fld[(int)eSpdFld.HENK_YMD].Retu);
                 }
 
                 denkuCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + with_1.Fld[(int)eSpdFld.DENKU_CD].Dan, with_1.Fld[(int)eSpdFld.DENKU_CD].Retu);
@@ -121,7 +121,7 @@ namespace MiteRio
                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, with_1.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu].Value = (int)hsb;
                 // 着納月・着納日
                 chakunouDt = string.Empty;
-                spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Dan, with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Retu].Value = chakunouDt;
+                spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HENK_YMD].Dan, with_1.Fld[(int)eSpdFld.HENK_YMD].Retu].Value = chakunouDt;
                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HAIT_CD].Dan, with_1.Fld[(int)eSpdFld.HAIT_CD].Retu].Value = string.Empty;
                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HAIT_NM].Dan, with_1.Fld[(int)eSpdFld.HAIT_NM].Retu].Value = string.Empty;
                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HENK_CD].Dan, with_1.Fld[(int)eSpdFld.HENK_CD].Retu].Value = string.Empty;
@@ -234,7 +234,7 @@ namespace MiteRio
                             if ((int)hsb >= 101) // レンタル
                             {
                                 chakunouDt = prevChakunouDt;
-                                spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Dan, with_1.Fld[(int)eSpdFld.CHAKUNOU_DT].Retu].Value = chakunouDt;
+                                spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HENK_YMD].Dan, with_1.Fld[(int)eSpdFld.HENK_YMD].Retu].Value = chakunouDt;
                                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HAIT_CD].Dan, with_1.Fld[(int)eSpdFld.HAIT_CD].Retu].Value = "1000";
                                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HAIT_NM].Dan, with_1.Fld[(int)eSpdFld.HAIT_NM].Retu].Value = m_HaitKbn[FK07.FK07_GetHaiHenIdx(ref m_HaitKbn, "1000", 0)].HAIHEN_NM;
                                 spd1_Main.Cells[PI_FirstRow + with_1.Fld[(int)eSpdFld.HENK_CD].Dan, with_1.Fld[(int)eSpdFld.HENK_CD].Retu].Value = "1000";

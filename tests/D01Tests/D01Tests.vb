@@ -8,7 +8,7 @@ Public Class D01Tests
     Implements IDisposable
 
     Private Const C_KAI As String = "M1"
-    Private Shared ReadOnly m_strTables() As String = {"D01_MIT_HD", "D02_MIT_BD", "C06_DENKU", "C10_SAIBAN", "C15_UNYO", "C16_OPELOG", "M29_TANTO", "M32_TOKSK", "M37_HAIHEN", "M38_TANI", "M52_HIN", "M62_HIN_SYU"}
+    Private Shared ReadOnly m_strTables() As String = {"D01_MIT_HD", "D02_MIT_BD", "C06_DENKU", "C10_SAIBAN", "C15_UNYO", "C16_OPELOG", "M29_TANTO", "M32_TOKSK", "M37_HAIHEN", "M38_TANI", "M52_HIN", "M53_SOUKO_HIN", "M62_HIN_SYU", "R31_SOUKO_HIN"}
 
 #Region "準備・後始末"
     Public Sub New()
@@ -198,7 +198,8 @@ Public Class D01Tests
         IO.Directory.CreateDirectory(strWork)
         gstrMyTmpDirNm = strWork
         Dim args() As Object = {Nothing, CInt(Scalar("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = 'M1'")), False, ""}
-        Assert.Equal(0, InvokeModule(GetType(FRM_D01_001).Assembly, "MDL_DL01_001", "PrintJikko_DL01", args))
+        RunUi(Sub() Assert.Equal(0, InvokeModule(GetType(FRM_D01_001).Assembly, "MDL_DL01_001", "PrintJikko_DL01", args)))
+        Assert.Contains(Messages, Function(m) m.Contains("見積書_" & strNo))
         Using wb As New ClosedXML.Excel.XLWorkbook(IO.Path.Combine(strWork, "見積書_" & strNo & ".xlsx"))
             Dim ws = wb.Worksheet("見積書")
             Assert.Equal(strNo, ws.Cell("B3").GetString)
@@ -230,6 +231,77 @@ Public Class D01Tests
               End Sub)
         Assert.Equal(2, intRows)
     End Sub
+
+    <Fact>
+    Public Sub 日極の行は開始日を変えると日数と金額が計算し直され保証単価で保証金額が出る()
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_RM, SIYO_KBN) VALUES ('M1', '111', 111, N'日極', 1)")
+        Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM1, HIN_RM, HIN_SYU_CD, KAZEI_URICD, KAZEI_URICD_HOSYO, TANI_NM, HURI_TNK_NUKI_HI, URI_TNK1_NUKI_HI, HOSYO_TYPE_FL, GENKA_HOU, SIYO_KBN, ZAIKO_YOUHI) VALUES " &
+             "('M1', 'R1', N'日極品', N'日極品', N'日極', '111', '11', '11', N'台', 50, 50, 1, 0, 1, 0)")
+        RunUi(Sub()
+                  Using frm As FRM_D01_001 = OpenAndInput("K1", "R1", 2)
+                      Invoke(frm, "SpdAddNewRow", 2)
+                      CType(Fld(frm, "txtStartYmd"), GrapeCity.Win.Editors.GcDateTime).Value = #12/1/2026#
+                      Invoke(frm, "OnKjnDateChanged")
+                      SetCell(frm, "HENK_YMD", "2026/12/20")
+                      Invoke(frm, "SpdInput_On_HenkYmd", 0, True)
+                      Assert.Equal(20D, CDec(Cell(frm, "NISSU")))
+                      Assert.Equal(2000D, CDec(Cell(frm, "KINGAKU")))
+                      CType(Fld(frm, "txtStartYmd"), GrapeCity.Win.Editors.GcDateTime).Value = #12/11/2026#
+                      Invoke(frm, "OnKjnDateChanged")
+                      Assert.Equal(10D, CDec(Cell(frm, "NISSU")))
+                      Assert.Equal(1000D, CDec(Cell(frm, "KINGAKU")))
+                      Assert.Equal("11", CStr(Cell(frm, "KAZEI_URICD_HOSYO")))
+                      SetCell(frm, "HOSYO_TANKA", 200D)
+                      Invoke(frm, "SpdInput_On_HosyoTanka", 0, True)
+                      Assert.Equal(4000D, CDec(Cell(frm, "HOSYO_KINGAKU")))
+                      Assert.Equal("【日数】貸出期間の日数が自動表示されます", ShowHelp(frm, "NISSU"))
+                      Assert.Equal("【返却予定日】貸出期間の返却予定日です", ShowHelp(frm, "HENK_YMD"))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub 在庫要否ありの品目は倉庫が入力でき倉庫の現在庫が出る()
+        Exec("UPDATE M52_HIN SET ZAIKO_YOUHI = 1 WHERE KAISYA_CD = 'M1' AND HIN_CD = 'H1'")
+        Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, SAIDAI_ZAI) VALUES ('M1', '01', 'H1', 5, 100)")
+        Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, SUR) VALUES ('M1', '01', 'H1', '20250101', '20250101', 25)")
+        gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari
+        Try
+            RunUi(Sub()
+                      Using frm As FRM_D01_001 = OpenAndInput("K1", "H1", 1)
+                          Dim info As SpdComm2.gtypSpdInfo = CType(Fld(frm, "m_SpdInfo"), SpdComm2.gtypSpdInfo)
+                          Invoke(frm, "SpdSetCellState_OneLine", 0)
+                          Assert.True(SpdComm.GetCellState_Editable(CType(Fld(frm, "spd1_Main"), FarPoint.Win.Spread.SheetView), info.Fld(6).Dan, info.Fld(6).Retu))
+                          SetCell(frm, "SOUKO_CD", "01")
+                          Invoke(frm, "ShowGenZaiko", 0)
+                          Assert.Equal("現在庫 01 H1：25", CType(Fld(frm, "lblGenZaiko"), Control).Text)
+                      End Using
+                  End Sub)
+        Finally
+            gunyUSE_SOUKO = FKDef.genmKyokaKbn.Nashi
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub 保存した文字の大きさで開きタイトルメニューが出る()
+        Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('M1', 'D01', '9999', 'FormFontSize', '12')")
+        RunUi(Sub()
+                  Using frm As New FRM_D01_001
+                      frm.Show()
+                      Application.DoEvents()
+                      Assert.Equal(12.0F, frm.Font.Size)
+                      Assert.True(CType(Fld(frm, "titleMenu"), MenuStrip).Visible)
+                  End Using
+              End Sub)
+    End Sub
+
+    ''' <summary>明細の項目の説明を出して返す</summary>
+    Private Shared Function ShowHelp(ByVal frm As FRM_D01_001, ByVal strFld As String) As String
+        Dim info As SpdComm2.gtypSpdInfo = CType(Fld(frm, "m_SpdInfo"), SpdComm2.gtypSpdInfo)
+        Dim intIdx As Integer = CInt([Enum].Parse(frm.GetType.GetNestedType("eSpdFld", C_FLAGS), strFld))
+        Invoke(frm, "ShowSetumei", "spd1", info.Fld(intIdx).Dan, info.Fld(intIdx).Retu)
+        Return CType(Fld(frm, "lblSetumei"), Control).Text
+    End Function
 #End Region
 
 End Class
