@@ -359,9 +359,11 @@ namespace GrapeCity.Win.Editors
             int intWidth = 0;
             foreach (SideButtonBase b in this)
             {
-                b.Host.Visible = b.Visible == ButtonVisibility.ShowAlways || b.Visible == ButtonVisibility.Focused && m_owner.ContainsFocus;
+                // Host.Visible reads false while the form is not shown yet: count what is set
+                bool bolVisible = b.Visible == ButtonVisibility.ShowAlways || b.Visible == ButtonVisibility.Focused && m_owner.ContainsFocus;
+                b.Host.Visible = bolVisible;
                 b.Host.Enabled = b.Enabled;
-                if (b.Host.Visible) intWidth += b.Host.Width;
+                if (bolVisible) intWidth += b.Host.Width;
             }
             // Mono's text box lays out its own text: keep right-aligned text left of the buttons
             object doc = typeof(TextBoxBase).GetField("document", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(m_owner);
