@@ -38,38 +38,18 @@ Public Class CLS_M01_Kazei
     ''' <summary>課税区分マスタを読む</summary>
     ''' <returns>0:正常 15:データなし -255:エラー</returns>
     Public Function GetMstLst(ByRef PO_DataList As List(Of gtypKazeiHd), ByVal PI_SiyoOnly As Boolean, ByRef PO_ErrMsg As String, ByVal PI_ZeibunJun As Boolean) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ErrMsg = ""
-        Try
-            If PO_DataList Is Nothing Then PO_DataList = New List(Of gtypKazeiHd)
-            PO_DataList.Clear()
-            Select Case BizSql_Select(m_Com01, "SELECT * FROM M01_KAZEI_HD WHERE (@p0 = 0 OR SIYO_KBN = 1) ORDER BY " & If(PI_ZeibunJun, "ZEIBUN, ", "") & "KAZEI", ds, If(PI_SiyoOnly, 1, 0))
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "課税区分マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
-                Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
-                Dim typ As gtypKazeiHd = Nothing
-                With typ
-                    .KAZEI = S("KAZEI") : .KAZEI_RM = S("KAZEI_RM") : .ZEIBUN = N("ZEIBUN") : .SIYO_KBN = N("SIYO_KBN")
-                    .KAZEI_NM = S("KAZEI_NM") : .HUKBN = N("HUKBN") : .ZEIRIT_KBN = S("ZEIRIT_KBN") : .BIKOU = S("BIKOU")
-                    .DAIJIN_ZEIKBN = S("DAIJIN_ZEIKBN") : .BUGYOI_ZEIKBN = S("BUGYOI_ZEIKBN")
-                End With
-                PO_DataList.Add(typ)
-            Next
-            Return 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return BizSql_SelectList(m_Com01, "SELECT * FROM M01_KAZEI_HD WHERE (@p0 = 0 OR SIYO_KBN = 1) ORDER BY " & If(PI_ZeibunJun, "ZEIBUN, ", "") & "KAZEI", "課税区分マスタの読み込みに失敗しました。",
+                                 Function(dr As DataRow)
+                                     Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
+                                     Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
+                                     Dim typ As gtypKazeiHd = Nothing
+                                     With typ
+                                         .KAZEI = S("KAZEI") : .KAZEI_RM = S("KAZEI_RM") : .ZEIBUN = N("ZEIBUN") : .SIYO_KBN = N("SIYO_KBN")
+                                         .KAZEI_NM = S("KAZEI_NM") : .HUKBN = N("HUKBN") : .ZEIRIT_KBN = S("ZEIRIT_KBN") : .BIKOU = S("BIKOU")
+                                         .DAIJIN_ZEIKBN = S("DAIJIN_ZEIKBN") : .BUGYOI_ZEIKBN = S("BUGYOI_ZEIKBN")
+                                     End With
+                                     Return typ
+                                 End Function, PO_DataList, PO_ErrMsg, If(PI_SiyoOnly, 1, 0))
     End Function
 
     ''' <summary>課税区分の施行日別税率を読む（施行日順）</summary>

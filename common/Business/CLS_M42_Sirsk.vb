@@ -24,36 +24,16 @@ Public Class CLS_M42_Sirsk
     ''' <summary>仕入先マスタを読む</summary>
     ''' <returns>0:正常 15:データなし -255:エラー</returns>
     Public Function GetSirsk(ByRef PO_DataList As List(Of gtypSirsk), ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ErrMsg = ""
-        Try
-            If PO_DataList Is Nothing Then PO_DataList = New List(Of gtypSirsk)
-            PO_DataList.Clear()
-            Select Case BizSql_Select(m_Com01, "SELECT * FROM M42_SIRSK WHERE KAISYA_CD = @p0 ORDER BY SIRSK_CD", ds, FK01.gstrKaiCd)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "仕入先マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
-                Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
-                Dim typ As gtypSirsk = Nothing
-                With typ
-                    .CD = S("SIRSK_CD") : .RM = S("SIRSK_RM") : .SIYO_KBN = N("SIYO_KBN")
-                End With
-                PO_DataList.Add(typ)
-            Next
-            Return 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return BizSql_SelectList(m_Com01, "SELECT * FROM M42_SIRSK WHERE KAISYA_CD = @p0 ORDER BY SIRSK_CD", "仕入先マスタの読み込みに失敗しました。",
+                                 Function(dr As DataRow)
+                                     Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
+                                     Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
+                                     Dim typ As gtypSirsk = Nothing
+                                     With typ
+                                         .CD = S("SIRSK_CD") : .RM = S("SIRSK_RM") : .SIYO_KBN = N("SIYO_KBN")
+                                     End With
+                                     Return typ
+                                 End Function, PO_DataList, PO_ErrMsg, FK01.gstrKaiCd)
     End Function
 
 End Class

@@ -24,36 +24,16 @@ Public Class CLS_M50_Souko
     ''' <summary>倉庫マスタを読む</summary>
     ''' <returns>0:正常 15:データなし -255:エラー</returns>
     Public Function GetSouko(ByRef PO_DataList As List(Of gtypSouko), ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ErrMsg = ""
-        Try
-            If PO_DataList Is Nothing Then PO_DataList = New List(Of gtypSouko)
-            PO_DataList.Clear()
-            Select Case BizSql_Select(m_Com01, "SELECT * FROM M50_SOUKO WHERE KAISYA_CD = @p0 ORDER BY SOUKO_CD", ds, FK01.gstrKaiCd)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
-                Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
-                Dim typ As gtypSouko = Nothing
-                With typ
-                    .CD = S("SOUKO_CD") : .RM = S("SOUKO_RM") : .SIYO_KBN = N("SIYO_KBN")
-                End With
-                PO_DataList.Add(typ)
-            Next
-            Return 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return BizSql_SelectList(m_Com01, "SELECT * FROM M50_SOUKO WHERE KAISYA_CD = @p0 ORDER BY SOUKO_CD", "倉庫マスタの読み込みに失敗しました。",
+                                 Function(dr As DataRow)
+                                     Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
+                                     Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
+                                     Dim typ As gtypSouko = Nothing
+                                     With typ
+                                         .CD = S("SOUKO_CD") : .RM = S("SOUKO_RM") : .SIYO_KBN = N("SIYO_KBN")
+                                     End With
+                                     Return typ
+                                 End Function, PO_DataList, PO_ErrMsg, FK01.gstrKaiCd)
     End Function
 
 End Class

@@ -21,36 +21,16 @@ Public Class CLS_M51_HinBnr
     ''' <summary>商品分類マスタを読む</summary>
     ''' <returns>0:正常 15:データなし -255:エラー</returns>
     Public Function GetHinBnr(ByVal PI_Kbn As String, ByRef PO_DataList As List(Of gtypBnr), ByVal PI_BnrCd1 As String, ByVal PI_BnrCd2 As String, ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ErrMsg = ""
-        Try
-            If PO_DataList Is Nothing Then PO_DataList = New List(Of gtypBnr)
-            PO_DataList.Clear()
-            Select Case BizSql_Select(m_Com01, "SELECT * FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = @p1 AND HIN_BNR_CD1 = @p2 AND HIN_BNR_CD2 = @p3 ORDER BY HIN_BNR_CD", ds, FK01.gstrKaiCd, PI_Kbn, If(PI_BnrCd1, "").Trim, If(PI_BnrCd2, "").Trim)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "商品分類マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
-                Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
-                Dim typ As gtypBnr = Nothing
-                With typ
-                    .CD = S("HIN_BNR_CD") : .NM = S("HIN_BNR_NM")
-                End With
-                PO_DataList.Add(typ)
-            Next
-            Return 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return BizSql_SelectList(m_Com01, "SELECT * FROM M51_HIN_BNR WHERE KAISYA_CD = @p0 AND HIN_BNR_KBN = @p1 AND HIN_BNR_CD1 = @p2 AND HIN_BNR_CD2 = @p3 ORDER BY HIN_BNR_CD", "商品分類マスタの読み込みに失敗しました。",
+                                 Function(dr As DataRow)
+                                     Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
+                                     Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
+                                     Dim typ As gtypBnr = Nothing
+                                     With typ
+                                         .CD = S("HIN_BNR_CD") : .NM = S("HIN_BNR_NM")
+                                     End With
+                                     Return typ
+                                 End Function, PO_DataList, PO_ErrMsg, FK01.gstrKaiCd, PI_Kbn, If(PI_BnrCd1, "").Trim, If(PI_BnrCd2, "").Trim)
     End Function
 
 End Class

@@ -13,6 +13,40 @@ Friend Module MDL_BizSql
     End Function
 
     ''' <summary>
+    ''' 選択系SQLの結果を１行ずつ PI_ToRec で構造体にして PO_DataList に入れる（読めない時は PI_ErrMsg）
+    ''' </summary>
+    ''' <returns>0:正常 15:データなし -255:エラー</returns>
+    Friend Function BizSql_SelectList(Of T)(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByVal PI_ErrMsg As String _
+                                         , ByVal PI_ToRec As Func(Of DataRow, T), ByRef PO_DataList As List(Of T), ByRef PO_ErrMsg As String _
+                                         , ByVal ParamArray PI_Prm() As Object) As Integer
+        Dim ds As DataSet = Nothing
+        PO_ErrMsg = ""
+        Try
+            If PO_DataList Is Nothing Then PO_DataList = New List(Of T)
+            PO_DataList.Clear()
+            Select Case BizSql_Select(PI_Com01, PI_Sql, ds, PI_Prm)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    Return 15
+                Case Else
+                    PO_ErrMsg = PI_ErrMsg
+                    Return -255
+            End Select
+            For Each dr As DataRow In ds.Tables(0).Rows
+                PO_DataList.Add(PI_ToRec(dr))
+            Next
+            Return 0
+        Catch ex As Exception
+            '呼出し元（読込メソッド）の名前を出す
+            Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
     ''' 更新系SQLを実行する（PO_Cnt に処理件数）
     ''' </summary>
     Friend Function BizSql_Run(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByRef PO_Cnt As Integer _

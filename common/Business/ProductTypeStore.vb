@@ -24,36 +24,16 @@ Public Class ProductTypeStore
     ''' <summary>商品種別マスタを読む</summary>
     ''' <returns>0:正常 15:データなし -255:エラー</returns>
     Public Function GetHinSyu(ByRef PO_DataList As List(Of ProductTypeRecord), ByRef PO_ErrMsg As String, ByVal PI_SiyoOnly As Boolean) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ErrMsg = ""
-        Try
-            If PO_DataList Is Nothing Then PO_DataList = New List(Of ProductTypeRecord)
-            PO_DataList.Clear()
-            Select Case BizSql_Select(m_Com01, "SELECT * FROM M62_HIN_SYU WHERE KAISYA_CD = @p0 AND (@p1 = 0 OR SIYO_KBN = 1) ORDER BY HIN_SYU_CD", ds, FK01.gstrKaiCd, If(PI_SiyoOnly, 1, 0))
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "商品種別マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
-                Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
-                Dim typ As ProductTypeRecord = Nothing
-                With typ
-                    .CD = S("HIN_SYU_CD") : .RM = S("HIN_SYU_RM") : .SIYO_KBN = N("SIYO_KBN")
-                End With
-                PO_DataList.Add(typ)
-            Next
-            Return 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return BizSql_SelectList(m_Com01, "SELECT * FROM M62_HIN_SYU WHERE KAISYA_CD = @p0 AND (@p1 = 0 OR SIYO_KBN = 1) ORDER BY HIN_SYU_CD", "商品種別マスタの読み込みに失敗しました。",
+                                 Function(dr As DataRow)
+                                     Dim S = Function(c As String) If(IsDBNull(dr(c)), "", CStr(dr(c)).Trim)
+                                     Dim N = Function(c As String) If(IsDBNull(dr(c)), 0, CInt(dr(c)))
+                                     Dim typ As ProductTypeRecord = Nothing
+                                     With typ
+                                         .CD = S("HIN_SYU_CD") : .RM = S("HIN_SYU_RM") : .SIYO_KBN = N("SIYO_KBN")
+                                     End With
+                                     Return typ
+                                 End Function, PO_DataList, PO_ErrMsg, FK01.gstrKaiCd, If(PI_SiyoOnly, 1, 0))
     End Function
 
 End Class
