@@ -407,7 +407,7 @@ Public Module FKDef
         GetSykaData = 9     '検索条件：出荷データ指定
     End Enum
     Public Enum enmSimeType As Integer
-        Tumitate = 1        '都度
+        Tumitate = 2        '都度
     End Enum
 
     ''' <summary>現掛区分</summary>

@@ -33,7 +33,7 @@ Public Class LU53Tests
 
     ''' <summary>
     ''' 得意先 K1 A商事 (本社 J1・山田 T1)、K2 B建設 (大阪 J2・鈴木 T2)、K3 C工業 (本社 J1・鈴木 T2)。品種 H0～H6 は内訳 0～6、H9 は 9。
-    ''' 2025年11月の計上済み売上：1 (K1 20日締)、2・8 (K2 20日締、8 は仕入先付き)、3 (K3 25日締)、4・5 (K1 都度)。
+    ''' 2025年11月の計上済み売上：1 (K1 20日締)、2・8 (K2 20日締、8 は仕入先付き)、3 (K3 25日締)、4・5 (K1 都度 = 売上入力の書く締集計区分 2)。
     ''' 6 は未計上、7 は12月締。
     ''' </summary>
     Private Shared Sub Seed()
@@ -45,7 +45,7 @@ Public Class LU53Tests
              "('U3', 'H3', 3), ('U3', 'H4', 4), ('U3', 'H5', 5), ('U3', 'H6', 6), ('U3', 'H9', 9)")
         Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, TOKSK_CD, SIME_TYPE, SIME_YMD, KEIJO_FL) VALUES " &
              "('U3', 1, 'K1', 0, '20251120', 1), ('U3', 2, 'K2', 0, '20251120', 1), ('U3', 3, 'K3', 0, '20251125', 1), " &
-             "('U3', 4, 'K1', 1, '20251105', 1), ('U3', 5, 'K1', 1, '20251112', 1), ('U3', 6, 'K2', 0, '20251120', 0), " &
+             "('U3', 4, 'K1', 2, '20251105', 1), ('U3', 5, 'K1', 2, '20251112', 1), ('U3', 6, 'K2', 0, '20251120', 0), " &
              "('U3', 7, 'K1', 0, '20251220', 1), ('U3', 8, 'K2', 0, '20251120', 1)")
         Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, HIN_SYU_CD, SIRSK_CD, ZEIOFF, IKKATUZEI) VALUES " &
              "('U3', 1, 1, 0, 'H0', '', 1000, 150), ('U3', 1, 2, 0, 'H1', '', 200, 0), ('U3', 1, 3, 0, 'H3', '', 300, 0), " &
@@ -190,7 +190,7 @@ Public Class LU53Tests
     Public Sub GetData_PerTransactionSlips_SumIntoOneRowAfterClosingDates()
         Dim dr As DataRow = RowOf(AllData(0), "A商事(都度)")
         Assert.Equal("20251199", dr("SIME_YMD"))
-        Assert.Equal(1, CInt(dr("SIME_TYPE")))
+        Assert.Equal(CInt(FKDef.genmSimeType.Tudo), CInt(dr("SIME_TYPE")))
         Assert.Equal("Rental=150", Kin(dr))
     End Sub
 
