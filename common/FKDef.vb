@@ -564,7 +564,7 @@ Public Module FKDef
 
     ''' <summary>合算区分</summary>
     Public Enum genmGoysyuRec As Integer
-        Basyo = 1
+        Basyo = 0
     End Enum
 
     ''' <summary>取込区分</summary>

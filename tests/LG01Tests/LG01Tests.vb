@@ -47,6 +47,7 @@ Public Class LG01Tests
     ''' <summary>
     ''' 商品 HIN1 : 在庫 S1 10・S2 6 (レンタル)。受注 1001 (S1) 3個 2日後～5日後 未出荷、受注 1002 (S2) 5個 3日前～3日後 出荷済、
     ''' 売上 5001 (S1・販売) 2個 1日後、修理 (S1) 1個 1日後～3日後、入庫 (S1) 2個 5日後、発注 7001 (S1) 4個 10日後
+    ''' 受注・売上の明細は通常行 (行種別 0)。
     ''' </summary>
     Private Shared Sub Seed()
         Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_SYU_CD, ZAIKO_YOUHI, SIYO_KBN) VALUES ('L1', 'HIN1', N'発電機 5kVA', N'発電機', 'R1', 1, 1)")
@@ -56,10 +57,10 @@ Public Class LG01Tests
         Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_RM) VALUES ('L1', 'V1', N'C機材')")
         Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD, HAIT_TIME) VALUES ('L1', 101, '1001', 'K1', '" & D(2) & "', '09:00'), ('L1', 102, '1002', 'K2', '" & D(-3) & "', '10:00')")
         Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR, HENK_YMD, SYUKKA_FL) VALUES " &
-             "('L1', 101, 1, 1, '410', 'HIN1', 'R1', 'S1', 3, '" & D(5) & "', 0), ('L1', 102, 1, 1, '410', 'HIN1', 'R1', 'S2', 5, '" & D(3) & "', 1)")
+             "('L1', 101, 1, 0, '410', 'HIN1', 'R1', 'S1', 3, '" & D(5) & "', 0), ('L1', 102, 1, 0, '410', 'HIN1', 'R1', 'S2', 5, '" & D(3) & "', 1)")
         Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, URI_SUR) VALUES ('L1', 201, 102, 1, '1002', 'K2', 'HIN1', 'R1', 'S2', 5)")
         Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, TOKSK_CD, HAIT_YMD, HAIT_TIME, JYU_NO) VALUES ('L1', 301, 5001, 'K1', '" & D(1) & "', '', '')")
-        Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR) VALUES ('L1', 301, 1, 1, '510', 'HIN1', 'U1', 'S1', 2)")
+        Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SUR) VALUES ('L1', 301, 1, 0, '510', 'HIN1', 'U1', 'S1', 2)")
         Exec("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, SIRSK_CD, HTU_STATE) VALUES ('L1', 401, '7001', 'V1', 0)")
         Exec("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, LINE_NO, HMEI_SEQ, DENKU_CD, HIN_CD, HIN_SYU_CD, SOUKO_CD, NOUKI_YMD, SUR, NYUUKA_FL) VALUES ('L1', 401, 1, 1, '010', 'HIN1', 'U1', 'S1', '" & D(10) & "', 4, 0)")
         Exec("INSERT INTO D61_SYURI (KAISYA_CD, DATA_NO, SYURI_STATE, START_YMD, END_YMD, HIN_CD, SOUKO_CD, SUR) VALUES ('L1', 501, 1, '" & D(1) & "', '" & D(3) & "', 'HIN1', 'S1', 1)")
