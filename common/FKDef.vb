@@ -650,7 +650,7 @@ Public Module FKDef
 
     ''' <summary>配達・返却区分コード：配送</summary>
     Public Enum enmHaiKB As Integer
-        Haiso = 1
+        Haiso = 2000
     End Enum
 
     ''' <summary>品種内訳（入出庫対象）</summary>

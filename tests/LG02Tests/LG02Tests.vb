@@ -60,6 +60,7 @@ Public Class LG02Tests
     ''' <summary>
     ''' 受注 9001 (A現場) : 明細1 運送会社(2000)・担当 T02・倉庫 S1、明細2 配送(1)・担当 T01・倉庫 S2 で翌々日に返却(引取は運送会社)
     ''' 受注 9002 (B工事) : 明細1 引取(0)・担当なし・倉庫 S1　　受注 9003 : 期間外
+    ''' 配送、引取のみ (配達・返却区分 2000) は 9001 明細1 の出庫と明細2 の入庫。
     ''' </summary>
     Private Shared Sub Seed()
         Exec("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, SIYO_KBN) VALUES ('L2', 'T01', N'山田太郎', N'山田', 1), ('L2', 'T02', N'鈴木次郎', N'鈴木', 1)")
@@ -178,7 +179,7 @@ Public Class LG02Tests
         Assert.Equal("出:9001-2,入:9001-2", GetRows(Jk("unsoTanCd", "T01")))
         Assert.Equal("出:9002-1", GetRows(Jk("GenbaNm_Like", "工事")))
         Assert.Equal("出:9001-2,入:9001-2", GetRows(Jk("SoukoCd", "S2")))
-        Assert.Equal("出:9001-2", GetRows(Jk("chkGetHaisoOnly", True)))
+        Assert.Equal("出:9001-1,入:9001-2", GetRows(Jk("chkGetHaisoOnly", True)))
         Assert.Equal("入:9001-2", GetRows(Jk("chkGetOut", False)))
         Assert.Equal("出:9001-1,出:9001-2,出:9002-1", GetRows(Jk("chkGetIn", False)))
     End Sub
@@ -404,6 +405,26 @@ Public Class LG02Tests
         Assert.Contains("投光器", lstIn)
         Assert.Contains("16:00", lstIn)
         Assert.DoesNotContain("発電機", lstIn)
+    End Sub
+
+    <Fact>
+    Public Sub F10_DeliveryOnly_WritesTheRowsTheSearchShows()
+        OnDialog = Sub(frm) Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
+        RunUi(Sub()
+                  Using frm As FRM_LG02_001 = NewList()
+                      DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = True
+                      DirectCast(Fld(frm, "chkGetUnsoOnly"), CheckBox).Checked = True
+                      DirectCast(Fld(frm, "chkPrintHaisoOnly"), CheckBox).Checked = True
+                      Search(frm)
+                      Assert.Equal(4, Sheet(frm).RowCount)
+                      Invoke(frm, "SubF10Syori")
+                  End Using
+              End Sub)
+        Assert.DoesNotContain(Messages, Function(m) m.Contains("出力するデータはありません"))
+        Dim lstOut As List(Of String) = BookValues(Path.Combine(m_strWork, "配送リスト.xlsx"))
+        Assert.Contains("発電機", lstOut)
+        Assert.DoesNotContain("投光器", lstOut)
+        Assert.Contains("投光器", BookValues(Path.Combine(m_strWork, "引取リスト.xlsx")))
     End Sub
 
     <Fact>
