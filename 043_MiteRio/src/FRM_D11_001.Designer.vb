@@ -254,9 +254,17 @@ Partial Public Class FRM_D11_001
         '
         Me.btnF11.Text = "明細拡大"
         '
+        'btnF7
+        '
+        Me.btnF7.Text = "新規"
+        '
         'btnF8
         '
         Me.btnF8.Text = "修正"
+        '
+        'btnF9
+        '
+        Me.btnF9.Text = "削除"
         '
         'btnF10
         '

@@ -309,6 +309,17 @@ Partial Public Class D11Tests
         '伝票毎外税の消費税行
         Assert.Equal(300D, typHd.Bd.First(Function(b) b.HIN_CD = "ZEI").IKKATUZEI)
     End Sub
+
+    <Fact>
+    Public Sub FunctionKeys_F7AndF9_ShowNewAndDelete()
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    Assert.Equal("新規", Ctl(frm, "btnF7").Text)
+                    Assert.Equal("削除", Ctl(frm, "btnF9").Text)
+                End Using
+            End Sub)
+    End Sub
 #End Region
 
 #Region "修正・削除"
