@@ -552,6 +552,12 @@ Partial Public Class FRM_D11_001
                 .GENBA_CD = Me.txtGenbaCd.Text
                 .GENBA_NM1 = Me.txtGenbaNm1.Text
                 .GENBA_NM2 = Me.txtGenbaNm2.Text
+                '住所・郵便番号は、現場があれば現場の、なければ得意先のもの
+                If m_GenbaRec.GENBA_CD <> "" Then
+                    .POST_NO = m_GenbaRec.POST_NO : .ADR1 = m_GenbaRec.ADR1 : .ADR2 = m_GenbaRec.ADR2
+                Else
+                    .POST_NO = m_Toksk.POST_NO : .ADR1 = m_Toksk.ADR1 : .ADR2 = m_Toksk.ADR2
+                End If
                 .GOTANTOU = Me.txtGotantou.Text
                 .GENKAKE_FL = m_Target.GENKAKE_FL
                 ' The combo item's Tag must hold a genmSimeType value. A missing selection throws,

@@ -55,6 +55,9 @@ Partial Public Class CLS_D11_Uri
         Dim GENBA_CD As String                  '現場コード
         Dim GENBA_NM1 As String                 '現場名１
         Dim GENBA_NM2 As String                 '現場名２
+        Dim POST_NO As String                   '郵便番号
+        Dim ADR1 As String                      '住所１
+        Dim ADR2 As String                      '住所２
         Dim TELNO As String                     '電話番号
         Dim GOTANTOU As String                  '御担当
         Dim TOKSK_TNO As String                 '得意先担当
@@ -112,7 +115,7 @@ Partial Public Class CLS_D11_Uri
             DEN_YMD = "" : SETL_YMD = "" : START_YMD = "" : HAIT_YMD = "" : HAIT_TIME = "" : HENK_YMD = ""
             JDATA_NO = 0 : JYU_NO = "" : JMEI_SEQ = 0 : SYUKKA_DATA_NO = 0 : HENK_DATA_NO = 0
             TOKSK_CD = "" : TOKSK_NM1 = "" : TOKSK_NM2 = "" : SEQSK_CD = ""
-            GENBA_CD = "" : GENBA_NM1 = "" : GENBA_NM2 = "" : TELNO = "" : GOTANTOU = "" : TOKSK_TNO = ""
+            GENBA_CD = "" : GENBA_NM1 = "" : GENBA_NM2 = "" : POST_NO = "" : ADR1 = "" : ADR2 = "" : TELNO = "" : GOTANTOU = "" : TOKSK_TNO = ""
             GENKAKE_FL = FKDef.genmGenKakeFl.Kake : SIME_TYPE = FKDef.genmSimeType.Sime
             SIME_YMD = "" : SIME_YMD_INIT = "" : MON_SIMYMD = "" : KESSAN_SETL_YMD = ""
             TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto

@@ -27,6 +27,9 @@ Public Class CLS_M32_Toksk
         Dim SEQSK_RM As String              '請求先略称
         Dim GOTANTOU As String              '御担当
         Dim TELNO As String                 '電話番号
+        Dim POST_NO As String               '郵便番号
+        Dim ADR1 As String                  '住所１
+        Dim ADR2 As String                  '住所２
         Dim HOSYO_SEIQ_FL As FKDef.genmHosyoSeiqFl   '補償料請求
         Dim EIG_TNT_CD As String            '営業担当
         Dim JIGYOU_CD As String             '事業所
@@ -67,7 +70,7 @@ Public Class CLS_M32_Toksk
         ''' <param name="PI_KeepCd">Trueの時は得意先コードを残す</param>
         Sub Initialize(Optional ByVal PI_KeepCd As Boolean = False)
             If Not PI_KeepCd OrElse CD Is Nothing Then CD = ""
-            NM1 = "" : NM2 = "" : RM = "" : SEQSK_CD = "" : SEQSK_RM = "" : GOTANTOU = "" : TELNO = "" : EIG_TNT_CD = "" : JIGYOU_CD = ""
+            NM1 = "" : NM2 = "" : RM = "" : SEQSK_CD = "" : SEQSK_RM = "" : GOTANTOU = "" : TELNO = "" : POST_NO = "" : ADR1 = "" : ADR2 = "" : EIG_TNT_CD = "" : JIGYOU_CD = ""
             GENKAKE_FL = FKDef.genmGenKakeFl.Kake : SIME_TYPE = FKDef.genmSimeType.Sime : SIME_YMD1 = 0
             HONKET_MD = "" : CHUKET_MD = ""
             TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto : TAX_HSU_FL = FKDef.genmTaxHsuFl.Down : KNG_HSU_FL = FKDef.genmKngHsuFl.Down
@@ -188,7 +191,8 @@ Public Class CLS_M32_Toksk
         With typ
             .CD = S("TOKSK_CD") : .NM1 = S("TOKSK_NM1") : .NM2 = S("TOKSK_NM2") : .RM = S("TOKSK_RM")
             .SEQSK_CD = S("SEQSK_CD") : .SEQSK_RM = S("SEQSK_RM") : .GOTANTOU = S("GOTANTOU")
-            .TELNO = S("TELNO") : .HOSYO_SEIQ_FL = CType(CInt(N("HOSYO_SEIQ_FL")), FKDef.genmHosyoSeiqFl)
+            .TELNO = S("TELNO") : .POST_NO = S("POST_NO") : .ADR1 = S("ADR1") : .ADR2 = S("ADR2")
+            .HOSYO_SEIQ_FL = CType(CInt(N("HOSYO_SEIQ_FL")), FKDef.genmHosyoSeiqFl)
             .EIG_TNT_CD = S("EIG_TNT_CD") : .JIGYOU_CD = S("JIGYOU_CD")
             .GENKAKE_FL = CType(CInt(N("GENKAKE_FL")), FKDef.genmGenKakeFl)
             .SIME_TYPE = CType(CInt(N("SIME_TYPE")), FKDef.genmSimeType)

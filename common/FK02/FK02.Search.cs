@@ -70,7 +70,7 @@ namespace MiteRio
         /// <summary>現場マスタ参照結果</summary>
         public struct gtypGenba_Rec
         {
-            public string GENBA_CD, GENBA_NM1, GENBA_NM2, GOTANTOU, TELNO;
+            public string GENBA_CD, GENBA_NM1, GENBA_NM2, GOTANTOU, TELNO, POST_NO, ADR1, ADR2;
             public int SIYO_KBN;
 
             public void Initialize() { this = new gtypGenba_Rec(); FK02_InitStr(ref this); SIYO_KBN = 1; }

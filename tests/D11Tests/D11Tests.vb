@@ -52,7 +52,7 @@ Partial Public Class D11Tests
 
     Private Shared Sub Clean()
         For Each strTbl As String In {"D11_URI_HD", "D12_URI_BD", "R31_SOUKO_HIN", "C06_DENKU", "C10_SAIBAN", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG",
-                                      "M29_TANTO", "M32_TOKSK", "M37_HAIHEN", "M38_TANI", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU"}
+                                      "M29_TANTO", "M32_TOKSK", "M33_GENBA", "M37_HAIHEN", "M38_TANI", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU"}
             gcnnMain.RunSql("DELETE FROM " & strTbl & " WHERE KAISYA_CD = '" & C_KAI & "'")
         Next
     End Sub
@@ -319,6 +319,27 @@ Partial Public Class D11Tests
                     Assert.Equal("削除", Ctl(frm, "btnF9").Text)
                 End Using
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewSlip_HeaderCarriesCustomerAddress_OrTheSitesWhenASiteIsGiven()
+        Exec("UPDATE M32_TOKSK SET POST_NO = '105-0001', ADR1 = N'東京都港区1-1', ADR2 = N'Aビル' WHERE KAISYA_CD = 'D1' AND TOKSK_CD = 'K1'")
+        Exec("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, ADR1, ADR2, SIYO_KBN) VALUES ('D1', 'K1', '000001', N'A現場', N'横浜市1-2', N'', 1)")
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    AddSlip(frm, "K1", 1D)
+                    InputToksk(frm, "K1")
+                    Dim txt As Control = Ctl(frm, "txtGenbaCd")
+                    txt.Text = "000001"
+                    txt.GetType.GetProperty("Modified").SetValue(txt, True)
+                    Key(frm, "txtGenbaCd", Keys.Enter)
+                    InputCell(frm, 0, "HIN_CD", "H1")
+                    Fkey(frm, 5)
+                End Using
+            End Sub)
+        Assert.Equal("105-0001|東京都港区1-1|Aビル", Scalar("SELECT POST_NO + '|' + ADR1 + '|' + ADR2 FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
+        Assert.Equal("A現場|横浜市1-2", Scalar("SELECT GENBA_NM1 + '|' + ADR1 FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 2"))
     End Sub
 #End Region
 

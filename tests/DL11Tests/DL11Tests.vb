@@ -40,7 +40,7 @@ Public Class DL11Tests
 
     Private Shared Sub Clean()
         CleanKaisya(C_KAI, "D11_URI_HD", "D12_URI_BD", "D06_JYU_HD", "D08_JYU_SYUKKA", "M02_KAISYA", "M20_JIGYOUSYO", "M24_KOZA", "M29_TANTO",
-                    "M32_TOKSK", "M52_HIN", "M62_HIN_SYU", "M09_TOKSK_HIN_INSATU", "C15_UNYO", "C14_ACTIVE_PG", "C16_OPELOG")
+                    "M32_TOKSK", "M52_HIN", "M62_HIN_SYU", "M09_TOKSK_HIN_INSATU", "C10_SAIBAN", "C15_UNYO", "C14_ACTIVE_PG", "C16_OPELOG")
         Exec("DELETE FROM M01_KAZEI_HD WHERE KAZEI = 'N6'")
     End Sub
 
@@ -463,6 +463,32 @@ Public Class DL11Tests
         Assert.Equal({"納品書"}, Book("納品書.xlsx").Keys.ToArray)
         Assert.Equal("1,0,1", DenFl())
         Assert.Equal(3, Messages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub QuickPrint_ASlipWrittenBySalesEntry_PrintsItsAddressLinesAndTotal()
+        Exec("INSERT INTO C10_SAIBAN (KAISYA_CD, DEN_BUNRUI, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('NH', '5', 1, 200, 200, 1, 999999999)")
+        Dim hd As New CLS_D11_Uri.gtypUriHd
+        hd.Initialize()
+        hd.DEN_YMD = "20260201" : hd.HAIT_YMD = "20260201" : hd.TOKSK_CD = "K1" : hd.TOKSK_NM1 = "A商事" : hd.JIGYOU_CD = "J1" : hd.TAN_CD = "T1"
+        hd.POST_NO = "105-0001" : hd.ADR1 = "東京都港区1-1" : hd.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
+        For Each strLine As String In {"H1|発電機|2|5000", "H2|投光器|1|1000"}
+            Dim v() As String = strLine.Split("|"c)
+            Dim bd As New CLS_D11_Uri.gtypUriBd
+            bd.Initialize()
+            bd.LINE_NO = hd.Bd.Count + 1 : bd.DENKU_CD = "510" : bd.HIN_CD = v(0) : bd.HIN_NM1 = v(1) : bd.HIN_SYU_CD = "S1" : bd.KAZEI_CD = "N6" : bd.ZEIRIT = 10
+            bd.SUR = CDec(v(2)) : bd.TANKA = CDec(v(3)) : bd.KIN = bd.SUR * bd.TANKA : bd.ZEIOFF = bd.KIN : bd.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
+            hd.Bd.Add(bd)
+        Next
+        Dim strErr As String = ""
+        Assert.True(New CLS_D11_Uri(gcnnMain).InsertOneDenpyo(hd, "2026/02/01 10:00:00", True, strErr, "", False, False, 0D, False) = 0, strErr)
+        QuickPrint("売上即伝", CStr(hd.DATA_NO))
+        Dim sh As Dictionary(Of String, String) = Book("納品書.xlsx")("納品書")
+        For Each kv In {"I1=000000201", "B8=東京都港区1-1", "B15=発電機", "H15=10000", "B17=投光器", "H17=1000", "H13=11,000"}
+            Dim strKv() As String = kv.Split("="c)
+            Assert.True(sh.ContainsKey(strKv(0)) AndAlso sh(strKv(0)) = strKv(1), kv & " <> " & If(sh.ContainsKey(strKv(0)), sh(strKv(0)), "(空)"))
+        Next
+        Assert.Equal("1", Scalar("SELECT DEN_FL FROM D11_URI_HD WHERE KAISYA_CD = 'NH' AND DATA_NO = " & hd.DATA_NO))
     End Sub
 #End Region
 
