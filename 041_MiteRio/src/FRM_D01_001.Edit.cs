@@ -330,7 +330,7 @@ namespace MiteRio
                 var bd = new CLS_D01_Mit.gtypMitBd
                 {
                     LINE_NO = r / m_SpdInfo.DanSuu + 1, DENKU_CD = GetStr(r, eSpdFld.DENKU_CD), SOUKO_CD = GetStr(r, eSpdFld.SOUKO_CD), HIN_CD = GetStr(r, eSpdFld.HIN_CD).Trim(),
-                    HIN_NM = GetStr(r, eSpdFld.HIN_NM), KIKAKU = GetStr(r, eSpdFld.KIKAKU), HIN_SYU_BNR = (FKDef.genmHinSyuBnr)(int)GetDec(r, eSpdFld.HIN_SYU_BNR),
+                    HIN_NM = GetStr(r, eSpdFld.HIN_NM), KIKAKU = GetStr(r, eSpdFld.KIKAKU), HIN_SYU_CD = GetStr(r, eSpdFld.HIN_SYU_CD), HIN_SYU_BNR = (FKDef.genmHinSyuBnr)(int)GetDec(r, eSpdFld.HIN_SYU_BNR),
                     TANI_NM = GetStr(r, eSpdFld.TANI_NM), KAZEI_CD = GetStr(r, eSpdFld.KAZEI_URICD), KAZEI_RM = GetStr(r, eSpdFld.KAZEI_URINM), ZEIRIT = (int)GetDec(r, eSpdFld.KAZEI_URIRITU),
                     SUR = GetDec(r, eSpdFld.SURYOU), TANKA = GetDec(r, eSpdFld.TANKA), TANKA_HIWARI = GetDec(r, eSpdFld.HI_TANKA), KIN = GetDec(r, eSpdFld.KINGAKU),
                     GENTANKA = GetDec(r, eSpdFld.GEN_TANKA), GENKA = GetDec(r, eSpdFld.GEN_KINGAKU),
@@ -364,7 +364,7 @@ namespace MiteRio
                 var bd = m_MitNew.Bd[i];
                 int r = i * m_SpdInfo.DanSuu;
                 SetVal(r, eSpdFld.DENKU_CD, bd.DENKU_CD); SetVal(r, eSpdFld.SOUKO_CD, bd.SOUKO_CD); SetVal(r, eSpdFld.HIN_CD, bd.HIN_CD);
-                SetVal(r, eSpdFld.HIN_NM, bd.HIN_NM); SetVal(r, eSpdFld.KIKAKU, bd.KIKAKU); SetVal(r, eSpdFld.HIN_SYU_BNR, (int)bd.HIN_SYU_BNR);
+                SetVal(r, eSpdFld.HIN_NM, bd.HIN_NM); SetVal(r, eSpdFld.KIKAKU, bd.KIKAKU); SetVal(r, eSpdFld.HIN_SYU_CD, bd.HIN_SYU_CD); SetVal(r, eSpdFld.HIN_SYU_BNR, (int)bd.HIN_SYU_BNR);
                 SetVal(r, eSpdFld.TANI_NM, bd.TANI_NM); SetVal(r, eSpdFld.KAZEI_URICD, bd.KAZEI_CD); SetVal(r, eSpdFld.KAZEI_URINM, bd.KAZEI_RM);
                 SetVal(r, eSpdFld.KAZEI_URIRITU, bd.ZEIRIT); SetVal(r, eSpdFld.SURYOU, bd.SUR); SetVal(r, eSpdFld.TANKA, bd.TANKA); SetVal(r, eSpdFld.HI_TANKA, bd.TANKA_HIWARI);
                 SetVal(r, eSpdFld.KINGAKU, bd.KIN); SetVal(r, eSpdFld.KIN_NUKI, bd.ZEIOFF); SetVal(r, eSpdFld.ZEI_GAKU, bd.ZEI); SetVal(r, eSpdFld.GEN_TANKA, bd.GENTANKA);

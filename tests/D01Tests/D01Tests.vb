@@ -136,6 +136,20 @@ Public Class D01Tests
     End Function
 
     <Fact>
+    Public Sub 明細の品種が登録され修正で開くと出る()
+        Dim strNo As String = SaveOne()
+        Assert.Equal("001", Scalar("SELECT HIN_SYU_CD FROM D02_MIT_BD WHERE KAISYA_CD = 'M1'"))
+        RunUi(Sub()
+                  Using frm As New FRM_D01_001
+                      frm.Show()
+                      Invoke(frm, "SubModeEdit_1", FRM_D01_001.MyMode.Edit_1)
+                      Assert.Equal(0, Invoke(frm, "LoadMit", strNo))
+                      Assert.Equal("001", CStr(Cell(frm, "HIN_SYU_CD")))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub 修正で変えた数量が読み戻せ削除で見積が消える()
         Dim strNo As String = SaveOne()
         RunUi(Sub()
