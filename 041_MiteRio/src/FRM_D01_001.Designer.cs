@@ -449,6 +449,7 @@ namespace MiteRio
 				}
 				
 				m_Target.Initialize();
+				m_MitNew.Initialize();
 				txtMitNo.Text = denpNo;
 				txtMitNo.Modified = false;
 				lblJyuRelayFl.Visible = false;

@@ -150,6 +150,24 @@ Public Class D01Tests
     End Sub
 
     <Fact>
+    Public Sub 登録の後に同じ得意先を入れるとヘッダーが埋まり登録される()
+        RunUi(Sub()
+                  Using frm As FRM_D01_001 = OpenAndInput("K1", "H1", 3)
+                      Invoke(frm, "SubF5Syori")
+                      CType(Fld(frm, "txtTokskCd"), Control).Text = "K1"
+                      Invoke(frm, "OnTokskCdChanged")
+                      Assert.Equal("A商事", CType(Fld(frm, "txtTokskNm1"), Control).Text)
+                      SetCell(frm, "HIN_CD", "H1")
+                      Dim cond As FK02.gtypFK02_SearchCondHin = Nothing
+                      FK02.FK02_Search_Hin("H1", False, cond)
+                      Invoke(frm, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True, True)
+                      Invoke(frm, "SubF5Syori")
+                  End Using
+              End Sub)
+        Assert.Equal("2", Scalar("SELECT COUNT(*) FROM D01_MIT_HD WHERE KAISYA_CD = 'M1' AND TOKSK_NM1 = N'A商事' AND TELNO = '03-1111-2222'"))
+    End Sub
+
+    <Fact>
     Public Sub 修正で変えた数量が読み戻せ削除で見積が消える()
         Dim strNo As String = SaveOne()
         RunUi(Sub()
