@@ -102,10 +102,12 @@ Public Class FRM_LZ15_001
 #End Region
 
 #Region "画面イベント"
-    ''' <summary>前回の画面の大きさ・位置</summary>
+    ''' <summary>起動中画面の登録、前回の画面の大きさ・位置</summary>
     Private Sub FRM_LZ15_001_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim strVal As String = ""
+        Dim strErrMsg As String = ""
 
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 AndAlso strVal = CStr(CInt(FormWindowState.Maximized)) Then
             Me.WindowState = FormWindowState.Maximized
             Exit Sub

@@ -19,6 +19,12 @@ Public Class FRM_F71_001
         InitCtrl()
     End Sub
 
+    ''' <summary>起動中画面として自分のウィンドウを登録する</summary>
+    Private Sub FRM_F71_001_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     ''' <summary>画面の部品を作る</summary>
     Private Sub InitCtrl()
         Me.Name = "FRM_F71_001"

@@ -81,6 +81,12 @@ Public Class FRM_LZ16_001
         End Try
     End Sub
 
+    ''' <summary>起動中画面として自分のウィンドウを登録する</summary>
+    Private Sub FRM_LZ16_001_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     ''' <summary>画面の部品を作る</summary>
     Private Sub InitCtrl()
         Dim strHead() As String = {"分類", "商品コード", "商品名", "管理番号", "取得金額", "稼働日数", "帳簿日数", "稼働率",

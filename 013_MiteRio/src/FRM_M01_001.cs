@@ -103,6 +103,7 @@ namespace MiteRio
             string strErr = "";
             try
             {
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref strErr) < 0) return;
                 cboZeibun.AddList("売上", 1);
                 cboZeibun.AddList("仕入", 2);
                 cboHukbn.AddList("対象外", 0);

@@ -48,6 +48,12 @@ Public Class FRM_F01_001
         cboMaster.SelectedIndex = enmMaster.Hin
     End Sub
 
+    ''' <summary>起動中画面として自分のウィンドウを登録する</summary>
+    Private Sub FRM_F01_001_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Shared Function Lbl(ByVal PI_Text As String, ByVal PI_Top As Integer, Optional ByVal PI_Width As Integer = 95) As Label
         Return New Label With {.Text = PI_Text, .Location = New Point(12, PI_Top), .Width = PI_Width}
     End Function

@@ -71,6 +71,7 @@ Public Class FRM_C22_001
         Dim intDataNo, intDenNo, intMin, intMax As Integer
 
         Try
+            If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Try
             '採番方法・課税区分・伝票クラス
             If FK01_GetSaiban(False, "4", "", g_Saiban.SaibanHou_Jyu, intDataNo, intDenNo, strErrMsg, intMin, intMax) <> 0 Then Exit Try
             If FK14_SetKazeiInfo(ImportCommon.g_KazeiAll, strErrMsg) <> 0 Then Exit Try

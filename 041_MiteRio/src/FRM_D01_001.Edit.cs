@@ -47,6 +47,7 @@ namespace MiteRio
             string msg = "";
             try
             {
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref msg) < 0) return;
                 base.OnLoad(e);
                 btnF5.Text = "登録"; btnF6.Text = "新規"; btnF7.Text = "修正"; btnF8.Text = "削除"; btnF9.Text = "複写"; btnF12.Text = "取消";
                 m_GamenKyoka = new typGamenKyoka { EditValue = true, RowAdd = true, RowDel = true, RowMov = true, DbKousin = true };

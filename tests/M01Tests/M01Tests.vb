@@ -30,6 +30,7 @@ Public Class M01Tests
     Private Shared Sub Clean()
         Exec("DELETE FROM M01_KAZEI_BD WHERE KAZEI LIKE 'T13%'")
         Exec("DELETE FROM M01_KAZEI_HD WHERE KAZEI LIKE 'T13%'")
+        Exec("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'M1'")
     End Sub
 
     ''' <summary>課税区分の税率（施行日:税率:地方税率 を施行日順にカンマ区切り）</summary>
@@ -106,6 +107,8 @@ Public Class M01Tests
                   Using frm As FRM_M01_001 = NewForm()
                       Assert.True(KazeiIndex(frm, "T131") >= 0)
                       Assert.Equal("更新", DirectCast(Fld(frm, "btnF5"), Button).Text)
+                      'メニューが表示中と分かるよう、自分のウィンドウを登録する
+                      Assert.Equal(frm.Handle.ToInt64.ToString, Scalar("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'M1' AND PG_ID = 'M01'"))
                   End Using
               End Sub)
     End Sub

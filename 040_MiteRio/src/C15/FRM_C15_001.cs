@@ -205,7 +205,7 @@ namespace MiteRio
 		private void FRM_C15_001_Load(object sender, EventArgs e)
 		{
 			string strErrMsg = "";
-			if (ReadUnyo(ref strErrMsg) != 0)
+			if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, this.Handle, ref strErrMsg) < 0 || ReadUnyo(ref strErrMsg) != 0)
 			{
 				MessageBox.Show(strErrMsg, MDL_C15_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				this.DialogResult = DialogResult.Abort;

@@ -20,6 +20,12 @@ Public Class FRM_C30_001
         InitializeComponent()
     End Sub
 
+    ''' <summary>起動中画面として自分のウィンドウを登録する</summary>
+    Private Sub FRM_C30_001_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub InitializeComponent()
         Dim lblYmd As New Label With {.Text = "削除締日", .Location = New Point(24, 24), .Size = New Size(80, 20)}
         dtpDelSetlYmd = New Ctl_GcColorDate With {.Name = "dtpDelSetlYmd", .Location = New Point(110, 20), .Size = New Size(120, 22)}
