@@ -619,7 +619,7 @@ Public Module FK01
         If gcnnMain.RunSql("UPDATE C14_ACTIVE_PG SET HWND = @HWND WHERE KAISYA_CD = @KAISYA_CD AND TANID = @TANID AND PG_ID = @PG_ID", intCnt,
                            ActivePgPrm(PI_PgId, PI_Hwnd)) < 0 OrElse
            (intCnt = 0 AndAlso
-            gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND) VALUES (@KAISYA_CD, @TANID, @PG_ID, @HWND)", intCnt,
+            gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, INPMAN) VALUES (@KAISYA_CD, @TANID, @PG_ID, @HWND, @INPMAN)", intCnt,
                             ActivePgPrm(PI_PgId, PI_Hwnd)) < 0) Then
             PO_ErrMsg = "起動中画面の登録に失敗しました。"
             Return -1
@@ -659,7 +659,7 @@ Public Module FK01
                 Return 1
         End Select
         If FK01_FncClear_PGID(PI_PgId, PO_ErrMsg) < 0 OrElse
-           gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND) VALUES (@KAISYA_CD, @TANID, @PG_ID, @HWND)", 0,
+           gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND, INPMAN) VALUES (@KAISYA_CD, @TANID, @PG_ID, @HWND, @INPMAN)", 0,
                            ActivePgPrm(PI_PgId, IntPtr.Zero)) < 0 Then
             PO_ErrMsg = "起動する画面の登録に失敗しました。"
             Return -1
@@ -858,7 +858,8 @@ Public Module FK01
 
     Private Function ActivePgPrm(ByVal PI_PgId As String, ByVal PI_Hwnd As IntPtr) As SqlClient.SqlParameter()
         Return New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd), New SqlClient.SqlParameter("@TANID", gstrTanmatu),
-                                   New SqlClient.SqlParameter("@PG_ID", PI_PgId), New SqlClient.SqlParameter("@HWND", PI_Hwnd.ToInt64)}
+                                   New SqlClient.SqlParameter("@PG_ID", PI_PgId), New SqlClient.SqlParameter("@HWND", PI_Hwnd.ToInt64),
+                                   New SqlClient.SqlParameter("@INPMAN", gstrInpMan)}
     End Function
 #End Region
 

@@ -101,6 +101,29 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub Launch_ShownProgramComesToFrontAndItsRowCarriesWindowAndOperator()
+        Dim strErr As String = "", strKyogoId As String = "", strKyogoNm As String = ""
+        OnDialog = Sub(dlg) dlg.Close()
+        WithMenu(Sub(frm)
+                     Using frmChild As New Form
+                         frmChild.Show()
+                         '起動前にメニューが登録し、起動した画面が開く時にウィンドウを登録する
+                         Assert.Equal(0, FK01_FncEntry_PGID("D61", strKyogoId, strKyogoNm, strErr))
+                         Assert.Equal(0, FK01_UpdateActivePG("D61", frmChild.Handle, strErr))
+                         Assert.Equal(frmChild.Handle.ToInt64 & " 0001", Scalar("SELECT CAST(HWND AS VARCHAR) + ' ' + INPMAN FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'MT' AND PG_ID = 'D61'"))
+                         '2回目のクリックは表示中の画面を前面に出すだけ (起動しない)
+                         Invoke(frm, "btnSyori_Click", CtlByTag(frm, "D61"), EventArgs.Empty)
+                         Assert.Same(frmChild, Form.ActiveForm)
+                     End Using
+                     Application.DoEvents()
+                     '閉じた画面は表示中と見ず (会社選択を断らない)、その行は消える
+                     Invoke(frm, "menuItemKaisya_Click", Nothing, EventArgs.Empty)
+                 End Sub)
+        Assert.Empty(Messages)
+        Assert.Null(Scalar("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'MT' AND PG_ID = 'D61'"))
+    End Sub
+
+    <Fact>
     Public Sub Launch_WaitsForWindowHandle()
         Assert.Equal(15, PgHandle("LG02"))
         Exec("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND) VALUES ('MT', '" & gstrTanmatu & "', 'LG02', 12345)")
