@@ -105,4 +105,51 @@ Public Module MstDef
     End Function
 #End Region
 
+#Region "マスタ履歴"
+    '履歴テーブルごとの、マスタから写す列
+    Private ReadOnly m_dicLogCol As New Dictionary(Of String, String())
+
+    ''' -----------------------------------------------------------------------------
+    ''' <summary>
+    '''     マスタ１行の追加・変更・削除の SQL を実行し、同じトランザクションで履歴テーブルに１行書きます。
+    '''     新規は実行後の行、変更は実行前の行（NEW_CNTER は変更後の CNTER）、削除は実行前の行（入力者・日時は削除のもの）。</summary>
+    ''' <param name="PI_Com01">(INP)接続</param>
+    ''' <param name="PI_Sql">(INP)マスタの追加・変更・削除の SQL</param>
+    ''' <param name="PO_Cnt">(OUT)PI_Sql の処理件数</param>
+    ''' <param name="PI_Prm">(INP)PI_Sql のパラメータ</param>
+    ''' <param name="PI_LogTbl">(INP)履歴テーブル</param>
+    ''' <param name="PI_MstTbl">(INP)マスタテーブル</param>
+    ''' <param name="PI_KeyCol">(INP)会社コード以外のキーの列</param>
+    ''' <param name="PI_KeyVal">(INP)キーの値</param>
+    ''' <param name="PI_LogFl">(INP)ログ区分</param>
+    ''' <returns>Com01Err</returns>
+    ''' -----------------------------------------------------------------------------
+    Public Function RunMstLog(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByRef PO_Cnt As Integer, ByVal PI_Prm() As SqlClient.SqlParameter,
+                              ByVal PI_LogTbl As String, ByVal PI_MstTbl As String, ByVal PI_KeyCol As String, ByVal PI_KeyVal As String,
+                              ByVal PI_LogFl As defLogFl) As Com01Def.Com01Err
+        Dim intRet As Com01Def.Com01Err = Com01Def.Com01Err.Ok
+        PO_Cnt = 0
+        If Not m_dicLogCol.ContainsKey(PI_LogTbl) Then
+            Dim ds As New DataSet
+            If PI_Com01.ExecuteAdapter("SELECT * FROM " & PI_LogTbl & " WHERE 1 = 0", ds, "Log") < 0 OrElse
+               PI_Com01.ExecuteAdapter("SELECT * FROM " & PI_MstTbl & " WHERE 1 = 0", ds, "Mst") < 0 Then Return Com01Def.Com01Err.SqlErr
+            m_dicLogCol(PI_LogTbl) = (From col As DataColumn In ds.Tables("Log").Columns Where ds.Tables("Mst").Columns.Contains(col.ColumnName)
+                                      Select col.ColumnName.ToUpper).ToArray
+        End If
+        Dim strSel = From strCol As String In m_dicLogCol(PI_LogTbl)
+                     Select If(PI_LogFl = defLogFl.Del AndAlso (strCol = "INPMAN" OrElse strCol = "MNT_YMD"), "@" & strCol, strCol)
+        Dim strLogSql As String = "INSERT INTO " & PI_LogTbl & " (LOG_FL, NEW_CNTER, " & String.Join(", ", m_dicLogCol(PI_LogTbl)) & ") SELECT @LOG_FL, " &
+            If(PI_LogFl = defLogFl.UpdBefore, "CNTER + 1", "NULL") & ", " & String.Join(", ", strSel) &
+            " FROM " & PI_MstTbl & " WHERE KAISYA_CD = @KAISYA_CD AND " & PI_KeyCol & " = @KEY"
+        Dim prmLog() As SqlClient.SqlParameter = {New SqlClient.SqlParameter("@LOG_FL", CInt(PI_LogFl)), New SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd),
+            New SqlClient.SqlParameter("@KEY", PI_KeyVal), New SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan), New SqlClient.SqlParameter("@MNT_YMD", PI_Com01.GetSvrTime(False))}
+
+        '変更・削除は実行前、新規は実行後の行を書く
+        If PI_LogFl <> defLogFl.Add Then intRet = PI_Com01.RunSql(strLogSql, 0, prmLog)
+        If intRet = Com01Def.Com01Err.Ok Then intRet = PI_Com01.RunSql(PI_Sql, PO_Cnt, PI_Prm)
+        If intRet = Com01Def.Com01Err.Ok AndAlso PI_LogFl = defLogFl.Add Then intRet = PI_Com01.RunSql(strLogSql, 0, prmLog)
+        Return intRet
+    End Function
+#End Region
+
 End Module

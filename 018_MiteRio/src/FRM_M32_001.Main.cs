@@ -365,7 +365,7 @@ namespace MiteRio
         #endregion
 
         #region "登録"
-        /// <summary>新規・変更・削除の行を1つのトランザクションで M32_TOKSK に登録し、一覧を表示し直す</summary>
+        /// <summary>新規・変更・削除の行を1つのトランザクションで M32_TOKSK とその履歴 MR32_TOKSK_LOG に登録し、一覧を表示し直す</summary>
         protected override void SubF5Syori()
         {
             string strErrMsg = "";
@@ -400,9 +400,11 @@ namespace MiteRio
                     int intCnter = (int)Num(sheet.Cells[intRow, 107].Text);
                     var lstVal = new List<object> { FK01.gstrKaiCd };
                     var sql = new StringBuilder();
+                    MstDef.defLogFl logFl = MstDef.defLogFl.UpdBefore;
                     if (IsChecked(intRow, m_delCol))
                     {
                         if (blnNew) continue;
+                        logFl = MstDef.defLogFl.Del;
                         sql.Append("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @p0 AND TOKSK_CD = @p1 AND CNTER = @p2");
                         lstVal.Add(strCd);
                         lstVal.Add(intCnter);
@@ -410,6 +412,7 @@ namespace MiteRio
                     else if (blnNew)
                     {
                         var sqlVal = new StringBuilder();
+                        logFl = MstDef.defLogFl.Add;
                         sql.Append("INSERT INTO M32_TOKSK (KAISYA_CD");
                         foreach (string strDef in C_DB_COLS)
                         {
@@ -440,7 +443,7 @@ namespace MiteRio
                     }
 
                     int intCnt = 0;
-                    Com01Def.Com01Err intRet = FK01.gcnnMain.RunSql(sql.ToString(), ref intCnt, Params(lstVal.ToArray()));
+                    Com01Def.Com01Err intRet = MstDef.RunMstLog(FK01.gcnnMain, sql.ToString(), ref intCnt, Params(lstVal.ToArray()), "MR32_TOKSK_LOG", "M32_TOKSK", "TOKSK_CD", strCd, logFl);
                     if (intRet == Com01Def.Com01Err.PrKeyErr)
                     {
                         strErrMsg = "得意先コード[" + strCd + "]は既に登録されています";

@@ -1686,6 +1686,8 @@ Public Class FRM_M65_001
                             udtWork.URI_TNK_NUKI_HOSYO = CDec(.Cells(intRow, enmCol.Hosyo_InpTnk).Value)
                             'COunter
                             udtWork.CNTER = CInt(.Cells(intRow, enmCol.Cnter).Value)
+                            '入力者
+                            udtWork.INPMAN = gstrInpMan
 
 
                         End If

@@ -327,7 +327,7 @@ Public Class CLS_M52_Hin
         Dim lstPrm As New List(Of String)
         For i As Integer = 1 To lstCol.Count : lstPrm.Add("@p" & i) : Next
         Return RunUpd("INSERT INTO M52_HIN (KAISYA_CD, " & String.Join(", ", lstCol) & ") VALUES (@p0, " & String.Join(", ", lstPrm) & ")",
-                      lstVal, PI_AddStruct.CD, PI_CanCommit, "追加", PO_ErrMsg)
+                      lstVal, PI_AddStruct.CD, PI_CanCommit, "追加", PO_ErrMsg, MstDef.defLogFl.Add)
     End Function
 
     ''' <summary>商品を更新する（レコード№が読込時と違えば -100、更新するとレコード№に１を足す）</summary>
@@ -342,13 +342,13 @@ Public Class CLS_M52_Hin
         Dim n As Integer = lstVal.Count
         lstVal.AddRange({m_Com01.GetSvrTime(False), strHinCd, PI_UpdStruct.CNTER})
         Return RunUpd("UPDATE M52_HIN SET " & String.Join(", ", lstSet) & ", MNT_YMD = @p" & (n + 1) & ", CNTER = CNTER + 1" &
-                      " WHERE KAISYA_CD = @p0 AND HIN_CD = @p" & (n + 2) & " AND CNTER = @p" & (n + 3), lstVal, strHinCd, PI_CanCommit, "更新", PO_ErrMsg)
+                      " WHERE KAISYA_CD = @p0 AND HIN_CD = @p" & (n + 2) & " AND CNTER = @p" & (n + 3), lstVal, strHinCd, PI_CanCommit, "更新", PO_ErrMsg, MstDef.defLogFl.UpdBefore)
     End Function
 
     ''' <summary>商品を削除する</summary>
     Public Function FncDelete(ByVal PI_HinCd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
         Return RunUpd("DELETE FROM M52_HIN WHERE KAISYA_CD = @p0 AND HIN_CD = @p1", New List(Of Object) From {If(PI_HinCd, "").Trim},
-                      PI_HinCd, PI_CanCommit, "削除", PO_ErrMsg)
+                      PI_HinCd, PI_CanCommit, "削除", PO_ErrMsg, MstDef.defLogFl.Del)
     End Function
 
     ''' <summary>表の列と値の並び（先頭は HIN_CD）</summary>
@@ -362,9 +362,9 @@ Public Class CLS_M52_Hin
         Next
     End Sub
 
-    ''' <summary>更新系SQLの実行（@p0 は会社コード）。１件も処理されなければ他で更新・削除済</summary>
+    ''' <summary>更新系SQLの実行（@p0 は会社コード）と商品履歴の書込み。１件も処理されなければ他で更新・削除済</summary>
     Private Function RunUpd(ByVal PI_Sql As String, ByVal PI_Val As List(Of Object), ByVal PI_HinCd As String, ByVal PI_CanCommit As Boolean,
-                            ByVal PI_Syori As String, ByRef PO_ErrMsg As String) As Integer
+                            ByVal PI_Syori As String, ByRef PO_ErrMsg As String, ByVal PI_LogFl As MstDef.defLogFl) As Integer
         Dim blnTrans As Boolean = False
         Dim intRtn As Integer = -255
         Dim intCnt As Integer = 0
@@ -379,7 +379,7 @@ Public Class CLS_M52_Hin
                 blnTrans = True
             End If
             PI_Val.Insert(0, FK01.gstrKaiCd)
-            Select Case BizSql_Run(m_Com01, PI_Sql, intCnt, PI_Val.ToArray)
+            Select Case MstDef.RunMstLog(m_Com01, PI_Sql, intCnt, BizSql_Params(PI_Val.ToArray), "MR52_HIN_LOG", "M52_HIN", "HIN_CD", If(PI_HinCd, "").Trim, PI_LogFl)
                 Case Com01Def.Com01Err.Ok
                     If intCnt = 0 Then
                         PO_ErrMsg = "他の端末または他の処理で更新または削除されたため" & PI_Syori & "できませんでした。" & strKey

@@ -37,7 +37,7 @@ Public Class F01Tests
     End Sub
 
     Private Shared Sub Clean()
-        CleanKaisya(C_KAI, "M52_HIN", "M57_TANPIN", "M54_TOKSK_TNK", "M65_GENBA_HIN_TNK", "M20_JIGYOUSYO", "M50_SOUKO", "M51_HIN_BNR",
+        CleanKaisya(C_KAI, "M52_HIN", "MR52_HIN_LOG", "M57_TANPIN", "M54_TOKSK_TNK", "M65_GENBA_HIN_TNK", "M20_JIGYOUSYO", "M50_SOUKO", "M51_HIN_BNR",
                     "M62_HIN_SYU", "M32_TOKSK", "M33_GENBA", "M29_TANTO", "C13_KENGEN", "R31_SOUKO_HIN", "C16_OPELOG")
     End Sub
 
@@ -85,6 +85,14 @@ Public Class F01Tests
         Assert.Equal("新名", Hin("H002", "HIN_NM"))
         Assert.Equal("残す", Hin("H002", "BIKOU"))
         Assert.Equal("1", Hin("H002", "CNTER"))
+    End Sub
+
+    <Fact>
+    Public Sub 商品_追加と更新を商品履歴に書く()
+        RunImport(0, {"見出し", "H001	発電機Ａ	発電A	01	B1	001	必要	A2	1500", "H002	新名	新	01	B1	001	不要	A2	800"}, m_idsHin)
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapter("SELECT LOG_FL, NEW_CNTER, HIN_CD, HIN_NM, INPMAN FROM MR52_HIN_LOG WHERE KAISYA_CD = 'F1' ORDER BY LOG_NO", ds, "W")
+        Assert.Equal({"0||H001|発電機Ａ|9999", "1|1|H002|旧名|"}, ds.Tables("W").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
     End Sub
 
     <Fact>

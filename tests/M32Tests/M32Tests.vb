@@ -31,7 +31,7 @@ Public Class M32Tests
     End Sub
 
     Private Shared Sub Clean()
-        CleanKaisya(C_KAI, "M32_TOKSK", "M20_JIGYOUSYO", "M29_TANTO", "C14_ACTIVE_PG", "C16_OPELOG")
+        CleanKaisya(C_KAI, "M32_TOKSK", "MR32_TOKSK_LOG", "M20_JIGYOUSYO", "M29_TANTO", "C14_ACTIVE_PG", "C16_OPELOG")
     End Sub
 
     ''' <summary>自プログラムの権限 (1:全て 2:照会のみ)</summary>
@@ -160,6 +160,30 @@ Public Class M32Tests
               End Sub)
         Assert.Null(Toksk("M3A", "TOKSK_CD"))
         Assert.Equal("M3B", Toksk("M3B", "TOKSK_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Register_WritesHistoryOfChangedAddedAndDeletedRows()
+        gstrInpMan = "T1"
+        RunUi(Sub()
+                  Using frm As FRM_M32_001 = NewForm()
+                      EditCell(frm, 0, 3, "東京建設株式会社")
+                      Invoke(frm, "SubF7Syori")
+                      EditCell(frm, 1, 2, "M3N")
+                      EditCell(frm, 1, 3, "新規商事")
+                      EditCell(frm, 1, 6, "新規")
+                      Invoke(frm, "SubF5Syori")
+                      DirectCast(Fld(frm, "cboItiranJigyou"), Ctl_GcColorCombo).SelectedIndex = 2
+                      Sheet(frm).Cells(0, 1).Value = True
+                      Invoke(frm, "SubF5Syori")
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+        '変更は変更前の行 (NEW_CNTER は変更後の CNTER)、新規は登録した行、削除は削除した入力者
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapter("SELECT LOG_FL, NEW_CNTER, TOKSK_CD, TOKSK_NM1, INPMAN FROM MR32_TOKSK_LOG WHERE KAISYA_CD = 'M3' ORDER BY LOG_NO", ds, "W")
+        Assert.Equal({"1|1|M3A|東京建設|", "0||M3N|新規商事|T1", "3||M3B|大阪リース|T1"},
+                     ds.Tables("W").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
     End Sub
 
     <Fact>

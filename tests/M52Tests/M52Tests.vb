@@ -37,7 +37,7 @@ Public Class M52Tests
     End Sub
 
     Private Shared Sub Clean()
-        CleanKaisya(C_KAI, "M52_HIN", "M51_HIN_BNR", "M62_HIN_SYU", "D08_JYU_SYUKKA", "C14_ACTIVE_PG", "C16_OPELOG")
+        CleanKaisya(C_KAI, "M52_HIN", "MR52_HIN_LOG", "M51_HIN_BNR", "M62_HIN_SYU", "D08_JYU_SYUKKA", "C14_ACTIVE_PG", "C16_OPELOG")
     End Sub
 
     ''' <summary>
@@ -340,6 +340,28 @@ Public Class M52Tests
         Assert.Equal("発電機(改)", Hin("T001", "HIN_NM"))
         Assert.Equal("発電機(改)", Hin("N003", "HIN_NM"))
         Assert.Null(Hin("T002", "HIN_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Itiran_F5WritesHistoryOfChangedAddedAndDeletedRows()
+        gstrInpMan = "M5OP"
+        RunUi(Sub()
+                  Using frm As FRM_M52_001 = NewForm()
+                      ShowList(frm)
+                      EditCell(frm, 0, 6, "発電機(改)")
+                      Sheet(frm).Cells(1, 2).Value = True
+                      Sheet(frm).SetActiveCell(0, 3)
+                      Invoke(frm, "SubF11Syori")
+                      EditCell(frm, Sheet(frm).RowCount - 2, 3, "N003")
+                      F(frm, 5)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+        '変更は変更前の行 (NEW_CNTER は変更後の CNTER)、削除は削除した入力者、新規は登録した行
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapter("SELECT LOG_FL, NEW_CNTER, HIN_CD, HIN_NM, INPMAN FROM MR52_HIN_LOG WHERE KAISYA_CD = 'M5' ORDER BY LOG_NO", ds, "W")
+        Assert.Equal({"0||T001|発電機|", "0||T002|投光器|", "1|1|T001|発電機|", "3||T002|投光器|M5OP", "0||N003|発電機(改)|M5OP"},
+                     ds.Tables("W").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
     End Sub
 
     <Fact>

@@ -125,6 +125,22 @@ Public Class M65Tests
     End Sub
 
     <Fact>
+    Public Sub 更新_追加した行に入力者を書く()
+        gstrInpMan = "M6OP"
+        RunUi(Sub()
+                  Dim frm As FRM_M65_001 = OpenSite("000001")
+                  SetRow(frm, 0, "", 150D)
+                  SetRow(frm, 2, "H03", 300D)
+                  Invoke(frm, "SpdAddRow")
+                  Invoke(frm, "SubF5Syori")
+                  WaitWorker(frm)
+                  CloseForm(frm)
+              End Sub)
+        Assert.Equal("M6OP", Tnk("000001", "H01", "INPMAN"))
+        Assert.Equal("M6OP", Tnk("000001", "H03", "INPMAN"))
+    End Sub
+
+    <Fact>
     Public Sub 他で更新された行は登録しない()
         RunUi(Sub()
                   Dim frm As FRM_M65_001 = OpenSite("000001")

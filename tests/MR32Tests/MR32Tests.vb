@@ -27,7 +27,7 @@ Public Class MR32Tests
     End Sub
 
     Private Shared Sub Clean()
-        CleanKaisya(C_KAI, "MR32_TOKSK_LOG", "M32_TOKSK", "M29_TANTO", "M42_SIRSK", "C14_ACTIVE_PG", "C16_OPELOG")
+        CleanKaisya(C_KAI, "MR32_TOKSK_LOG", "M32_TOKSK", "M20_JIGYOUSYO", "M29_TANTO", "M42_SIRSK", "C14_ACTIVE_PG", "C16_OPELOG")
     End Sub
 
     ''' <summary>
@@ -182,6 +182,49 @@ Public Class MR32Tests
                       Assert.Equal("新規登録", sht.Columns(2).Label)
                   End Using
               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub 得意先登録での新規_変更_削除が出て変わった項目に色が付く()
+        Exec("INSERT INTO M20_JIGYOUSYO (KAISYA_CD, JIGYOU_CD, JIGYOU_NM) VALUES ('R3', '01', N'本社')")
+        RunUi(Sub()
+                  Using frm As New FRM_M32_001
+                      frm.Show()
+                      Dim spd As FarPoint.Win.Spread.FpSpread = DirectCast(Fld(frm, "spdMaster"), FarPoint.Win.Spread.FpSpread)
+                      '一覧のセルをキー入力で書き換えて確定する
+                      Dim EditCell = Sub(intR As Integer, intCol As Integer, strVal As String)
+                                         Invoke(spd, "MoveTo", intR, intCol, False, False)
+                                         Invoke(spd, "OnKeyPress", New KeyPressEventArgs("x"c))
+                                         DirectCast(Fld(spd, "editor"), Control).Text = strVal
+                                         Invoke(spd, "EndEdit", True)
+                                     End Sub
+                      Invoke(frm, "SubF7Syori")
+                      Dim intRow As Integer = spd.ActiveSheet.RowCount - 1
+                      EditCell(intRow, 2, "K3")
+                      EditCell(intRow, 3, "D物産")
+                      EditCell(intRow, 6, "D物産")
+                      Invoke(frm, "SubF5Syori")
+                      intRow = Enumerable.Range(0, spd.ActiveSheet.RowCount).First(Function(r) spd.ActiveSheet.Cells(r, 2).Text = "K3")
+                      EditCell(intRow, 3, "E物産")
+                      Invoke(frm, "SubF5Syori")
+                      spd.ActiveSheet.Cells(intRow, 1).Value = True
+                      Invoke(frm, "SubF5Syori")
+                  End Using
+                  Using frm As FRM_MR32_001 = NewForm()
+                      Hyoji(frm, "K3")
+                      Assert.Equal("  3/  3", Counter(frm))
+                      Assert.Equal("削除", Ctl(frm, "lblLogFl").Text)
+                      Invoke(frm, "btnPrev_Click", Nothing, EventArgs.Empty)
+                      Assert.Equal("変更", Ctl(frm, "lblLogFl").Text)
+                      Assert.Equal("D物産", Cell(frm, "TOKSK_NM1", 2).Text)
+                      Assert.Equal("E物産", Cell(frm, "TOKSK_NM1", 3).Text)
+                      Assert.Equal(Color.MistyRose, Cell(frm, "TOKSK_NM1", 3).BackColor)
+                      Assert.Equal(Color.White, Cell(frm, "TOKSK_RM", 3).BackColor)
+                      Invoke(frm, "btnPrev_Click", Nothing, EventArgs.Empty)
+                      Assert.Equal("新規", Ctl(frm, "lblLogFl").Text)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>

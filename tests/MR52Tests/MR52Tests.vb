@@ -154,6 +154,38 @@ Public Class MR52Tests
     End Sub
 
     <Fact>
+    Public Sub Job9_ItemMasterWritesShowWithChangedFieldsMarked()
+        '商品マスタのクラス (商品登録・マスタインポートの書込み) で新規 → 変更 → 削除
+        Dim cls As New CLS_M52_Hin(gcnnMain)
+        Dim strErr As String = ""
+        Dim typHin As New CLS_M52_Hin.gtypHin
+        typHin.Initialize(True)
+        typHin.CD = "P3" : typHin.NM1 = "品名A" : typHin.HIN_SYU_CD = "001" : typHin.INPMAN = "A1"
+        Assert.True(cls.FncInsert(typHin, True, strErr) = 0, strErr)
+        typHin.NM1 = "品名B" : typHin.INPMAN = "A2"
+        Assert.True(cls.FncUpdate(typHin, True, strErr) = 0, strErr)
+        gstrInpMan = "A3"
+        Assert.True(cls.FncDelete("P3", True, strErr) = 0, strErr)
+        WithForm(Sub(frm)
+                     Dim sht As SheetView = Sheet(frm)
+                     ShowCode(frm, "P3")
+                     Assert.Equal("  3/  3", Txt(frm, "lblCounter"))
+                     Assert.Equal("削除", Txt(frm, "lblLogFl"))
+                     Assert.Equal("入力者三", Txt(frm, "lblInpman"))
+                     Click(frm, "btnPrev")
+                     Assert.Equal("変更", Txt(frm, "lblLogFl"))
+                     Assert.Equal("品名A", sht.Cells(RowOf(frm, "HIN_NM"), 2).Text)
+                     Assert.Equal("品名B", sht.Cells(RowOf(frm, "HIN_NM"), 3).Text)
+                     Assert.Equal(Color.MistyRose, sht.Cells(RowOf(frm, "HIN_NM"), 3).BackColor)
+                     Assert.Equal(Color.White, sht.Cells(RowOf(frm, "HIN_SYU_CD"), 3).BackColor)
+                     Click(frm, "btnPrev")
+                     Assert.Equal("新規", Txt(frm, "lblLogFl"))
+                     Assert.Equal("入力者一", Txt(frm, "lblInpman"))
+                 End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub Job4_CodeFieldsShowNames()
         WithForm(Sub(frm)
                      Dim sht As SheetView = Sheet(frm)
