@@ -279,7 +279,10 @@ namespace FarPoint.Win.Spread
         void SetLeft(int scrolled)
         {
             var s = ActiveSheet;
-            int old = s.leftCol, left = Math.Max(s.FrozenColumnCount, Math.Min(scrolled + s.FrozenColumnCount, s.ColumnCount - 1));
+            // As the grid's default (ScrollBarMaxAlign): no further than the last column at the right edge
+            int width = DataRect.Width - ColBands(s).Where(b => b.Index < s.FrozenColumnCount).Sum(b => b.Size), max = s.ColumnCount - 1;
+            for (int w = 0, c = s.ColumnCount - 1; c >= s.FrozenColumnCount && (w += Shown(s, c)) <= width; c--) max = c;
+            int old = s.leftCol, left = Math.Max(s.FrozenColumnCount, Math.Min(scrolled + s.FrozenColumnCount, max));
             if (left == old) return;
             EndEdit(true);
             s.leftCol = left; UpdateBars(); Invalidate();

@@ -254,6 +254,29 @@ Public Class D13Tests
     End Sub
 
     <Fact>
+    Public Sub History_OpensAtItsFirstColumn()
+        Dim strShown As String = ""
+        GetType(FK01).GetField("m_intMyKengen", C_FLAGS).SetValue(Nothing, 1)    '更新できる権限 (削除欄に入る)
+        OnDialog = Sub(dlg)
+                       Dim spd As FpSpread = DirectCast(Fld(dlg, "spd1"), FpSpread)
+                       '終了日・返却日・返却数・返却先倉庫・補償・削除 の欄が見えているか
+                       strShown = String.Join(",", Enumerable.Range(0, 6).Select(Function(c) Not spd.GetCellRectangle(0, 0, 0, c).IsEmpty))
+                       Invoke(dlg, "btnCancel_Click", Nothing, EventArgs.Empty)
+                   End Sub
+        RunUi(Sub()
+                  Using frm As FRM_D13_001 = NewForm()
+                      Search(frm)
+                      EnterReturn(frm, "2026/12/10", 1, "S1")
+                      Save(frm)
+                      Search(frm)
+                      Invoke(frm, "SubF8Syori")
+                  End Using
+              End Sub)
+        GetType(FK01).GetField("m_intMyKengen", C_FLAGS).SetValue(Nothing, 0)
+        Assert.Equal("True,True,True,True,True,True", strShown)
+    End Sub
+
+    <Fact>
     Public Sub QuickEdit_OpensOnTheShipmentLine()
         gstrAddParam = New String() {gstrTanmatuName, "0", "即時修正", "5001"}
         RunUi(Sub()
