@@ -966,9 +966,8 @@ Public Class ReturnSlipListForm
             m_dtPrintOn = m_dtDenpyo.Clone
 
             Dim idx As Integer
-            ' Each selected range is copied row by row in selection order. A row covered by two
-            ' ranges is therefore printed twice, and slips print in the order the ranges were
-            ' picked.
+            ' Each selected range is copied row by row in the order the grid gives them, largest
+            ' first; a range lying inside another is not given again.
             For idx = 0 To srs.Length - 1
                 Dim r As Integer
                 For r = 0 To srs(idx).RowCount - 1

@@ -773,8 +773,8 @@ Public Class FRM_DL06_001
         Dim kIdx As Integer
 
         Try
-            ' Overlapping or repeated selections are read range by range, in selection order
-            ' rather than grid order.
+            ' Selections are read range by range, largest first as the grid gives them, rather
+            ' than in grid order.
             crRangeArr = Me.spdBody_Sheet1.GetSelections
             If crRangeArr.Length = 0 Then
                 ' In 受注即伝 mode nothing is shown when the search found no rows.

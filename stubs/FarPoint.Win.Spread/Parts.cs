@@ -310,6 +310,10 @@ namespace FarPoint.Win.Spread.Model
         {
             return (Row < 0 || r >= Row && r < Row + RowCount) && (Column < 0 || c >= Column && c < Column + ColumnCount);
         }
+        internal bool Covers(CellRange o)
+        {
+            return (Row < 0 || o.Row >= Row && o.Row + o.RowCount <= Row + RowCount) && (Column < 0 || o.Column >= Column && o.Column + o.ColumnCount <= Column + ColumnCount);
+        }
     }
 
     public interface ISheetSelectionModel

@@ -238,7 +238,12 @@ namespace FarPoint.Win.Spread
         public SelectionPolicy SelectionPolicy { get { return Models.Selection.SelectionPolicy; } set { Models.Selection.SelectionPolicy = value; } }
         public SelectionUnit SelectionUnit { get { return Models.Selection.SelectionUnit; } set { Models.Selection.SelectionUnit = value; } }
         public void AddSelection(int row, int column, int rowCount, int columnCount) { Sel.AddSelection(row, column, rowCount, columnCount); }
-        public CellRange[] GetSelections() { return Sel.Ranges.ToArray(); }
+        // As the grid gives them: largest first, a range lying wholly inside a larger one left out
+        public CellRange[] GetSelections()
+        {
+            var big = Sel.Ranges.OrderByDescending(r => (long)(r.Row < 0 ? RowCount : r.RowCount) * (r.Column < 0 ? ColumnCount : r.ColumnCount)).ToList();
+            return big.Where((r, i) => !big.Take(i).Any(o => o.Covers(r))).ToArray();
+        }
 
         internal bool IsSelected(int r, int c)
         {

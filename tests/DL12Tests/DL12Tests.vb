@@ -294,6 +294,19 @@ Public Class DL12Tests
     End Sub
 
     <Fact>
+    Public Sub F10_AfterSearchThenSelectAll_PrintsEachSlipOnce()
+        RunUi(Sub()
+                  Using frm As ReturnSlipListForm = NewList()
+                      DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = False
+                      Search(frm, "20260105", "20260105")
+                      Invoke(frm, "btnAllChoose_Click", Nothing, EventArgs.Empty)
+                      Invoke(frm, "SubF10Syori")
+                  End Using
+              End Sub)
+        Assert.Equal({"返却書", "返却書 (2)"}, Book().Keys.ToArray)
+    End Sub
+
+    <Fact>
     Public Sub F10_DecimalZeroStyles_AndSalesUnitPrice_FollowTheSharedSettings()
         gKetaSUR_SYOSU_DISP = 2
         gKetaTANKA_SYOSU_DISP = 2
