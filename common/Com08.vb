@@ -111,7 +111,7 @@ Public Module Com08
             For r As Integer = 0 To sht.RowCount - 1
                 If Not sht.Rows(r).Visible Then Continue For
                 intRow += 1
-                WriteRow(ws, intRow, sht, Function(c) sht.Cells(r, c).Text)
+                WriteRow(ws, intRow, sht, Function(c) sht.Cells(r, c).Text, r)
             Next
             ws.Columns().AdjustToContents()
             wb.SaveAs(Com05_NormPath(strPath))
@@ -125,14 +125,23 @@ Public Module Com08
         Return 0
     End Function
 
-    ''' <summary>表示中の列の値を1行書く</summary>
+    ''' <summary>表示中の列の値を1行書く (一覧の行なら PI_SpdRow にその行)</summary>
     Private Sub WriteRow(ByVal PI_Ws As ClosedXML.Excel.IXLWorksheet, ByVal PI_Row As Integer, ByVal PI_Sht As FarPoint.Win.Spread.SheetView,
-                         ByVal PI_Text As Func(Of Integer, String))
+                         ByVal PI_Text As Func(Of Integer, String), Optional ByVal PI_SpdRow As Integer = -1)
         Dim intCol As Integer = 0
         For c As Integer = 0 To PI_Sht.ColumnCount - 1
             If Not PI_Sht.Columns(c).Visible Then Continue For
             intCol += 1
-            PI_Ws.Cell(PI_Row, intCol).Value = If(PI_Text(c), "")
+            Dim strText As String = If(PI_Text(c), "")
+            Dim objType As Object = If(PI_SpdRow < 0, Nothing, PI_Sht.GetCellType(PI_SpdRow, c))
+            If strText <> "" AndAlso (TypeOf objType Is FarPoint.Win.Spread.CellType.NumberCellType OrElse TypeOf objType Is FarPoint.Win.Spread.CellType.CurrencyCellType) Then
+                '数値・金額のセルは数値で、一覧と同じ桁区切り・小数桁で書く
+                PI_Ws.Cell(PI_Row, intCol).Value = CDbl(PI_Sht.Cells(PI_SpdRow, c).Value)
+                PI_Ws.Cell(PI_Row, intCol).Style.NumberFormat.Format = If(objType.ShowSeparator, "#,##0", "0") & If(objType.DecimalPlaces > 0, "." & New String("0"c, objType.DecimalPlaces), "")
+            Else
+                'コードなどは一覧の表示どおりの文字列で書く
+                PI_Ws.Cell(PI_Row, intCol).SetValue(strText)
+            End If
         Next
     End Sub
 #End Region

@@ -245,6 +245,9 @@ namespace FarPoint.Win.Spread
             return big.Where((r, i) => !big.Take(i).Any(o => o.Covers(r))).ToArray();
         }
 
+        /// <summary>The cell type the cell shows with (its own, else its style's, row's, column's or the sheet's).</summary>
+        public ICellType GetCellType(int row, int column) { return LookAt(data, row, column).Type; }
+
         internal bool IsSelected(int r, int c)
         {
             if (OperationMode == OperationMode.RowMode) return r == activeRow;

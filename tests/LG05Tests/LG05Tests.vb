@@ -225,6 +225,27 @@ Public Class LG05Tests
     End Sub
 
     <Fact>
+    Public Sub F11_WritesOrderNoAsText_AndAmountsAsNumbers()
+        OnDialog = Sub(dlg) DirectCast(dlg.AcceptButton, Button).PerformClick()
+        RunUi(Sub()
+                  Using frm As FRM_LG05_001 = NewForm()
+                      Search(frm, D(1), D(30))
+                      Invoke(frm, "SubF11Syori")
+                  End Using
+              End Sub)
+        Using wb As New XLWorkbook(Path.Combine(m_strWork, "貸出一覧表.xlsx"))
+            Dim ws As IXLWorksheet = wb.Worksheets.First
+            '見出しの2行下が出荷 11 の行
+            Dim fnCell As Func(Of String, IXLCell) = Function(strHd) ws.CellsUsed.First(Function(c) c.GetString = strHd).CellBelow(2)
+            Assert.Equal(XLDataType.Text, fnCell("受注No").DataType)
+            Assert.Equal(J(1), fnCell("受注No").GetString)
+            Assert.Equal(XLDataType.Number, fnCell("リース料").DataType)
+            Assert.Equal(3000.0, fnCell("リース料").GetDouble)
+            Assert.Equal("#,##0", fnCell("リース料").Style.NumberFormat.Format)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DoubleClick_StartsOrderEntry_OrFailsTheSameWayTwice()
         File.WriteAllText(Path.Combine(m_strWork, "FkHb_D06.exe"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > """ & Path.Combine(m_strWork, "FkHb_D06.txt") & """" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(m_strWork, "FkHb_D06.exe") & """").WaitForExit()
