@@ -169,6 +169,24 @@ Public Class D13Tests
     End Sub
 
     <Fact>
+    Public Sub Search_SampleCustomer_ListsRental_OfRowsLeavingColumnsOut()
+        CopySample("M32_TOKSK", "TOKSK_CD = 'M32A'", C_KAI)
+        Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, START_YMD, HAIT_YMD) VALUES ('D3', 1002, '     1002', '20261201', 'M32A', '20261201', '20261201')")
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_SYU_CD, SYUKKA_FL, SUR) VALUES ('D3', 1002, 1, 0, 1, '410', 'H001', 'R1', 1, 1)")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JYU_NO, JMEI_SEQ, URI_SUR, TOKSK_CD, SOUKO_CD, HIN_CD, HIN_SYU_CD, START_YMD) VALUES " &
+             "('D3', 5002, 1002, '     1002', 1, 1, 'M32A', 'S1', 'H001', 'R1', '20261201')")
+        RunUi(Sub()
+                  Using frm As FRM_D13_001 = NewForm()
+                      DirectCast(Fld(frm, "txtTokskCd"), Control).Text = "M32A"
+                      Invoke(frm, "btnSearch_Click", Nothing, EventArgs.Empty)
+                      Assert.Equal("Kekka", Mode(frm))
+                      Assert.Equal(1D, Dec(frm, "HENK_ZAN_SUR"))
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub Columns_FollowFldId_AndEditorsServeTheirColumns()
         RunUi(Sub()
                   Using frm As FRM_D13_001 = NewForm()

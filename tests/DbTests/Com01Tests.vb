@@ -20,7 +20,7 @@ Public Class Com01Tests
     End Sub
 
     Private Function Insert(ByVal strTanCd As String, ByVal strTanNm As String) As Integer
-        Return m_cnn.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM) VALUES ('ZZ', '" & strTanCd & "', N'" & strTanNm & "')")
+        Return m_cnn.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM) VALUES ('ZZ', '" & strTanCd & "', N'" & strTanNm & "', NULL)")
     End Function
 
     Private Function Scalar(ByVal strSql As String) As Object

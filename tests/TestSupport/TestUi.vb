@@ -53,6 +53,18 @@ Public Module TestUi
         Next
     End Sub
 
+    ''' <summary>db/data のサンプル (会社 01) の行を、会社コードだけ変えて写す (行が無ければ失敗)</summary>
+    Public Sub CopySample(ByVal strTable As String, ByVal strWhere As String, ByVal strKaiCd As String)
+        Dim ds As New DataSet
+        Assert.True(gcnnMain.ExecuteAdapter("SELECT * FROM " & strTable & " WHERE KAISYA_CD = '01' AND " & strWhere, ds, "W") = 0, "サンプルの行がありません: " & strTable & " " & strWhere)
+        For Each dr As DataRow In ds.Tables("W").Rows
+            Dim prms() As SqlClient.SqlParameter = ds.Tables("W").Columns.Cast(Of DataColumn).Select(
+                Function(c) New SqlClient.SqlParameter("@" & c.ColumnName, If(c.ColumnName.ToUpper = "KAISYA_CD", strKaiCd, dr(c)))).ToArray
+            Assert.True(gcnnMain.RunSql("INSERT INTO " & strTable & " (" & String.Join(", ", prms.Select(Function(p) p.ParameterName.Substring(1))) & ") VALUES (" &
+                                        String.Join(", ", prms.Select(Function(p) p.ParameterName)) & ")", 0, prms) = 0, gcnnMain.ErrMsg)
+        Next
+    End Sub
+
     '裏処理 (BackgroundWorker) の完了は最初に画面を作ったスレッドへ送られるので、画面は全テストで同じ STA スレッドで動かす
     Private ReadOnly m_queUi As New Concurrent.BlockingCollection(Of Action)
     Private m_thUi As Threading.Thread
