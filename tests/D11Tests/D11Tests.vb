@@ -341,6 +341,18 @@ Partial Public Class D11Tests
         Assert.Equal("105-0001|東京都港区1-1|Aビル", Scalar("SELECT POST_NO + '|' + ADR1 + '|' + ADR2 FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
         Assert.Equal("A現場|横浜市1-2", Scalar("SELECT GENBA_NM1 + '|' + ADR1 FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 2"))
     End Sub
+
+    <Fact>
+    Public Sub NewSlip_ForSampleCustomer_Saves()
+        TestUi.CopySample("M32_TOKSK", "TOKSK_CD = 'M32A'", C_KAI)
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    AddSlip(frm, "M32A", 1D)
+                End Using
+            End Sub)
+        Assert.Equal("M32A", ReadSlip(1).TOKSK_CD)
+    End Sub
 #End Region
 
 #Region "修正・削除"

@@ -38,7 +38,7 @@ Public Class F01Tests
 
     Private Shared Sub Clean()
         CleanKaisya(C_KAI, "M52_HIN", "MR52_HIN_LOG", "M57_TANPIN", "M54_TOKSK_TNK", "M65_GENBA_HIN_TNK", "M20_JIGYOUSYO", "M50_SOUKO", "M51_HIN_BNR",
-                    "M62_HIN_SYU", "M32_TOKSK", "M33_GENBA", "M29_TANTO", "C13_KENGEN", "R31_SOUKO_HIN", "C16_OPELOG")
+                    "M62_HIN_SYU", "M32_TOKSK", "M33_GENBA", "M29_TANTO", "C13_KENGEN", "R31_SOUKO_HIN", "C16_OPELOG", "M02_KAISYA")
     End Sub
 
     ''' <summary>画面でマスタ・区切り・文字コード・列を指定して実行する（キー項目の後の列を PI_Ids の順に選ぶ）</summary>
@@ -156,6 +156,17 @@ Public Class F01Tests
         Assert.Equal("S1", Scalar("SELECT SOUKO_CD FROM M57_TANPIN WHERE KAISYA_CD = 'F1' AND KANRI_NO = 'K1'"))
         Assert.Equal("20240401", Scalar("SELECT ST_KAZN_YMD FROM M57_TANPIN WHERE KAISYA_CD = 'F1' AND KANRI_NO = 'K1'").Replace("/", ""))
         Assert.Equal("XYZ", Scalar("SELECT MAKER_NM FROM M57_TANPIN WHERE KAISYA_CD = 'F1' AND KANRI_NO = 'K2'"))
+    End Sub
+
+    <Fact>
+    Public Sub 単品_サンプルの担当者9999は所属事業所の倉庫で2台を追加する()
+        CopySample("M02_KAISYA", "1 = 1", C_KAI)
+        CopySample("M29_TANTO", "TAN_CD = '9999'", C_KAI)
+        Assert.Equal(0, CInt(GetType(FK01).GetMethod("ReadKaisyaTanto", C_FLAGS).Invoke(Nothing, New Object() {""})))
+        FK02.gusrFK02_Jigyou = Nothing      '起動したてのプログラムと同じく、事業所の検索結果の無い所から
+        RunImport(1, {"コード	管理No", "H002	K1", "H002	K2"}, New Integer() {})
+        Assert.Contains("追加 2 件、更新 0 件", Messages.Last)
+        Assert.Equal("S1", Scalar("SELECT SOUKO_CD FROM M57_TANPIN WHERE KAISYA_CD = 'F1' AND KANRI_NO = 'K2'"))
     End Sub
 
     <Fact>

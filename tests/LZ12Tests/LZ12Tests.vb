@@ -11,7 +11,8 @@ Public Class LZ12Tests
 
     Private Const C_KAI As String = "LQ"
     Private Shared ReadOnly m_strTables() As String = {"R31_SOUKO_HIN", "M50_SOUKO", "M52_HIN", "C06_DENKU", "M42_SIRSK", "D31_SIR_HD", "D32_SIR_BD",
-                                                       "D41_NYUSYU_HD", "D42_NYUSYU_BD", "M57_TANPIN", "C13_KENGEN", "C14_ACTIVE_PG", "C16_OPELOG"}
+                                                       "D41_NYUSYU_HD", "D42_NYUSYU_BD", "M57_TANPIN", "C13_KENGEN", "C14_ACTIVE_PG", "C16_OPELOG",
+                                                       "D06_JYU_HD", "D07_JYU_BD", "D08_JYU_SYUKKA", "D09_TANPIN_KOKAN", "M62_HIN_SYU", "M32_TOKSK"}
     Private ReadOnly m_strWork As String = Path.Combine(Path.GetTempPath(), "LZ12Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
@@ -109,6 +110,24 @@ Public Class LZ12Tests
                    Assert.Equal("【繰越】,,,5,|＊　発電機計　＊,0,0,5,", Cols(frm, "本社倉庫_発電機", 1, 11, 13, 14, 18))
                End Sub)
         Assert.Empty(Messages)
+    End Sub
+
+    ''' <summary>サンプルの伝区 (出荷 B10・交換入 B11) で、H1 の単品 K01 を 1/5 に出荷し 1/15 に K02 と交換</summary>
+    <Fact>
+    Public Sub Job1_SampleDenku_ShowsShipmentAndExchangeIn()
+        CopySample("C06_DENKU", "DENKU_CD IN ('B10', 'B11')", C_KAI)
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_RM) VALUES ('LQ', 'R1', 111, N'日極')")
+        Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM) VALUES ('LQ', 'T1', N'東京建設')")
+        Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, TOKSK_CD) VALUES ('LQ', 1, 'T1')")
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO, HIN_CD) VALUES ('LQ', 1, 1, 0, 1, 'H1')")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, DENKU_CD, HAIT_YMD, TOKSK_CD, SOUKO_CD, HIN_CD, KIKAKU, HIN_SYU_CD, URI_SUR) VALUES " &
+             "('LQ', 1, 1, 1, 'B10', '20260105', 'T1', 'S1', 'H1', 'K01', 'R1', 1)")
+        Exec("INSERT INTO D09_TANPIN_KOKAN (KAISYA_CD, SYUKKA_DATA_NO, LINE_NO, HIN_CD_MAE, KIKAKU_MAE, SOUKO_CD_MAE_SYUKKO, SOUKO_CD_MAE_NYUKO, KOKAN_YMD_ATO, HIN_CD_ATO, KIKAKU_ATO, SAISIN_FL) VALUES " &
+             "('LQ', 1, 1, 'H1', 'K01', 'S1', 'S1', '20260115', 'H1', 'K02', 1)")
+        '日付, 入出庫先, 伝区, 規格, 貸出数, 返却数
+        Search("20260101", "20260131", True, 0,
+               Sub(frm) Assert.Equal(",【繰越】,,,,|2026/01/05,東京建設,出荷,K01,1,|2026/01/10,山田商事,仕入,,,|2026/01/15,東京建設(H1 (K02) と交換入庫),交換入,K01,,1|" &
+                                     "2026/01/20,（出庫）,出庫,,,|,＊　ドリル計　＊,,,1,1", Cols(frm, "本社倉庫_ドリル", 0, 1, 4, 6, 8, 9)))
     End Sub
 
     <Fact>

@@ -365,6 +365,23 @@ Public Class M52Tests
     End Sub
 
     <Fact>
+    Public Sub Itiran_F5_KeepsSampleItems()
+        CopySample("M52_HIN", "HIN_CD IN ('SORYO', 'MR52A')", C_KAI)
+        RunUi(Sub()
+                  Using frm As FRM_M52_001 = NewForm()
+                      ShowList(frm)
+                      Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
+                      For Each strCd As String In {"MR52A", "SORYO"}
+                          EditCell(frm, Enumerable.Range(0, sh.RowCount).First(Function(r) sh.Cells(r, 3).Text = strCd), 6, strCd & "改")
+                      Next
+                      F(frm, 5)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+        Assert.Equal("MR52A改|SORYO改", Hin("MR52A", "HIN_NM") & "|" & Hin("SORYO", "HIN_NM"))
+    End Sub
+
+    <Fact>
     Public Sub HinWriteList_RefusedRow_RollsBackWholeList()
         Dim objRet() As Object = Nothing
         RunUi(Sub()
