@@ -142,7 +142,7 @@ Public Module MstDef
             If(PI_LogFl = defLogFl.UpdBefore, "CNTER + 1", "NULL") & ", " & String.Join(", ", strSel) &
             " FROM " & PI_MstTbl & " WHERE KAISYA_CD = @KAISYA_CD AND " & PI_KeyCol & " = @KEY"
         Dim prmLog() As SqlClient.SqlParameter = {New SqlClient.SqlParameter("@LOG_FL", CInt(PI_LogFl)), New SqlClient.SqlParameter("@KAISYA_CD", FK01.gstrKaiCd),
-            New SqlClient.SqlParameter("@KEY", PI_KeyVal), New SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan), New SqlClient.SqlParameter("@MNT_YMD", PI_Com01.GetSvrTime(False))}
+            New SqlClient.SqlParameter("@KEY", PI_KeyVal), New SqlClient.SqlParameter("@INPMAN", FK01.gstrInpMan), New SqlClient.SqlParameter("@MNT_YMD", If(PI_LogFl = defLogFl.Del, PI_Com01.GetSvrTime(False), ""))}
 
         '変更・削除は実行前、新規は実行後の行を書く
         If PI_LogFl <> defLogFl.Add Then intRet = PI_Com01.RunSql(strLogSql, 0, prmLog)
