@@ -56,6 +56,7 @@ namespace MiteRio
                         return new FK02MstInfo
                         {
                             strTitle = "現場検索", strTable = "M33_GENBA", strCdCol = "GENBA_CD", strKeyCols = new[] { "TOKSK_CD" },
+                            strSelect = ", T.TEL1 AS TELNO",
                             strListCols = new[] { "GENBA_CD", "GENBA_NM1", "GENBA_NM2" },
                             strListHeads = new[] { "現場コード", "現場名１", "現場名２" },
                             strRmCol = "GENBA_NM1", strNm1Col = "GENBA_NM1", strNm2Col = "GENBA_NM2"

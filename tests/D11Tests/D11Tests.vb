@@ -343,6 +343,25 @@ Partial Public Class D11Tests
     End Sub
 
     <Fact>
+    Public Sub SiteCode_FillsSitePhone_AndSlipKeepsIt()
+        Exec("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, TEL1, SIYO_KBN) VALUES ('D1', 'K1', '000002', N'B現場', '03-1111-2222', 1)")
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    InputToksk(frm, "K1")
+                    Dim txt As Control = Ctl(frm, "txtGenbaCd")
+                    txt.Text = "000002"
+                    txt.GetType.GetProperty("Modified").SetValue(txt, True)
+                    Key(frm, "txtGenbaCd", Keys.Enter)
+                    Assert.Equal("03-1111-2222", Ctl(frm, "txtTelNo").Text)
+                    InputCell(frm, 0, "HIN_CD", "H1")
+                    Fkey(frm, 5)
+                End Using
+            End Sub)
+        Assert.Equal("03-1111-2222", Scalar("SELECT TELNO FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND GENBA_CD = '000002'"))
+    End Sub
+
+    <Fact>
     Public Sub NewSlip_ForSampleCustomer_Saves()
         TestUi.CopySample("M32_TOKSK", "TOKSK_CD = 'M32A'", C_KAI)
         RunUi(
