@@ -206,20 +206,22 @@ Partial Public Class D11Tests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>テキスト strCtl に入力して Enter</summary>
+    Private Shared Sub InputText(ByVal frm As FRM_D11_001, ByVal strCtl As String, ByVal strText As String)
+        Dim txt As Control = Ctl(frm, strCtl)
+        txt.Text = strText
+        txt.GetType.GetProperty("Modified").SetValue(txt, True)
+        Key(frm, strCtl, Keys.Enter)
+    End Sub
+
     ''' <summary>得意先を入力して Enter (新規)</summary>
     Private Shared Sub InputToksk(ByVal frm As FRM_D11_001, ByVal strCd As String)
-        Dim txt As Control = Ctl(frm, "txtTokskCd")
-        txt.Text = strCd
-        txt.GetType.GetProperty("Modified").SetValue(txt, True)
-        Key(frm, "txtTokskCd", Keys.Enter)
+        InputText(frm, "txtTokskCd", strCd)
     End Sub
 
     ''' <summary>伝票Noを入力して Enter (修正・削除)</summary>
     Private Shared Sub InputDenNo(ByVal frm As FRM_D11_001, ByVal intDenNo As Integer)
-        Dim txt As Control = Ctl(frm, "txtDenNo")
-        txt.Text = CStr(intDenNo)
-        txt.GetType.GetProperty("Modified").SetValue(txt, True)
-        Key(frm, "txtDenNo", Keys.Enter)
+        InputText(frm, "txtDenNo", CStr(intDenNo))
     End Sub
 
     ''' <summary>明細 intLine の項目にセルの入力コントロールから値を入れる</summary>
@@ -330,10 +332,7 @@ Partial Public Class D11Tests
                 Using frm As FRM_D11_001 = NewForm()
                     AddSlip(frm, "K1", 1D)
                     InputToksk(frm, "K1")
-                    Dim txt As Control = Ctl(frm, "txtGenbaCd")
-                    txt.Text = "000001"
-                    txt.GetType.GetProperty("Modified").SetValue(txt, True)
-                    Key(frm, "txtGenbaCd", Keys.Enter)
+                    InputText(frm, "txtGenbaCd", "000001")
                     InputCell(frm, 0, "HIN_CD", "H1")
                     Fkey(frm, 5)
                 End Using
@@ -349,10 +348,7 @@ Partial Public Class D11Tests
             Sub()
                 Using frm As FRM_D11_001 = NewForm()
                     InputToksk(frm, "K1")
-                    Dim txt As Control = Ctl(frm, "txtGenbaCd")
-                    txt.Text = "000002"
-                    txt.GetType.GetProperty("Modified").SetValue(txt, True)
-                    Key(frm, "txtGenbaCd", Keys.Enter)
+                    InputText(frm, "txtGenbaCd", "000002")
                     Assert.Equal("03-1111-2222", Ctl(frm, "txtTelNo").Text)
                     InputCell(frm, 0, "HIN_CD", "H1")
                     Fkey(frm, 5)
