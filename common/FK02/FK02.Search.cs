@@ -14,7 +14,7 @@ namespace MiteRio
     /// <summary>
     /// マスタ参照（コード検索）
     /// 各 FK02_Search_XXX は blnDisp=True で参照画面 FRM_FK02_001 を開き、False でコードを直接読む。
-    /// 見つかった（選択された）レコードは gusrFK02_XXX に入る。該当なし・キャンセル時は変更しない。
+    /// 見つかった（選択された）レコードは gusrFK02_XXX に入る。該当なしは空（Initialize）にし、キャンセル時は変更しない。
     /// </summary>
     public sealed partial class FK02
     {
@@ -279,6 +279,13 @@ namespace MiteRio
             List<DataRow> lstRow;
             gtypFK02_SearchCondHin usrCond = new gtypFK02_SearchCondHin { JigyouCd = strJigyouCd };
             int intRet = FK02_SearchMst(enmMode, strCd, blnDisp, enmSiyo, strKeys, usrCond, strTopCd, false, out lstRow);
+            MethodInfo miInit = typeof(T).GetMethod("Initialize");
+            if (intRet == C_RTN_NOTFOUND && miInit != null)
+            {
+                object objRec = usrRec;
+                miInit.Invoke(objRec, null);
+                usrRec = (T)objRec;
+            }
             if (intRet != C_RTN_NORMAL) return intRet;
             usrRec = FK02_ToRec<T>(lstRow[0]);
             //締日（99:月末）を２桁の日で持つ

@@ -358,6 +358,27 @@ Partial Public Class D11Tests
     End Sub
 
     <Fact>
+    Public Sub UnknownSiteCode_AfterAFoundSite_LeavesSiteEmpty()
+        Exec("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, TEL1, SIYO_KBN) VALUES ('D1', 'K1', '000002', N'B現場', '03-1111-2222', 1)")
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    InputToksk(frm, "K1")
+                    InputText(frm, "txtGenbaCd", "000002")
+                    Assert.Equal("B現場", Ctl(frm, "txtGenbaNm1").Text)
+                End Using
+                Using frm As FRM_D11_001 = NewForm()
+                    InputToksk(frm, "K2")
+                    InputText(frm, "txtGenbaCd", "999999")
+                    Assert.Equal("", Ctl(frm, "txtGenbaCd").Text & Ctl(frm, "txtGenbaNm1").Text & Ctl(frm, "txtTelNo").Text)
+                    InputCell(frm, 0, "HIN_CD", "H1")
+                    Fkey(frm, 5)
+                End Using
+            End Sub)
+        Assert.Equal("K2|", Scalar("SELECT TOKSK_CD + '|' + ISNULL(GENBA_CD, '') FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
+    End Sub
+
+    <Fact>
     Public Sub NewSlip_ForSampleCustomer_Saves()
         TestUi.CopySample("M32_TOKSK", "TOKSK_CD = 'M32A'", C_KAI)
         RunUi(
