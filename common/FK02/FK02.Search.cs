@@ -279,8 +279,8 @@ namespace MiteRio
             List<DataRow> lstRow;
             gtypFK02_SearchCondHin usrCond = new gtypFK02_SearchCondHin { JigyouCd = strJigyouCd };
             int intRet = FK02_SearchMst(enmMode, strCd, blnDisp, enmSiyo, strKeys, usrCond, strTopCd, false, out lstRow);
-            MethodInfo miInit = typeof(T).GetMethod("Initialize");
-            if (intRet == C_RTN_NOTFOUND && miInit != null)
+            MethodInfo miInit = intRet == C_RTN_NOTFOUND ? typeof(T).GetMethod("Initialize") : null;
+            if (miInit != null)
             {
                 object objRec = usrRec;
                 miInit.Invoke(objRec, null);
