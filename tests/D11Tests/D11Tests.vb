@@ -342,7 +342,7 @@ Partial Public Class D11Tests
     End Sub
 
     <Fact>
-    Public Sub SiteCode_FillsSitePhone_AndSlipKeepsIt()
+    Public Sub SiteCode_FillsSitePhone_AndSlipKeepsIt_AnUnknownCodeLaterLeavesSiteEmpty()
         Exec("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, TEL1, SIYO_KBN) VALUES ('D1', 'K1', '000002', N'B現場', '03-1111-2222', 1)")
         RunUi(
             Sub()
@@ -353,20 +353,7 @@ Partial Public Class D11Tests
                     InputCell(frm, 0, "HIN_CD", "H1")
                     Fkey(frm, 5)
                 End Using
-            End Sub)
-        Assert.Equal("03-1111-2222", Scalar("SELECT TELNO FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND GENBA_CD = '000002'"))
-    End Sub
-
-    <Fact>
-    Public Sub UnknownSiteCode_AfterAFoundSite_LeavesSiteEmpty()
-        Exec("INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, TEL1, SIYO_KBN) VALUES ('D1', 'K1', '000002', N'B現場', '03-1111-2222', 1)")
-        RunUi(
-            Sub()
-                Using frm As FRM_D11_001 = NewForm()
-                    InputToksk(frm, "K1")
-                    InputText(frm, "txtGenbaCd", "000002")
-                    Assert.Equal("B現場", Ctl(frm, "txtGenbaNm1").Text)
-                End Using
+                '該当のない現場コードは先に見つけた現場を持ち込まない
                 Using frm As FRM_D11_001 = NewForm()
                     InputToksk(frm, "K2")
                     InputText(frm, "txtGenbaCd", "999999")
@@ -375,7 +362,8 @@ Partial Public Class D11Tests
                     Fkey(frm, 5)
                 End Using
             End Sub)
-        Assert.Equal("K2|", Scalar("SELECT TOKSK_CD + '|' + ISNULL(GENBA_CD, '') FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
+        Assert.Equal("K1|000002|03-1111-2222", Scalar("SELECT TOKSK_CD + '|' + GENBA_CD + '|' + TELNO FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 1"))
+        Assert.Equal("K2|", Scalar("SELECT TOKSK_CD + '|' + ISNULL(GENBA_CD, '') FROM D11_URI_HD WHERE KAISYA_CD = 'D1' AND DEN_NO = 2"))
     End Sub
 
     <Fact>
