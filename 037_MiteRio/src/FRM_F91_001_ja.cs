@@ -461,6 +461,10 @@ public partial class FRM_F91_001 : MiteRio.FRM_COM01_001
 
             //検索結果をスプレッドに表示
             if (ShowData() < 0) {
+                ret = Handle;
+                FK01.FK01_FncToTopGamen(ref ret, ref errmsg);
+                MDL_F91_Main.m_frmSyori.Close();
+                MDL_F91_Main.m_frmSyori = null;
                 return functionReturnValue;
             }
 
@@ -517,6 +521,11 @@ public partial class FRM_F91_001 : MiteRio.FRM_COM01_001
             Enabled = true;
             Cursor = Cursors.Default;
             Ani_ProgressRev1.EndDsp();
+            if (MDL_F91_Main.m_frmSyori != null)
+            {
+                MDL_F91_Main.m_frmSyori.Close();
+                MDL_F91_Main.m_frmSyori = null;
+            }
             ProjectData.ClearProjectError();
         }
         finally
