@@ -520,6 +520,7 @@ namespace MiteRio
 
                         if (strHinCd != "" && genGenkaHou != FKDef.genmGenkaHou.Non)
                         {
+                            decGenkaTemp = decGenkani;
                             switch (genGenkaHou)
                             {
                                 case FKDef.genmGenkaHou.LastSir:

@@ -265,6 +265,19 @@ Public Class D01Tests
     End Sub
 
     <Fact>
+    Public Sub 見積日を変えると倉庫を使わない移動平均の品目の原単価は標準原価のまま()
+        Exec("UPDATE M52_HIN SET GENKA_HOU = 2 WHERE KAISYA_CD = 'M1' AND HIN_CD = 'H1'")
+        RunUi(Sub()
+                  Using frm As FRM_D01_001 = OpenAndInput("K1", "H1", 1)
+                      Assert.Equal(600D, CDec(Cell(frm, "GEN_TANKA")))
+                      CType(Fld(frm, "txtDenYmd"), GrapeCity.Win.Editors.GcDateTime).Value = Today.AddDays(-1)
+                      Invoke(frm, "OnKjnDateChanged")
+                      Assert.Equal(600D, CDec(Cell(frm, "GEN_TANKA")))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub 日極の行は開始日を変えると日数と金額が計算し直され保証単価で保証金額が出る()
         Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_RM, SIYO_KBN) VALUES ('M1', '111', 111, N'日極', 1)")
         Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM1, HIN_RM, HIN_SYU_CD, KAZEI_URICD, KAZEI_URICD_HOSYO, TANI_NM, HURI_TNK_NUKI_HI, URI_TNK1_NUKI_HI, HOSYO_TYPE_FL, GENKA_HOU, SIYO_KBN, ZAIKO_YOUHI) VALUES " &
