@@ -416,7 +416,7 @@ namespace MiteRio
 				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[26].Dan, m_SpdInfo.Fld[26].Retu, decHosyoKin, ref blnDummy);
 				spd1_Main = spread;
 				// 保証料原価再計算
-				SpdInput_On_HosyoGenka(PI_FirstRow, false);
+				SpdInput_On_HosyoGenka(PI_FirstRow, PI_RefreshTotal);
 				return;
 			}
 			catch (Exception ex)
