@@ -1296,6 +1296,9 @@ Public Class OrderImportForm
             End If
 
             If ShowData() < 0 Then
+                Call AppContext.FK01_FncToTopGamen(Me.Handle, strErrStack)
+                MDL_F90_Main.m_frmSyori.Close()
+                MDL_F90_Main.m_frmSyori = Nothing
                 Exit Try
             End If
 
@@ -1343,6 +1346,10 @@ Public Class OrderImportForm
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
             Me.Ani_ProgressRev1.EndDsp()
+            If MDL_F90_Main.m_frmSyori IsNot Nothing Then
+                MDL_F90_Main.m_frmSyori.Close()
+                MDL_F90_Main.m_frmSyori = Nothing
+            End If
         Finally
             ' A message left here sets InitErr, which hides pnl1 and disables F5 to F11. No
             ' further search is possible on this form instance.

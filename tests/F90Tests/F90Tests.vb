@@ -191,6 +191,33 @@ Public Class F90Tests
     End Sub
 
     <Fact>
+    Public Sub Search_CancelWhileShowing_ClosesProgress()
+        For i As Integer = 10 To 39
+            Cart("F9R" & i, 2, "F9K2", -3, "F90TEST-D-0000000000" & i, 7, 1, 0)
+        Next
+        Dim fi As FieldInfo = ModFld("MDL_F90_Main", "m_frmSyori")
+        RunUi(Sub()
+                  Using frm As New OrderImportForm
+                      frm.Show()
+                      Dim sht As SheetView = DirectCast(Fld(frm, "spdMain"), FpSpread).ActiveSheet
+                      Dim tmr As New Timer With {.Interval = 1}
+                      AddHandler tmr.Tick, Sub()
+                                               '一覧の表示中に中止を押す
+                                               If fi.GetValue(Nothing) Is Nothing OrElse sht.RowCount = 0 Then Return
+                                               tmr.Stop()
+                                               Invoke(fi.GetValue(Nothing), "btnCancel_Click", Nothing, EventArgs.Empty)
+                                           End Sub
+                      tmr.Start()
+                      Invoke(frm, "FRM_F90_001_KeyDown", frm, New KeyEventArgs(Keys.F1))
+                      tmr.Dispose()
+                      Assert.Contains("処理を中止しました。", Messages)
+                      Assert.Null(fi.GetValue(Nothing))
+                      Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is FRM_COM09_001)
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GetCartList_FiltersAndSorts()
         Dim dt As DataTable = CartList("F9K1", "F9K2").Tables(0)
         Assert.Equal({"F9R01", "F9R02", "F9R03", "F9R04"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("RECORD_NO"))).ToArray)
