@@ -164,7 +164,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 67)
             Case sender Is txtYayoiKariHjo
                 ShowSetumei(0, 68)
-            Case sender Is txtHgenTnkNuki   '現在単価/原価／時価(現在_未来) _ext ###111
+            Case sender Is txtHgenTnkNuki   '現在単価/原価／時価(現在_未来)
                 ShowSetumei(0, 69)
             Case sender Is txtHuriTnkNuki
                 ShowSetumei(0, 70)
@@ -178,7 +178,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 74)
             Case sender Is txtHsirTnkNuki
                 ShowSetumei(0, 75)
-            Case sender Is txtHgenTnkNukiKihon    '現在単価/原価／時価(基本)  ###111
+            Case sender Is txtHgenTnkNukiKihon    '現在単価/原価／時価(基本)
                 ShowSetumei(0, 76)
             Case sender Is txtHuriTnkNukiKihon
                 ShowSetumei(0, 77)
@@ -190,7 +190,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 80)
             Case sender Is txtUriTnk4_NukiKihon
                 ShowSetumei(0, 81)
-            Case sender Is txtHgenTnkNukiHosyo    '現在単価/原価／時価(保証)  ###111
+            Case sender Is txtHgenTnkNukiHosyo    '現在単価/原価／時価(保証)
                 ShowSetumei(0, 82)
             Case sender Is txtHuriTnkNukiHosyo
                 ShowSetumei(0, 83)
@@ -202,7 +202,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 86)
             Case sender Is txtUriTnk4_NukiHosyo
                 ShowSetumei(0, 87)
-            Case sender Is txtHgenTnkNukiRent    '現在単価/原価／時価(日極)  ###111
+            Case sender Is txtHgenTnkNukiRent    '現在単価/原価／時価(日極)
                 ShowSetumei(0, 88)
             Case sender Is txtHuriTnkNukiRent
                 ShowSetumei(0, 89)
@@ -214,7 +214,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 92)
             Case sender Is txtUriTnk4_NukiRent
                 ShowSetumei(0, 93)
-            Case sender Is txtHgenTnkNukiHi    '現在単価/原価／時価(日割)  ###111
+            Case sender Is txtHgenTnkNukiHi    '現在単価/原価／時価(日割)
                 ShowSetumei(0, 94)
             Case sender Is txtHuriTnkNukiHi
                 ShowSetumei(0, 95)
@@ -226,7 +226,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 98)
             Case sender Is txtUriTnk4_NukiHi
                 ShowSetumei(0, 99)
-            Case sender Is txtHgenTnkNukiTuki   '現在単価/原価/時価(月極)   ###111
+            Case sender Is txtHgenTnkNukiTuki   '現在単価/原価/時価(月極)
                 ShowSetumei(0, 100)
             Case sender Is txtHuriTnkNukiTuki
                 ShowSetumei(0, 101)
@@ -244,7 +244,7 @@ Partial Public Class FRM_M52_001
                 ShowSetumei(0, 107)
 
 
-                'accessories ###06
+                'accessories
             Case sender Is txtHinCd_Accessory_1, sender Is txtHinCd_Accessory_2, sender Is txtHinCd_Accessory_3, sender Is txtHinCd_Accessory_4, sender Is txtHinCd_Accessory_5,
                     sender Is txtHinCd_Accessory_6, sender Is txtHinCd_Accessory_7, sender Is txtHinCd_Accessory_8, sender Is txtHinCd_Accessory_9, sender Is txtHinCd_Accessory_10
                 ShowSetumei(0, 112)
@@ -324,8 +324,8 @@ Partial Public Class FRM_M52_001
         Try
             ' Row and column are stored before anything else. This lets the edited value be
             ' written back to the right record, and the Select below reads the same cell.
-            m_curCol = PI_Col   '### レコードへのデータ格納に必要 ###000
-            m_curRow = PI_Row   '### レコードへのデータ格納に必要 ###000
+            m_curCol = PI_Col   'レコードへのデータ格納に必要
+            m_curRow = PI_Row   'レコードへのデータ格納に必要
 
             ' Items are cleared on every call; without this the entries of the previously edited
             ' column would stay in the list.
@@ -333,7 +333,7 @@ Partial Public Class FRM_M52_001
             cboItiranCombo.ReadOnly = False
 
             Select Case m_curCol
-                Case 30       '事業所コード区分   ###002
+                Case 30       '事業所コード区分
                     ' Text and Tag are copied from the office combo on the form, so the grid list
                     ' matches what that combo holds at this moment.
                     For I = 0 To cboJigyou.Items.Count - 1
@@ -343,42 +343,42 @@ Partial Public Class FRM_M52_001
                 Case 15   '在庫設定要否
                     wItems = m_listZaikoYouhi
 
-                Case 45  '売上消費税課税区分   ###013
+                Case 45  '売上消費税課税区分
                     wItems = m_listKazeiUri
 
-                Case 47  '仕入消費税課税区分   ###013
+                Case 47  '仕入消費税課税区分
                     wItems = m_listKazeiSir
 
                 ' Warranty tax class reuses the sales tax class list; giving it a separate list
                 ' means assigning that list here.
-                Case 49  '保証消費税課税区分 _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 49  '保証消費税課税区分
                     wItems = m_listKazeiUri
 
-                Case 37  '管理外区分 _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 37  '管理外区分
                     wItems = m_listKngHsuFl
 
-                Case 39  '掛率要否 _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 39  '掛率要否
                     wItems = m_listKakerituYouhi
 
-                Case 41  '原価償却方法 _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 41  '原価償却方法
                     wItems = m_listGenkaHou
 
-                Case 43  '棚卸方法 _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 43  '棚卸方法
                     wItems = m_listTanaHou
 
-                Case 51  '保証タイプ _ext ###081 source ###013 from Gcheck to Gcombo
+                Case 51  '保証タイプ
                     wItems = m_listHosyoTypeFl
 
-                Case 17        '単品（＝１）フラグ _ext ###013
+                Case 17        '単品（＝１）フラグ
                     wItems = m_listTanpinFl
 
-                Case 13        'レンタル使用フラグ _ext ###013
+                Case 13        'レンタル使用フラグ
                     wItems = m_listKizaiFl
 
-                Case 26        '納品書要否フラグ _ext ###103 from check->combo
+                Case 26        '納品書要否フラグ
                     wItems = m_listNouhinPrinFl
 
-                Case 28        '出荷指図書要否フラグ _ext ###103 from check->combo
+                Case 28        '出荷指図書要否フラグ
                     wItems = m_listSyukkaPrinFl
 
                 Case 111
@@ -498,7 +498,7 @@ Partial Public Class FRM_M52_001
                         ShowEditor(wRow, wCol)
                     End If
 
-                Case Keys.Up  '矢印キー（↑）  ###004 condition add ###054
+                Case Keys.Up  '矢印キー（↑）
                     If e.Control = False AndAlso e.Alt = False AndAlso e.Shift = False Then
                         ' On the first row the key is left unhandled and goes to the editor; the
                         ' same holds for Down on the last row.
@@ -514,7 +514,7 @@ Partial Public Class FRM_M52_001
                         End If
                     End If
 
-                Case Keys.Down  '矢印キー（↓）  ###004 condition add ###054
+                Case Keys.Down  '矢印キー（↓）
                     If e.Control = False AndAlso e.Alt = False AndAlso e.Shift = False Then
                         If m_curRow = spdMaster.ActiveSheet.RowCount - 1 Then
                             Exit Try
@@ -654,7 +654,7 @@ Partial Public Class FRM_M52_001
                         HideEditor(True)
 
                         wRow = m_curRow
-                        wCol = 135  '###103
+                        wCol = 135
                         ShowEditor(wRow, wCol)
                     End If
             End Select
@@ -686,15 +686,15 @@ Partial Public Class FRM_M52_001
         ' column change nothing.
         Select Case m_curCol
             Case 4
-                Shtmst.Cells(m_curRow, 5).Text = txtItiranMstCd.m_Rm    '### return nm -> Rm
+                Shtmst.Cells(m_curRow, 5).Text = txtItiranMstCd.m_Rm
             Case 18
-                Shtmst.Cells(m_curRow, 19).Text = txtItiranMstCd.m_Rm    '### return nm -> Rm
+                Shtmst.Cells(m_curRow, 19).Text = txtItiranMstCd.m_Rm
             Case 20
-                Shtmst.Cells(m_curRow, 21).Text = txtItiranMstCd.m_Rm    '### return nm -> Rm
+                Shtmst.Cells(m_curRow, 21).Text = txtItiranMstCd.m_Rm
             Case 57
-                Shtmst.Cells(m_curRow, 58).Text = txtItiranMstCd.m_Rm    '### return nm -> Rm
+                Shtmst.Cells(m_curRow, 58).Text = txtItiranMstCd.m_Rm
             Case 59
-                Shtmst.Cells(m_curRow, 60).Text = txtItiranMstCd.m_Rm    '### return nm -> Rm
+                Shtmst.Cells(m_curRow, 60).Text = txtItiranMstCd.m_Rm
         End Select
 
         Shtmst = Nothing
