@@ -10,7 +10,7 @@ Partial Public Class FRM_M52_001
     ''' One Enter handler for the detail fields shows the help text for whichever field or button
     ''' receives focus.
     ''' </summary>
-    Private Sub txtCd_Enter(sender As Object, e As EventArgs) Handles txtLeadTime.Enter, txtHiriSur.Enter, cboKazeiUricd.Enter _
+    Private Sub DetailField_Enter(sender As Object, e As EventArgs) Handles txtLeadTime.Enter, txtHiriSur.Enter, cboKazeiUricd.Enter _
                                                                    , cboHinSyuCd.Enter, cboKazeiSircd.Enter, cboKngHsuFl.Enter _
                                                                    , cboKakerituYouhi.Enter, cboZaikoYouhi.Enter, cboTanaHou.Enter _
                                                                    , cboGenkaHou.Enter, txtHgenTnkNuki.Enter, txtHsirTnkNuki.Enter _
@@ -421,7 +421,7 @@ Partial Public Class FRM_M52_001
     ''' 一覧グループ保護部に文字が入力される直前にシフトTabが行われたタイミング
     ''' の処理
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranDate.KeyDown _
+    Private Sub ItiranEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDown, txtItiranDate.KeyDown _
                                                                                , cboItiranCombo.KeyDown _
                                                                                , txtItiranHinBnr1.KeyDown _
                                                                                , txtItiranMultiLine.KeyDown _
@@ -438,7 +438,7 @@ Partial Public Class FRM_M52_001
     ''' txtItiranNum also routes its KeyDownArrow event to the same handler, so arrow keys on the
     ''' number editor reach the cell navigation.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDownArrow(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDownArrow
+    Private Sub txtItiranNum_KeyDownArrow(sender As Object, e As KeyEventArgs) Handles txtItiranNum.KeyDownArrow
         FncItiranKeyDown(sender, e)
     End Sub
 
