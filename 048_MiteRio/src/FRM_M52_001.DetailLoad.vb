@@ -487,7 +487,7 @@ Partial Public Class FRM_M52_001
 
     End Sub
 
-    Private Sub txtKobetuNm1_Validated(sender As Object, e As EventArgs) Handles txtNm1.Validated
+    Private Sub txtNm1_Validated(sender As Object, e As EventArgs) Handles txtNm1.Validated
         ' The short name is filled from the product name only while it is blank, so a value the
         ' user typed is never overwritten.
         If Trim(txtRm.Text) = "" Then
@@ -542,7 +542,7 @@ Partial Public Class FRM_M52_001
     ''' switches the mode from here. Among those not listed are txtNm1, txtKm, txtRm, txtHinBnrCd1
     ''' and txtHinKbn1–5.
     ''' </summary>
-    Private Sub txtCd_ModifiedChanged(sender As Object, e As EventArgs) Handles _
+    Private Sub DetailField_ModifiedChanged(sender As Object, e As EventArgs) Handles _
                     txtLeadTime.ModifiedChanged, txtHiriSur.ModifiedChanged, cboKazeiUricd.ModifiedChanged, cboHinSyuCd.ModifiedChanged,
                     cboKazeiSircd.ModifiedChanged, cboKngHsuFl.ModifiedChanged, cboKakerituYouhi.ModifiedChanged, cboZaikoYouhi.ModifiedChanged,
                     cboTanaHou.ModifiedChanged, cboGenkaHou.ModifiedChanged, txtHgenTnkNuki.ModifiedChanged, txtHsirTnkNuki.ModifiedChanged,
