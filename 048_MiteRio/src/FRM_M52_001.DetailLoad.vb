@@ -666,7 +666,7 @@ Partial Public Class FRM_M52_001
             Else
                 ' When m_curTaisyo is 0, the list is shown. Otherwise the entry panel is reopened
                 ' with an empty code.
-                If m_curTaisyo = 0 Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     '一覧に戻す
                     Call ShowItiranPanel()
                 Else
