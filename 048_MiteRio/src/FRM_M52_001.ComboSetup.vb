@@ -525,14 +525,14 @@ Partial Public Class FRM_M52_001
     End Sub
 
     '------------------------------------------------------------------------------------------------------------
-    ' Private Sub txtGazoSansyo_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
+    ' Private Sub btnGazoSansyo_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
     '                                                Handles btnGazoSansyo.Click
     ' 機能      : 画像参照
     ' 返り値    : 
     ' 機能説明  : 
     ' 備考      :
     '------------------------------------------------------------------------------------------------------------
-    Private Sub txtGazoSansyo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGazoSansyo.Click
+    Private Sub btnGazoSansyo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGazoSansyo.Click
 
         Dim Wk_strMsg As String = ""       'エラーメッセージ格納
         Try
