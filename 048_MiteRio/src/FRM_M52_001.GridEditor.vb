@@ -21,7 +21,7 @@ Partial Public Class FRM_M52_001
     ''' <remarks>アクティブセルにしたエディタを設定</remarks>
     Private Sub SetEditor()
 
-        Dim PR_strTextType As genmZaikoYouhi
+        Dim PR_ZaikoYouhi As genmZaikoYouhi
 
         ' When the cell is not editable, no editor is set. HideEditor and CellUpdateFromEditor
         ' then do nothing.
@@ -31,7 +31,7 @@ Partial Public Class FRM_M52_001
         End If
 
         '在庫用途を取得
-        PR_strTextType = spdMaster.ActiveSheet.Cells(m_curRow, 14).Text
+        PR_ZaikoYouhi = spdMaster.ActiveSheet.Cells(m_curRow, 14).Text
 
         '該当セルのエディタ選択
         Select Case m_curCol
@@ -121,7 +121,7 @@ Partial Public Class FRM_M52_001
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
 
-                Select Case PR_strTextType
+                Select Case PR_ZaikoYouhi
                     Case genmZaikoYouhi.MasterBlank
                         '該当セルのエディタのリスト更新
 
