@@ -78,11 +78,11 @@ Partial Public Class FRM_M52_001
             Return 0
 
         Catch ex As Exception
-            Dim ErMsg As New System.Diagnostics.StackTrace
+            Dim st As New System.Diagnostics.StackTrace
             ' Frame 0 is this method, so the message ends with this class and method name.
-            Dim ErMsgNm As System.Diagnostics.StackFrame = ErMsg.GetFrame(0)
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
 
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & ErMsgNm.GetMethod.ReflectedType.ToString & vbCrLf & ErMsgNm.GetMethod.Name
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             'トランザクション開始中にエラーになればロールバック
             If lngErr <> 0 And blnTrn Then
