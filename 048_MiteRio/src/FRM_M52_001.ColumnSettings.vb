@@ -327,7 +327,7 @@ Partial Public Class FRM_M52_001
 
         'ver1.21
         ReadSetteiFile = -255
-        Dim stwSetteiFile As StreamReader = Nothing
+        Dim srSetteiFile As StreamReader = Nothing
         Dim strFilePath As String = ""
 
         Try
@@ -339,7 +339,7 @@ Partial Public Class FRM_M52_001
             Com05.Com05_PathBuild(gstrMyRegDirNm, "M52_Config_ItiranCol", strFilePath)
 
             Try
-                stwSetteiFile = New System.IO.StreamReader(strFilePath)
+                srSetteiFile = New System.IO.StreamReader(strFilePath)
             Catch ex As Exception
                 'ない場合は、初期値をset
                 For i As Integer = 0 To m_itiranColList.Count - 1
@@ -351,7 +351,7 @@ Partial Public Class FRM_M52_001
             End Try
 
             Dim recJkns As String
-            recJkns = stwSetteiFile.ReadLine
+            recJkns = srSetteiFile.ReadLine
 
             ' Reading stops at the first blank line or at end of file, because ReadLine returns
             ' Nothing there and VB treats Nothing as equal to "". Any lines after a blank line are
@@ -376,14 +376,14 @@ Partial Public Class FRM_M52_001
                 Catch ex As Exception
                 End Try
 
-                recJkns = stwSetteiFile.ReadLine
+                recJkns = srSetteiFile.ReadLine
 
             Loop
 
             'ver1.21
-            stwSetteiFile.Close()
-            stwSetteiFile.Dispose()
-            stwSetteiFile = Nothing
+            srSetteiFile.Close()
+            srSetteiFile.Dispose()
+            srSetteiFile = Nothing
 
             Return 0
 
@@ -396,9 +396,9 @@ Partial Public Class FRM_M52_001
         Finally
             'Finallyは、例外が発生しているかに関わらず、必ず実行される。
             'ver1.21
-            If stwSetteiFile IsNot Nothing Then
-                stwSetteiFile.Close()
-                stwSetteiFile.Dispose()
+            If srSetteiFile IsNot Nothing Then
+                srSetteiFile.Close()
+                srSetteiFile.Dispose()
             End If
 
             If strMsg <> "" Then
