@@ -116,16 +116,14 @@ Partial Public Class FRM_M52_001
             txtGazoPath.Text = ""
             Me.ActiveControl = txtGazoPath
             picHinGazo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-            Dim imgErr As Image = picHinGazo.ErrorImage
-            picHinGazo.Image = imgErr
+            picHinGazo.Image = picHinGazo.ErrorImage
 
         Catch ex As DirectoryNotFoundException
             picHinGazo.Image = Nothing
             txtGazoPath.Text = ""
             Me.ActiveControl = txtGazoPath
             picHinGazo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-            Dim imgErr As Image = picHinGazo.ErrorImage
-            picHinGazo.Image = imgErr
+            picHinGazo.Image = picHinGazo.ErrorImage
 
         Catch ex_File As FileNotFoundException
             'エラーメッセージ表示せず表示エリアをクリア
@@ -133,8 +131,7 @@ Partial Public Class FRM_M52_001
             txtGazoPath.Text = ""
             Me.ActiveControl = txtGazoPath
             picHinGazo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-            Dim imgErr As Image = picHinGazo.ErrorImage
-            picHinGazo.Image = imgErr
+            picHinGazo.Image = picHinGazo.ErrorImage
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -149,8 +146,7 @@ Partial Public Class FRM_M52_001
                 txtGazoPath.Text = ""
                 Me.ActiveControl = txtGazoPath
                 picHinGazo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-                Dim imgErr As Image = picHinGazo.ErrorImage
-                picHinGazo.Image = imgErr
+                picHinGazo.Image = picHinGazo.ErrorImage
             End If
         End Try
 
