@@ -83,7 +83,7 @@ Partial Public Class FRM_D13_001
                         ' Only editors tagged 19, 25 or 31 start the item search, and only when
                         ' not read-only. Other tags keep e.Handled False and fall through to
                         ' FncItiranKeyDown.
-                        Case 19, 25, 31
+                        Case fldId.AddLine1_HIN_CD, fldId.AddLine2_HIN_CD, fldId.AddLine3_HIN_CD
                             If txtEditorStr_Cd.ReadOnly = False Then
                                 ' Handled is set before the search, so FncItiranKeyDown is skipped
                                 ' whether or not the search returns a record.
@@ -93,7 +93,7 @@ Partial Public Class FRM_D13_001
                                 '項目毎追加項目（開始）--------------------------------------
 
                                 '売上日取得（※利用が必要な場合は記述）
-                                With m_SpdInfo.Fld(37)
+                                With m_SpdInfo.Fld(fldId.SyukkaLstIdx)
                                     ' The value read from field 37 is used as the key into
                                     ' g_SyukkaData below. If no entry matches, the exception is
                                     ' caught and shown as a message, and the search does not open.
@@ -233,13 +233,13 @@ Partial Public Class FRM_D13_001
                     Select Case CType(txtEditorStr_Nm.Tag, Integer)
                         ' Tag 15 is the warehouse name cell. Its lookup starts from the warehouse
                         ' code held in field 41 of the same record.
-                        Case 15 '倉庫名
+                        Case fldId.SOUKO_RM '倉庫名
                             If blnEditable = True Then
                                 e.Handled = True
 
                                 '項目毎追加項目（開始）------------------------------------------
 
-                                With m_SpdInfo.Fld(41)
+                                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                     ' Field 41 is read in the cursor's record (intRow + .Dan), not
                                     ' at a fixed sheet row.
                                     Souko_Cd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Dan, .Retu)
@@ -267,7 +267,7 @@ Partial Public Class FRM_D13_001
                 Case Keys.Delete, Keys.Back
 
                     Select Case CType(txtEditorStr_Nm.Tag, Integer)
-                        Case 15 '倉庫名
+                        Case fldId.SOUKO_RM '倉庫名
                             If blnEditable = True Then
                                 ' Delete or Back clears both the stored warehouse record and the
                                 ' name only when the name is not already empty. On an empty cell
@@ -346,7 +346,7 @@ Partial Public Class FRM_D13_001
 
                             'マイナスクリア
                             Select Case CType(txtEditorNum.Tag, Integer)
-                                Case 13  '数量
+                                Case fldId.KON_HENK_SUR  '数量
                                     '単価金額マイナスクリア
                                     If .ValueSign <> ValueSignControl.Positive Then
                                         '符号をプラスに
@@ -365,7 +365,7 @@ Partial Public Class FRM_D13_001
                     With txtEditorNum
                         'プラス入力
                         Select Case CType(txtEditorNum.Tag, Integer)
-                            Case 13  '数量
+                            Case fldId.KON_HENK_SUR  '数量
                                 If .ValueSign <> ValueSignControl.Positive Then
                                     '符号をプラスに
                                     .ValueSign = ValueSignControl.Positive
