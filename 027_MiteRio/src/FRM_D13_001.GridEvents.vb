@@ -63,7 +63,7 @@ Partial Public Class FRM_D13_001
         Dim WK_Message As String = ""
 
         '項目毎追加項目（開始）------------------------------------------
-        Dim intDate As Integer
+        Dim intSyukkaIdx As Integer
 
         Dim Work_Cd As String
         '項目毎追加項目（終了）------------------------------------------
@@ -97,7 +97,7 @@ Partial Public Class FRM_D13_001
                                     ' The value read from field 37 is used as the key into
                                     ' g_SyukkaData below. If no entry matches, the exception is
                                     ' caught and shown as a message, and the search does not open.
-                                    intDate = SpdComm.GetCellValue_Integer(spd1_Main, .Dan, .Retu)
+                                    intSyukkaIdx = SpdComm.GetCellValue_Integer(spd1_Main, .Dan, .Retu)
                                 End With
 
                                 ' The shared search condition is reset before each lookup, so
@@ -110,10 +110,10 @@ Partial Public Class FRM_D13_001
                                     ' Only one of JigyouCd or TokskCd is set, chosen by
                                     ' gunyKNSK_INIT_URI_HIN. For any other setting neither is set
                                     ' and the search runs without that restriction.
-                                    gusrFK02_SearchCondHin.JigyouCd = g_SyukkaData(intDate).JyuHd.JIGYOU_CD
+                                    gusrFK02_SearchCondHin.JigyouCd = g_SyukkaData(intSyukkaIdx).JyuHd.JIGYOU_CD
 
                                 ElseIf gunyKNSK_INIT_URI_HIN = genmKnskInitUriHin.Toksk Then
-                                    gusrFK02_SearchCondHin.TokskCd = g_SyukkaData(intDate).TOKSK_CD
+                                    gusrFK02_SearchCondHin.TokskCd = g_SyukkaData(intSyukkaIdx).TOKSK_CD
                                 End If
 
                                 '紐づく品を表示する
