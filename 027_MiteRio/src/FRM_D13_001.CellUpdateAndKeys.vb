@@ -47,7 +47,7 @@ Partial Public Class FRM_D13_001
                 Exit Sub
             End If
 
-            Dim WW_Fld37Value As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(37).Dan, m_SpdInfo.Fld(37).Retu)
+            Dim WW_Fld37Value As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
             '-------------------------------------------------------------------------------
             '   エディタの値を取得
@@ -111,11 +111,11 @@ Partial Public Class FRM_D13_001
                 ' WW_SetCellLock starts False and is only read after the SetCellValue calls, so
                 ' those calls are what raise it. Every follow-up step below, and the update
                 ' button, depend on it.
-                Case 10
+                Case fldId.KON_HENK_YMD
                     ' The return date is copied into the end date as well, so the billing period
                     ' ends on the return day unless the end date is changed afterwards.
-                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, WW_Value_Str, WW_SetCellLock)
-                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, WW_Value_Str, WW_SetCellLock)
+                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.KON_HENK_YMD).Dan, m_SpdInfo.Fld(fldId.KON_HENK_YMD).Retu, WW_Value_Str, WW_SetCellLock)
+                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.KON_END_YMD).Dan, m_SpdInfo.Fld(fldId.KON_END_YMD).Retu, WW_Value_Str, WW_SetCellLock)
 
                     Call SpdSetCellState_OneLine(WW_DanTop)
                     If WW_SetCellLock Then
@@ -123,19 +123,19 @@ Partial Public Class FRM_D13_001
                         SpdInput_On_KonEndYmd_KonSur(WW_DanTop)
                     End If
 
-                Case 11
-                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, WW_Value_Str, WW_SetCellLock)
+                Case fldId.KON_END_YMD
+                    SpdComm.SetCellValue_Date(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.KON_END_YMD).Dan, m_SpdInfo.Fld(fldId.KON_END_YMD).Retu, WW_Value_Str, WW_SetCellLock)
                     Call SpdSetCellState_OneLine(WW_DanTop)
                     If WW_SetCellLock Then
                         '終了日最終日dずけ
                         SpdInput_On_KonEndYmd_KonSur(WW_DanTop)
                     End If
 
-                Case 12
-                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, WW_Value_Str, WW_SetCellLock)
+                Case fldId.KON_HENK_TIME
+                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.KON_HENK_TIME).Dan, m_SpdInfo.Fld(fldId.KON_HENK_TIME).Retu, WW_Value_Str, WW_SetCellLock)
 
-                Case 13
-                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_DanTop + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, WW_Value_Ktk, WW_SetCellLock)
+                Case fldId.KON_HENK_SUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.KON_HENK_SUR).Dan, m_SpdInfo.Fld(fldId.KON_HENK_SUR).Retu, WW_Value_Ktk, WW_SetCellLock)
                     Call SpdSetCellState_OneLine(WW_DanTop)
                     If WW_SetCellLock Then
                         ' A quantity change refreshes the returned quantity first and the end date
@@ -146,32 +146,32 @@ Partial Public Class FRM_D13_001
                         SpdInput_On_KonEndYmd_KonSur(WW_DanTop)
                     End If
 
-                Case 14
+                Case fldId.OFF_YMD_Btn
 
-                Case 15
+                Case fldId.SOUKO_RM
                     ' The warehouse cell is not written from the editor text. The code from
                     ' m_MeisaiInput_Souko goes into field 41 and, only if that changed, its name
                     ' goes into field 15.
-                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu, m_MeisaiInput_Souko.SOUKO_CD, WW_SetCellLock)
+                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, m_MeisaiInput_Souko.SOUKO_CD, WW_SetCellLock)
                     If WW_SetCellLock Then
-                        SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
                     End If
-                Case 18
-                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, WW_Value_Str, WW_SetCellLock)
-                Case 17
+                Case fldId.BIKOU
+                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, WW_Value_Str, WW_SetCellLock)
+                Case fldId.ODOMETER_END
                     ' The numeric editor's Decimal is passed to SetCellValue_Integer, so it is
                     ' converted to Integer on the way.
-                    SpdComm.SetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, WW_Value_Ktk, WW_SetCellLock)
-                Case 16
+                    SpdComm.SetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.ODOMETER_END).Dan, m_SpdInfo.Fld(fldId.ODOMETER_END).Retu, WW_Value_Ktk, WW_SetCellLock)
+                Case fldId.HOSYO_TO_FL_NM
                     ' A literal False is passed, so a change here alone never raises
                     ' WW_SetCellLock or enables the update button.
-                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_Value_Other, False)
+                    SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.HOSYO_TO_FL_NM).Dan, m_SpdInfo.Fld(fldId.HOSYO_TO_FL_NM).Retu, WW_Value_Other, False)
 
 
                 ' Fields 19, 25 and 31 are the item codes of three fee groups of six fields each
                 ' (19–24, 25–30, 31–36). Within each group, code, name, management number, two
                 ' amounts and remarks sit at the same offsets.
-                Case 19, 25, 31
+                Case fldId.AddLine1_HIN_CD, fldId.AddLine2_HIN_CD, fldId.AddLine3_HIN_CD
                     If WW_Value_Str = "" Then
                         m_MeisaiInput_Hin.Initialize()
 
@@ -210,10 +210,10 @@ Partial Public Class FRM_D13_001
                         Call Application.DoEvents()
                     End If
 
-                Case 20, 26, 32
+                Case fldId.AddLine1_HIN_NM1, fldId.AddLine2_HIN_NM1, fldId.AddLine3_HIN_NM1
                     SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(WW_SpdFldIdx).Dan, m_SpdInfo.Fld(WW_SpdFldIdx).Retu, WW_Value_Str, WW_SetCellLock)
 
-                Case 21, 27, 33
+                Case fldId.AddLine1_KIKAKU, fldId.AddLine2_KIKAKU, fldId.AddLine3_KIKAKU
                     ' Rows.Find searches the DataTable by its primary key, which must be set. A
                     ' value not in the list clears both the combo and the cell instead of storing
                     ' free text.
@@ -225,10 +225,10 @@ Partial Public Class FRM_D13_001
                     Else
                         SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(WW_SpdFldIdx).Dan, m_SpdInfo.Fld(WW_SpdFldIdx).Retu, WW_Value_Str, WW_SetCellLock)
                     End If
-                Case 22, 23, 28, 29, 34, 35
+                Case fldId.AddLine1_SUR, fldId.AddLine1_TANKA, fldId.AddLine2_SUR, fldId.AddLine2_TANKA, fldId.AddLine3_SUR, fldId.AddLine3_TANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, WW_DanTop + m_SpdInfo.Fld(WW_SpdFldIdx).Dan, m_SpdInfo.Fld(WW_SpdFldIdx).Retu, WW_Value_Ktk, WW_SetCellLock)
 
-                Case 24, 30, 36
+                Case fldId.AddLine1_BIKOU, fldId.AddLine2_BIKOU, fldId.AddLine3_BIKOU
                     SpdComm.SetCellValue_String(spd1_Main, WW_DanTop + m_SpdInfo.Fld(WW_SpdFldIdx).Dan, m_SpdInfo.Fld(WW_SpdFldIdx).Retu, WW_Value_Str, WW_SetCellLock)
 
                 Case Else
@@ -582,33 +582,33 @@ Partial Public Class FRM_D13_001
             Case Else
                 Call SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, WW_SpdFldIdx, WW_SpdFldGrpIdx)
                 Select Case WW_SpdFldIdx
-                    Case 0
+                    Case fldId.HIN_CD
                         lblSetumei.Text = "【商品コード】出荷データの商品コードを表示しています"
-                    Case 1
+                    Case fldId.HIN_NM1
                         lblSetumei.Text = "【品名】出荷データの品名を表示しています"
-                    Case 2
+                    Case fldId.KIKAKU
                         lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】出荷データの" & FK01.gstrKIKAKU_TITLE & "を表示しています"
-                    Case 4
+                    Case fldId.TOKSK_RM
                         lblSetumei.Text = "【得意先略名】出荷データの得意先略名を表示しています"
-                    Case 5
+                    Case fldId.GENBA_NM
                         lblSetumei.Text = "【現場名】受注伝票の現場名を表示しています"
-                    Case 6
+                    Case fldId.START_YMD
                         lblSetumei.Text = "【開始日】商品の貸出期間開始日を表示しています"
-                    Case 8
+                    Case fldId.SUR
                         lblSetumei.Text = "【貸出数】出荷データの出荷数量を表示しています"
-                    Case 9
+                    Case fldId.HENK_ZAN_SUR
                         lblSetumei.Text = "【返却残数】「貸出数－前回迄の合計返却数」を計算表示しています。前回迄の返却数の詳細は、[F8:履歴]で確認できます"
-                    Case 10
+                    Case fldId.KON_HENK_YMD
                         lblSetumei.Text = "【返却日】今回の返却日を入力します。開始日以降の日付を入力してください。（開始日は詳細情報の貸出期間に表示されます）"
-                    Case 11
+                    Case fldId.KON_END_YMD
                         lblSetumei.Text = "【終了日】ここに入力した日付迄が、今回返却分の請求期間となります"
-                    Case 12
+                    Case fldId.KON_HENK_TIME
                         lblSetumei.Text = "【時刻】今回の返却時刻を入力します"
-                    Case 13
+                    Case fldId.KON_HENK_SUR
                         lblSetumei.Text = "【今回返却数】今回の返却数を入力します。返却残数以下の数値を入力してください"
-                    Case 14
+                    Case fldId.OFF_YMD_Btn
                         lblSetumei.Text = "【休止】クリックで休止日設定画面が表示されます。終了日と返却数を入力すると使用できます。（一括ﾚﾝﾀﾙは休止日を指定できません）"
-                    Case 15
+                    Case fldId.SOUKO_RM
                         ' The warehouse help appears only when warehouse use is enabled; otherwise
                         ' the line stays empty.
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
@@ -616,13 +616,13 @@ Partial Public Class FRM_D13_001
                         End If
                     ' This case must stay above 19 To 35. Select Case takes the first match, so
                     ' remarks fields 24 and 30 would otherwise show the fuel text.
-                    Case 18, 24, 30, 36
+                    Case fldId.BIKOU, fldId.AddLine1_BIKOU, fldId.AddLine2_BIKOU, fldId.AddLine3_BIKOU
                         lblSetumei.Text = "【備考】売上時にセットされる備考欄を入力できます"
-                    Case 16
+                    Case fldId.HOSYO_TO_FL_NM
                         lblSetumei.Text = "【補償終了日区分】一括を除くレンタル明細で定額補償料の場合の終了日を返却日か終了日より選択します"
-                    Case 19 To 35
+                    Case fldId.AddLine1_HIN_CD To fldId.AddLine3_TANKA
                         lblSetumei.Text = "【燃料代等-①～③】今回返却分の売上伝票で燃料代等を計上したい場合に入力してください"
-                    Case 17
+                    Case fldId.ODOMETER_END
                         lblSetumei.Text = "【入庫時距離（km）】機材タイプが車両で単品管理する商品の場合に入力可能です"
                 End Select
         End Select
