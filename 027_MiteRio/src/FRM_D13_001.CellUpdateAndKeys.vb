@@ -47,7 +47,7 @@ Partial Public Class FRM_D13_001
                 Exit Sub
             End If
 
-            Dim WW_Fld37Value As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
+            Dim WW_SyukkaLstIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WW_DanTop + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
 
             '-------------------------------------------------------------------------------
             '   エディタの値を取得
