@@ -82,15 +82,15 @@ Partial Public Class FRM_D13_001
             If chkKakuteiHen.Checked Then
                 '20200326↓
                 '過去データの場合、見積番号、請求金額、サシカエ、金額を非表示
-                spd1_Main.Columns(m_SpdInfo.Fld(12).Retu).Visible = False
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.KON_HENK_TIME).Retu).Visible = False
                 ' Columns(a, b) hides the whole range from field 16 to field 36, so field 17 must
                 ' be shown again after it. This only works while the range hide comes first.
-                spd1_Main.Columns(m_SpdInfo.Fld(14).Retu).Visible = False
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.OFF_YMD_Btn).Retu).Visible = False
                 '20200423
-                spd1_Main.Columns(m_SpdInfo.Fld(16).Retu, m_SpdInfo.Fld(36).Retu).Visible = False
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.HOSYO_TO_FL_NM).Retu, m_SpdInfo.Fld(fldId.AddLine3_BIKOU).Retu).Visible = False
 
                 '20200723↓
-                spd1_Main.Columns(m_SpdInfo.Fld(17).Retu).Visible = True
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.ODOMETER_END).Retu).Visible = True
                 '20200723↑
 
                 '20200326↑
@@ -110,7 +110,7 @@ Partial Public Class FRM_D13_001
                          )
 
                     '20200421↓
-                    If chkKakuteiHen.Checked AndAlso 10 <= colMei AndAlso colMei <= 11 Then
+                    If chkKakuteiHen.Checked AndAlso fldId.KON_HENK_YMD <= colMei AndAlso colMei <= fldId.KON_END_YMD Then
                         ' In past mode, return date and end date are made uneditable and skipped.
                         ' This runs after the general state above so it overrides it.
                         iCol = m_SpdInfo.Fld(colMei).Retu
@@ -131,33 +131,33 @@ Partial Public Class FRM_D13_001
                 ' Row index equals the list index, and the detail number column relies on this.
                 For rowCnt = 0 To g_SyukkaData.Count - 1
 
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(0).Retu, g_SyukkaData.Item(rowCnt).HIN_CD) '品名コード
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(1).Retu, g_SyukkaData.Item(rowCnt).HIN_NM1) '品名1
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(2).Retu, g_SyukkaData.Item(rowCnt).KIKAKU) '規格
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(3).Retu, g_SyukkaData.Item(rowCnt).JYU_NO) '受注番号
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(4).Retu, g_SyukkaData.Item(rowCnt).Toksk.TOKSK_RM) '得意先名
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.HIN_CD).Retu, g_SyukkaData.Item(rowCnt).HIN_CD) '品名コード
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.HIN_NM1).Retu, g_SyukkaData.Item(rowCnt).HIN_NM1) '品名1
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.KIKAKU).Retu, g_SyukkaData.Item(rowCnt).KIKAKU) '規格
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.JYU_NO).Retu, g_SyukkaData.Item(rowCnt).JYU_NO) '受注番号
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.TOKSK_RM).Retu, g_SyukkaData.Item(rowCnt).Toksk.TOKSK_RM) '得意先名
                     ' The two site names are joined with one space, so an empty second name leaves
                     ' a trailing space.
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(5).Retu, g_SyukkaData.Item(rowCnt).JyuHd.GENBA_NM1 + " " + g_SyukkaData.Item(rowCnt).JyuHd.GENBA_NM2) '現場名
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(6).Retu, Com06_DayFmt(g_SyukkaData.Item(rowCnt).JyuHd.START_YMD)) '開始日
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(7).Retu, g_SyukkaData.Item(rowCnt).HIN_SYU_RM) '品種
-                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(8).Retu, g_SyukkaData.Item(rowCnt).URI_SUR) '数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(9).Retu, g_SyukkaData.Item(rowCnt).HENK_ZAN_SUR) '残数
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.GENBA_NM).Retu, g_SyukkaData.Item(rowCnt).JyuHd.GENBA_NM1 + " " + g_SyukkaData.Item(rowCnt).JyuHd.GENBA_NM2) '現場名
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.START_YMD).Retu, Com06_DayFmt(g_SyukkaData.Item(rowCnt).JyuHd.START_YMD)) '開始日
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.HIN_SYU_RM).Retu, g_SyukkaData.Item(rowCnt).HIN_SYU_RM) '品種
+                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(fldId.SUR).Retu, g_SyukkaData.Item(rowCnt).URI_SUR) '数量
+                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(fldId.HENK_ZAN_SUR).Retu, g_SyukkaData.Item(rowCnt).HENK_ZAN_SUR) '残数
 
-                    SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(10).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_YMD) '返却日
+                    SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(fldId.KON_HENK_YMD).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_YMD) '返却日
 
-                    SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(11).Retu, g_SyukkaData.Item(rowCnt).KON_END_YMD) '終了日
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(12).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_TIME) '返却時刻
-                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(13).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_SUR) '返却数量
+                    SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(fldId.KON_END_YMD).Retu, g_SyukkaData.Item(rowCnt).KON_END_YMD) '終了日
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.KON_HENK_TIME).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_TIME) '返却時刻
+                    SpdComm.SetCellValue_Decimal(spd1_Main, rowCnt, .Fld(fldId.KON_HENK_SUR).Retu, g_SyukkaData.Item(rowCnt).KON_HENK_SUR) '返却数量
                     ' Without warehouse use, the warehouse columns keep the new-row default set
                     ' above.
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(41).Retu, g_SyukkaData.Item(rowCnt).SOUKO_CD) '倉庫CD
-                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(15).Retu, g_SyukkaData.Item(rowCnt).M50_SOUKO_RM) '倉庫名
+                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.SOUKO_CD).Retu, g_SyukkaData.Item(rowCnt).SOUKO_CD) '倉庫CD
+                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.SOUKO_RM).Retu, g_SyukkaData.Item(rowCnt).M50_SOUKO_RM) '倉庫名
                     End If
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(18).Retu, g_SyukkaData.Item(rowCnt).JyuBd.BIKOU) '備考
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.BIKOU).Retu, g_SyukkaData.Item(rowCnt).JyuBd.BIKOU) '備考
 
-                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(17).Retu, g_SyukkaData.Item(rowCnt).ODOMETER_END) 'km読
+                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(fldId.ODOMETER_END).Retu, g_SyukkaData.Item(rowCnt).ODOMETER_END) 'km読
 
                     ' The return-date label is shown only for fixed-amount guarantee types that
                     ' are neither kind of lump-sum rental. Otherwise the cell is blanked.
@@ -165,31 +165,31 @@ Partial Public Class FRM_D13_001
                             (Not g_SyukkaData.Item(rowCnt).HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_HigimeIkkatu And _
                             Not g_SyukkaData.Item(rowCnt).HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Ikkatu) Then
 
-                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(16).Retu, "返却日")
+                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.HOSYO_TO_FL_NM).Retu, "返却日")
 
                     Else
-                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(16).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.HOSYO_TO_FL_NM).Retu, "")
 
                     End If
 
                     ' Zero-based position in g_SyukkaData, used to map a grid row back to its
                     ' record.
-                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(37).Retu, rowCnt) '明細NO
-                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(38).Retu, g_SyukkaData.Item(rowCnt).SYUKKA_DATA_NO) '出荷データNO
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(39).Retu, g_SyukkaData.Item(rowCnt).TOKSK_CD) '得意先CD
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(40).Retu, g_SyukkaData.Item(rowCnt).GENBA_CD) '現場CD
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(42).Retu, g_SyukkaData.Item(rowCnt).OFF_YMD) 'OFF
+                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(fldId.SyukkaLstIdx).Retu, rowCnt) '明細NO
+                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(fldId.SYUKKA_DATA_NO).Retu, g_SyukkaData.Item(rowCnt).SYUKKA_DATA_NO) '出荷データNO
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.TOKSK_CD).Retu, g_SyukkaData.Item(rowCnt).TOKSK_CD) '得意先CD
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.GENBA_CD).Retu, g_SyukkaData.Item(rowCnt).GENBA_CD) '現場CD
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, .Fld(fldId.OFF_YMD_KONKAI).Retu, g_SyukkaData.Item(rowCnt).OFF_YMD) 'OFF
                     ' The same OFF value also goes into field 43.
-                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, m_SpdInfo.Fld(43).Retu, g_SyukkaData.Item(rowCnt).OFF_YMD)
+                    SpdComm.SetCellValue_String(spd1_Main, rowCnt, m_SpdInfo.Fld(fldId.OFF_YMD_TEMP).Retu, g_SyukkaData.Item(rowCnt).OFF_YMD)
 
-                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(50).Retu, g_SyukkaData.Item(rowCnt).ODOMETER_START) 'km検針
+                    SpdComm.SetCellValue_Integer(spd1_Main, rowCnt, .Fld(fldId.ODOMETER_START).Retu, g_SyukkaData.Item(rowCnt).ODOMETER_START) 'km検針
 
                     ' Return date and end date were already written above. For past closed data
                     ' they are overwritten with the billing confirm date, so this must stay after
                     ' those writes.
                     If chkKakuteiHen.Checked Then '過去締データを表示したとき
-                        SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(10).Retu, Com06_99toDD(g_SyukkaData.Item(rowCnt).Toksk.SEIQ_KAKUTEI_YMD))
-                        SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(11).Retu, Com06_99toDD(g_SyukkaData.Item(rowCnt).Toksk.SEIQ_KAKUTEI_YMD))
+                        SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(fldId.KON_HENK_YMD).Retu, Com06_99toDD(g_SyukkaData.Item(rowCnt).Toksk.SEIQ_KAKUTEI_YMD))
+                        SpdComm.SetCellValue_Date(spd1_Main, rowCnt, .Fld(fldId.KON_END_YMD).Retu, Com06_99toDD(g_SyukkaData.Item(rowCnt).Toksk.SEIQ_KAKUTEI_YMD))
                     End If
 
                     '20200707↓
@@ -225,7 +225,7 @@ Partial Public Class FRM_D13_001
                 '20200316↑
 
                 With spd1
-                    With m_SpdInfo.Fld(0)
+                    With m_SpdInfo.Fld(fldId.HIN_CD)
                         ' This then moves the active cell to field 0's row offset and column,
                         ' unless a selected record was found.
                         m_curRow = 0 + .Dan
