@@ -65,8 +65,8 @@ Partial Public Class FRM_D13_001
 
             ' Every column except the check-box style is locked for all rows, so only check cells
             ' take input.
-            For lngSpdRow = 0 To m_SpdInfo.FldCnt_All - 1
-                With m_SpdInfo.Fld(lngSpdRow)
+            For intFld = 0 To m_SpdInfo.FldCnt_All - 1
+                With m_SpdInfo.Fld(intFld)
                     spd1_Main.Columns(.Retu).StyleName = .CellStyleNm
 
                     '20200224↓
