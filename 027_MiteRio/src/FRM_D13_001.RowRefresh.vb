@@ -19,21 +19,21 @@ Partial Public Class FRM_D13_001
         Dim wHIN_CD_BNR As String = ""                      '品種区分
 
         Try
-            With m_SpdInfo.Fld(13)
+            With m_SpdInfo.Fld(fldId.KON_HENK_SUR)
                 wHENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
-            With m_SpdInfo.Fld(11)
+            With m_SpdInfo.Fld(fldId.KON_END_YMD)
                 ' Slashes are removed so the date reaches CalcKikanFrom and Get_OffNissu without
                 ' separators.
                 wKIKAN_TO_YMD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu).Replace("/", "")
             End With
 
-            With m_SpdInfo.Fld(37)
+            With m_SpdInfo.Fld(fldId.SyukkaLstIdx)
                 intBangou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
-            With m_SpdInfo.Fld(42)
+            With m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI)
                 wHIN_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
@@ -64,14 +64,14 @@ Partial Public Class FRM_D13_001
             End If
 
             '保証返金日数
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, wHOSYO_HENKIN_KAHI_FL)
             End With
 
             ' When the refund is off, the cell is blanked as well as locked, so an old day count
             ' does not stay on screen.
             If wHOSYO_HENKIN_KAHI_FL = False Then
-                With m_SpdInfo.Fld(14)
+                With m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                 End With
                 Exit Sub
@@ -80,7 +80,7 @@ Partial Public Class FRM_D13_001
             'オフ日数
             wOff_Nissu = FK21.Get_OffNissu(wHIN_CD_BNR, udtSyukkaData.KIKAN_FROM, wKIKAN_TO_YMD)
 
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
                 ' The count is shown followed by 日, so 3 becomes "3日".
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, CType(wOff_Nissu, String) & "日")
             End With
@@ -120,26 +120,26 @@ Partial Public Class FRM_D13_001
             Dim udtSyukkaHinData As FK02.gtypHin_Rec
             With m_SpdInfo
                 '出荷データ行番号
-                intBangou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
+                intBangou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu)
 
                 '返却残数
-                wHENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)
-                wKIKAN_TO_YMD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                wHENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KON_HENK_SUR).Dan, .Fld(fldId.KON_HENK_SUR).Retu)
+                wKIKAN_TO_YMD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KON_END_YMD).Dan, .Fld(fldId.KON_END_YMD).Retu)
 
                 ' Each search result is read from the shared FK02.gusrFK02_Hin right after its
                 ' call, so every search must stay directly ahead of its read.
-                FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu), False, , FK02.FK02Siyokbn.SiyoOn)
+                FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu), False, , FK02.FK02Siyokbn.SiyoOn)
                 udtSyukkaHinData = FK02.gusrFK02_Hin
 
-                wHINKAE_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu)
+                wHINKAE_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_HIN_CD).Dan, .Fld(fldId.AddLine1_HIN_CD).Retu)
                 FK02.FK02_Search_Hin(wHINKAE_CD_BNR, False, , FK02.FK02Siyokbn.SiyoOn)
                 udtHinkaeHinData = FK02.gusrFK02_Hin
 
-                wHOSYOKIN_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu)
+                wHOSYOKIN_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_HIN_CD).Dan, .Fld(fldId.AddLine2_HIN_CD).Retu)
                 FK02.FK02_Search_Hin(wHOSYOKIN_CD_BNR, False, , FK02.FK02Siyokbn.SiyoOn)
                 udtHosyokinHinData = FK02.gusrFK02_Hin
 
-                wKIZAI_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
+                wKIZAI_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_HIN_CD).Dan, .Fld(fldId.AddLine3_HIN_CD).Retu)
                 FK02.gusrFK02_SearchCondHin.Initialize()
                 FK02.FK02_Search_Hin(wKIZAI_CD_BNR, False, , FK02.FK02Siyokbn.SiyoOn)
                 udtKizaiHinData = FK02.gusrFK02_Hin
@@ -149,83 +149,83 @@ Partial Public Class FRM_D13_001
                     '残数有効(品種マスタの値を参照)
                     If udtSyukkaHinData.ZAIKO_YOUHI = 1 Then
                         '残数編集可能
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, True)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, True)
                     Else
                         '残数編集不可
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
                     End If
 
                     '変更数量
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, True)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, True)
 
                     '繰越トン数
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, (udtSyukkaHinData.TANPIN_FL AndAlso udtSyukkaHinData.KIZAI_FL = FKDef.genmKizaiFl.Car))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.ODOMETER_END).Dan, .Fld(fldId.ODOMETER_END).Retu, (udtSyukkaHinData.TANPIN_FL AndAlso udtSyukkaHinData.KIZAI_FL = FKDef.genmKizaiFl.Car))
 
                     '2015/02/20 追加開始 ---------------------------------------------------------------------
                     If g_SyukkaData(intBangou).M52_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku AndAlso _
                        (Not g_SyukkaData(intBangou).HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_HigimeIkkatu And _
                         Not g_SyukkaData(intBangou).HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Ikkatu) Then
                         '要素をセットする可否をセット(保証金品が定額の場合(コア高めはセットしない))
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, True)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TO_FL_NM).Dan, .Fld(fldId.HOSYO_TO_FL_NM).Retu, True)
                     Else
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TO_FL_NM).Dan, .Fld(fldId.HOSYO_TO_FL_NM).Retu, False)
                     End If
                     '2015/02/20 追加終了 ---------------------------------------------------------------------
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, True)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_HIN_CD).Dan, .Fld(fldId.AddLine1_HIN_CD).Retu, True)
                     ' In the swap product group (19 to 24), the code cell is always editable. The
                     ' other cells become editable only once a code is entered, and Fld 21 also
                     ' needs the product to have TANPIN_FL set. The guarantee product group (25 to
                     ' 30) and the equipment group (31 to 36) follow the same pattern.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, (wHINKAE_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, (wHINKAE_CD_BNR.Trim <> "" AndAlso udtHinkaeHinData.TANPIN_FL))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, (wHINKAE_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, (wHINKAE_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, (wHINKAE_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_HIN_NM1).Dan, .Fld(fldId.AddLine1_HIN_NM1).Retu, (wHINKAE_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_KIKAKU).Dan, .Fld(fldId.AddLine1_KIKAKU).Retu, (wHINKAE_CD_BNR.Trim <> "" AndAlso udtHinkaeHinData.TANPIN_FL))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_SUR).Dan, .Fld(fldId.AddLine1_SUR).Retu, (wHINKAE_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_TANKA).Dan, .Fld(fldId.AddLine1_TANKA).Retu, (wHINKAE_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_BIKOU).Dan, .Fld(fldId.AddLine1_BIKOU).Retu, (wHINKAE_CD_BNR.Trim <> ""))
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, True)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, (wHOSYOKIN_CD_BNR.Trim <> "" AndAlso udtHosyokinHinData.TANPIN_FL))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_HIN_CD).Dan, .Fld(fldId.AddLine2_HIN_CD).Retu, True)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_HIN_NM1).Dan, .Fld(fldId.AddLine2_HIN_NM1).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_KIKAKU).Dan, .Fld(fldId.AddLine2_KIKAKU).Retu, (wHOSYOKIN_CD_BNR.Trim <> "" AndAlso udtHosyokinHinData.TANPIN_FL))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_SUR).Dan, .Fld(fldId.AddLine2_SUR).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_TANKA).Dan, .Fld(fldId.AddLine2_TANKA).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_BIKOU).Dan, .Fld(fldId.AddLine2_BIKOU).Retu, (wHOSYOKIN_CD_BNR.Trim <> ""))
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu, True)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu, (wKIZAI_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, (wKIZAI_CD_BNR.Trim <> "" AndAlso udtKizaiHinData.TANPIN_FL))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, (wKIZAI_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, (wKIZAI_CD_BNR.Trim <> ""))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, (wKIZAI_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_HIN_CD).Dan, .Fld(fldId.AddLine3_HIN_CD).Retu, True)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_HIN_NM1).Dan, .Fld(fldId.AddLine3_HIN_NM1).Retu, (wKIZAI_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_KIKAKU).Dan, .Fld(fldId.AddLine3_KIKAKU).Retu, (wKIZAI_CD_BNR.Trim <> "" AndAlso udtKizaiHinData.TANPIN_FL))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_SUR).Dan, .Fld(fldId.AddLine3_SUR).Retu, (wKIZAI_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_TANKA).Dan, .Fld(fldId.AddLine3_TANKA).Retu, (wKIZAI_CD_BNR.Trim <> ""))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_BIKOU).Dan, .Fld(fldId.AddLine3_BIKOU).Retu, (wKIZAI_CD_BNR.Trim <> ""))
 
                 Else
                     '残数有効＝0なら編集不可
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
                     ' With nothing left to return, every cell made editable in the branch above is
                     ' locked. A cell added there needs a matching line here.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.ODOMETER_END).Dan, .Fld(fldId.ODOMETER_END).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TO_FL_NM).Dan, .Fld(fldId.HOSYO_TO_FL_NM).Retu, False)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_HIN_CD).Dan, .Fld(fldId.AddLine1_HIN_CD).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_HIN_NM1).Dan, .Fld(fldId.AddLine1_HIN_NM1).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_KIKAKU).Dan, .Fld(fldId.AddLine1_KIKAKU).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_SUR).Dan, .Fld(fldId.AddLine1_SUR).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_TANKA).Dan, .Fld(fldId.AddLine1_TANKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine1_BIKOU).Dan, .Fld(fldId.AddLine1_BIKOU).Retu, False)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_HIN_CD).Dan, .Fld(fldId.AddLine2_HIN_CD).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_HIN_NM1).Dan, .Fld(fldId.AddLine2_HIN_NM1).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_KIKAKU).Dan, .Fld(fldId.AddLine2_KIKAKU).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_SUR).Dan, .Fld(fldId.AddLine2_SUR).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_TANKA).Dan, .Fld(fldId.AddLine2_TANKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine2_BIKOU).Dan, .Fld(fldId.AddLine2_BIKOU).Retu, False)
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_HIN_CD).Dan, .Fld(fldId.AddLine3_HIN_CD).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_HIN_NM1).Dan, .Fld(fldId.AddLine3_HIN_NM1).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_KIKAKU).Dan, .Fld(fldId.AddLine3_KIKAKU).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_SUR).Dan, .Fld(fldId.AddLine3_SUR).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_TANKA).Dan, .Fld(fldId.AddLine3_TANKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.AddLine3_BIKOU).Dan, .Fld(fldId.AddLine3_BIKOU).Retu, False)
 
                 End If
             End With
@@ -252,7 +252,7 @@ Partial Public Class FRM_D13_001
 
         Try
             Dim intBangou As Integer '出荷データの行番号
-            With m_SpdInfo.Fld(37)
+            With m_SpdInfo.Fld(fldId.SyukkaLstIdx)
                 '出荷データ行番号
                 intBangou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
