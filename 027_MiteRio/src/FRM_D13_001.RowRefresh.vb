@@ -281,11 +281,11 @@ Partial Public Class FRM_D13_001
             ' In spd2_Main, row 0 holds the valid period (col 1) and the order line remarks (col
             ' 3). Rows 1 and 2 hold the customer and site names. Row 3 holds delivery (col 1),
             ' return (col 3) and guarantee days (col 5).
-            SpdComm.SetCellValue_String(spd2_Main, 0, 1, wSTR)
-            SpdComm.SetCellValue_String(spd2_Main, 0, 3, udtSyukkaData.JyuBd.BIKOU)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.KIKAN_INFO_Row, fldPos.KIKAN_INFO_Col, wSTR)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.BIKOU_Row, fldPos.BIKOU_Col, udtSyukkaData.JyuBd.BIKOU)
 
-            SpdComm.SetCellValue_String(spd2_Main, 1, 1, udtSyukkaData.JyuHd.TOKSK_NM1 & " " & udtSyukkaData.JyuHd.TOKSK_NM2)
-            SpdComm.SetCellValue_String(spd2_Main, 2, 1, udtSyukkaData.JyuHd.GENBA_NM1 & " " & udtSyukkaData.JyuHd.GENBA_NM2)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.TOKSK_NM_Row, fldPos.TOKSK_NM_Col, udtSyukkaData.JyuHd.TOKSK_NM1 & " " & udtSyukkaData.JyuHd.TOKSK_NM2)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.GENBA_NM_Row, fldPos.GENBA_NM_Col, udtSyukkaData.JyuHd.GENBA_NM1 & " " & udtSyukkaData.JyuHd.GENBA_NM2)
 
             '配達日
             If udtSyukkaData.JyuHd.HAIT_YMD.Trim = "" Then
@@ -296,7 +296,7 @@ Partial Public Class FRM_D13_001
             wSTR &= " "
             wSTR &= Com06_StrCut(udtSyukkaData.JyuHd.HAIT_TIME.Trim, 5, "L", True)          '納品時間
             wSTR &= "【" & Com06_StrCut(udtSyukkaData.JyuBd.HAIT_KBN_NM.Trim, 4, "L", True) & "】"
-            SpdComm.SetCellValue_String(spd2_Main, 3, 1, wSTR)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.HAIT_INFO_Row, fldPos.HAIT_INFO_Col, wSTR)
 
             If udtSyukkaData.JyuBd.HENK_YMD.Trim = "" Then
                 wSTR = Space(10)
@@ -306,10 +306,10 @@ Partial Public Class FRM_D13_001
             wSTR &= "【" & Com06_StrCut(udtSyukkaData.JyuBd.HENK_KBN_NM.Trim, 4, "L", True) & "】"
             '2014/11/14 変更開始 返却日の右側の備考を表示する -----------------------------------------
             wSTR &= udtSyukkaData.HENK_TAN_RM
-            SpdComm.SetCellValue_String(spd2_Main, 3, 3, wSTR)
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.HENK_INFO_Row, fldPos.HENK_INFO_Col, wSTR)
             '2014/11/14 変更終了 返却日の右側の備考を表示する -----------------------------------------
             '保証期間
-            SpdComm.SetCellValue_String(spd2_Main, 3, 5, CType(udtSyukkaData.JyuBd.HOSYO_NISSU, String))
+            SpdComm.SetCellValue_String(spd2_Main, fldPos.HOSYO_NISSU_Row, fldPos.HOSYO_NISSU_Col, CType(udtSyukkaData.JyuBd.HOSYO_NISSU, String))
 
             udtSyukkaData = Nothing
 
