@@ -12,15 +12,15 @@ Partial Public Class FRM_D13_001
         Dim intBangou As Integer                            '出荷データの行番号
         Dim udtSyukkaData As gtypSyukkaData
         udtSyukkaData = Nothing
-        Dim wHENK_ZAN_SUR As Decimal = 0                    '数量
+        Dim wKON_HENK_SUR As Decimal = 0                    '数量
         Dim wHOSYO_HENKIN_KAHI_FL As Boolean = False        '保証返金可否
         Dim wKIKAN_TO_YMD As String = ""                    '返却日
         Dim wOff_Nissu As Decimal = 0                       'オフ日数
-        Dim wHIN_CD_BNR As String = ""                      '品種区分
+        Dim wOFF_YMD As String = ""                      'オフ日
 
         Try
             With m_SpdInfo.Fld(fldId.KON_HENK_SUR)
-                wHENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                wKON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             With m_SpdInfo.Fld(fldId.KON_END_YMD)
@@ -34,7 +34,7 @@ Partial Public Class FRM_D13_001
             End With
 
             With m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI)
-                wHIN_CD_BNR = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                wOFF_YMD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             ' A negative result ends the method before Fld 14 is touched, so the cell keeps its
@@ -49,7 +49,7 @@ Partial Public Class FRM_D13_001
 
             ' A refund is possible only with a non-zero remaining quantity, a return date and one
             ' of the three rent kinds below.
-            If wHENK_ZAN_SUR <> 0 AndAlso wKIKAN_TO_YMD.Trim <> "" Then
+            If wKON_HENK_SUR <> 0 AndAlso wKIKAN_TO_YMD.Trim <> "" Then
                 If udtSyukkaData.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Higime OrElse
                    udtSyukkaData.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew OrElse
                    udtSyukkaData.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeKirikae Then
@@ -78,7 +78,7 @@ Partial Public Class FRM_D13_001
             End If
 
             'オフ日数
-            wOff_Nissu = FK21.Get_OffNissu(wHIN_CD_BNR, udtSyukkaData.KIKAN_FROM, wKIKAN_TO_YMD)
+            wOff_Nissu = FK21.Get_OffNissu(wOFF_YMD, udtSyukkaData.KIKAN_FROM, wKIKAN_TO_YMD)
 
             With m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
                 ' The count is shown followed by 日, so 3 becomes "3日".
@@ -109,7 +109,7 @@ Partial Public Class FRM_D13_001
 
         Try
             Dim intBangou As Integer '出荷データの行番号
-            Dim wHENK_ZAN_SUR As Decimal   '数量
+            Dim wKON_HENK_SUR As Decimal   '数量
             Dim wKIKAN_TO_YMD As String
             Dim wHINKAE_CD_BNR As String
             Dim wHOSYOKIN_CD_BNR As String
@@ -122,8 +122,8 @@ Partial Public Class FRM_D13_001
                 '出荷データ行番号
                 intBangou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu)
 
-                '返却残数
-                wHENK_ZAN_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KON_HENK_SUR).Dan, .Fld(fldId.KON_HENK_SUR).Retu)
+                '今回返却数
+                wKON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KON_HENK_SUR).Dan, .Fld(fldId.KON_HENK_SUR).Retu)
                 wKIKAN_TO_YMD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KON_END_YMD).Dan, .Fld(fldId.KON_END_YMD).Retu)
 
                 ' Each search result is read from the shared FK02.gusrFK02_Hin right after its
@@ -145,7 +145,7 @@ Partial Public Class FRM_D13_001
                 udtKizaiHinData = FK02.gusrFK02_Hin
 
                 '数量
-                If wHENK_ZAN_SUR <> 0 Then
+                If wKON_HENK_SUR <> 0 Then
                     '残数有効(品種マスタの値を参照)
                     If udtSyukkaHinData.ZAIKO_YOUHI = 1 Then
                         '残数編集可能
