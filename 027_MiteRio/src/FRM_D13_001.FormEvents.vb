@@ -351,7 +351,7 @@ Partial Public Class FRM_D13_001
         End If
     End Sub
 
-    Private Sub txtMeiHenkYmd_Fr_LostFocus(sender As Object, e As EventArgs) Handles txtStartYmd_Fr.LostFocus
+    Private Sub txtStartYmd_Fr_LostFocus(sender As Object, e As EventArgs) Handles txtStartYmd_Fr.LostFocus
         If txtStartYmd_Fr.Modified = True Then
             ' This compares text, so it only orders dates correctly while both use the same fixed
             ' format. An empty To is always lower, so it takes the From date.
@@ -494,7 +494,7 @@ Partial Public Class FRM_D13_001
             PO_ErrMsg = msg & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         End Try
     End Function
-    Private Sub cboEditableType_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboEditor.KeyPress
+    Private Sub cboEditor_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cboEditor.KeyPress
         ' A full-width space toggles the drop-down, the same way a half-width space would on a
         ' plain combo.
         If CStr(e.KeyChar) = "　" Then
