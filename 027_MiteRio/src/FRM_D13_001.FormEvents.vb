@@ -511,7 +511,7 @@ Partial Public Class FRM_D13_001
 
         Try
             Dim wOffNissu As Decimal
-            Dim wSyukkaKikanTo, wSijiBi As String
+            Dim wSyukkaKikanFrom, wSijiBi As String
             Dim wCdAry As New List(Of String)
 
             '選択中の行のインデックス（出荷情報のインデックス）を求める
@@ -526,7 +526,7 @@ Partial Public Class FRM_D13_001
 
             Dim stSyukkaData As MDL_D13_001.gtypSyukkaData = g_SyukkaData(idx)
 
-            wSyukkaKikanTo = stSyukkaData.KIKAN_FROM
+            wSyukkaKikanFrom = stSyukkaData.KIKAN_FROM
             wSijiBi = SpdComm.GetCellValue_Date(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.KON_END_YMD).Dan, m_SpdInfo.Fld(fldId.KON_END_YMD).Retu)
             Dim wSyukkaCodeSyu As String = SpdComm.GetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Retu)
             ' The code list is sorted before the dialog sees it. After the dialog it is compared
@@ -535,7 +535,7 @@ Partial Public Class FRM_D13_001
             wCdAry.Sort()
 
             Dim wOutNissu As Decimal
-            If FK21.ShowSansyo(Me, stSyukkaData.HIN_SYU_BNR, wSyukkaKikanTo, wSijiBi, wCdAry, wOutNissu) = 0 Then
+            If FK21.ShowSansyo(Me, stSyukkaData.HIN_SYU_BNR, wSyukkaKikanFrom, wSijiBi, wCdAry, wOutNissu) = 0 Then
                 Dim sCodeSyu As String = Com06.Com06_ListToStr(wCdAry, " ")
                 If wSyukkaCodeSyu <> sCodeSyu Then
                     SpdComm.SetCellValue_String(spd1_Main, dan_Top2 + m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Dan, m_SpdInfo.Fld(fldId.OFF_YMD_KONKAI).Retu, sCodeSyu, True)
