@@ -322,7 +322,7 @@ Partial Public Class FRM_D13_001
     Private Sub NrmCtrl_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtJyuNo.DropDownOpening
         ' The drop-down is cancelled and the F4 handler runs instead, so the lookup dialog is the
         ' only way to pick from a list.
-        DirectCast(e, CancelEventArgs).Cancel = True
+        e.Cancel = True
         Dim e2 As New KeyEventArgs(Keys.F4)
         If DirectCast(sender, Control).Name = txtJyuNo.Name Then
             txtJyuNo_KeyDown(sender, e2)
@@ -571,7 +571,7 @@ Partial Public Class FRM_D13_001
 #Region "エディタの項目"
 
     Private Sub txtEditor_DropDownOpen(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtEditorNum.DropDownOpening, txtEditorStr_Nm.DropDownOpening, txtEditorStr_Cd.DropDownOpening
-        DirectCast(e, CancelEventArgs).Cancel = True
+        e.Cancel = True
         Dim e2 As New KeyEventArgs(Keys.F4)
         Select Case DirectCast(sender, Control).Name
             Case txtEditorStr_Cd.Name
