@@ -35,7 +35,7 @@ Partial Public Class FRM_D13_001
 
             '入力事業所を初期選択
             If FK01.gstrInpJigyou.Trim() <> "" Then
-                FK04.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), FK01.gstrInpJigyou, True, -1, 0)
+                FK04.FK04_GetComboSelectIndex(Me.cboJigyou, FK01.gstrInpJigyou, True, -1, 0)
             Else
                 ' With no input office held, the first item is chosen, which the condition check
                 ' treats as no office.
@@ -96,7 +96,7 @@ Partial Public Class FRM_D13_001
 
             '入力事業所を初期選択
             If FK01.gstrInpJigyou.Trim() <> "" Then
-                FK04.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), FK01.gstrInpJigyou, True, -1, 0)
+                FK04.FK04_GetComboSelectIndex(Me.cboJigyou, FK01.gstrInpJigyou, True, -1, 0)
             Else
                 Me.cboJigyou.SelectedIndex = 0
             End If
