@@ -479,7 +479,6 @@ Partial Public Class FRM_D13_001
                 ' the types above is toggled and not recursed into.
                 Case TypeOf ctlChild Is Panel, _
                      TypeOf ctlChild Is GroupBox
-                    Dim stst As String = ctlChild.Name
                     If ctlChild.HasChildren Then
                         SetChildCtrlEnabled(ctlChild, PI_ChildEnabled)
                     End If
