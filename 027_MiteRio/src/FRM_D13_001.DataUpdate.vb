@@ -96,7 +96,7 @@ Partial Public Class FRM_D13_001
                 For RowIdx As Integer = 0 To g_SyukkaData.Count - 1
 
                     '行番号取得
-                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu))
+                    lngSyukkaDataIndex = SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu)
 
                     '返却入力終了日を設定
                     SpdComm.SetCellValue_Date(spd1_Main, RowIdx, .Fld(fldId.KON_END_YMD).Retu, g_SyukkaData(lngSyukkaDataIndex).KON_END_YMD)
@@ -489,7 +489,7 @@ Partial Public Class FRM_D13_001
                 For RowIdx As Integer = 0 To g_SyukkaData.Count - 1
 
                     '行番号取得
-                    lngSyukkaDataIndex = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu))
+                    lngSyukkaDataIndex = SpdComm.GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaLstIdx).Dan, .Fld(fldId.SyukkaLstIdx).Retu)
 
                     tmpData = g_SyukkaData(lngSyukkaDataIndex)
 
@@ -515,16 +515,16 @@ Partial Public Class FRM_D13_001
                     tmpData.KON_HENK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx, .Fld(fldId.KON_HENK_SUR).Retu)
 
                     '返却予定オフ日を取得
-                    tmpData.KON_OFF_YMD = CStr(SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.OFF_YMD_KONKAI).Retu))
+                    tmpData.KON_OFF_YMD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.OFF_YMD_KONKAI).Retu)
 
                     tmpData.KON_SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.SOUKO_CD).Retu)
                     '返却備考
                     tmpData.HENK_BIKOU = SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.BIKOU).Retu)
 
                     '出荷系メータ取得
-                    tmpData.ODOMETER_START = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_START).Retu))
+                    tmpData.ODOMETER_START = SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_START).Retu)
                     '出荷系メータ終了
-                    tmpData.ODOMETER_END = CInt(SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_END).Retu))
+                    tmpData.ODOMETER_END = SpdComm.GetCellValue_Integer(spd1_Main, RowIdx, .Fld(fldId.ODOMETER_END).Retu)
                     '保証区分取得
                     If SpdComm.GetCellValue_String(spd1_Main, RowIdx, .Fld(fldId.HOSYO_TO_FL_NM).Retu) = "返却日" Then
                         tmpData.KON_HOSYO_TO_FL = FKDef.genmHosyoToFl.Henkyaku_Bi
