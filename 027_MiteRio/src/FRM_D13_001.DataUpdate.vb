@@ -236,10 +236,10 @@ Partial Public Class FRM_D13_001
                 Exit Sub
             End If
 
-            Dim rntGamenIndex As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
+            Dim intGamenIndex As Integer = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + m_SpdInfo.Fld(fldId.SyukkaLstIdx).Dan, m_SpdInfo.Fld(fldId.SyukkaLstIdx).Retu)
             ' This JDATA_NO is the last argument on the order-entry command line, after the fixed
             ' word for immediate correction.
-            Dim strJDataNo As String = CStr(g_SyukkaData(rntGamenIndex).JDATA_NO)
+            Dim strJDataNo As String = CStr(g_SyukkaData(intGamenIndex).JDATA_NO)
 
             Com05.Com05_PathBuild(FK01.gstrExeDirNm, m_BgKick_NoWait.TargetExeNm, m_BgKick_NoWait.ExeFullPath)
 
