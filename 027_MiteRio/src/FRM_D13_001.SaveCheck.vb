@@ -521,7 +521,7 @@ Exit_Function:
         Dim w_PrePID As String = ""
         Dim w_ExecFlg As Boolean = False
         Dim w_IniFkStp As Boolean = False                         'FK処理管理にINSERT済？
-        Dim s As Boolean = False
+        Dim w_InvokedBgTask As Boolean = False
 
         Try
             With m_BgKick_NoWait
@@ -571,10 +571,10 @@ Exit_Function:
                 '操作LOG
                 FK01_WriteOpeLog("発行", "返却書")
 
-                ' s becomes True only after the worker starts, so the cleanup and messages in
+                ' w_InvokedBgTask becomes True only after the worker starts, so the cleanup and messages in
                 ' Finally are skipped on success.
                 bgwKick_NoWait.RunWorkerAsync()
-                s = True
+                w_InvokedBgTask = True
             End With
 
             '-----------------------------------------------
@@ -585,7 +585,7 @@ Exit_Function:
         Catch ex As Exception
             w_Msg = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
         Finally
-            If s = False Then
+            If w_InvokedBgTask = False Then
                 If w_Msg <> "" Then MessageBox.Show(w_Msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' The program entry is cleared only when it was registered but the program never
                 ' started. Once started, the entry is left in place.
