@@ -111,7 +111,7 @@ Partial Public Class SalesListEditForm
                 Next
 
                 'スタイルを消さないように別途設定
-                With m_SpdInfo.Fld(9)
+                With m_SpdInfo.Fld(FieldId.KIKAKU)
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppCommon.gstrKIKAKU_TITLE
                 End With
 
