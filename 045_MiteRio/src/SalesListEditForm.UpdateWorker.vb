@@ -516,17 +516,17 @@ ERR_EXIT:
                     ' saved but change no column.
                     Select Case i
                         Case 0
-                            spd1_Main.Columns(m_SpdInfo.Fld(4).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.GENBA_CD).Retu).Visible = WkHyoji
                         Case 1
-                            spd1_Main.Columns(m_SpdInfo.Fld(5).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.GENBA_NM1).Retu).Visible = WkHyoji
                         Case 2
-                            spd1_Main.Columns(m_SpdInfo.Fld(6).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.GENBA_NM2).Retu).Visible = WkHyoji
                         Case 3
-                            spd1_Main.Columns(m_SpdInfo.Fld(7).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.HIN_CD).Retu).Visible = WkHyoji
                         Case 4
-                            spd1_Main.Columns(m_SpdInfo.Fld(9).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.KIKAKU).Retu).Visible = WkHyoji
                         Case 5
-                            spd1_Main.Columns(m_SpdInfo.Fld(12).Retu).Visible = WkHyoji
+                            spd1_Main.Columns(m_SpdInfo.Fld(FieldId.SIME_YMD).Retu).Visible = WkHyoji
                     End Select
 
                     If PI_isNeed_Save Then
