@@ -59,63 +59,62 @@ Partial Public Class SalesListEditForm
                     'デフォルト値セット(一覧の行毎)
                     For intRow = 0 To m_UriMei.Count - 1
 
-                        ' Fld(0) to Fld(30) are addressed by position, so their order must match
-                        ' the field order held in m_SpdInfo.
-                        With .Fld(0)
+                        ' Each shown field is addressed by its FieldId, from DEN_NO to HOSYO_NISSU.
+                        With .Fld(FieldId.DEN_NO)
                             SpdComm.SetCellValue_Integer(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.DEN_NO)
                         End With
-                        With .Fld(1)
+                        With .Fld(FieldId.JYU_NO)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.JYU_NO)
                         End With
-                        With .Fld(2)
+                        With .Fld(FieldId.TOKSK_CD)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.TOKSK_CD)
                         End With
-                        With .Fld(3)
+                        With .Fld(FieldId.TOKSK_RM)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.TOKSK_RM)
                         End With
-                        With .Fld(4)
+                        With .Fld(FieldId.GENBA_CD)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.GENBA_CD)
                         End With
-                        With .Fld(5)
+                        With .Fld(FieldId.GENBA_NM1)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.GENBA_NM1)
                         End With
-                        With .Fld(6)
+                        With .Fld(FieldId.GENBA_NM2)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.GENBA_NM2)
                         End With
-                        With .Fld(7)
+                        With .Fld(FieldId.HIN_CD)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HIN_CD)
                         End With
-                        With .Fld(8)
+                        With .Fld(FieldId.HIN_NM)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HIN_NM1)
                         End With
-                        With .Fld(9)
+                        With .Fld(FieldId.KIKAKU)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KIKAKU)
                         End With
-                        With .Fld(10)
+                        With .Fld(FieldId.HIN_SYU_RM)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HIN_SYU_RM)
                         End With
 
-                        With .Fld(11)
+                        With .Fld(FieldId.DEN_YMD)
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriHd.DEN_YMD)
                         End With
-                        With .Fld(12)
+                        With .Fld(FieldId.SIME_YMD)
                             ' The list holds the closing date in the form Com06_DDto99 produces;
                             ' it is converted back for the grid here.
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, DateConvert.Com06_99toDD(m_UriMei.Item(intRow).UriHd.SIME_YMD))
                         End With
-                        With .Fld(13)
+                        With .Fld(FieldId.SUR)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.SUR)
                         End With
-                        With .Fld(14)
+                        With .Fld(FieldId.KIKAN_FROM)
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KIKAN_FROM)
                         End With
-                        With .Fld(15)
+                        With .Fld(FieldId.KIKAN_KARA)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, "～")
                         End With
-                        With .Fld(16)
+                        With .Fld(FieldId.KIKAN_TO)
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KIKAN_TO)
                         End With
-                        With .Fld(17)
+                        With .Fld(FieldId.OFF_YMD_Btn)
                             ' The off-day count is shown only for rental sales, or for the other
                             ' rental kinds when RENTAL_FL is 1 and the line is not an AkaMeis
                             ' line; otherwise the column default from above stays.
@@ -130,48 +129,48 @@ Partial Public Class SalesListEditForm
                                     'Nopにて必要
                             End Select
                         End With
-                        With .Fld(18)
+                        With .Fld(FieldId.TUKISU)
                             SpdComm.SetCellValue_Integer(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.TUKISU)
                         End With
-                        With .Fld(19)
+                        With .Fld(FieldId.NISSU)
                             SpdComm.SetCellValue_Integer(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.NISSU)
                         End With
-                        With .Fld(20)
+                        With .Fld(FieldId.TANKA)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.TANKA)
                         End With
-                        With .Fld(21)
+                        With .Fld(FieldId.KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KIN)
                         End With
 
-                        With .Fld(22)
+                        With .Fld(FieldId.KIHON_TANKA)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KihonLine.TANKA)
                         End With
-                        With .Fld(23)
+                        With .Fld(FieldId.KIHON_KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.KihonLine.KIN)
                         End With
-                        With .Fld(24)
+                        With .Fld(FieldId.HOSYO_TANKA)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HosyoLine.TANKA)
                         End With
-                        With .Fld(25)
+                        With .Fld(FieldId.HOSYO_KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HosyoLine.KIN)
                         End With
-                        With .Fld(26)
+                        With .Fld(FieldId.BIKOU)
                             SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.BIKOU)
                         End With
-                        With .Fld(27)
+                        With .Fld(FieldId.HOSYO_KIKAN_FROM)
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HosyoLine.KIKAN_FROM)
                         End With
                         ' Unlike the rental period, which always shows the separator, the warranty
                         ' separator appears only when a warranty start or end is present.
                         If m_UriMei.Item(intRow).UriBd.HosyoLine.KIKAN_FROM.Trim <> "" OrElse m_UriMei.Item(intRow).UriBd.HosyoLine.KIKAN_TO.Trim <> "" Then
-                            With .Fld(28)
+                            With .Fld(FieldId.HOSYO_KIKAN_KARA)
                                 SpdComm.SetCellValue_String(spd1_Main, intRow, .Retu, "～")
                             End With
                         End If
-                        With .Fld(29)
+                        With .Fld(FieldId.HOSYO_KIKAN_TO)
                             SpdComm.SetCellValue_Date(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HosyoLine.KIKAN_TO)
                         End With
-                        With .Fld(30)
+                        With .Fld(FieldId.HOSYO_NISSU)
                             SpdComm.SetCellValue_Decimal(spd1_Main, intRow, .Retu, m_UriMei.Item(intRow).UriBd.HosyoLine.NISSU)
                         End With
 
@@ -228,7 +227,7 @@ Partial Public Class SalesListEditForm
                                             FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
                             With Spread
-                                With m_SpdInfo.Fld(0) 'NO列
+                                With m_SpdInfo.Fld(FieldId.DEN_NO) 'NO列
                                     ' Focus then moves to the NO column, offset by that field's
                                     ' Dan rows.
                                     m_curRow = 0 + .Dan
