@@ -45,7 +45,7 @@ Partial Public Class SalesListEditForm
                 ' Each case only sets m_curEditor when the cell is editable. The shared text and
                 ' number editors are set up again each time because another column may have
                 ' changed their limits.
-                Case 4 '規格品番
+                Case FieldId.GENBA_CD '規格品番
 
                     If wSiyoOk = True Then
 
@@ -60,7 +60,7 @@ Partial Public Class SalesListEditForm
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case 5 '規格・品名
+                Case FieldId.GENBA_NM1 '規格・品名
 
                     If wSiyoOk = True Then
                         With txtEditorStr_Nm
@@ -75,7 +75,7 @@ Partial Public Class SalesListEditForm
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case 6 '品名
+                Case FieldId.GENBA_NM2 '品名
 
                     If wSiyoOk = True Then
                         With txtEditorStr_Nm
@@ -90,7 +90,7 @@ Partial Public Class SalesListEditForm
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case 8 '物件名
+                Case FieldId.HIN_NM '物件名
 
                     If wSiyoOk = True Then
                         With txtEditorStr_Nm
@@ -109,7 +109,7 @@ Partial Public Class SalesListEditForm
                 ' Combo items persist between calls, so every filter starts by making all items
                 ' visible again. Then the usage filter runs, then the category filter. The
                 ' category filter can still hide the line's current code.
-                Case 10 '品種コード
+                Case FieldId.HIN_SYU_RM '品種コード
 
                     If wSiyoOk = True Then
 
@@ -189,32 +189,32 @@ Partial Public Class SalesListEditForm
 
                     End If
 
-                Case 11
+                Case FieldId.DEN_YMD
 
                     If wSiyoOk = True Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case 12
+                Case FieldId.SIME_YMD
 
                     If wSiyoOk = True Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case 14, 16
+                Case FieldId.KIKAN_FROM, FieldId.KIKAN_TO
 
                     If wSiyoOk = True Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case 17
+                Case FieldId.OFF_YMD_Btn
 
                     If wSiyoOk = True Then
                         m_curEditor = btnEditor
                     End If
 
                 ' Whole number from 0 to 9999, with no decimals. A value of 1234 shows as "1,234".
-                Case 18, 19
+                Case FieldId.TUKISU, FieldId.NISSU
 
                     If wSiyoOk = True Then
                         With txtEditorNum
@@ -230,7 +230,7 @@ Partial Public Class SalesListEditForm
 
                 ' Up to 9 integer digits plus gKetaTANKA_SYOSU_DISP decimals, signed. With 2
                 ' decimals, 1234.5 shows as "1,234.50".
-                Case 20, 22, 24
+                Case FieldId.TANKA, FieldId.KIHON_TANKA, FieldId.HOSYO_TANKA
 
                     If wSiyoOk = True Then
                         With txtEditorNum
@@ -246,7 +246,7 @@ Partial Public Class SalesListEditForm
 
                 ' Up to 11 integer digits, signed, with no decimals. These limits are too large
                 ' for Integer, so they are Long literals.
-                Case 21, 23, 25
+                Case FieldId.KIN, FieldId.KIHON_KIN, FieldId.HOSYO_KIN
 
                     If wSiyoOk = True Then
                         With txtEditorNum
@@ -260,7 +260,7 @@ Partial Public Class SalesListEditForm
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 26
+                Case FieldId.BIKOU
 
                     If wSiyoOk = True Then
                         With txtEditorStr_Nm
@@ -275,7 +275,7 @@ Partial Public Class SalesListEditForm
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case 27, 29
+                Case FieldId.HOSYO_KIKAN_FROM, FieldId.HOSYO_KIKAN_TO
 
                     If wSiyoOk = True Then
                         m_curEditor = txtEditorYmd
@@ -369,13 +369,13 @@ Partial Public Class SalesListEditForm
 
                     ' Every listed column, and any other column, leaves the sign mode Undefined.
                     Select Case wColIdx
-                        Case 18, 19, 30
+                        Case FieldId.TUKISU, FieldId.NISSU, FieldId.HOSYO_NISSU
                             wKYOSIKI = ValueSignControl.[Undefined]
 
-                        Case 20, 22, 24
+                        Case FieldId.TANKA, FieldId.KIHON_TANKA, FieldId.HOSYO_TANKA
                             wKYOSIKI = ValueSignControl.[Undefined]
 
-                        Case 21, 23, 25
+                        Case FieldId.KIN, FieldId.KIHON_KIN, FieldId.HOSYO_KIN
                             wKYOSIKI = ValueSignControl.[Undefined]
                     End Select
 
@@ -410,7 +410,7 @@ Partial Public Class SalesListEditForm
                     Select Case wColIdx
 
                         ' 品種分類
-                        Case 10
+                        Case FieldId.HIN_SYU_RM
 
                             ' The index into m_Hinsyu is used directly as the combo index, so the
                             ' combo items must be in the same order as m_Hinsyu.
@@ -537,7 +537,7 @@ Partial Public Class SalesListEditForm
 
             Select Case CInt(btnEditor.Tag)
                 '------------------------------------------------------------------------------------
-                Case 17
+                Case FieldId.OFF_YMD_Btn
                     '年月日集約
                     wFrom = m_UriMei(wDanTop).UriBd.KIKAN_FROM
                     wTo = m_UriMei(wDanTop).UriBd.KIKAN_TO
