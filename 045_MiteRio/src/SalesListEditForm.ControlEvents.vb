@@ -220,7 +220,7 @@ Partial Public Class SalesListEditForm
                         '　tagに保持している値により処理を判断
                         '----------------------------------------------------------------
 
-                        Case 4  '現場CD
+                        Case FieldId.GENBA_CD  '現場CD
 
                             If txtEditorStr_Cd.ReadOnly = False Then
                                 e.Handled = True
@@ -334,7 +334,7 @@ Partial Public Class SalesListEditForm
                     ' sign.
                     If wkTxtEditorNum.SelectedText = wkTxtEditorNum.Text Then
                         Select Case CInt(txtEditorNum.Tag)
-                            Case 20 To 25
+                            Case FieldId.TANKA To FieldId.HOSYO_KIN
                                 If wkTxtEditorNum.ValueSign <> 0 Then
                                     wkTxtEditorNum.ValueSign = 0
                                 End If
