@@ -171,7 +171,7 @@ Partial Public Class SalesListEditForm
                     End If
                     '種別コード又は種別（売上種別区分）がかわっている場合「請求期間開始-終了」のセット
                     'フックするので、変更は注意[2014.02.20]
-                    If curSelStr <> CType(m_UriMei, List(Of gtypUriMei))(intDan).UriBd.HIN_SYU_CD Then
+                    If curSelStr <> m_UriMei(intDan).UriBd.HIN_SYU_CD Then
                         SetUrimeiListValue(intDan, "HIN_SYU_CD", m_Hinsyu(curSelIdx).HIN_SYU_CD)
                         SetUrimeiListValue(intDan, "HIN_SYU_BNR", m_Hinsyu(curSelIdx).HIN_SYU_BNR)
                         ' Types with a class of 101 or more get their billing period recalculated.
