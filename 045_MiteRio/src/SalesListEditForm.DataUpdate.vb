@@ -298,20 +298,20 @@ Partial Public Class SalesListEditForm
                         ' all of its lines are sent.
                         If WW_HenkoAri Then
 
-                            Dim WW_UriDendTA As New CLS_D11_Uri.gtypUriHd
-                            WW_UriDendTA.Initialize()
+                            Dim WW_UriHD_Old As New CLS_D11_Uri.gtypUriHd
+                            WW_UriHD_Old.Initialize()
                             ' Finds the slip as loaded, by DATA_NO. If none matches, an
                             ' initialized empty header is passed on.
                             For EI = 0 To m_uriDenList.Count - 1
                                 If WW_UriHD.DATA_NO = m_uriDenList(EI).DATA_NO Then
 
-                                    WW_UriDendTA = m_uriDenList(EI).Clone()
+                                    WW_UriHD_Old = m_uriDenList(EI).Clone()
                                     Exit For
                                 End If
                             Next
 
                             If m_clsUri.SetBdList_DenpyoZei(WW_UriHD.TAX_PROC_FL, WW_UriHD.M32_TAX_HSU_FL, WW_UriHD.GENKAKE_FL,
-                                                  False, Nothing, WW_UriHD, WW_UriDendTA, PO_ErrMsg) <> 0 Then
+                                                  False, Nothing, WW_UriHD, WW_UriHD_Old, PO_ErrMsg) <> 0 Then
                                 Exit Function
                             End If
 
