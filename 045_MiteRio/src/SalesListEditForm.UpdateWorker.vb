@@ -150,7 +150,7 @@ Partial Public Class SalesListEditForm
             Dim i As Integer = 0
             Dim strWk As String
             Dim warnKey As New List(Of String)
-            Dim Kakjijyo As New List(Of String)
+            Dim kakuteiKey As New List(Of String)
             Do While i < PI_UriList.Count
                 strWk = "売上伝票No「" & PI_UriList(i).DEN_NO & "」（得意先：" & PI_UriList(i).TOKSK_CD & " " & PI_UriList(i).TOKSK_RM & "）"
                 Dim iRtn As Integer = m_clsToksk.GetOneToksk(PI_UriList(i).TOKSK_CD, PO_ErrMsg, MasterDefinitions.defFindSiyoKbn.All)
@@ -181,8 +181,8 @@ Partial Public Class SalesListEditForm
                             Dim DspMsg As String = PI_UriList(i).TOKSK_CD & " : " & PI_UriList(i).TOKSK_RM.PadRight(12, "　"c) & "請求確定日 ： " & SeiqKakuteiYmd
                             ' The confirmed-date message appears only once per customer. DspMsg
                             ' serves as the dedupe key, but every matching slip is still removed.
-                            If Not Kakjijyo.Contains(DspMsg) Then
-                                Kakjijyo.Add(DspMsg)
+                            If Not kakuteiKey.Contains(DspMsg) Then
+                                kakuteiKey.Add(DspMsg)
                                 PO_ErrMsg = PI_UriList(i).TOKSK_CD & " : " & PI_UriList(i).TOKSK_RM & "　は　" & DateConvert.Com06_DayFmt(SeiqKakuteiYmd) & "　の請求確定済みです。 " & vbCrLf & "請求締日が請求確定日以前の伝票は更新されません"
                                 MessageBox.Show(PO_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
