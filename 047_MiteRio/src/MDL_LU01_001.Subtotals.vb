@@ -229,7 +229,7 @@ Partial Module MDL_LU01_001
         Else
             ' Example: sales 1000, cost 755 gives (245 / 1000) * 100 = 24.5 before rounding with
             ' the Down mode to 0 places.
-            WK_ArariRitu = CType(((PI_Zeioff - PI_GenZeioff) / PI_Zeioff) * 100, Decimal)
+            WK_ArariRitu = ((PI_Zeioff - PI_GenZeioff) / PI_Zeioff) * 100
             CalcArariRituStr = COM07_RoundDecimal(CDbl(WK_ArariRitu), 0, Com07_RoundKbn.Down, False) & "%"
         End If
 
