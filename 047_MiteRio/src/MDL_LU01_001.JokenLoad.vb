@@ -27,7 +27,7 @@ Partial Module MDL_LU01_001
             Rtn = FK12_Joken.GetJokenNo(PI_JokenNm, JokenNo, PO_ErrMsg)
             If Rtn < 0 Then
                 Exit Try
-            ElseIf Rtn = 15 Then
+            ElseIf Rtn = FK12_Joken.RtnStatus.EntryNew Then
                 PO_ErrMsg = "指定した条件は削除されています"
                 Exit Try
             End If
@@ -40,7 +40,7 @@ Partial Module MDL_LU01_001
             Rtn = FK12_Joken.ReadUserJoken(Prefix, JokenDs, PO_ErrMsg)
             If Rtn < 0 Then
                 Exit Try
-            ElseIf Rtn = 15 Then
+            ElseIf Rtn = FK12_Joken.RtnStatus.EntryNew Then
                 m_Joken.Initialize()
                 Ret = 15
                 Exit Try
