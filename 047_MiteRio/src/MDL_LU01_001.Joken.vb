@@ -504,7 +504,7 @@ Partial Module MDL_LU01_001
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub SetSortCombo(ByRef PO_Combo1 As Ctl_GcColorCombo, ByRef PO_Combo2 As Ctl_GcColorCombo, ByRef PO_Combo3 As Ctl_GcColorCombo)
-        Dim jyoken As String = ""
+        Dim strErrMsg As String = ""
         Try
             Dim p_combo As Ctl_GcColorCombo
             For ii = 1 To 3
@@ -576,12 +576,12 @@ Partial Module MDL_LU01_001
         Catch ex As Exception
             Dim st As New StackTrace(New StackFrame(True))
             Dim sf As StackFrame = st.GetFrame(0)
-            jyoken = ex.Message & vbCrLf & vbCrLf _
+            strErrMsg = ex.Message & vbCrLf & vbCrLf _
                 & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod.Name()
             Exit Sub
         Finally
-            If jyoken <> "" Then
-                MessageBox.Show(jyoken, "売上明細表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "売上明細表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
