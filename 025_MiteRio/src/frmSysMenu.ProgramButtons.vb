@@ -662,9 +662,8 @@ Partial Public Class frmSysMenu
                 If FK01_FncToTopGamen(rtInfo, strErrMsg) < 0 Then
                     Exit Sub
                 End If
-                ' The result is replaced by 7 before the check below. Whether closing is cancelled
-                ' depends on whether 7 equals Ima_syori_PG_NG.
-                ret = 7 '先頭に
+                ' The result is replaced by Ima_syori_PG_NG, so the check below cancels the close.
+                ret = FKDef.enmCheckPGstatus.Ima_syori_PG_NG '先頭に
             End If
 
             'ログ書き込み
