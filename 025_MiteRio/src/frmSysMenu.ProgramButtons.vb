@@ -182,7 +182,7 @@ Partial Public Class frmSysMenu
                 オプションToolStripMenuItem.Visible = False
             End If
 
-            '処理ボタン用権限取得(M23)  'No.2021-03-08-00117 リンクが複数登録できない件の改良
+            '処理ボタン用権限取得(M23)
             If SetSyoriToolStrip(オプションToolStripMenuItem) < 0 Then  '帳票用権限取得(M23)
                 ' The option menu's entries are checked even when the menu itself is hidden.
                 Exit Function
@@ -698,7 +698,6 @@ Partial Public Class frmSysMenu
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks>No.2021-01-05-00075</remarks>
     Private Sub btnUriDoc_Click(sender As Object, e As EventArgs) Handles btnRenDoc.Click, btnSeqDoc.Click, btnSirDoc.Click, btnZaiDoc.Click
         ' Double buffering reduces flicker while the form is resized.
         Me.SetStyle(ControlStyles.DoubleBuffer, True)
@@ -735,7 +734,6 @@ Partial Public Class frmSysMenu
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks>No.2021-01-05-00075</remarks>
     Private Sub LinkLabelMouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel30.MouseHover, LinkLabel21.MouseHover, LinkLabel24.MouseHover,
                                                                                                 LinkLabel40.MouseHover, LinkLabel41.MouseHover, LinkLabel46.MouseHover,
                                                                                                 LinkLabel47.MouseHover, LinkLabel48.MouseHover, LinkLabel50.MouseHover,
@@ -760,7 +758,6 @@ Partial Public Class frmSysMenu
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks>No.2021-01-05-00075</remarks>
     Private Sub LabelMouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinkLabel30.MouseLeave, LinkLabel21.MouseLeave, LinkLabel24.MouseLeave,
                                                                                                 LinkLabel40.MouseLeave, LinkLabel41.MouseLeave, LinkLabel46.MouseLeave,
                                                                                                 LinkLabel47.MouseLeave, LinkLabel48.MouseLeave, LinkLabel50.MouseLeave,
