@@ -343,7 +343,7 @@ Partial Public Class frmSysMenu
             If mRtn < 0 Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
-            ElseIf mRtn = 15 Then
+            ElseIf mRtn = FKDef.enmCheckPGstatus.ShoriYuko Then
                 MessageBox.Show("表示中の画面があります。" & vbCrLf &
                                 "先に全ての画面を閉じてください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
@@ -506,7 +506,7 @@ Partial Public Class frmSysMenu
             ' A negative result exits with the strMsg from the check, which Finally shows.
             ret = FK01_FncCheckHyojiPG("C01", PgHandle, strMsg)
             If ret < 0 Then Exit Sub
-            If ret = 15 Then
+            If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
                 MessageBox.Show("会社データ作成表示中です。先に閉じてください", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -713,7 +713,7 @@ Partial Public Class frmSysMenu
             ret = FK01_FncCheckHyojiPG("C16", pgHandle, strMsg)
             ' 15 means the program is already displayed. It is brought to the front and the form
             ' is restored here, since no worker runs on this path.
-            If ret = 15 Then
+            If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
 
                 'pgundoの最前面処理
                 If FK01_FncToTopGamen(pgHandle, strMsg) < 0 Then
@@ -780,7 +780,7 @@ Partial Public Class frmSysMenu
                 ret = FK01_FncEntry_PGID("C16", entryPgId, entryPgNm, strMsg, waitFlg)
 
                 Select Case ret
-                    Case 0
+                    Case FKDef.enmCheckPGstatus.Nashi
                         'サーバーに登録しているプログラムIDを保存
                         mstrPgid = "C16"
                     Case Is > 0
