@@ -665,7 +665,7 @@ Partial Public Class frmSysMenu
     Private Sub menuItemopelog_Click(sender As Object, e As EventArgs) Handles menuItemOpelog.Click
         Dim strMsg As String = ""
         Dim ret As Integer
-        Dim pgId As String
+        Dim exeFileNm As String
         Dim pgNm As String
         Dim arg As String
         Dim entryPgId As String
@@ -706,7 +706,7 @@ Partial Public Class frmSysMenu
                 pgNm = Trim(r.Item("PG_NM"))
                 ' Example: a PG_ID of "C16" gives "FkHb_C16.exe", and the process search uses that
                 ' name without ".exe".
-                pgId = "FkHb_" & CStr(r.Item("PG_ID")) & ".exe"
+                exeFileNm = "FkHb_" & CStr(r.Item("PG_ID")) & ".exe"
             End If
 
             'pgundoの多重チェック
@@ -733,7 +733,7 @@ Partial Public Class frmSysMenu
 
             '実行ファイルフルパス
             Dim exePathname As String = ""
-            Com05_PathBuild(gstrExeDirNm, pgId, exePathname)
+            Com05_PathBuild(gstrExeDirNm, exeFileNm, exePathname)
 
             'プロセスの多重チェック
             Try
@@ -741,7 +741,7 @@ Partial Public Class frmSysMenu
                 ' from another folder is not activated. When MainModule cannot be read, it throws
                 ' Win32Exception and that process counts as no match. Any other failure in the
                 ' scan is swallowed and a new instance is started.
-                Dim ps() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName(pgId.Replace(".exe", ""))
+                Dim ps() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName(exeFileNm.Replace(".exe", ""))
                 For Each p As System.Diagnostics.Process In ps
                     Dim pName As String
                     Try
