@@ -37,22 +37,22 @@ Partial Public Class DeliveryPrintForm
                 .RowCount = MDL_DL11_Main.m_dtDenpyo.Rows.Count
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' Column 2 holds DEN_NO and is right aligned.
-                .Cells(0, 2, .RowCount - 1, 2).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(0, enmCol.DenNo, .RowCount - 1, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                 'データの取得
                 For LI_Row = 0 To MDL_DL11_Main.m_dtDenpyo.Rows.Count - 1
 
                     Dim dr As DataRow = MDL_DL11_Main.m_dtDenpyo.Rows(LI_Row)
 
-                    .Cells(LI_Row, 0).Text = CommonFormatter.Com06_DayFmt(dr("HAIT_YMD").ToString()) + " " + dr("HAIT_TIME").ToString()
-                    .Cells(LI_Row, 1).Text = CommonFormatter.Com06_DayFmt(dr("DEN_YMD").ToString())
-                    .Cells(LI_Row, 2).Text = dr("DEN_NO").ToString()
-                    .Cells(LI_Row, 3).Text = dr("TOKSK_NM1").ToString().Trim() + " " + dr("TOKSK_NM2").ToString()
-                    .Cells(LI_Row, 4).Text = dr("GENBA_NM1").ToString().Trim() + " " + dr("GENBA_NM2").ToString()
-                    .Cells(LI_Row, 5).Text = dr("HIN_NM1_Line1").ToString().Trim()
-                    .Cells(LI_Row, 6).Text = dr("HIN_NM1_Line2").ToString().Trim()
-                    .Cells(LI_Row, 7).Text = dr("TAN_RM").ToString()
-                    .Cells(LI_Row, 8).Text = dr("INPMAN_RM").ToString()
+                    .Cells(LI_Row, enmCol.HaitYmdTime).Text = CommonFormatter.Com06_DayFmt(dr("HAIT_YMD").ToString()) + " " + dr("HAIT_TIME").ToString()
+                    .Cells(LI_Row, enmCol.DenYmd).Text = CommonFormatter.Com06_DayFmt(dr("DEN_YMD").ToString())
+                    .Cells(LI_Row, enmCol.DenNo).Text = dr("DEN_NO").ToString()
+                    .Cells(LI_Row, enmCol.TokskNm).Text = dr("TOKSK_NM1").ToString().Trim() + " " + dr("TOKSK_NM2").ToString()
+                    .Cells(LI_Row, enmCol.GenbaNm).Text = dr("GENBA_NM1").ToString().Trim() + " " + dr("GENBA_NM2").ToString()
+                    .Cells(LI_Row, enmCol.HinNm1_Line1).Text = dr("HIN_NM1_Line1").ToString().Trim()
+                    .Cells(LI_Row, enmCol.HinNm1_Line2).Text = dr("HIN_NM1_Line2").ToString().Trim()
+                    .Cells(LI_Row, enmCol.TanNm).Text = dr("TAN_RM").ToString()
+                    .Cells(LI_Row, enmCol.InpmanRm).Text = dr("INPMAN_RM").ToString()
 
                     If MDL_DL11_Main.m_frmSyori IsNot Nothing Then
 
