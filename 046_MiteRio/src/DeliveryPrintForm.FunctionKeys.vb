@@ -211,7 +211,7 @@ Partial Public Class DeliveryPrintForm
 
         Dim strErrMsg As String = ""
         Dim strFileDelPath As String
-        Dim iPrintCount As Integer
+        Dim iUploadFl As Integer
 
         Try
 
@@ -296,14 +296,14 @@ Partial Public Class DeliveryPrintForm
             ' and is shown.
             ParameterDefaults.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の売上No: " & CStr(MDL_DL11_Main.m_dtMeisai.Rows(0).Item("DEN_NO")).Trim & ", 指定伝票件数: " & CStr(MDL_DL11_Main.m_dtPrintOn.Rows.Count))
 
-            iPrintCount = 0
+            iUploadFl = 0
 
 
-            If Upload_WR_Denpyo(strFileDelPath, iPrintCount, strErrMsg) <> 0 Then Exit Sub
+            If Upload_WR_Denpyo(strFileDelPath, iUploadFl, strErrMsg) <> 0 Then Exit Sub
 
 
-            ' The completion message appears only when the count comes back as exactly 1.
-            If iPrintCount = 1 Then
+            ' The completion message appears only when the upload flag comes back as 1.
+            If iUploadFl = 1 Then
 
                 If m_sokuden = True Then
                     ' Default button is No; declining sets the skip flag so the print that follows
