@@ -29,7 +29,7 @@ Partial Public Class RentalInquiryForm
                     Dim cellRow As Integer = CurrentSheet.RowCount - 1
 
                     'txtがフォーカスしても色反転しない
-                    CurrentSheet.Cells(cellRow, 1, cellRow, C_DSN_START_ROW).StyleName = C_STYLENAME_TEXT
+                    CurrentSheet.Cells(cellRow, 1, cellRow, enmCol.ItemTypeRemark).StyleName = C_STYLENAME_TEXT
 
                     CurrentSheet.Cells(cellRow, CellKikanDailyStartCol, cellRow, CellKikanDailyEndCol).StyleName = C_STYLENAME_TEXT
 
@@ -91,7 +91,7 @@ Partial Public Class RentalInquiryForm
                         CurrentSheet.Cells(cellRow, 7).Value = DateUtil.Com06_DayFmt(PI_Data.HENK_YMD)
                         CurrentSheet.Cells(cellRow, 8).Value = DateUtil.Com06_DayFmt(PI_Data.ALL_HENK_YMD)
                         CurrentSheet.Cells(cellRow, 9).Value = PI_Data.SOUKO_RM
-                        CurrentSheet.Cells(cellRow, C_DSN_START_ROW).Value = PI_Data.HIN_SYU_RM
+                        CurrentSheet.Cells(cellRow, enmCol.ItemTypeRemark).Value = PI_Data.HIN_SYU_RM
                         CurrentSheet.Cells(cellRow, 11).Value = PI_Data.SUR.ToString(ScreenUtil.gstrFmtSurSyosuDisp)
                         CurrentSheet.Cells(cellRow, 12).Value = PI_Data.SUMI_SUR.ToString(ScreenUtil.gstrFmtSurSyosuDisp)
                         CurrentSheet.Cells(cellRow, 13).Value = PI_Data.ZAN_SUR.ToString(ScreenUtil.gstrFmtSurSyosuDisp)
@@ -104,7 +104,7 @@ Partial Public Class RentalInquiryForm
                         CurrentSheet.Cells(cellRow, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
                         CurrentSheet.Cells(cellRow, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
                         CurrentSheet.Cells(cellRow, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
-                        CurrentSheet.Cells(cellRow, C_DSN_START_ROW).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+                        CurrentSheet.Cells(cellRow, enmCol.ItemTypeRemark).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
 
                         '照会種類ごとの色設定
                         Select Case PI_Data.DATA_SYU
