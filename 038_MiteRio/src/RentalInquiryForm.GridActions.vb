@@ -300,7 +300,7 @@ Partial Public Class RentalInquiryForm
             ' On a negative result, any message set in stbErrMsg is shown by Finally.
             If lngFncRtn < 0 Then
                 Exit Sub
-            ElseIf lngFncRtn = 15 Then
+            ElseIf lngFncRtn = FKDef.enmCheckPGstatus.ShoriYuko Then
                 MessageBox.Show(strPgName & "は表示中です。先に閉じてください", Me.C_XLS_SHEET_NM, _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
