@@ -503,14 +503,8 @@ Partial Public Class RentalInquiryForm
 
 #End Region
 
-    ''' <summary>
-    ''' The reference is handed over in a local and then assigned back, so any replacement made by
-    ''' the handler reaches XlsxReport1.
-    ''' </summary>
     Private Sub XlsxReport1_Error(ByVal sender As Object, ByVal e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        Dim xlsrevent As AdvanceSoftware.VBReport.CellReport = XlsxReport1
-        Call Com02.Com02_JudgeVBReportError(xlsrevent, e)
-        XlsxReport1 = xlsrevent
+        Call Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
     Private Sub radKikanSitei_CheckedChanged(sender As Object, e As EventArgs) Handles radKikanSitei.CheckedChanged
