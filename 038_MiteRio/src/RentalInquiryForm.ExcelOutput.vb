@@ -573,7 +573,7 @@ Partial Public Class RentalInquiryForm
         Dim crlSender As System.Windows.Forms.Label = CType(sender, System.Windows.Forms.Label)
 
         Dim dlgColor As New ColorDialog
-        dlgColor.Color = CType(sender, System.Windows.Forms.Label).BackColor
+        dlgColor.Color = crlSender.BackColor
 
         If dlgColor.ShowDialog() = DialogResult.OK Then
             crlSender.BackColor = dlgColor.Color
