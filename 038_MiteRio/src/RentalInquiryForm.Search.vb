@@ -437,15 +437,15 @@ ErrExit:
             ' CurrentSheet.RowCount rows of the column.
             For i As Integer = 0 To arrNowDayCol.Count - 1
                 Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrNowDayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
-                Dim sideTop As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Red)  '枠の色を設定します
+                Dim sideLeft As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Red)  '枠の色を設定します
                 ' Only the first side of the outline is given a line; the other three are Nothing.
-                CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideTop, Nothing, Nothing, Nothing))
+                CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideLeft, Nothing, Nothing, Nothing))
             Next
 
             For i As Integer = 0 To arrHolidayCol.Count - 1
                 Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrHolidayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
-                Dim sideTop As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Blue)  '枠の色を設定します
-                CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideTop, Nothing, Nothing, Nothing))
+                Dim sideLeft As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Blue)  '枠の色を設定します
+                CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideLeft, Nothing, Nothing, Nothing))
             Next
 
             iRtn = 0
