@@ -348,8 +348,8 @@ ErrExit:
         Dim sMsg As String = ""
         Dim iRtn As Integer = -255
 
-        Dim arrNowDayCol As New List(Of Integer)
-        Dim arrHolidayCol As New List(Of Integer)
+        Dim arrSundayCol As New List(Of Integer)
+        Dim arrSaturdayCol As New List(Of Integer)
 
         Try
             ' This is the last column index: the day columns start at index 14, so a 7-day list
@@ -389,15 +389,15 @@ ErrExit:
                     CurrentSheet.ColumnHeader.Cells(2, i + C_DSN_KIKAN_START_COL).BackColor = Color.Orange
                 End If
 
-                ' Sunday columns are collected in arrNowDayCol and Saturday columns in
-                ' arrHolidayCol; the borders further down use these lists.
+                ' Sunday columns are collected in arrSundayCol and Saturday columns in
+                ' arrSaturdayCol; the borders further down use these lists.
                 Select Case m_kikanList(i).Youbi
                     Case "日"
                         CurrentSheet.ColumnHeader.Cells(2, i + C_DSN_KIKAN_START_COL).ForeColor = Color.Red
-                        arrNowDayCol.Add(i + C_DSN_KIKAN_START_COL)
+                        arrSundayCol.Add(i + C_DSN_KIKAN_START_COL)
                     Case "土"
                         CurrentSheet.ColumnHeader.Cells(2, i + C_DSN_KIKAN_START_COL).ForeColor = Color.Blue
-                        arrHolidayCol.Add(i + C_DSN_KIKAN_START_COL)
+                        arrSaturdayCol.Add(i + C_DSN_KIKAN_START_COL)
                     Case Else
                 End Select
 
@@ -435,15 +435,15 @@ ErrExit:
 
             ' Borders are drawn only after the rows are added, because each range covers
             ' CurrentSheet.RowCount rows of the column.
-            For i As Integer = 0 To arrNowDayCol.Count - 1
-                Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrNowDayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
+            For i As Integer = 0 To arrSundayCol.Count - 1
+                Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrSundayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
                 Dim sideLeft As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Red)  '枠の色を設定します
                 ' Only the first side of the outline is given a line; the other three are Nothing.
                 CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideLeft, Nothing, Nothing, Nothing))
             Next
 
-            For i As Integer = 0 To arrHolidayCol.Count - 1
-                Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrHolidayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
+            For i As Integer = 0 To arrSaturdayCol.Count - 1
+                Dim iRange As New FarPoint.Win.Spread.Model.CellRange(0, arrSaturdayCol(i), CurrentSheet.RowCount, 1)   'View上の、左上の起点の位置にします
                 Dim sideLeft As New ComplexBorderSide(ComplexBorderSideStyle.ThinLine, Color.Blue)  '枠の色を設定します
                 CurrentSheet.SetOutlineBorder(iRange, New ComplexBorder(sideLeft, Nothing, Nothing, Nothing))
             Next
