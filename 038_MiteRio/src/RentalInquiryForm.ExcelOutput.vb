@@ -171,7 +171,7 @@ Partial Public Class RentalInquiryForm
                     ' year and month. A span of 1 shows the month only.
                     If Not m_kikanList(WW_IX).ColSpan = -1 Then
                         If m_kikanList(WW_IX).ColSpan > 1 Then
-                            .Pos(C_DSN_KIKAN_START_COL + WW_IX, 6, C_DSN_KIKAN_START_COL + WW_IX + CInt(m_kikanList(WW_IX).ColSpan) - 1, 6).Attr.MergeCells = True
+                            .Pos(C_DSN_KIKAN_START_COL + WW_IX, C_DSN_KIKAN_YM_ROW, C_DSN_KIKAN_START_COL + WW_IX + CInt(m_kikanList(WW_IX).ColSpan) - 1, C_DSN_KIKAN_YM_ROW).Attr.MergeCells = True
                             ' InvariantInfo keeps the Gregorian year and two-digit month
                             ' regardless of the user's culture.
                             .Cell("**期間月", WW_IX, 0).Value = m_kikanList(WW_IX).dateYmd.ToString("yyyy年MM月", System.Globalization.DateTimeFormatInfo.InvariantInfo)
