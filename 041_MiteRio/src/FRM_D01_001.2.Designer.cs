@@ -227,20 +227,10 @@ namespace MiteRio
                         bool blnChangeYkKikan = false;
                         bool blnChangeZeirit = false;
                         bool blnChangeLineNo;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Lin_No];
-                            var withBlock2 = spd1_Main;
-                            blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
 
                         string strDenkuCd;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hin_Knb];
-                            var withBlock2 = spd1_Main;
-                            strDenkuCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
 
                         FK07.FK07_GetDenkuIdx(ref m_DenkuMit, strDenkuCd);
 
@@ -251,54 +241,19 @@ namespace MiteRio
                         decimal MinNissu;
                         string strKazeiCd;
                         string strHKakc;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hin_Cd];
-                            var withBlock2 = spd1_Main;
-                            strHinCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strHinCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Cd].Dan, withBlock.Fld[col.Hin_Cd].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Syk_Kb];
-                            var withBlock2 = spd1_Main;
-                            intHinSyuBnr = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Syk_Kb].Dan, withBlock.Fld[col.Syk_Kb].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Ykkosi_Yd];
-                            var withBlock2 = spd1_Main;
-                            YmdEnd = SpdComm.GetCellValue_Date(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        YmdEnd = SpdComm.GetCellValue_Date(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi_Yd].Dan, withBlock.Fld[col.Ykkosi_Yd].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Ykkosi];
-                            var withBlock2 = spd1_Main;
-                            MinNissu = SpdComm.GetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        MinNissu = SpdComm.GetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi].Dan, withBlock.Fld[col.Ykkosi].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Ykkosi_Kage];
-                            var withBlock2 = spd1_Main;
-                            MaxNissu = SpdComm.GetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        MaxNissu = SpdComm.GetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi_Kage].Dan, withBlock.Fld[col.Ykkosi_Kage].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Kazei_Cd];
-                            var withBlock2 = spd1_Main;
-                            strKazeiCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strKazeiCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Kazei_Cd].Dan, withBlock.Fld[col.Kazei_Cd].Retu);
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.H_Kb_Cd];
-                            var withBlock2 = spd1_Main;
-                            strHKakc = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strHKakc = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.H_Kb_Cd].Dan, withBlock.Fld[col.H_Kb_Cd].Retu);
 
                         // 有効日数の再設定
                         FK21.CalcYoteiNissu((FKDef.genmHinSyuBnr)intHinSyuBnr, PI_StartYmd, YmdEnd, ref MinNissu,
@@ -309,29 +264,16 @@ namespace MiteRio
                             {
                                 case "C10":
                                     {
-                                        {
-                                            var withBlock1 = withBlock.Fld[col.Ykkosi];
-                                            var withBlock2 = spd1_Main;
-                                            SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, MinNissu, ref blnChangeYkKikan);
-                                            spd1_Main = withBlock2;
-                                        }
+                                        SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi].Dan, withBlock.Fld[col.Ykkosi].Retu, MinNissu, ref blnChangeYkKikan);
 
-                                        {
-                                            var withBlock1 = withBlock.Fld[col.Ykkosi_Kage];
-                                            var withBlock2 = spd1_Main;
-                                            SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, MaxNissu, ref blnChangeZeirit);
-                                            spd1_Main = withBlock2;
-                                        }
+                                        SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi_Kage].Dan, withBlock.Fld[col.Ykkosi_Kage].Retu, MaxNissu, ref blnChangeZeirit);
 
                                         break;
                                     }
 
                                 case "C12":
                                     {
-                                        var withBlock1 = withBlock.Fld[col.Ykkosi_Kage];
-                                        var withBlock2 = spd1_Main;
-                                        SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, curYkKikan, ref blnChangeZeirit);
-                                        spd1_Main = withBlock2;
+                                        SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Ykkosi_Kage].Dan, withBlock.Fld[col.Ykkosi_Kage].Retu, curYkKikan, ref blnChangeZeirit);
                                         break;
                                     }
                             }
@@ -350,12 +292,7 @@ namespace MiteRio
                         // 税率取得
                         int intZeiRit = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, strKazeiCd, PI_TaxKjnYmd);
                         int intZeiRitSaiki = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, strHKakc, PI_TaxKjnYmd);
-                        {
-                            var withBlock1 = withBlock.Fld[col.Zeirit];
-                            var withBlock2 = spd1_Main;
-                            SpdComm.SetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, intZeiRit, ref blnSetCell);
-                            spd1_Main = withBlock2;
-                        }
+                        SpdComm.SetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Zeirit].Dan, withBlock.Fld[col.Zeirit].Retu, intZeiRit, ref blnSetCell);
 
                         if (blnSetCell)
                         {
@@ -370,12 +307,7 @@ namespace MiteRio
                             SpdInput_On_KihonKin(intRow, false);
                         }
 
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hosyo_Keisi];
-                            var withBlock2 = spd1_Main;
-                            SpdComm.SetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, intZeiRitSaiki, ref blnSetCell);
-                            spd1_Main = withBlock2;
-                        }
+                        SpdComm.SetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Hosyo_Keisi].Dan, withBlock.Fld[col.Hosyo_Keisi].Retu, intZeiRitSaiki, ref blnSetCell);
 
                         if (blnSetCell)
                         {
@@ -444,38 +376,20 @@ namespace MiteRio
                          intRow += withBlock.DanSuu)
                     {
                         bool blnChangeLineNo;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Lin_No];
-                            var withBlock2 = spd1_Main;
-                            blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
 
                         string strDenkuCd;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hin_Knb];
-                            var withBlock2 = spd1_Main;
-                            strDenkuCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
 
                         int intDenkIdx = FK07.FK07_GetDenkuIdx(ref m_DenkuMit, strDenkuCd);
 
                         string strHinCd;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hin_Cd];
-                            var withBlock2 = spd1_Main;
-                            strHinCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strHinCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Cd].Dan, withBlock.Fld[col.Hin_Cd].Retu);
 
                         string strSoukoCd;
                         if (FK01.gunyUSE_SOUKO == FKDef.genmKyokaKbn.Ari)
                         {
-                            var withBlock1 = withBlock.Fld[col.Sok_Cd];
-                            var withBlock2 = spd1_Main;
-                            strSoukoCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
+                            strSoukoCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Sok_Cd].Dan, withBlock.Fld[col.Sok_Cd].Retu);
                         }
                         else
                         {
@@ -483,40 +397,20 @@ namespace MiteRio
                         }
 
                         int intHinSyuBnr;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Syk_Kb];
-                            var withBlock2 = spd1_Main;
-                            intHinSyuBnr = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Syk_Kb].Dan, withBlock.Fld[col.Syk_Kb].Retu);
 
                         FKDef.genmHinSyuBnr HinSyuBnr =
                             (FKDef.genmHinSyuBnr)intHinSyuBnr;
                         int intZeiRit;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Zeirit];
-                            var withBlock2 = spd1_Main;
-                            intZeiRit = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intZeiRit = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Zeirit].Dan, withBlock.Fld[col.Zeirit].Retu);
 
                         int intGenkaHou;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Gen_Tnk_Kh];
-                            var withBlock2 = spd1_Main;
-                            intGenkaHou = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intGenkaHou = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Gen_Tnk_Kh].Dan, withBlock.Fld[col.Gen_Tnk_Kh].Retu);
 
                         FKDef.genmGenkaHou genGenkaHou =
                             (FKDef.genmGenkaHou)intGenkaHou;
                         decimal decGenkani;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Gen_Tnk_Nuki];
-                            var withBlock2 = spd1_Main;
-                            decGenkani = SpdComm.GetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        decGenkani = SpdComm.GetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Gen_Tnk_Nuki].Dan, withBlock.Fld[col.Gen_Tnk_Nuki].Retu);
 
                         if (strHinCd != "" && genGenkaHou != FKDef.genmGenkaHou.Non)
                         {
@@ -531,11 +425,8 @@ namespace MiteRio
                                         }
 
                                         {
-                                            var withBlock1 = withBlock.Fld[col.Gen_Tnk_LSir];
-                                            var withBlock2 = spd1_Main;
                                             bool blnSetTemp = false;
-                                            SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, decSirLastTnk, ref blnSetTemp);
-                                            spd1_Main = withBlock2;
+                                            SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Gen_Tnk_LSir].Dan, withBlock.Fld[col.Gen_Tnk_LSir].Retu, decSirLastTnk, ref blnSetTemp);
                                         }
 
                                         decGenkaTemp = decSirLastTnk;
@@ -553,11 +444,8 @@ namespace MiteRio
                                             }
 
                                             {
-                                                var withBlock1 = withBlock.Fld[col.Gen_Tnk_Sok];
-                                                var withBlock2 = spd1_Main;
                                                 bool blnSetTemp = false;
-                                                SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, decSkoAvgTnk, ref blnSetTemp);
-                                                spd1_Main = withBlock2;
+                                                SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Gen_Tnk_Sok].Dan, withBlock.Fld[col.Gen_Tnk_Sok].Retu, decSkoAvgTnk, ref blnSetTemp);
                                             }
 
                                             decGenkaTemp = decSkoAvgTnk;
@@ -576,12 +464,7 @@ namespace MiteRio
                                 // 伝区によって原単価にも符号を付ける
                                 decGenkaTemp = decimal.Multiply(Math.Abs(decGenkaTemp), new decimal(m_DenkuMit[intDenkIdx].TANKA_FUGO));
 
-                                {
-                                    var withBlock1 = withBlock.Fld[col.Gen_Tnk];
-                                    var withBlock2 = spd1_Main;
-                                    SpdComm.SetCellValue_Decimal(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu, decGenkaTemp, ref blnSetCell);
-                                    spd1_Main = withBlock2;
-                                }
+                                SpdComm.SetCellValue_Decimal(ref spd1_Main, intRow + withBlock.Fld[col.Gen_Tnk].Dan, withBlock.Fld[col.Gen_Tnk].Retu, decGenkaTemp, ref blnSetCell);
 
                                 if (blnSetCell)
                                 {
@@ -641,38 +524,18 @@ namespace MiteRio
                          intRow += withBlock.DanSuu)
                     {
                         bool blnLineNo;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Lin_No];
-                            var withBlock2 = spd1_Main;
-                            blnLineNo = SpdComm.GetCellValue_Boolean(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        blnLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
 
                         string strDenkuCd;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hin_Knb];
-                            var withBlock2 = spd1_Main;
-                            strDenkuCd = SpdComm.GetCellValue_String(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
 
                         int intHinSyuBnr;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Syk_Kb];
-                            var withBlock2 = spd1_Main;
-                            intHinSyuBnr = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Syk_Kb].Dan, withBlock.Fld[col.Syk_Kb].Retu);
 
                         FKDef.genmHinSyuBnr HinSyuBnr =
                             (FKDef.genmHinSyuBnr)intHinSyuBnr;
                         int intHosyoTypeFl;
-                        {
-                            var withBlock1 = withBlock.Fld[col.Hosyo_TypeFl];
-                            var withBlock2 = spd1_Main;
-                            intHosyoTypeFl = SpdComm.GetCellValue_Integer(ref withBlock2, intRow + withBlock1.Dan, withBlock1.Retu);
-                            spd1_Main = withBlock2;
-                        }
+                        intHosyoTypeFl = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Hosyo_TypeFl].Dan, withBlock.Fld[col.Hosyo_TypeFl].Retu);
 
                         FKDef.genmHosyoTypeFl genHosyoTypeFl =
                             (FKDef.genmHosyoTypeFl)intHosyoTypeFl;
