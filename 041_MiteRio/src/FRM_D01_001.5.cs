@@ -21,7 +21,7 @@ namespace MiteRio
 				// 商品区分
 				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
-				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)System.Convert.ToInt32(SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu));
+				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
 				// 基本単価／基本金額
 				decimal decKihonTanka = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[20].Dan, m_SpdInfo.Fld[20].Retu);
 				// 参照料税区分
@@ -251,7 +251,7 @@ namespace MiteRio
 			{
 				FarPoint.Win.Spread.SheetView spread = spd1_Main;
 				// 商品区分
-				string strSyohinKbn = (string)SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
+				string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
 				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
 				// 基本原価
@@ -307,7 +307,7 @@ namespace MiteRio
 			{
 				FarPoint.Win.Spread.SheetView spread = spd1_Main;
 				// 商品区分
-				string strSyohinKbn = (string)SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
+				string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
 				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
 				// 基本金額
@@ -373,7 +373,7 @@ namespace MiteRio
 			{
 				FarPoint.Win.Spread.SheetView spread = spd1_Main;
 				// 商品区分
-				string strSyouKbn = (string)SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
+				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
 				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
 				// 数量
@@ -383,7 +383,7 @@ namespace MiteRio
 				// 保証役務単価
 				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
-				string strHosyoEndYmd = (string)SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
+				string strHosyoEndYmd = SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
 				// 保証契約日数
 				decimal decHosyoKeiNissu = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[25].Dan, m_SpdInfo.Fld[25].Retu);
 				spd1_Main = spread;
@@ -449,7 +449,7 @@ namespace MiteRio
 				// The product category is read from field 35, the same source as in the other
 				// recalculation methods.
 				int index = 35;
-				string strSyouKbn = (string)SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[index].Dan, m_SpdInfo.Fld[index].Retu);
+				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[index].Dan, m_SpdInfo.Fld[index].Retu);
 				// 品種別分類区分
 				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
 				// 数量
@@ -459,7 +459,7 @@ namespace MiteRio
 				// 保証役務単価
 				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
-				string strHosyoEndYmd = (string)SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
+				string strHosyoEndYmd = SpdComm.GetCellValue_Date(ref spread, PI_FirstRow + m_SpdInfo.Fld[10].Dan, m_SpdInfo.Fld[10].Retu);
 				// 保証契約日数
 				int intHosyoKeiNissu = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[62].Dan, m_SpdInfo.Fld[62].Retu);
 				// 保険額
