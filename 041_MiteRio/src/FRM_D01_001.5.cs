@@ -21,14 +21,14 @@ namespace MiteRio
 				// 商品区分
 				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
-				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
 				// 基本単価／基本金額
 				decimal decKihonTanka = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[20].Dan, m_SpdInfo.Fld[20].Retu);
 				// 参照料税区分
 				int intSyouhiZeiKbn = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[38].Dan, m_SpdInfo.Fld[38].Retu);
 				// 保証契約終了日／保証契約開始日
 				int intHosyoEndYmd = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[62].Dan, m_SpdInfo.Fld[62].Retu);
-				int intHosyoStaYmd = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[63].Dan, m_SpdInfo.Fld[63].Retu);
+				int intHosyoStaYmd = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KIKAN_FROM].Dan, m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KIKAN_FROM].Retu);
 				// 本体料金／料金計(月)
 				decimal decHontaiRyokin = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[18].Dan, m_SpdInfo.Fld[18].Retu);
 				decimal decRyokinKei = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[19].Dan, m_SpdInfo.Fld[19].Retu);
@@ -101,7 +101,7 @@ namespace MiteRio
 					spread = spd1_Main;
 					// blnChanged from this write decides whether the dependent guarantee fee chain
 					// below runs.
-					SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[28].Dan, m_SpdInfo.Fld[28].Retu, decHosyoKin, ref blnChanged);
+					SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KINGAKU].Retu, decHosyoKin, ref blnChanged);
 					spd1_Main = spread;
 					if (blnChanged)
 					{
@@ -151,11 +151,11 @@ namespace MiteRio
                 var index = m_SpdInfo.Fld[35];
                 string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + index.Dan, index.Retu);
                 // 品種別分類区分
-                FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+                FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
                 // 数量
-                decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
+                decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
                 // 基本定価
-                decimal decKihonTei = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[21].Dan, m_SpdInfo.Fld[21].Retu);
+                decimal decKihonTei = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_TANKA].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_TANKA].Retu);
                 spd1_Main = spread;
                 decimal decKihonKin = 0;
                 string strErrMode = "エラー表示する";
@@ -163,7 +163,7 @@ namespace MiteRio
                 FK22.FK22_AutoCalc_KihonKin(strSyohinKbn, eHinSyuBnr, decSuryo, decKihonTei, FKDef.genmKngHsuFl.Hyoujun, ref decKihonKin, ref strErrMode);
                 // 基本金額
                 spread = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[22].Dan, m_SpdInfo.Fld[22].Retu, decKihonKin, ref blnChanged);
+                SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_KINGAKU].Retu, decKihonKin, ref blnChanged);
                 spd1_Main = spread;
 
                 // 再計算
@@ -204,11 +204,11 @@ namespace MiteRio
 				int index = 35;
                 string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[index].Dan, m_SpdInfo.Fld[index].Retu);
                 // 品種別分類区分
-                FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+                FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
                 // 数量
-                decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
+                decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
                 // 基本定価
-                decimal decKihonTei = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[23].Dan, m_SpdInfo.Fld[23].Retu);
+                decimal decKihonTei = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_TANKA].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_TANKA].Retu);
                 spd1_Main = spread;
                 decimal decKihonKin = 0;
                 string strErrMode = "エラー表示する";
@@ -216,7 +216,7 @@ namespace MiteRio
                 FK22.FK22_AutoCalc_KihonKin(strSyohinKbn, eHinSyuBnr, decSuryo, decKihonTei, m_Toksk.KNG_HSU_FL, ref decKihonKin, ref strErrMode);
                 // 基本金額
                 spread = spd1_Main;
-                SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[24].Dan, m_SpdInfo.Fld[24].Retu, decKihonKin, ref blnChanged);
+                SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_KINGAKU].Retu, decKihonKin, ref blnChanged);
                 spd1_Main = spread;
 
                 // 再計算
@@ -253,9 +253,9 @@ namespace MiteRio
 				// 商品区分
 				string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
-				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
 				// 基本原価
-				decimal decKihonGenka = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[22].Dan, m_SpdInfo.Fld[22].Retu);
+				decimal decKihonGenka = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_GEN_KINGAKU].Retu);
 				// 参照料税区分
 				int intSyouhiZeiKbn = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[38].Dan, m_SpdInfo.Fld[38].Retu);
 				spd1_Main = spread;
@@ -309,9 +309,9 @@ namespace MiteRio
 				// 商品区分
 				string strSyohinKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
-				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+				int intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
 				// 基本金額
-				decimal decKihonKin = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[24].Dan, m_SpdInfo.Fld[24].Retu);
+				decimal decKihonKin = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.KIHON_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.KIHON_KINGAKU].Retu);
 				// 参照料税区分
 				int intSyouhiZeiKbn = SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[38].Dan, m_SpdInfo.Fld[38].Retu);
 				spd1_Main = spread;
@@ -375,9 +375,9 @@ namespace MiteRio
 				// 商品区分
 				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[35].Dan, m_SpdInfo.Fld[35].Retu);
 				// 品種別分類区分
-				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
 				// 数量
-				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
+				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
 				// 保証料金
 				decimal decG_c = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
@@ -413,7 +413,7 @@ namespace MiteRio
 				spread = spd1_Main;
 				bool blnDummy = false;
 				// The write's change flag is ignored, so the cost recalculation below always runs.
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[26].Dan, m_SpdInfo.Fld[26].Retu, decHosyoKin, ref blnDummy);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HOSYO_GEN_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.HOSYO_GEN_KINGAKU].Retu, decHosyoKin, ref blnDummy);
 				spd1_Main = spread;
 				// 保証料原価再計算
 				SpdInput_On_HosyoGenka(PI_FirstRow, PI_RefreshTotal);
@@ -451,9 +451,9 @@ namespace MiteRio
 				int index = 35;
 				string strSyouKbn = SpdComm.GetCellValue_String(ref spread, PI_FirstRow + m_SpdInfo.Fld[index].Dan, m_SpdInfo.Fld[index].Retu);
 				// 品種別分類区分
-				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[54].Dan, m_SpdInfo.Fld[54].Retu);
+				FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)SpdComm.GetCellValue_Integer(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Dan, m_SpdInfo.Fld[(int)eSpdFld.HIN_SYU_BNR].Retu);
 				// 数量
-				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[7].Dan, m_SpdInfo.Fld[7].Retu);
+				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
 				// 保証料金
 				decimal decG_u = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
@@ -488,7 +488,7 @@ namespace MiteRio
 				spread = spd1_Main;
 				// blnChanged is true only when the proposed premium differs from the value already
 				// in the cell.
-				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[28].Dan, m_SpdInfo.Fld[28].Retu, decHosyoRyo, ref blnChanged);
+				SpdComm.SetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KINGAKU].Dan, m_SpdInfo.Fld[(int)eSpdFld.HOSYO_KINGAKU].Retu, decHosyoRyo, ref blnChanged);
 				spd1_Main = spread;
 				// 保険金額が変わるので再計算
 				if (blnChanged)
