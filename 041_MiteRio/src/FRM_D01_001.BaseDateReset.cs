@@ -240,7 +240,7 @@ namespace MiteRio
                         decimal MaxNissu;
                         decimal MinNissu;
                         string strKazeiCd;
-                        string strHKakc;
+                        string strHosyoKazeiCd;
                         strHinCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Cd].Dan, withBlock.Fld[col.Hin_Cd].Retu);
 
                         intHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Syk_Kb].Dan, withBlock.Fld[col.Syk_Kb].Retu);
@@ -253,7 +253,7 @@ namespace MiteRio
 
                         strKazeiCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Kazei_Cd].Dan, withBlock.Fld[col.Kazei_Cd].Retu);
 
-                        strHKakc = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.H_Kb_Cd].Dan, withBlock.Fld[col.H_Kb_Cd].Retu);
+                        strHosyoKazeiCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.H_Kb_Cd].Dan, withBlock.Fld[col.H_Kb_Cd].Retu);
 
                         // 有効日数の再設定
                         FK21.CalcYoteiNissu((FKDef.genmHinSyuBnr)intHinSyuBnr, PI_StartYmd, YmdEnd, ref MinNissu,
@@ -291,7 +291,7 @@ namespace MiteRio
 
                         // 税率取得
                         int intZeiRit = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, strKazeiCd, PI_TaxKjnYmd);
-                        int intZeiRitSaiki = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, strHKakc, PI_TaxKjnYmd);
+                        int intHosyoZeiRit = MDL_FK14.FK14_GetZeirit(ref m_KazeiAll, strHosyoKazeiCd, PI_TaxKjnYmd);
                         SpdComm.SetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Zeirit].Dan, withBlock.Fld[col.Zeirit].Retu, intZeiRit, ref blnSetCell);
 
                         if (blnSetCell)
@@ -307,7 +307,7 @@ namespace MiteRio
                             SpdInput_On_KihonKin(intRow, false);
                         }
 
-                        SpdComm.SetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Hosyo_Keisi].Dan, withBlock.Fld[col.Hosyo_Keisi].Retu, intZeiRitSaiki, ref blnSetCell);
+                        SpdComm.SetCellValue_Integer(ref spd1_Main, intRow + withBlock.Fld[col.Hosyo_Keisi].Dan, withBlock.Fld[col.Hosyo_Keisi].Retu, intHosyoZeiRit, ref blnSetCell);
 
                         if (blnSetCell)
                         {
