@@ -226,8 +226,8 @@ namespace MiteRio
                         bool blnZeirit = false;
                         bool blnChangeYkKikan = false;
                         bool blnChangeZeirit = false;
-                        bool blnChangeLineNo;
-                        blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
+                        bool blnLossChk;
+                        blnLossChk = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Loss_Chk].Dan, withBlock.Fld[col.Loss_Chk].Retu);
 
                         string strDenkuCd;
                         strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
@@ -280,7 +280,7 @@ namespace MiteRio
 
                             if (blnChangeYkKikan | blnChangeZeirit)
                             {
-                                if (!blnChangeLineNo)
+                                if (!blnLossChk)
                                 {
                                     blnNissu = true;
                                 }
@@ -296,7 +296,7 @@ namespace MiteRio
 
                         if (blnSetCell)
                         {
-                            if (!blnChangeLineNo)
+                            if (!blnLossChk)
                             {
                                 blnZeirit = true;
                             }
@@ -311,7 +311,7 @@ namespace MiteRio
 
                         if (blnSetCell)
                         {
-                            if (!blnChangeLineNo)
+                            if (!blnLossChk)
                             {
                                 blnZeirit = true;
                             }
@@ -375,8 +375,8 @@ namespace MiteRio
                          intRow <= loopTo;
                          intRow += withBlock.DanSuu)
                     {
-                        bool blnChangeLineNo;
-                        blnChangeLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
+                        bool blnLossChk;
+                        blnLossChk = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Loss_Chk].Dan, withBlock.Fld[col.Loss_Chk].Retu);
 
                         string strDenkuCd;
                         strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
@@ -469,7 +469,7 @@ namespace MiteRio
                                 if (blnSetCell)
                                 {
                                     SpdInput_On_GenTanka(intRow, false);
-                                    if (!blnChangeLineNo)
+                                    if (!blnLossChk)
                                     {
                                         intUpdLine += 1;
                                     }
@@ -523,8 +523,8 @@ namespace MiteRio
                          intRow <= loopTo;
                          intRow += withBlock.DanSuu)
                     {
-                        bool blnLineNo;
-                        blnLineNo = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Lin_No].Dan, withBlock.Fld[col.Lin_No].Retu);
+                        bool blnLossChk;
+                        blnLossChk = SpdComm.GetCellValue_Boolean(ref spd1_Main, intRow + withBlock.Fld[col.Loss_Chk].Dan, withBlock.Fld[col.Loss_Chk].Retu);
 
                         string strDenkuCd;
                         strDenkuCd = SpdComm.GetCellValue_String(ref spd1_Main, intRow + withBlock.Fld[col.Hin_Knb].Dan, withBlock.Fld[col.Hin_Knb].Retu);
@@ -540,7 +540,7 @@ namespace MiteRio
                         FKDef.genmHosyoTypeFl genHosyoTypeFl =
                             (FKDef.genmHosyoTypeFl)intHosyoTypeFl;
 
-                        if (!blnLineNo && (strDenkuCd ?? "") == "C10" && (int)HinSyuBnr >= 101 && genHosyoTypeFl == FKDef.genmHosyoTypeFl.TeiGaku)
+                        if (!blnLossChk && (strDenkuCd ?? "") == "C10" && (int)HinSyuBnr >= 101 && genHosyoTypeFl == FKDef.genmHosyoTypeFl.TeiGaku)
                         {
                             SpdInput_On_HosyoTanka(intRow, true);
                             SpdInput_On_HosyoGenTanka(intRow, true);

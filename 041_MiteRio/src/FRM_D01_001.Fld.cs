@@ -224,7 +224,7 @@ namespace MiteRio
         /// <summary>明細の項目（別名、添字）</summary>
         private static class col
         {
-            public const int Lin_No = (int)eSpdFld.LOSS_CHK;
+            public const int Loss_Chk = (int)eSpdFld.LOSS_CHK;
             public const int Hin_Knb = (int)eSpdFld.DENKU_CD;
             public const int Hin_Cd = (int)eSpdFld.HIN_CD;
             public const int Syk_Kb = (int)eSpdFld.HIN_SYU_BNR;
