@@ -379,7 +379,7 @@ namespace MiteRio
 				// 数量
 				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
 				// 保証料金
-				decimal decG_c = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
+				decimal decTukisu = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
 				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
@@ -406,7 +406,7 @@ namespace MiteRio
 				else
 				{
 					strErrMode = "エラー表示する";
-					FK22.FK22_AutoCalc_HosyoKin(strSyouKbn, eHinSyuBnr, decSuryo, decHosyoKeiNissu, decG_c, decHosyoYouTan, m_Toksk.KNG_HSU_FL, ref decHosyoKin, ref strErrMode);
+					FK22.FK22_AutoCalc_HosyoKin(strSyouKbn, eHinSyuBnr, decSuryo, decHosyoKeiNissu, decTukisu, decHosyoYouTan, m_Toksk.KNG_HSU_FL, ref decHosyoKin, ref strErrMode);
 				}
 
 				// 保険料(計画)
@@ -455,7 +455,7 @@ namespace MiteRio
 				// 数量
 				decimal decSuryo = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Dan, m_SpdInfo.Fld[(int)eSpdFld.SURYOU].Retu);
 				// 保証料金
-				decimal decG_u = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
+				decimal decTukisu = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Dan, m_SpdInfo.Fld[(int)eSpdFld.TUKI_SU].Retu);
 				// 保証役務単価
 				decimal decHosyoYouTan = SpdComm.GetCellValue_Decimal(ref spread, PI_FirstRow + m_SpdInfo.Fld[(int)eSpdFld.NISSU].Dan, m_SpdInfo.Fld[(int)eSpdFld.NISSU].Retu);
 				// 保証契約終了日
@@ -481,7 +481,7 @@ namespace MiteRio
 				else
 				{
 					strErrMode = "エラー表示する";
-					FK22.FK22_AutoCalc_HosyoKin(strSyouKbn, eHinSyuBnr, decSuryo, decHosyoKin, decG_u, decHosyoYouTan, m_Toksk.KNG_HSU_FL, ref decHosyoRyo, ref strErrMode);
+					FK22.FK22_AutoCalc_HosyoKin(strSyouKbn, eHinSyuBnr, decSuryo, decHosyoKin, decTukisu, decHosyoYouTan, m_Toksk.KNG_HSU_FL, ref decHosyoRyo, ref strErrMode);
 				}
 
 				// 保険料(提案)
