@@ -351,13 +351,13 @@ namespace MiteRio
                                 SpdComm.SetCellValue_String(ref WK_Sheet, danStart + m_SpdInfo.Fld[(int)eSprFld.FLD_HSYU_RM].Dan, m_SpdInfo.Fld[(int)eSprFld.FLD_HSYU_RM].Retu, m_Hinsyu[itemIdx].HIN_SYU_RM, ref WK_F);
 
                                 // 月日区分が前回と違っている場合
-                                bool omoteblank = false;
+                                bool blnTukiNissuChanged = false;
                                 // The month-day kind cell takes its value from the item type. The
                                 // item-type chain runs only when that kind cell actually changes
-                                // value, which the omoteblank flag reports. Choosing a type with
+                                // value, which the blnTukiNissuChanged flag reports. Choosing a type with
                                 // the same kind therefore leaves the dependent cells as they were.
-                                SpdComm.SetCellValue_Integer(ref WK_Sheet, danStart + m_SpdInfo.Fld[(int)eSprFld.FLD_Tuki_Nissu_Flag].Dan, m_SpdInfo.Fld[(int)eSprFld.FLD_Tuki_Nissu_Flag].Retu, (int)m_Hinsyu[itemIdx].HIN_SYU_BNR, ref omoteblank);
-                                if (omoteblank)
+                                SpdComm.SetCellValue_Integer(ref WK_Sheet, danStart + m_SpdInfo.Fld[(int)eSprFld.FLD_Tuki_Nissu_Flag].Dan, m_SpdInfo.Fld[(int)eSprFld.FLD_Tuki_Nissu_Flag].Retu, (int)m_Hinsyu[itemIdx].HIN_SYU_BNR, ref blnTukiNissuChanged);
+                                if (blnTukiNissuChanged)
                                 {
                                     // 入力ボックスの入力後値を見て、品種コード、品種データを基に他スプレッド連動項目を設定
                                     SpdInput_On_HinSyu(danStart, true, true);
