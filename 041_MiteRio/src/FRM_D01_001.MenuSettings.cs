@@ -243,9 +243,9 @@ namespace MiteRio
 						case "得意先債権情報を表示(&U)":
 							{
 								this.Cursor = Cursors.WaitCursor;
-								bool sa = true;
+								bool blnShow = true;
 								FK20.typFK20Saiken struSaiken = default(FK20.typFK20Saiken);
-								GetSaikenInfo(sa, ref struSaiken);
+								GetSaikenInfo(blnShow, ref struSaiken);
 								System.Threading.Thread.Sleep(1000); // 別画面軽い処理で目まぐるしいので
 								this.Cursor = Cursors.Default;
 								break;
