@@ -79,7 +79,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '非表示項目情報(スプレッドシート）を取得
-            wkSpdHideFldIdx = SpdComm.GetCellValue_Integer(spd1_Main, wkRowIdx + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            wkSpdHideFldIdx = SpdComm.GetCellValue_Integer(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             ' The integer in hidden field 46 of the block selects this line's entry in
             ' m_SpdHideFldLst. Edits to wkSpdHideFld reach the list only when it is assigned back
             ' to that index.
@@ -154,7 +154,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.DENKU_CD = wkListKey
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu, wkListValue, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, wkListValue, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -173,7 +173,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.SYUKKA_FL = CType(wkListKey, FKDef.genmSyukkaFl)
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(2).Dan, m_SpdInfo.Fld(2).Retu, wkListValue, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SYUKKA_RM).Dan, m_SpdInfo.Fld(fldId.SYUKKA_RM).Retu, wkListValue, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -203,7 +203,7 @@ Partial Public Class FRM_D11_001
                     End If
 
                     'スプレッドの値を更新する
-                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, wkStringValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         If wkStringValue = "" Then
@@ -223,17 +223,17 @@ Partial Public Class FRM_D11_001
                                 If FK02_Search_Hin(wkAccessoryHinCd, False, wkSearchCond2, FK02Siyokbn.SiyoOn) = 0 Then
                                     Dim wkHin_Rec As FK02.gtypHin_Rec = gusrFK02_Hin
                                     wkRowIdx = wkRowIdx + m_SpdInfo.DanSuu
-                                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, wkAccessoryHinCd, wkDoUpdate)
+                                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, wkAccessoryHinCd, wkDoUpdate)
                                     SpdInput_On_HinCd_Input(wkRowIdx, wkHin_Rec, True, True)
                                     If wkAccessorySur <> 0 Then
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, wkAccessorySur, wkDoUpdate)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wkAccessorySur, wkDoUpdate)
                                         SpdInput_On_Sur(wkRowIdx, True)
                                     End If
 
                                     ' Reads the hidden index from the accessory's own block, not
                                     ' the parent's, so only the accessory row is flagged as a
                                     ' child (Ko).
-                                    Dim wkIntValue As Integer = SpdComm.GetCellValue_Integer(spd1_Main, wkRowIdx + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+                                    Dim wkIntValue As Integer = SpdComm.GetCellValue_Integer(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                                     Dim wkSpdHideFld2 As New typSpdHideFld
                                     wkSpdHideFld2 = m_SpdHideFldLst(wkIntValue)
                                     wkSpdHideFld2.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Ko
@@ -270,7 +270,7 @@ Partial Public Class FRM_D11_001
                         wkSpdHideFld.SOUKO_CD = m_MeisaiInput_Souko.SOUKO_CD
 
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -281,7 +281,7 @@ Partial Public Class FRM_D11_001
 
                 Case FKDef.genmNyuryokuSpdSetList.Sur
                     '数量
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Sur(wkRowIdx, True)
@@ -291,7 +291,7 @@ Partial Public Class FRM_D11_001
                     wkStringValue = Com06_StrCut(wkStringValue, 4, "L", False).Trim
 
                     '売上計上日付
-                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.TANI_NM).Dan, m_SpdInfo.Fld(fldId.TANI_NM).Retu, wkStringValue, wkDoUpdate)
 
                 Case FKDef.genmNyuryokuSpdSetList.HinSyu
                     Dim wkBnrFl As Boolean
@@ -305,7 +305,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.HIN_SYU_CD = m_Hinsyu(wkListIdx).HIN_SYU_CD
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, m_Hinsyu(wkListIdx).HIN_SYU_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(wkListIdx).HIN_SYU_RM, False)
 
                         ' The classification-dependent cells are rebuilt only when the
                         ' classification itself changes, not on every change of item kind.
@@ -333,53 +333,53 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.HAIT_KBN_CD = m_HaitKbn(wkListIdx).HAIHEN_CD
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, m_HaitKbn(wkListIdx).HAIHEN_NM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(wkListIdx).HAIHEN_NM, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
 
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.HakSymd
-                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu, wkStringValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Kikan(wkRowIdx, True)
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.KjytDate
-                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu, wkStringValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Kikan(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.Nissu
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Nissu(wkRowIdx, True)
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.GenTanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_GenTanka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.Genka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Genka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.Tanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Tanka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.Kin
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         ' A slip number of 999999999 is handled as a super slip. Its total is
@@ -393,8 +393,8 @@ Partial Public Class FRM_D11_001
                             ' スプレッド上の表示で Add
                             For i As Integer = 0 To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
                                 wkKin = 0D
-                                If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu) = True Then
-                                    wkKin = SpdComm.GetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu)
+                                If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu) = True Then
+                                    wkKin = SpdComm.GetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
                                     wkGokeiKin = wkGokeiKin + wkKin
                                 End If
                             Next
@@ -405,52 +405,52 @@ Partial Public Class FRM_D11_001
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.KihonGenTanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_KihonGenTanka(wkRowIdx, True)
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.KihonGenka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_KihonGenka(wkRowIdx, True)
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.KihonTanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
-                        SpdColumWidthFit(m_SpdInfo.Fld(23).Retu)            'カラムの最適化処理
+                        SpdColumWidthFit(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)            'カラムの最適化処理
                         SpdInput_On_KihonTanka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.KihonKin
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_KihonKin(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.HosyoGenTanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(25).Dan, m_SpdInfo.Fld(25).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoGenTanka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.HosyoGenka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(26).Dan, m_SpdInfo.Fld(26).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_GENKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_GENKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoGenka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.HosyoTanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_TANKA).Dan, m_SpdInfo.Fld(fldId.HOSYO_TANKA).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoTanka(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.HosyoKin
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_KIN).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIN).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoKin(wkRowIdx, True)
@@ -484,7 +484,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.SIRSK_CD = m_MeisaiInput_Sirsk.SIRSK_CD
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(29).Dan, m_SpdInfo.Fld(29).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -500,7 +500,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.KAZEI_CD = wkListKey
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu, wkListValue, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, wkListValue, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -519,7 +519,7 @@ Partial Public Class FRM_D11_001
                         '値があればSpreadにセットする
                         wkSpdHideFld.HOSYO_KAZEI_CD = wkListKey
                         'スプレッドの値を更新
-                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu, wkListValue, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.HOSYO_KAZEI_RM).Retu, wkListValue, False)
 
                         'スプレッドの隠し項目を更新
                         m_SpdHideFldLst(wkSpdHideFldIdx) = wkSpdHideFld
@@ -533,20 +533,20 @@ Partial Public Class FRM_D11_001
                     SpdComm.SetCellValue_String(spd1_Main, wkRowIdx + m_SpdInfo.Fld(wkTagNo).Dan, m_SpdInfo.Fld(wkTagNo).Retu, wkStringValue, wkDoUpdate)
 
                 Case FKDef.genmNyuryokuSpdSetList.HosyoHakSymd
-                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Retu, wkStringValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoKikan(wkRowIdx, True)
                     End If
 
                 Case FKDef.genmNyuryokuSpdSetList.HosyoKjytDate
-                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(37).Dan, m_SpdInfo.Fld(37).Retu, wkStringValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Date(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu, wkStringValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_HosyoKikan(wkRowIdx, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.GyoZeiRit
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(43).Dan, m_SpdInfo.Fld(43).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.GYO_ZEI).Dan, m_SpdInfo.Fld(fldId.GYO_ZEI).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         ' All three tax fields share one recalculation routine. The line kind
@@ -554,13 +554,13 @@ Partial Public Class FRM_D11_001
                         SpdInput_On_Gyo_Zei(wkRowIdx, FKDef.genmGyoSyuFl.NrmLine, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.GyoKihonSyohiZei
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Dan, m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Gyo_Zei(wkRowIdx, FKDef.genmGyoSyuFl.KihonLine, True)
                     End If
                 Case FKDef.genmNyuryokuSpdSetList.GyoHosyoSyohiZei
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(45).Dan, m_SpdInfo.Fld(45).Retu, wkDecimalValue, wkDoUpdate)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wkRowIdx + m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Dan, m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Retu, wkDecimalValue, wkDoUpdate)
 
                     If wkDoUpdate Then
                         SpdInput_On_Gyo_Zei(wkRowIdx, FKDef.genmGyoSyuFl.HosyoLine, True)
@@ -610,7 +610,7 @@ Partial Public Class FRM_D11_001
     Private Sub SpdColumWidthFit(PI_RetuIdx As Integer)
         Dim wkRetu As New List(Of Integer)
 
-        wkRetu.Add(m_SpdInfo.Fld(7).Retu)
+        wkRetu.Add(m_SpdInfo.Fld(fldId.SUR).Retu)
 
         For i As Integer = 0 To wkRetu.Count - 1
             Dim iCol As Integer = wkRetu.Item(i)
@@ -625,9 +625,9 @@ Partial Public Class FRM_D11_001
         Next
 
         wkRetu.Clear()
-        wkRetu.Add(m_SpdInfo.Fld(19).Retu)
-        wkRetu.Add(m_SpdInfo.Fld(23).Retu)
-        wkRetu.Add(m_SpdInfo.Fld(27).Retu)
+        wkRetu.Add(m_SpdInfo.Fld(fldId.TANKA).Retu)
+        wkRetu.Add(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
+        wkRetu.Add(m_SpdInfo.Fld(fldId.HOSYO_TANKA).Retu)
 
         For i As Integer = 0 To wkRetu.Count - 1
             Dim iCol As Integer = wkRetu.Item(i)
