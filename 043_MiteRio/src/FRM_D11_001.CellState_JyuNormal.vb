@@ -24,7 +24,7 @@ Partial Public Class FRM_D11_001
             '------------------------------------------------------
             '構成品
             '------------------------------------------------------
-            WK_Fld = m_SpdInfo.Fld(4)
+            WK_Fld = m_SpdInfo.Fld(fldId.HIN_NM1)
             ' Set before the category switch, so it applies to every category. Case Else does not
             ' touch this cell, so a component cell on an unlisted category stays editable unless
             ' cost-only edit mode is on.
@@ -33,7 +33,7 @@ Partial Public Class FRM_D11_001
             '------------------------------------------------------
             '品ｺｰﾄﾞ
             '------------------------------------------------------
-            WK_Fld = m_SpdInfo.Fld(8)
+            WK_Fld = m_SpdInfo.Fld(fldId.TANI_NM)
             ' Category 590 locks the product code. 590 also falls into Case Else, which locks the
             ' remaining cells, so such a line is fully read-only apart from the component cell.
             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.DENKU_CD <> "590" AndAlso Not m_bGenkaOnlyEdit)
@@ -44,7 +44,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '在庫状況
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(2)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SYUKKA_RM)
                     ' HIN_SYU_BNR 101 splits the product types. Stock status, single item and
                     ' warehouse open only below 101, while the continuation, warranty,
                     ' warehouse-stop and field 34 cells open only at 101 and above, so a line
@@ -55,7 +55,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '単品
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(5)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIKAKU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.Hin_TANPIN_FL AndAlso Not m_bGenkaOnlyEdit _
                                                                                                     AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
 
@@ -65,7 +65,7 @@ Partial Public Class FRM_D11_001
                         '------------------------------------------------------
                         '倉庫
                         '------------------------------------------------------
-                        WK_Fld = m_SpdInfo.Fld(6)
+                        WK_Fld = m_SpdInfo.Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso Not m_bGenkaOnlyEdit _
                                                                                                         AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
                     End If
@@ -73,7 +73,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '数量
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(9)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                     ' Quantity is editable only on non-rental lines (RENTAL_FL 0). Delivery date
                     ' below needs RENTAL_FL 1, so within this branch the two are never open
                     ' together.
@@ -82,7 +82,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(13)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                     ' Period opens only when HIN_SYU_BNR is exactly 0, not for every type below
                     ' 101.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR = 0 _
@@ -90,7 +90,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '納入日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(14)
+                    WK_Fld = m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
 
                     '対応日付（スペース）セット
                     Call Com06.Com06_CorrespondingDay(m_UriNew.START_YMD, 1)
@@ -110,7 +110,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '取日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(17)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENTANKA)
                     ' Take date depends only on display setting 6, not on cost-only edit mode, so
                     ' it can stay editable while cost-only editing is on.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, g_Settei.Hyoji_ItemValue(6))
@@ -118,26 +118,26 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '出庫日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(18)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENKA)
                     ' Shipping date ignores cost-only edit mode for the same reason as take date.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, g_Settei.Hyoji_ItemValue(6))
 
                     '------------------------------------------------------
                     '仮受日付
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(19)
+                    WK_Fld = m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(20)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '継続
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(21)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                     ' Continuation cells open only when the slip header's KEIZOKU_FL is 0 and the
                     ' product type is 101 or above. They are gated by display setting 6 rather
                     ' than by cost-only edit mode.
@@ -147,14 +147,14 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '継開始期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(22)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, m_UriNew.KEIZOKU_FL = 0 AndAlso PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
                                                                                                     AndAlso g_Settei.Hyoji_ItemValue(6))
 
                     '------------------------------------------------------
                     '継終了期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(23)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_TANKA)
                     ' Continuation end period follows the same header and product type rules as
                     ' the continuation flag, but checks cost-only edit mode instead of display
                     ' setting 6.
@@ -164,7 +164,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '継日数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(24)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_KIN)
                     ' Continuation days also needs display setting 8. All four conditions must
                     ' hold.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, m_UriNew.KEIZOKU_FL = 0 AndAlso PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
@@ -174,7 +174,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '保証期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(25)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_GENTANKA)
                     ' Warranty period needs a TeiGaku warranty type and display setting 6. It does
                     ' not check cost-only edit mode.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
@@ -184,14 +184,14 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '保日数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(26)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
                                                                                                     AndAlso g_Settei.Hyoji_ItemValue(6))
 
                     '------------------------------------------------------
                     '保証終了日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(27)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_TANKA)
                     ' Warranty end date needs a TeiGaku warranty type like the warranty period,
                     ' but checks cost-only edit mode instead of display setting 6.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
@@ -200,27 +200,27 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '倉庫止
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(28)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
                                                                                                     AndAlso Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(33)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(34)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.HIN_SYU_BNR >= 101 _
                                                                                                     AndAlso Not m_bGenkaOnlyEdit)
 
                     ' Field 29 also needs display setting 11 in this branch. In the 511/521 and
                     ' 513/523 branches it depends on cost-only edit mode alone.
-                    WK_Fld = m_SpdInfo.Fld(29)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit _
                                                                                                     AndAlso g_Settei.Hyoji_ItemValue(11))
 
                     '------------------------------------------------------
                     '終納入日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(35)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM)
                     ' Final delivery date is only ever made editable here, never locked, so a cell
                     ' left editable earlier stays editable when this condition is false. It is
                     ' also opened even in cost-only edit mode. Only the Case Else branch locks it.
@@ -233,7 +233,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '終返却日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(37)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO)
                     ' Final return date follows the same rule as final delivery date: opened when
                     ' the condition holds, left untouched when it does not, and opened regardless
                     ' of cost-only edit mode.
@@ -252,58 +252,58 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '在庫状況
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(2)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SYUKKA_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit _
                                                                                                     AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
 
                     '------------------------------------------------------
                     '単品
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(5)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIKAKU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, PI_tSpdHideFld.Hin_TANPIN_FL AndAlso Not m_bGenkaOnlyEdit)
 
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         '------------------------------------------------------
                         '倉庫
                         '------------------------------------------------------
-                        WK_Fld = m_SpdInfo.Fld(6)
+                        WK_Fld = m_SpdInfo.Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso Not m_bGenkaOnlyEdit)
                     End If
 
                     '------------------------------------------------------
                     '数量
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(9)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '取日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(17)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, g_Settei.Hyoji_ItemValue(6))
 
                     '------------------------------------------------------
                     '出庫日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(18)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, g_Settei.Hyoji_ItemValue(6))
 
                     '------------------------------------------------------
                     '仮受日付
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(19)
+                    WK_Fld = m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(20)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(33)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(29)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
 
@@ -313,7 +313,7 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '在庫状況
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(2)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SYUKKA_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit _
                                                                                                     AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
 
@@ -321,29 +321,29 @@ Partial Public Class FRM_D11_001
                         '------------------------------------------------------
                         '倉庫
                         '------------------------------------------------------
-                        WK_Fld = m_SpdInfo.Fld(6)
+                        WK_Fld = m_SpdInfo.Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso Not m_bGenkaOnlyEdit)
                     End If
 
                     '------------------------------------------------------
                     '数量
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(9)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(16)
+                    WK_Fld = m_SpdInfo.Fld(fldId.NISSU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受日付
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(19)
+                    WK_Fld = m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(20)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
 
@@ -353,32 +353,32 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '在庫状況
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(2)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SYUKKA_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit _
                                                                                                     AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
 
                     '------------------------------------------------------
                     '数量
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(9)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受日付
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(19)
+                    WK_Fld = m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                     '------------------------------------------------------
                     '仮受数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(20)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(33)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
-                    WK_Fld = m_SpdInfo.Fld(29)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, Not m_bGenkaOnlyEdit)
 
                 ' Any category not listed above locks every cell except component and product
@@ -389,140 +389,140 @@ Partial Public Class FRM_D11_001
                     '------------------------------------------------------
                     '在庫状況
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(2)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SYUKKA_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '単品
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(5)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIKAKU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         '------------------------------------------------------
                         '倉庫
                         '------------------------------------------------------
-                        WK_Fld = m_SpdInfo.Fld(6)
+                        WK_Fld = m_SpdInfo.Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
                     End If
 
                     '------------------------------------------------------
                     '価格
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(7)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SUR)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '数量
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(9)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(13)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
                     '------------------------------------------------------
                     '納入日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(14)
+                    WK_Fld = m_SpdInfo.Fld(fldId.OFF_YMD_Btn)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
-                    WK_Fld = m_SpdInfo.Fld(16)
+                    WK_Fld = m_SpdInfo.Fld(fldId.NISSU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '取日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(17)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '出庫日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(18)
+                    WK_Fld = m_SpdInfo.Fld(fldId.GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '仮受日付
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(19)
+                    WK_Fld = m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '仮受数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(20)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '継続
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(21)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '継開始期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(22)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '継終了期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(23)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '継日数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(24)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KIHON_KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '保証期間
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(25)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '保日数
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(26)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '保証終了日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(27)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '倉庫止
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(28)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
-                    WK_Fld = m_SpdInfo.Fld(33)
+                    WK_Fld = m_SpdInfo.Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
-                    WK_Fld = m_SpdInfo.Fld(34)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
-                    WK_Fld = m_SpdInfo.Fld(29)
+                    WK_Fld = m_SpdInfo.Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '終納入日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(35)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
                     '------------------------------------------------------
                     '終返却日
                     '------------------------------------------------------
-                    WK_Fld = m_SpdInfo.Fld(37)
+                    WK_Fld = m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + WK_Fld.Dan, WK_Fld.Retu, False)
 
             End Select
