@@ -577,13 +577,13 @@ Partial Public Class FRM_D11_001
                     blnRowChg = False
 
                     '行No
-                    intRow = CInt(SpdComm.GetCellValue_Integer(spd1_Main, Row + .Fld(46).Dan, .Fld(46).Retu))
+                    intRow = CInt(SpdComm.GetCellValue_Integer(spd1_Main, Row + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu))
 
                     '隠し項目の取得
                     tSHIN_DATA = m_SpdHideFldLst(intRow)
 
                     '継続フラグ
-                    KEIZOKU_FL = SpdComm.GetCellValue_Boolean(spd1_Main, Row + .Fld(0).Dan, .Fld(0).Retu)
+                    KEIZOKU_FL = SpdComm.GetCellValue_Boolean(spd1_Main, Row + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     strBeforeZeirtKazeiCd = tSHIN_DATA.KAZEI_CD
                     strBeforeHosyoZeirtKazeiCd = tSHIN_DATA.HOSYO_KAZEI_CD
