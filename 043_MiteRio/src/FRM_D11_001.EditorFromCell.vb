@@ -20,7 +20,7 @@ Partial Public Class FRM_D11_001
 
             ' Hidden field 46 of the current row holds that row's index into m_SpdHideFldLst. Its
             ' sheet row is the row returned for the clicked cell plus field 46's own row offset.
-            wHideLinIx = SpdComm.GetCellValue_Integer(spd1_Main, wDan + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            wHideLinIx = SpdComm.GetCellValue_Integer(spd1_Main, wDan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             wDenKuCd = m_SpdHideFldLst(wHideLinIx).DENKU_CD
             ' wIdx is used both as the combo position for column 1 and as the index into m_Denku
             ' for the sign rules below. Column 1 therefore relies on the combo items being in
