@@ -68,7 +68,7 @@ Partial Public Class FRM_D11_001
             Dim iHidRow As Integer = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu) '選択中セルの段先頭の行数
             ' Field 46 of the record holds the index into m_SpdHideFldLst; every hidden-value
             ' lookup in this handler goes through it.
-            Dim nRowNo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, iHidRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            Dim nRowNo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, iHidRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             Select Case e.KeyCode
                 Case Keys.F3
@@ -321,7 +321,7 @@ Partial Public Class FRM_D11_001
                                         m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(nRowNo).SIRSK_CD
                                         ' The previous record's cell lies DanSuu rows up; e.g.
                                         ' iHidRow 6, DanSuu 3 and Dan 1 read row 4.
-                                        m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, iHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(29).Dan, m_SpdInfo.Fld(29).Retu)
+                                        m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, iHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu)
 
                                         txtEditorStr_Cd.Text = m_MeisaiInput_Sirsk.SIRSK_CD
                                         .Modified = True
@@ -394,7 +394,7 @@ Partial Public Class FRM_D11_001
         Try
             nCurRow = m_curRow
             nHidRow = nCurRow - (nCurRow Mod m_SpdInfo.DanSuu) '選択中セルの段先頭の行数
-            nRowNo = SpdComm.GetCellValue_Integer(spd1_Main, nHidRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            nRowNo = SpdComm.GetCellValue_Integer(spd1_Main, nHidRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             ' The editor's Tag doubles as the field index when reading whether the current cell is
             ' editable.
             bEnableFlg = SpdComm.GetCellState_Editable(spd1_Main, nHidRow + m_SpdInfo.Fld(txtEditorStr_Nm.Tag).Dan, m_SpdInfo.Fld(txtEditorStr_Nm.Tag).Retu)
@@ -415,7 +415,7 @@ Partial Public Class FRM_D11_001
 
                                 ' e.Handled is already set, so F3 never reaches FncItiranKeyDown
                                 ' for this editor type, even when no list opens.
-                                sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+                                sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
                                 ' Stock lists open only for products flagged Hin_Youhi.
                                 ' Hin_TANPIN_FL picks KickKizaiLst; otherwise KickHinYoteiLst is
                                 ' opened for the row's warehouse.
@@ -515,7 +515,7 @@ Partial Public Class FRM_D11_001
                                 '1行目なら何もしない
 
                             Else
-                                Dim rowNoFf As Integer = SpdComm.GetCellValue_Integer(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+                                Dim rowNoFf As Integer = SpdComm.GetCellValue_Integer(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                                 '1行目以外
                                 Dim nKeyType As Integer = CType(txtEditorStr_Nm.Tag, Integer)
                                 Select Case nKeyType
@@ -523,7 +523,7 @@ Partial Public Class FRM_D11_001
                                         'キーイベント却下
                                         e.Handled = True
                                         '詳細
-                                        sTekiyouCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
+                                        sTekiyouCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
 
                                         txtEditorStr_Nm.Text = sTekiyouCd
                                         .Modified = True
@@ -533,7 +533,7 @@ Partial Public Class FRM_D11_001
                                         'キーイベント却下
                                         e.Handled = True
                                         '詳細
-                                        sSoukoNm = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(30).Dan, m_SpdInfo.Fld(30).Retu)
+                                        sSoukoNm = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
 
                                         txtEditorStr_Nm.Text = sSoukoNm
                                         .Modified = True
