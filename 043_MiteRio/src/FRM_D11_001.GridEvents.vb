@@ -48,7 +48,7 @@ Partial Public Class FRM_D11_001
             ' down to the line's first row. For example, with DanSuu 2, row 5 gives 4. Field 46 on
             ' that line holds the index into m_SpdHideFldLst, and every hidden value below is read
             ' through it.
-            spdHideIdx = SpdComm.GetCellValue_Integer(spd1_Main, tmpRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            spdHideIdx = SpdComm.GetCellValue_Integer(spd1_Main, tmpRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
 
             Select Case e.KeyCode
@@ -91,7 +91,7 @@ Partial Public Class FRM_D11_001
 
 
                                 '行の品名コード取得
-                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(3).Dan, .Fld(3).Retu)
+                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                             End With
 
@@ -133,7 +133,7 @@ Partial Public Class FRM_D11_001
                             '一覧単価計算マスタボックス表示
 
                             '自分の行の品名コード取得
-                            gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+                            gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
                             '一覧単価を取得元とした排出事業所別単価マスタ照会ボックス表示
                             iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, FKDef.genmHinSyuBnr.SystemUse, gnrTanka, False)
@@ -157,7 +157,7 @@ Partial Public Class FRM_D11_001
                             '一覧単価計算マスタボックス表示
 
                             '自分の行の品名コード取得
-                            gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+                            gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
                             '一覧単価を取得元とした排出事業所別単価マスタ照会ボックス表示
                             iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, FKDef.genmHinSyuBnr.SystemUse, gnrTanka, True)
@@ -189,7 +189,7 @@ Partial Public Class FRM_D11_001
                                 gnrDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, gnrDenkuCd)
 
                                 '行の品名コード取得
-                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(3).Dan, .Fld(3).Retu)
+                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                                 '行の品名種類コード取得
                                 gnrSagyoTaniCd = m_SpdHideFldLst(spdHideIdx).HIN_SYU_CD
@@ -235,7 +235,7 @@ Partial Public Class FRM_D11_001
                                 gnrDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, gnrDenkuCd)
 
                                 '行の品名コード取得
-                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(3).Dan, .Fld(3).Retu)
+                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                                 '行の品名種類コード取得
                                 gnrSagyoTaniCd = "061"
@@ -275,7 +275,7 @@ Partial Public Class FRM_D11_001
                                 gnrDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, gnrDenkuCd)
 
                                 '行の品名コード取得
-                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(3).Dan, .Fld(3).Retu)
+                                gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                                 '行の品名種類コード取得
                                 gnrSagyoTaniCd = "062"
@@ -337,9 +337,9 @@ Partial Public Class FRM_D11_001
             Dim jyutyusur As Decimal
             Dim jyusur As Decimal
 
-            spdHideIdx = SpdComm.GetCellValue_Integer(spd1_Main, shtRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            spdHideIdx = SpdComm.GetCellValue_Integer(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
-            sysyukkasursum = SpdComm.GetCellValue_Decimal(spd1_Main, shtRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+            sysyukkasursum = SpdComm.GetCellValue_Decimal(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             jyutyusur = m_SpdHideFldLst(spdHideIdx).SyukkaSur_Other
             jyusur = m_SpdHideFldLst(spdHideIdx).JyuSur
 
@@ -404,7 +404,7 @@ Partial Public Class FRM_D11_001
             Dim dtpEnd As String
             Dim rowOffLst As List(Of String) = New List(Of String)
 
-            spdHideOfs = SpdComm.GetCellValue_Integer(spd1_Main, shtRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+            spdHideOfs = SpdComm.GetCellValue_Integer(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             ' The hidden record is edited as a local copy. It reaches the list only through the
             ' assignment further down.
@@ -413,8 +413,8 @@ Partial Public Class FRM_D11_001
             Select Case CInt(btnEditor.Tag)
                 Case CInt(FKDef.genmHinSyuBnr.SystemUse)
                     '締め日変更ボタン
-                    dtpStart = SpdComm.GetCellValue_Date(spd1_Main, shtRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
-                    dtpEnd = SpdComm.GetCellValue_Date(spd1_Main, shtRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
+                    dtpStart = SpdComm.GetCellValue_Date(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
+                    dtpEnd = SpdComm.GetCellValue_Date(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
                     ' OFF_YMD stores the cut-off dates as one space-separated string. The
                     ' reference window works on the list form and edits it in place.
                     rowOffLst = Com06.Com06_StrToList(spdHide.OFF_YMD, " ")
@@ -626,7 +626,7 @@ Partial Public Class FRM_D11_001
 
             '挿入行の最初の項目をアクティブにする
             HideEditor(True)
-            With m_SpdInfo.Fld(3)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 ShowEditor(shtRow + .Dan, .Retu, True, False)
             End With
 
