@@ -254,7 +254,7 @@ Partial Public Class FRM_D11_001
                     ' 消費税額 and the gross profit and total labels are hidden. Add_2 always takes
                     ' the else branch.
                     If PI_Mode <> MyMode.Add_2 And m_UriOld.DEN_NO = 999999999 Then
-                        With m_SpdInfo.Fld(20)
+                        With m_SpdInfo.Fld(fldId.KIN)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
 
@@ -278,7 +278,7 @@ Partial Public Class FRM_D11_001
                         lblJurSum.Visible = False
                         lblJurSum_Kg.Visible = False
                     Else
-                        With m_SpdInfo.Fld(20)
+                        With m_SpdInfo.Fld(fldId.KIN)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
                         lblArariGak_Title.Visible = True
