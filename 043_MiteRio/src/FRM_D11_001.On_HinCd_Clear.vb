@@ -37,34 +37,34 @@ Partial Public Class FRM_D11_001
         Try
             ' The row's hidden-field entry is found by the index stored in Fld(46), not by the
             ' sheet row number.
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 intIdx = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             hideFld = m_SpdHideFldLst(intIdx)
 
             With m_SpdInfo
-                With .Fld(4)
+                With .Fld(fldId.HIN_NM1)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
-                With .Fld(5)
+                With .Fld(fldId.KIKAKU)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 ' The warehouse is cleared only when warehouse use is enabled. Otherwise the row's
                 ' warehouse cell and code stay as they were.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     hideFld.SOUKO_CD = ""
-                    With .Fld(6)
+                    With .Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                     End With
                 End If
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(8)
+                With .Fld(fldId.TANI_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 hideFld.HIN_SYU_CD = ""
-                With .Fld(9)
+                With .Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 ' Defaults are restored here rather than blanks: Hanbai, Nasi, TeiRitu and
@@ -72,70 +72,70 @@ Partial Public Class FRM_D11_001
                 ' moving-average step, and a quantity change skips the TeiGaku warranty step.
                 hideFld.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Hanbai
                 hideFld.HAIT_KBN_CD = ""
-                With .Fld(13)
+                With .Fld(fldId.HAIT_KBN_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 hideFld.OFF_YMD = ""
                 hideFld.OFF_YMD_Lst.Clear()
-                With .Fld(14)
+                With .Fld(fldId.OFF_YMD_Btn)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(38)
+                With .Fld(fldId.HOSYO_NISSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(18)
+                With .Fld(fldId.GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(20)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(22)
+                With .Fld(fldId.KIHON_GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(23)
+                With .Fld(fldId.KIHON_TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(24)
+                With .Fld(fldId.KIHON_KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(25)
+                With .Fld(fldId.HOSYO_GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(26)
+                With .Fld(fldId.HOSYO_GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(27)
+                With .Fld(fldId.HOSYO_TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
-                With .Fld(28)
+                With .Fld(fldId.HOSYO_KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                 End With
                 hideFld.SIRSK_CD = ""
-                With .Fld(29)
+                With .Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 hideFld.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Nasi
                 hideFld.KAZEI_CD = ""
-                With .Fld(33)
+                With .Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
                 hideFld.HOSYO_KAZEI_CD = ""
-                With .Fld(34)
+                With .Fld(fldId.HOSYO_KAZEI_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                 End With
             End With
@@ -218,7 +218,7 @@ Partial Public Class FRM_D11_001
         Dim genTanka As Decimal
 
         Try
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 intIdx = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             hideFld = m_SpdHideFldLst(intIdx)
@@ -227,7 +227,7 @@ Partial Public Class FRM_D11_001
                 denkuCd = hideFld.DENKU_CD
                 denkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, denkuCd)
                 soukoCd = hideFld.SOUKO_CD
-                With .Fld(3)
+                With .Fld(fldId.HIN_CD)
                     hinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 hinSyuBnr = hideFld.HIN_SYU_BNR
@@ -270,7 +270,7 @@ Partial Public Class FRM_D11_001
                                     ' had. Example: an average of 1,200 with TANKA_FUGO -1 gives
                                     ' -1,200.
                                     genTanka = Math.Abs(genTanka) * m_Denku(denkuIdx).TANKA_FUGO
-                                    With .Fld(17)
+                                    With .Fld(fldId.GENTANKA)
                                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, genTanka, isChanged)
                                     End With
                                     ' isChanged reports whether the cell value really changed. The
@@ -337,7 +337,7 @@ Partial Public Class FRM_D11_001
             Dim uriBd As CLS_D11_Uri.gtypUriBd = Nothing
             uriBd.Initialize()
 
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 intIdx = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             hideFld = m_SpdHideFldLst(intIdx)
@@ -345,54 +345,54 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 denkuCd = hideFld.DENKU_CD
                 denkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, denkuCd)
-                With .Fld(3)
+                With .Fld(fldId.HIN_CD)
                     hinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 hinSyuBnr = hideFld.HIN_SYU_BNR
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     kikanFrom = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     kikanTo = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 lstOffYmd = Com06.Com06_StrToList(hideFld.OFF_YMD, " ")
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     tukisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     nissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     genTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENTANKA)
                     kihonGenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(23)
+                With .Fld(fldId.KIHON_TANKA)
                     kihonTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(25)
+                With .Fld(fldId.HOSYO_GENTANKA)
                     hosyoGenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(27)
+                With .Fld(fldId.HOSYO_TANKA)
                     hosyoTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(35)
+                With .Fld(fldId.HOSYO_KIKAN_FROM)
                     kikanFromOff = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(37)
+                With .Fld(fldId.HOSYO_KIKAN_TO)
                     kikanToOff = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(39)
+                With .Fld(fldId.KirikaeYmd_addOffYmd)
                     kirikaeYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(40)
+                With .Fld(fldId.OutouYmd_addOffYmd)
                     outouYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -418,7 +418,7 @@ Partial Public Class FRM_D11_001
                 FK23Uri.AutoCalc_Genka(m_UriOld, uriBd, "エラー表示する")
                 genka = uriBd.GENKA
 
-                With .Fld(18)
+                With .Fld(fldId.GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, genka, isChanged)
                 End With
                 If isChanged Then
@@ -427,7 +427,7 @@ Partial Public Class FRM_D11_001
                     SpdInput_On_Genka(PI_FirstRow, False)
                 End If
 
-                With .Fld(20)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, kin, isChanged)
                 End With
                 If isChanged Then
@@ -439,7 +439,7 @@ Partial Public Class FRM_D11_001
                     ' The cost side is always rounded with UpDown, while the sales side below uses
                     ' the customer's KNG_HSU_FL.
                     FK23Uri.AutoCalc_KihonKin(denkuCd, hinSyuBnr, sur, kihonGenTanka, FKDef.genmKngHsuFl.UpDown, kihonGenka)
-                    With .Fld(22)
+                    With .Fld(fldId.KIHON_GENKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, kihonGenka, isChanged)
                     End With
                     If isChanged Then
@@ -447,7 +447,7 @@ Partial Public Class FRM_D11_001
                     End If
 
                     FK23Uri.AutoCalc_KihonKin(denkuCd, hinSyuBnr, sur, kihonTanka, m_Toksk.KNG_HSU_FL, kihonKin)
-                    With .Fld(24)
+                    With .Fld(fldId.KIHON_KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, kihonKin, isChanged)
                     End With
                     If isChanged Then
@@ -464,7 +464,7 @@ Partial Public Class FRM_D11_001
                     FK21.CalcNobeNissu(kikanFrom, kikanTo, nobeNissu, 0, 0)
 
                     FK23Uri.AutoCalc_HosyoKin(denkuCd, hinSyuBnr, sur, hosyoGenTanka, nobeNissu, FKDef.genmKngHsuFl.UpDown, hosyoGenka)
-                    With .Fld(26)
+                    With .Fld(fldId.HOSYO_GENKA)
                         ' Unlike the cells above, the warranty cells are written without change
                         ' detection, and their handlers always run.
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, hosyoGenka, False)
@@ -472,7 +472,7 @@ Partial Public Class FRM_D11_001
                     SpdInput_On_HosyoGenka(PI_FirstRow, False)
 
                     FK23Uri.AutoCalc_HosyoKin(denkuCd, hinSyuBnr, sur, hosyoTanka, nobeNissu, m_Toksk.KNG_HSU_FL, hosyoKin)
-                    With .Fld(28)
+                    With .Fld(fldId.HOSYO_KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, hosyoKin, False)
                     End With
                     SpdInput_On_HosyoKin(PI_FirstRow, False)
