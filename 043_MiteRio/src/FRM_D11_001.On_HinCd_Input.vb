@@ -76,7 +76,7 @@ Partial Public Class FRM_D11_001
             Me.m_FK08UriTnkArg.GENBA_CD = Me.txtGenbaCd.Text
 
             '処理行の行IDX
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 ' The detail index is read from the row's Fld(46) cell, not worked out from
                 ' PI_FirstRow. The hidden record used below is the one that this stored value
                 ' points to.
@@ -96,8 +96,8 @@ Partial Public Class FRM_D11_001
                 ' by the 512/522 day-count call.
                 If PI_FirstRow > 0 Then
                     L_RowIDX_SyukeiTop = PI_FirstRow - .DanSuu
-                    L_KYOTEN_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(10).Dan, .Fld(10).Retu)
-                    L_TANTO_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(12).Dan, .Fld(12).Retu)
+                    L_KYOTEN_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
+                    L_TANTO_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
                 End If
 
                 L_STR_ZEN_DENKU_CD = L_RtnHideFld.DENKU_CD
@@ -106,17 +106,17 @@ Partial Public Class FRM_D11_001
                 L_IDX_DENKU = FK07.FK07_GetDenkuIdx(m_Denku, L_STR_ZEN_DENKU_CD)
 
                 '数量
-                L_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                L_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '課税(売上)
                 L_STR_KAZEI_URICD = PI_HinStruct.KAZEI_URICD.Trim
                 L_IDX_KAZEI = MDL_FK14.FK14_GetZeirit(m_KazeiAll, L_STR_KAZEI_URICD, m_KjnDate.TaxKjnYmd)
 
                 '品名をセット
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Trim(PI_HinStruct.HIN_NM))
 
                 'セット品名をクリア
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "")
 
                 ' When warehouse use is allowed, the warehouse is cleared for every new item code.
                 ' Only the slip-type branches below fill it in again, and only for items that need
@@ -126,7 +126,7 @@ Partial Public Class FRM_D11_001
                     L_RtnHideFld.SOUKO_CD = ""
 
                     '倉庫名を空白にする
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
 
                 End If
 
@@ -142,10 +142,10 @@ Partial Public Class FRM_D11_001
                 ' The slip type decides the sign and the entered sign is dropped. For example, an
                 ' entry of -3 with SUR_FUGO = 1 becomes 3, and an entry of 3 with SUR_FUGO = -1
                 ' becomes -3.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, L_Suryo)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, L_Suryo)
 
                 '単位をセット
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, Trim(PI_HinStruct.TANI_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM))
 
                 '品種コード
                 L_STR_HIN_SYU_CD = PI_HinStruct.HIN_SYU_CD.Trim
@@ -164,13 +164,13 @@ Partial Public Class FRM_D11_001
                 End If
 
                 L_RtnHideFld.HIN_SYU_CD = L_STR_HIN_SYU_CD
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, m_Hinsyu(L_IDX_HIN_SYU).HIN_SYU_RM)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(L_IDX_HIN_SYU).HIN_SYU_RM)
 
                 L_RtnHideFld.HIN_SYU_BNR = L_HIN_SYU_KEY
 
                 '配送区分(隠し)、配送区分名
                 L_RtnHideFld.HAIT_KBN_CD = ""
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "")
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "")
 
                 '取消日
                 L_STR_OFF_YMD = ""
@@ -179,58 +179,58 @@ Partial Public Class FRM_D11_001
                 L_RtnHideFld.OFF_YMD = L_STR_OFF_YMD
                 L_RtnHideFld.OFF_YMD_Lst = Com06.Com06_StrToList(L_RtnHideFld.OFF_YMD, " ")
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.OFF_YMD_Btn).Dan, .Fld(fldId.OFF_YMD_Btn).Retu, "")
 
                 '単価をクリア
                 L_Tanka = 0
                 ' Every price, cost and amount cell is reset to 0 here, before the slip-type
                 ' branches run. A branch that sets no price, such as 513/523 or any code not
                 ' listed below, leaves the row with all zeros.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, L_Tanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, L_Tanka)
 
                 '金額をクリア
                 L_Kingaku = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, L_Kingaku)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, L_Kingaku)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
 
                 '原価単価をクリア
                 L_GenkaTanka = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, L_GenkaTanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, L_GenkaTanka)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0)
 
                 '基本原価単価をクリア
                 L_KihonGenTanka = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, L_KihonGenTanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, L_KihonGenTanka)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0)
 
                 '基本単価をクリア
                 L_KihonTanka = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, L_KihonTanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, L_KihonTanka)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0)
 
                 '保証原価単価をクリア
                 L_HosyoGenTanka = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, L_HosyoGenTanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, L_HosyoGenTanka)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu, 0)
 
                 '保証単価をクリア
                 L_HosyoTanka = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, L_HosyoTanka)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, L_HosyoTanka)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu, 0)
 
                 '発注先コード&発注先名
                 L_RtnHideFld.SIRSK_CD = PI_HinStruct.SIRSK_CD.Trim
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, PI_HinStruct.SIRSK_RM.Trim)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_HinStruct.SIRSK_RM.Trim)
 
                 '親子セットフラグ
                 L_RtnHideFld.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Nasi
@@ -239,12 +239,12 @@ Partial Public Class FRM_D11_001
                 L_RtnHideFld.KAZEI_CD = L_STR_KAZEI_URICD
                 ' The tax name comes from the sales tax list. The rate index stored in ZEIRIT
                 ' comes from m_KazeiAll at the tax base date.
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, L_STR_KAZEI_URICD)).KAZEI_RM)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, L_STR_KAZEI_URICD)).KAZEI_RM)
 
                 '課税(保証売上)、課税名(保証売上)
                 L_STR_KAZEI_HOSYO_URICD = ""
                 L_RtnHideFld.HOSYO_KAZEI_CD = L_STR_KAZEI_HOSYO_URICD
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, "")
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, "")
 
                 '税率
                 L_RtnHideFld.ZEIRIT = L_IDX_KAZEI
@@ -331,7 +331,7 @@ Partial Public Class FRM_D11_001
                         '倉庫の利用が許可かつ在庫要の場合は倉庫をセット
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 AndAlso Not L_RtnHideFld.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Uri Then
                             L_RtnHideFld.SOUKO_CD = m_Tanto.SOUKO_CD.Trim
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                         End If
 
                         Select Case L_HIN_SYU_KEY
@@ -347,7 +347,7 @@ Partial Public Class FRM_D11_001
                             Case FKDef.genmHinSyuBnr.Rent_Uri
                                 '倉庫は利用しないのでクリアする
                                 L_RtnHideFld.SOUKO_CD = ""
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
 
                                 'レンタル単価のセット
                                 L_GenkaTanka = L_RtnHideFld.Hin_HGEN_TNK_NUKI_HI
@@ -367,7 +367,7 @@ Partial Public Class FRM_D11_001
                                 '課税(保証売上)、課税名(保証売上)、税率
                                 L_STR_KAZEI_HOSYO_URICD = PI_HinStruct.KAZEI_URICD_HOSYO.Trim
                                 L_RtnHideFld.HOSYO_KAZEI_CD = L_STR_KAZEI_HOSYO_URICD
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, L_STR_KAZEI_HOSYO_URICD)).KAZEI_RM)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, L_STR_KAZEI_HOSYO_URICD)).KAZEI_RM)
                                 L_IDX_ZEIRITU_HOSYO = MDL_FK14.FK14_GetZeirit(m_KazeiAll, L_STR_KAZEI_HOSYO_URICD, m_KjnDate.TaxKjnYmd)
 
                                 '税率
@@ -379,7 +379,7 @@ Partial Public Class FRM_D11_001
                                 '配送区分
                                 L_RtnHideFld.HAIT_KBN_CD = "1000"
 
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "1000", 0)).HAIHEN_NM)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "1000", 0)).HAIHEN_NM)
 
                                 Select Case PI_HinStruct.GENKA_HOU
                                     Case FKDef.genmGenkaHou.LastSir
@@ -408,30 +408,30 @@ Partial Public Class FRM_D11_001
                         L_GenkaTanka = Math.Abs(L_GenkaTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
                         ' The cost sign also comes from the slip type. For example, 500 with
                         ' TANKA_FUGO = -1 becomes -500.
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, L_GenkaTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, L_GenkaTanka)
 
                         '単価に符号をかけてGridにセット
                         L_RentalTanka = Math.Abs(L_RentalTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, L_RentalTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, L_RentalTanka)
 
                         '基本原価単価をGridにセット
                         L_KihonGenTanka = Math.Abs(L_KihonGenTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, L_KihonGenTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, L_KihonGenTanka)
 
                         '基本単価をGridにセット
                         L_KihonTanka = Math.Abs(L_KihonTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, L_KihonTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, L_KihonTanka)
 
                         '2013/10/26 保証料計算用
                         '保証単価をセット
                         If PI_HinStruct.HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku Then
                             '保証原価単価
                             L_HosyoGenTanka = Math.Abs(L_HosyoGenTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, L_HosyoGenTanka)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu, L_HosyoGenTanka)
 
                             '保証単価
                             L_HosyoTanka = Math.Abs(L_HosyoTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, L_HosyoTanka)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu, L_HosyoTanka)
 
                         End If
 
@@ -441,7 +441,7 @@ Partial Public Class FRM_D11_001
                         '倉庫の利用が許可なら表示
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
                             L_RtnHideFld.SOUKO_CD = m_Tanto.SOUKO_CD.Trim
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                         End If
 
                         Select Case PI_HinStruct.GENKA_HOU
@@ -463,13 +463,13 @@ Partial Public Class FRM_D11_001
 
                         '原価単価
                         L_GenkaTanka = Math.Abs(L_GenkaTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, L_GenkaTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, L_GenkaTanka)
 
                         '単価をセット
                         Call FK08.GetUriTnk_Hanbai(m_FK08UriTnkArg, PI_HinStruct.HIN_CD, L_RentalTanka)
 
                         L_RentalTanka = Math.Abs(L_RentalTanka) * m_Denku(L_IDX_DENKU).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, L_RentalTanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, L_RentalTanka)
 
                     ' Slip types 512/522 put the billing-period day count into the amount cell.
                     ' This count is worked out from the codes read from the block above, which are
@@ -478,15 +478,15 @@ Partial Public Class FRM_D11_001
                         '倉庫の利用が許可なら表示
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
                             L_RtnHideFld.SOUKO_CD = m_Tanto.SOUKO_CD.Trim
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, Trim(m_Tanto.SOUKO_RM))
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                         End If
 
                         '請求期間日数を取得する
                         FK21.CalcNobeNissu(L_KYOTEN_CD, L_TANTO_CD, L_NobeNissu, 0, 0)
                         L_Kingaku = L_NobeNissu
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, L_Kingaku)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, L_Kingaku)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
 
                     ' Slip types 513/523 keep only the common values set above. All prices stay 0.
                     Case "513", "523"
@@ -520,7 +520,7 @@ Partial Public Class FRM_D11_001
                 If PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
                     If m_GamenKyoka.RowDel = True Then
                         '削除できる行なら編集可能にしておく
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             ' If deletion is allowed, the Fld(0) cell of the filled row is
                             ' unlocked before the new block is appended after it.
                             spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
