@@ -54,7 +54,7 @@ Partial Public Class FRM_D11_001
             Dim WW_ZEIRIT As Integer
 
             'Hidden情報構造を取得
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 ' Field 46 holds the row's index into m_SpdHideFldLst, not a visible value.
                 WW_idx = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
@@ -69,48 +69,48 @@ Partial Public Class FRM_D11_001
             End If
 
             With m_SpdInfo
-                With .Fld(3)
+                With .Fld(fldId.HIN_CD)
                     WW_HIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 WW_HIN_SYU_BNR = WW_HideFld.HIN_SYU_BNR
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     WW_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     WW_HIN_UPD_YMD_From = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     WW_HIN_UPD_YMD_To = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 WW_OFF_YMD_Lst = Com06.Com06_StrToList(WW_HideFld.OFF_YMD, " ")
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     WW_UriTnk_Kbn = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     WW_HosTnk_Kbn = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     WW_GenTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     WW_UriTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENTANKA)
                     WW_GenGaka_KIHON = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(23)
+                With .Fld(fldId.KIHON_TANKA)
                     WW_KihonTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(25)
+                With .Fld(fldId.HOSYO_GENTANKA)
                     WW_HosGaka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(27)
+                With .Fld(fldId.HOSYO_TANKA)
                     WW_HosTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(35)
+                With .Fld(fldId.HOSYO_KIKAN_FROM)
                     WW_KIKAN_From = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(37)
+                With .Fld(fldId.HOSYO_KIKAN_TO)
                     WW_KIKAN_To = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 WW_Hin_MESSON_TNK = WW_HideFld.Hin_MESSON_TNK_NUKI
@@ -129,7 +129,7 @@ Partial Public Class FRM_D11_001
                         ' Rental sales carry no warehouse, so both the hidden code and cell 6 are
                         ' cleared.
                         WW_HideFld.SOUKO_CD = ""
-                        With .Fld(6)
+                        With .Fld(fldId.SOUKO_RM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
                         'レンタル売上の場合は、ここで、標準原価、売上単価を字引
@@ -151,7 +151,7 @@ Partial Public Class FRM_D11_001
 
                         WW_KAZEI_CD = WW_Hin_Rec.KAZEI_URICD_HOSYO.Trim
                         WW_HideFld.HOSYO_KAZEI_CD = WW_KAZEI_CD
-                        With .Fld(34)
+                        With .Fld(fldId.HOSYO_KAZEI_RM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu,
                                                              m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, WW_KAZEI_CD)).KAZEI_RM, False)
                         End With
@@ -165,19 +165,19 @@ Partial Public Class FRM_D11_001
                         'メッソン売上の場合は、ここで、単価、売上日付、配送区分、現場CD作業CDをクリア
                         WW_HideFld.HAIT_KBN_CD = ""
                         'メッソン売上の場合は、ここで、配送区分名称をクリア
-                        With .Fld(13)
+                        With .Fld(fldId.HAIT_KBN_NM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(10)
+                        With .Fld(fldId.KIKAN_FROM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(12)
+                        With .Fld(fldId.KIKAN_TO)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(35)
+                        With .Fld(fldId.HOSYO_KIKAN_FROM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(37)
+                        With .Fld(fldId.HOSYO_KIKAN_TO)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
@@ -185,19 +185,19 @@ Partial Public Class FRM_D11_001
                         ' OFF_YMD_Lst stay in step.
                         WW_HideFld.OFF_YMD = ""
                         WW_HideFld.OFF_YMD_Lst = Com06.Com06_StrToList(WW_HideFld.OFF_YMD, " ")
-                        With .Fld(14)
+                        With .Fld(fldId.OFF_YMD_Btn)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
                         WW_UriTnk_Kbn = 0
-                        With .Fld(15)
+                        With .Fld(fldId.TUKISU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriTnk_Kbn, False)
                         End With
                         WW_HosTnk_Kbn = 0
-                        With .Fld(16)
+                        With .Fld(fldId.NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosTnk_Kbn, False)
                         End With
-                        With .Fld(38)
+                        With .Fld(fldId.HOSYO_NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                         End With
 
@@ -211,7 +211,7 @@ Partial Public Class FRM_D11_001
                         WW_HosTnk = 0
 
                         WW_HideFld.HOSYO_KAZEI_CD = ""
-                        With .Fld(34)
+                        With .Fld(fldId.HOSYO_KAZEI_RM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
                         WW_HideFld.HOSYO_ZEIRIT = 0
@@ -235,40 +235,40 @@ Partial Public Class FRM_D11_001
                         If WW_HideFld.HAIT_KBN_CD.Trim = "" Then
                             '『配送区分』初期値は"置配"
                             WW_HideFld.HAIT_KBN_CD = "1000"
-                            With .Fld(13)
+                            With .Fld(fldId.HAIT_KBN_NM)
                                 Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu,
                                                                  m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, WW_HideFld.HAIT_KBN_CD, 0)).HAIHEN_NM, False)
                             End With
                         End If
 
-                        With .Fld(10)
+                        With .Fld(fldId.KIKAN_FROM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(12)
+                        With .Fld(fldId.KIKAN_TO)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(35)
+                        With .Fld(fldId.HOSYO_KIKAN_FROM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
-                        With .Fld(37)
+                        With .Fld(fldId.HOSYO_KIKAN_TO)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
                         WW_HideFld.OFF_YMD = ""
                         WW_HideFld.OFF_YMD_Lst = Com06.Com06_StrToList(WW_HideFld.OFF_YMD, " ")
-                        With .Fld(14)
+                        With .Fld(fldId.OFF_YMD_Btn)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
                         WW_UriTnk_Kbn = 0
-                        With .Fld(15)
+                        With .Fld(fldId.TUKISU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriTnk_Kbn, False)
                         End With
                         WW_HosTnk_Kbn = 0
-                        With .Fld(16)
+                        With .Fld(fldId.NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosTnk_Kbn, False)
                         End With
-                        With .Fld(38)
+                        With .Fld(fldId.HOSYO_NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
                         End With
 
@@ -296,7 +296,7 @@ Partial Public Class FRM_D11_001
                         WW_HosTnk = 0
 
                         WW_HideFld.HOSYO_KAZEI_CD = ""
-                        With .Fld(34)
+                        With .Fld(fldId.HOSYO_KAZEI_RM)
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
                         WW_HideFld.HOSYO_ZEIRIT = 0
@@ -306,33 +306,33 @@ Partial Public Class FRM_D11_001
                 ' Each price takes its sign from the slip type, never from the input. For example,
                 ' with TANKA_FUGO = -1, a cost of 1200 or -1200 is stored as -1200.
                 WW_GenTnk = Math.Abs(WW_GenTnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_GenTnk, WW_FORMAT)
                 End With
 
                 WW_UriTnk = Math.Abs(WW_UriTnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriTnk, WW_FORMAT)
                 End With
 
                 WW_GenGaka_KIHON = Math.Abs(WW_GenGaka_KIHON) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENTANKA)
                     Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_GenGaka_KIHON, False)
                 End With
 
                 WW_KihonTnk = Math.Abs(WW_KihonTnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                With .Fld(23)
+                With .Fld(fldId.KIHON_TANKA)
                     Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_KihonTnk, False)
                 End With
 
                 If WW_HideFld.Hin_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku Then
                     WW_HosGaka = Math.Abs(WW_HosGaka) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                    With .Fld(25)
+                    With .Fld(fldId.HOSYO_GENTANKA)
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosGaka, False)
                     End With
 
                     WW_HosTnk = Math.Abs(WW_HosTnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                    With .Fld(27)
+                    With .Fld(fldId.HOSYO_TANKA)
                         Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosTnk, False)
                     End With
 
