@@ -47,8 +47,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             ' Field 46 of each line holds an index into m_SpdHideFldLst. Every routine in this
             ' region starts this way. An index outside the list throws, and the error ends up in
             ' the warning box shown in Finally.
@@ -58,31 +58,31 @@ Partial Public Class FRM_D11_001
             ' 情報等取得
             ' ****************************************************************
             WW_SU = SpdComm.GetCellValue_Decimal(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(7).Dan,
-                           m_SpdInfo.Fld(7).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan,
+                           m_SpdInfo.Fld(fldId.SUR).Retu)
 
             Dim WW_SYUKA_DATE As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(10).Dan,
-                           m_SpdInfo.Fld(10).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan,
+                           m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
             Dim WW_TOUTYAKU_DATE As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(12).Dan,
-                           m_SpdInfo.Fld(12).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan,
+                           m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
 
             WW_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(27).Dan,
-                           m_SpdInfo.Fld(27).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_TANKA).Dan,
+                           m_SpdInfo.Fld(fldId.HOSYO_TANKA).Retu)
 
             Dim WW_HOKAN_DATE As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(35).Dan,
-                           m_SpdInfo.Fld(35).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Dan,
+                           m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Retu)
 
             Dim WW_MODOSI_DATE As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(37).Dan,
-                           m_SpdInfo.Fld(37).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan,
+                           m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu)
 
             Dim WW_Nissuu As Decimal
             ' The day count passed to AutoCalc_HosyoKin comes only from fields 35 and 37. The
@@ -102,8 +102,8 @@ Partial Public Class FRM_D11_001
             ' Cells are addressed as PI_FirstRow plus the field's Dan offset, in column Retu. For
             ' example, a line starting at row 6 with Fld(28).Dan = 1 is written to row 7.
             SpdComm.SetCellValue_Decimal(spd1_Main,
-                         PI_FirstRow + m_SpdInfo.Fld(28).Dan,
-                         m_SpdInfo.Fld(28).Retu,
+                         PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIN).Dan,
+                         m_SpdInfo.Fld(fldId.HOSYO_KIN).Retu,
                          WW_KIN, WW_bChg)
 
             ' When WW_bChg stays False, neither SpdInput_On_HosyoKin nor RefreshTotal runs, even
@@ -153,8 +153,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -162,8 +162,8 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             Dim WW_KIN As Decimal =
                            SpdComm.GetCellValue_Decimal(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(26).Dan,
-                           m_SpdInfo.Fld(26).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENKA).Dan,
+                           m_SpdInfo.Fld(fldId.HOSYO_GENKA).Retu)
 
             ' ****************************************************************
             ' 自動計算実施（補償金税抜額）
@@ -219,8 +219,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -228,8 +228,8 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             Dim WW_HOSYO_KIN As Decimal =
                            SpdComm.GetCellValue_Decimal(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(28).Dan,
-                           m_SpdInfo.Fld(28).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIN).Dan,
+                           m_SpdInfo.Fld(fldId.HOSYO_KIN).Retu)
 
             ' ****************************************************************
             ' 自動計算実施（補償金消費税額）
@@ -250,8 +250,8 @@ Partial Public Class FRM_D11_001
                 ' HOSYO_ZEI is kept in the hidden fields only. The same tax-mode condition governs
                 ' whether field 45 can be edited in SpdSetCellState_OneLine.
                 SpdComm.SetCellValue_Decimal(spd1_Main,
-                            PI_FirstRow + m_SpdInfo.Fld(45).Dan,
-                            m_SpdInfo.Fld(45).Retu,
+                            PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Dan,
+                            m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Retu,
                             m_SpdHideFldLst(WW_Row).HOSYO_ZEI, WW_bChg)
             End If
 
@@ -295,8 +295,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -366,8 +366,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -437,8 +437,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -450,24 +450,24 @@ Partial Public Class FRM_D11_001
                 Case FKDef.genmGyoSyuFl.KihonLine
                     ' 基本行
                     WW_Zei = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                   PI_FirstRow + m_SpdInfo.Fld(44).Dan,
-                                   m_SpdInfo.Fld(44).Retu)
+                                   PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Dan,
+                                   m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Retu)
 
                     WW_SpdHideFld.KIHON_ZEI = WW_Zei
 
                 Case FKDef.genmGyoSyuFl.HosyoLine
                     ' 補償行
                     WW_Zei = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                   PI_FirstRow + m_SpdInfo.Fld(45).Dan,
-                                   m_SpdInfo.Fld(45).Retu)
+                                   PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Dan,
+                                   m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Retu)
 
                     WW_SpdHideFld.HOSYO_ZEI = WW_Zei
 
                 Case FKDef.genmGyoSyuFl.NrmLine
                     ' 通常行
                     WW_Zei = SpdComm.GetCellValue_Decimal(spd1_Main,
-                                   PI_FirstRow + m_SpdInfo.Fld(43).Dan,
-                                   m_SpdInfo.Fld(43).Retu)
+                                   PI_FirstRow + m_SpdInfo.Fld(fldId.GYO_ZEI).Dan,
+                                   m_SpdInfo.Fld(fldId.GYO_ZEI).Retu)
 
                     WW_SpdHideFld.ZEI = WW_Zei
 
@@ -524,8 +524,8 @@ Partial Public Class FRM_D11_001
             ' 隠し情報等取得
             ' ****************************************************************
             WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(46).Dan,
-                           m_SpdInfo.Fld(46).Retu))
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -533,8 +533,8 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             Dim WW_TOKU_KBN As String =
                            SpdComm.GetCellValue_String(spd1_Main,
-                           PI_FirstRow + m_SpdInfo.Fld(3).Dan,
-                           m_SpdInfo.Fld(3).Retu)
+                           PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan,
+                           m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
 
             ' A nonzero result ends the routine before the colour settings further down. Exit Sub
@@ -546,10 +546,10 @@ Partial Public Class FRM_D11_001
                 Exit Sub
             ElseIf m_UriNew.DEN_NO = 999999999 OrElse (m_UriNew.IMPORT_FL = 1 AndAlso WW_SpdHideFld.HIN_SYU_BNR >= FKDef.genmHinSyuBnr.Org_Sonota_1) Then
                 '新規作成前行か、インポート商品の場合、伝票区分、特別区分は編集可
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, _
-                                            m_SpdInfo.Fld(4).Retu, True)
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, _
-                                            m_SpdInfo.Fld(20).Retu, True)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, _
+                                            m_SpdInfo.Fld(fldId.HIN_NM1).Retu, True)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, _
+                                            m_SpdInfo.Fld(fldId.KIN).Retu, True)
             ElseIf m_UriNew.KESSAN_SETL_YMD.Trim <> "" Then
                 '海社決算行（決算後手動入力行）の場合
                 If SpdSetCellState_OneLine_KaisyaKessan(PI_FirstRow, WW_SpdHideFld, WW_ErrMsg) <> 0 Then
@@ -558,8 +558,8 @@ Partial Public Class FRM_D11_001
             Else
                 ' Field 43 is editable only under line-external tax, with DENKU_CD other than
                 ' "590", a non-blank field 3 value and m_bGenkaOnlyEdit False.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(43).Dan, _
-                                        m_SpdInfo.Fld(43).Retu, _
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GYO_ZEI).Dan, _
+                                        m_SpdInfo.Fld(fldId.GYO_ZEI).Retu, _
                                         (m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto) _
                                          AndAlso (WW_SpdHideFld.DENKU_CD <> "590") _
                                          AndAlso (WW_TOKU_KBN.Trim <> "") AndAlso (Not m_bGenkaOnlyEdit))
@@ -567,8 +567,8 @@ Partial Public Class FRM_D11_001
                 ' Field 44 also needs KEIZOKU_FL = 0 and HIN_SYU_BNR at or above Org_Sonota_1. The
                 ' >= test relies on the member order of genmHinSyuBnr, so inserting or reordering
                 ' members changes which lines qualify.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(44).Dan, _
-                                        m_SpdInfo.Fld(44).Retu, _
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Dan, _
+                                        m_SpdInfo.Fld(fldId.KIHON_GYO_ZEI).Retu, _
                                         (m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto) _
                                          AndAlso (m_UriNew.KEIZOKU_FL = 0) _
                                          AndAlso (WW_SpdHideFld.HIN_SYU_BNR >= FKDef.genmHinSyuBnr.Org_Sonota_1) _
@@ -576,8 +576,8 @@ Partial Public Class FRM_D11_001
 
                 ' Field 45 uses the same tax mode in which SpdInput_On_HosyoKin displays HOSYO_ZEI
                 ' there, plus the same HIN_SYU_BNR range as field 44.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(45).Dan, _
-                                       m_SpdInfo.Fld(45).Retu, _
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Dan, _
+                                       m_SpdInfo.Fld(fldId.HOSYO_GYO_ZEI).Retu, _
                                        (m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto) _
                                         AndAlso (WW_SpdHideFld.HIN_SYU_BNR >= FKDef.genmHinSyuBnr.Org_Sonota_1) _
                                         AndAlso (Not m_bGenkaOnlyEdit))
@@ -618,14 +618,14 @@ Partial Public Class FRM_D11_001
             Dim WW_MinusDsp As Boolean
 
             ' 自動計算
-            Dim WW_col As Integer = m_SpdInfo.Fld(29).Retu
+            Dim WW_col As Integer = m_SpdInfo.Fld(fldId.SIRSK_RM).Retu
             ' Setting 11 only switches field 29 between black and transparent text. The value
             ' stays in the cell when it is hidden.
             If MDL_Main.g_Settei.Hyoji_ItemValue(11) Then
-                spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(29).Dan,
+                spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan,
                             WW_col).ForeColor = Color.Black
             Else
-                spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(29).Dan,
+                spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan,
                             WW_col).ForeColor = Color.Transparent
             End If
             ' Setting 6 drives both negative-red display and visibility for the amount cells
@@ -633,31 +633,31 @@ Partial Public Class FRM_D11_001
             WW_MinusDsp = MDL_Main.g_Settei.Hyoji_ItemValue(6)
             ' Cells 17 and 18 must have a CurrencyCellType. Any other cell type throws
             ' InvalidCastException here, and the colour settings that follow are then skipped.
-            CType(spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(17).Dan, _
-                              m_SpdInfo.Fld(17).Retu).CellType,  _
+            CType(spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, _
+                              m_SpdInfo.Fld(fldId.GENTANKA).Retu).CellType,  _
                               FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = WW_MinusDsp
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(17).Dan, _
-                              m_SpdInfo.Fld(17).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, _
+                              m_SpdInfo.Fld(fldId.GENTANKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
-            CType(spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(18).Dan, _
-                              m_SpdInfo.Fld(18).Retu).CellType,  _
+            CType(spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, _
+                              m_SpdInfo.Fld(fldId.GENKA).Retu).CellType,  _
                               FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = WW_MinusDsp
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(18).Dan, _
-                              m_SpdInfo.Fld(18).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, _
+                              m_SpdInfo.Fld(fldId.GENKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
             ' Fields 21, 22, 25 and 26 get only the foreground colour; their NegativeRed is not
             ' touched here.
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(21).Dan, _
-                                m_SpdInfo.Fld(21).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, _
+                                m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(22).Dan, _
-                                m_SpdInfo.Fld(22).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, _
+                                m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(25).Dan, _
-                                m_SpdInfo.Fld(25).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Dan, _
+                                m_SpdInfo.Fld(fldId.HOSYO_GENTANKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
-            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(26).Dan, _
-                                m_SpdInfo.Fld(26).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
+            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_GENKA).Dan, _
+                                m_SpdInfo.Fld(fldId.HOSYO_GENKA).Retu).ForeColor = If(WW_MinusDsp, Color.Black, Color.Transparent)
 
         Catch ex As Exception
 
