@@ -30,7 +30,7 @@ Partial Public Class FRM_D11_001
             WW_UriBd.Initialize()
 
             'Spreadから行数を取得
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 ' Field 46 holds the line number that indexes m_SpdHideFldLst. PI_FirstRow plus a
                 ' field's Dan gives the sheet row that field sits on.
                 WW_Lin = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -40,15 +40,15 @@ Partial Public Class FRM_D11_001
             WW_SpdHideFld = Me.m_SpdHideFldLst(WW_Lin)
             With Me.m_SpdInfo
                 '数量入力時
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '開始年月日
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     WW_KIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '終了年月日
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     WW_KIKAN_TO = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -59,16 +59,16 @@ Partial Public Class FRM_D11_001
                 Dim WW_Kin As Decimal
                 Dim WW_Genka As Decimal
 
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     WW_TukiSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     WW_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     WW_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     WW_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -184,26 +184,26 @@ Partial Public Class FRM_D11_001
                 WW_Genka = WW_UriBd.GENKA
 
                 'Sprend表示
-                With .Fld(14)
+                With .Fld(fldId.OFF_YMD_Btn)
                     Dim WW_Disp As String = ""
                     ' This count comes from the line's OFF_YMD within the period, not from the
                     ' merged list used for the day counts above.
                     WW_Disp = FK21.Get_OffNissu(WW_SpdHideFld.OFF_YMD, WW_KIKAN_FROM, WW_KIKAN_TO) & "日"
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Disp, False)
                 End With
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TukiSu, False)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_NISSU, False)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_GENTANKA, False)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TANKA, False)
                 End With
-                With .Fld(18)
+                With .Fld(fldId.GENKA)
                     ' When WW_flg is True after the write, the dependent handler runs with False
                     ' so it does not refresh totals itself; totals are refreshed once at the end.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Genka, WW_flg)
@@ -211,7 +211,7 @@ Partial Public Class FRM_D11_001
                         SpdInput_On_Genka(PI_FirstRow, False)
                     End If
                 End With
-                With .Fld(20)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Kin, WW_flg)
                     If WW_flg = True Then
                         SpdInput_On_Kin(PI_FirstRow, False)
@@ -219,10 +219,10 @@ Partial Public Class FRM_D11_001
                 End With
                 ' Nothing fills these two dates for classes other than Rent_TukigimeKirikae, so
                 ' fields 39 and 40 then get whatever Initialize left in WW_UriBd.
-                With .Fld(39)
+                With .Fld(fldId.KirikaeYmd_addOffYmd)
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriBd.KirikaeYmd_addOffYmd, False)
                 End With
-                With .Fld(40)
+                With .Fld(fldId.OutouYmd_addOffYmd)
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriBd.OutouYmd_addOffYmd, False)
                 End With
 
@@ -270,7 +270,7 @@ Partial Public Class FRM_D11_001
 
         Try
             'Spreadから行数を取得
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 WW_Lin = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
@@ -278,11 +278,11 @@ Partial Public Class FRM_D11_001
             Dim WW_KIKAN_TO As String
             With Me.m_SpdInfo
                 '開始年月日
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     WW_KIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 '終了年月日
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     WW_KIKAN_TO = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
             End With
@@ -304,7 +304,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '休月日のカウントをセット
-            With Me.m_SpdInfo.Fld(14) 'Sprend表示
+            With Me.m_SpdInfo.Fld(fldId.OFF_YMD_Btn) 'Sprend表示
                 ' The count shown here is the size of the trimmed list.
                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SpdHideFld.OFF_YMD_Lst.Count & "日", False)
             End With
@@ -320,7 +320,7 @@ Partial Public Class FRM_D11_001
             ' shown.
             Me.m_SpdHideFldLst(WW_Lin) = WW_SpdHideFld '更新
             'Sprend表示
-            With Me.m_SpdInfo.Fld(16)
+            With Me.m_SpdInfo.Fld(fldId.NISSU)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Nissu, WW_flg)
                 If WW_flg = True Then
                     ' True only reaches SpdInput_On_Kin through SpdInput_On_Nissu; this method
@@ -376,7 +376,7 @@ Partial Public Class FRM_D11_001
             '保守・金額計算（IKN0160 2012/12/27 A）
 
             'Spreadから行数を取得
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 WW_Lin = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '部分表示項目判断のため再度情報を取得
@@ -384,19 +384,19 @@ Partial Public Class FRM_D11_001
 
             With Me.m_SpdInfo
                 '数量入力時
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(25)
+                With .Fld(fldId.HOSYO_GENTANKA)
                     WW_Hosyo_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(27)
+                With .Fld(fldId.HOSYO_TANKA)
                     WW_Sgh = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(35)
+                With .Fld(fldId.HOSYO_KIKAN_FROM)
                     WW_HosyoKIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(37)
+                With .Fld(fldId.HOSYO_KIKAN_TO)
                     WW_HosyoKIKAN_TO = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
             End With
@@ -413,11 +413,11 @@ Partial Public Class FRM_D11_001
                 FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_Hosyo_Tanka, WW_TUKITANKA, FKDef.genmKngHsuFl.UpDown, WW_dblHosyoSubTotal_Min) '2013/02/20 SL
 
                 'Sprend表示
-                With m_SpdInfo.Fld(26)
+                With m_SpdInfo.Fld(fldId.HOSYO_GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_dblHosyoSubTotal_Min, False)
                 End With
 
-                With m_SpdInfo.Fld(38)
+                With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TUKITANKA, False)
                 End With
                 ' Called only after fields 26 and 38 hold the new values, as SpdInput_On_HosyoKin
@@ -430,7 +430,7 @@ Partial Public Class FRM_D11_001
                 FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_Sgh, WW_TUKITANKA, Me.m_Toksk.KNG_HSU_FL, WW_dblHosyoSGK)
 
                 'Sprend表示
-                With m_SpdInfo.Fld(28)
+                With m_SpdInfo.Fld(fldId.HOSYO_KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_dblHosyoSGK, False)
                 End With
 
@@ -490,7 +490,7 @@ Partial Public Class FRM_D11_001
             WW_UriBd.Initialize()
 
             'Spreadから行数を取得
-            With m_SpdInfo.Fld(46)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 WW_Lin = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '部分表示項目判断のため再度情報を取得
@@ -508,35 +508,35 @@ Partial Public Class FRM_D11_001
 
             With Me.m_SpdInfo
                 '数量入力時
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(15)
+                With .Fld(fldId.TUKISU)
                     WW_TukiSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     WW_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     WW_GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     WW_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     WW_KIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     WW_KIKAN_TO = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 ' Fields 39 and 40 are read back from the sheet and passed to AutoCalc_Kin, so the
                 ' amount uses the dates SpdInput_On_OffYmd last wrote.
-                With .Fld(39)
+                With .Fld(fldId.KirikaeYmd_addOffYmd)
                     WW_KirikaeYmd_addOffYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(40)
+                With .Fld(fldId.OutouYmd_addOffYmd)
                     WW_OutouYmd_addOffYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -556,7 +556,7 @@ Partial Public Class FRM_D11_001
                 FK23Uri.AutoCalc_Kin(Me.m_UriOld, WW_UriBd, "エラー表示する")
                 WW_Kin = WW_UriBd.KIN
 
-                With .Fld(20)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Kin, WW_flg)
                     If WW_flg = True Then
                         ' This method has no RefreshTotal call of its own; PI_RefreshTotal reaches
@@ -571,7 +571,7 @@ Partial Public Class FRM_D11_001
                     FK23Uri.AutoCalc_Genka(Me.m_UriOld, WW_UriBd, "エラー表示する")
                     WW_Genka = WW_UriBd.GENKA
 
-                    With .Fld(18)
+                    With .Fld(fldId.GENKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Genka, WW_flg)
                         If WW_flg = True Then
                             SpdInput_On_Genka(PI_FirstRow, False)
