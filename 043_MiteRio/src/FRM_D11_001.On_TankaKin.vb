@@ -295,7 +295,7 @@ Partial Public Class FRM_D11_001
                                  m_Toksk.KNG_HSU_FL, WW_KinHosyoKin)
                 '不足分は強制設定
                 SpdComm.SetCellValue_Decimal(spd1_Main,
-                                             PI_FirstRow + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu,
+                                             PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIN).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIN).Retu,
                                              WW_KinHosyoKin, WW_Flg)
                 If WW_Flg Then
                     ' False is passed so the guarantee amount handler does not refresh totals; the
@@ -554,9 +554,9 @@ Partial Public Class FRM_D11_001
             ' The guarantee period comes from the fields at index 35 and 37, not from DATE_KIKAN_F
             ' and DATE_KIKAN_T.
             WW_KindoFrom = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Retu)
             WW_KindoTo = SpdComm.GetCellValue_Date(spd1_Main,
-                                                 PI_FirstRow + m_SpdInfo.Fld(37).Dan, m_SpdInfo.Fld(37).Retu)
+                                                 PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu)
             WW_HosyoGenka = 0
 
             '補正用　日数計算
