@@ -43,7 +43,7 @@ Partial Public Class FRM_D11_001
                     ' Field 46 holds the index into m_SpdHideFldLst, so hidden values are found by
                     ' that stored index, not by grid position. An out-of-range index throws and
                     ' ends in the Catch.
-                    lngRow = GetCellValue_Integer(spd1_Main, lngSpdRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+                    lngRow = GetCellValue_Integer(spd1_Main, lngSpdRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     HideFld = m_SpdHideFldLst.Item(lngRow)
 
                     Dim lngNewMeiSEQ As Integer = HideFld.MEI_SEQ
@@ -72,7 +72,7 @@ Partial Public Class FRM_D11_001
                         End If
                         udtUriBd = m_UriOld.Bd(lngOldDtlIndex)
                     End If
-                    udtUriBd.DelChk = GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(0).Dan, .Fld(0).Retu)
+                    udtUriBd.DelChk = GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     Dim celX As FarPoint.Win.Spread.Cell
                     ' The line number comes from the row header of the block's first row. A
@@ -88,41 +88,41 @@ Partial Public Class FRM_D11_001
                     udtUriBd.DENKU_CD = HideFld.DENKU_CD                                            'DENKU_CD
                     udtUriBd.SYUKKA_FL = HideFld.SYUKKA_FL                                          'SYUKKA_FL
 
-                    udtUriBd.HIN_CD = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(3).Dan, .Fld(3).Retu)         'HIN_CD
-                    udtUriBd.HIN_NM1 = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(4).Dan, .Fld(4).Retu)        'HIN_NM1
-                    udtUriBd.KIKAKU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(5).Dan, .Fld(5).Retu)         'KIKAKU
+                    udtUriBd.HIN_CD = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)         'HIN_CD
+                    udtUriBd.HIN_NM1 = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)        'HIN_NM1
+                    udtUriBd.KIKAKU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)         'KIKAKU
                     ' Warehouse fields are only taken when warehouses are in use. Otherwise they
                     ' keep the loaded or initialized values.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         udtUriBd.SOUKO_CD = HideFld.SOUKO_CD                                        'SOUKO_CD
-                        udtUriBd.SOUKO_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(6).Dan, .Fld(6).Retu)    'SOUKO_RM
+                        udtUriBd.SOUKO_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)    'SOUKO_RM
                     End If
 
-                    udtUriBd.SUR = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(7).Dan, .Fld(7).Retu)        'SUR
-                    udtUriBd.TANI_NM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(8).Dan, .Fld(8).Retu)    'TANI_NM
+                    udtUriBd.SUR = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)        'SUR
+                    udtUriBd.TANI_NM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu)    'TANI_NM
 
                     udtUriBd.HIN_SYU_CD = HideFld.HIN_SYU_CD                                            'HIN_SYU_CD
-                    udtUriBd.HIN_SYU_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(9).Dan, .Fld(9).Retu)   'HIN_SYU_RM
+                    udtUriBd.HIN_SYU_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu)   'HIN_SYU_RM
                     udtUriBd.HIN_SYU_BNR = HideFld.HIN_SYU_BNR
 
-                    udtUriBd.KIKAN_FROM = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(10).Dan, .Fld(10).Retu)     'KIKAN_FROM
-                    udtUriBd.KIKAN_TO = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(12).Dan, .Fld(12).Retu)                'KIKAN_TO
+                    udtUriBd.KIKAN_FROM = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)     'KIKAN_FROM
+                    udtUriBd.KIKAN_TO = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)                'KIKAN_TO
                     udtUriBd.HAIT_KBN = HideFld.HAIT_KBN_CD
 
-                    udtUriBd.TUKISU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(15).Dan, .Fld(15).Retu)              'TUKISU
-                    udtUriBd.NISSU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(16).Dan, .Fld(16).Retu)               'NISSU
+                    udtUriBd.TUKISU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)              'TUKISU
+                    udtUriBd.NISSU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)               'NISSU
 
-                    udtUriBd.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(17).Dan, .Fld(17).Retu)            'GENTANKA
-                    udtUriBd.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(18).Dan, .Fld(18).Retu)               'GENKA
-                    udtUriBd.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(19).Dan, .Fld(19).Retu)               'TANKA
-                    udtUriBd.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(20).Dan, .Fld(20).Retu)                 'KIN
+                    udtUriBd.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)            'GENTANKA
+                    udtUriBd.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)               'GENKA
+                    udtUriBd.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)               'TANKA
+                    udtUriBd.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)                 'KIN
 
                     udtUriBd.SIRSK_CD = HideFld.SIRSK_CD   'SIRSK_CD
-                    udtUriBd.SIRSK_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(29).Dan, .Fld(29).Retu)         'SIRSK_RM
-                    udtUriBd.BIKOU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(30).Dan, .Fld(30).Retu)              'BIKOU
+                    udtUriBd.SIRSK_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu)         'SIRSK_RM
+                    udtUriBd.BIKOU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)              'BIKOU
 
                     ' The checkbox is stored as 1 or 0.
-                    If GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(31).Dan, .Fld(31).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then
                         udtUriBd.CHECK_MK = 1
                     Else
                         udtUriBd.CHECK_MK = 0
@@ -130,10 +130,10 @@ Partial Public Class FRM_D11_001
 
                     udtUriBd.SET_OYAKO_FL = HideFld.SET_OYAKO_FL
                     udtUriBd.KAZEI_CD = HideFld.KAZEI_CD
-                    udtUriBd.KAZEI_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(33).Dan, .Fld(33).Retu)       'KAZEI_RM
-                    udtUriBd.HosyoLine.KIKAN_FROM = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(35).Dan, .Fld(35).Retu)    'KIKAN_FROM
-                    udtUriBd.HosyoLine.KIKAN_TO = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(37).Dan, .Fld(37).Retu)      'KIKAN_TO
-                    udtUriBd.HosyoLine.NISSU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(38).Dan, .Fld(38).Retu)     'NISSU
+                    udtUriBd.KAZEI_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)       'KAZEI_RM
+                    udtUriBd.HosyoLine.KIKAN_FROM = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_KIKAN_FROM).Dan, .Fld(fldId.HOSYO_KIKAN_FROM).Retu)    'KIKAN_FROM
+                    udtUriBd.HosyoLine.KIKAN_TO = GetCellValue_Date(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_KIKAN_TO).Dan, .Fld(fldId.HOSYO_KIKAN_TO).Retu)      'KIKAN_TO
+                    udtUriBd.HosyoLine.NISSU = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)     'NISSU
 
                     udtUriBd.JDATA_NO = HideFld.JDATA_NO
                     udtUriBd.JYU_NO = HideFld.JYU_NO
@@ -250,8 +250,8 @@ Partial Public Class FRM_D11_001
                                     udtUriBd.KihonLine.KAZEI_RM = udtUriBd.KAZEI_RM
                                     '課税売上コードの税率
                                     udtUriBd.KihonLine.ZEIRIT = udtUriBd.ZEIRIT
-                                    udtUriBd.KihonLine.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(23).Dan, .Fld(23).Retu)                 'TANKA
-                                    udtUriBd.KihonLine.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(24).Dan, .Fld(24).Retu)                   'AMOUNT
+                                    udtUriBd.KihonLine.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)                 'TANKA
+                                    udtUriBd.KihonLine.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)                   'AMOUNT
                                     '消費税エリア
                                     udtUriBd.KihonLine.ZEIOFF = HideFld.KIHON_ZEIOFF       '消費税
                                     udtUriBd.KihonLine.ZEI = HideFld.KIHON_ZEI             '消費税（外税専用）
@@ -263,8 +263,8 @@ Partial Public Class FRM_D11_001
                                         udtUriBd.KihonLine.IKKATUZEI = 0
                                     End If
 
-                                    udtUriBd.KihonLine.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(21).Dan, .Fld(21).Retu)   'GENTANKA
-                                    udtUriBd.KihonLine.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(22).Dan, .Fld(22).Retu)     'GENKA
+                                    udtUriBd.KihonLine.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)   'GENTANKA
+                                    udtUriBd.KihonLine.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)     'GENKA
                                     udtUriBd.KihonLine.GEN_ZEIOFF = HideFld.KIHON_GEN_ZEIOFF       '消費税（原価）
                                     udtUriBd.KihonLine.GEN_ZEI = HideFld.KIHON_GEN_ZEI             '消費税（原価外税専用）
 
@@ -301,11 +301,11 @@ Partial Public Class FRM_D11_001
                                         udtUriBd.HosyoLine.ZEIRIT = bytZeirit                'HOSYO_ZEIRIT
                                     Else
                                         udtUriBd.HosyoLine.KAZEI_CD = HideFld.HOSYO_KAZEI_CD    'HOSYO_KAZEI_CD
-                                        udtUriBd.HosyoLine.KAZEI_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(34).Dan, .Fld(34).Retu)   '課税売上理由
+                                        udtUriBd.HosyoLine.KAZEI_RM = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_KAZEI_RM).Dan, .Fld(fldId.HOSYO_KAZEI_RM).Retu)   '課税売上理由
                                         udtUriBd.HosyoLine.ZEIRIT = HideFld.HOSYO_ZEIRIT               'HOSYO_ZEIRIT
                                     End If
-                                    udtUriBd.HosyoLine.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(27).Dan, .Fld(27).Retu)  'TANKA
-                                    udtUriBd.HosyoLine.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(28).Dan, .Fld(28).Retu)    'AMOUNT
+                                    udtUriBd.HosyoLine.TANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_TANKA).Dan, .Fld(fldId.HOSYO_TANKA).Retu)  'TANKA
+                                    udtUriBd.HosyoLine.KIN = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_KIN).Dan, .Fld(fldId.HOSYO_KIN).Retu)    'AMOUNT
                                     '消費税エリア
                                     udtUriBd.HosyoLine.ZEIOFF = HideFld.HOSYO_ZEIOFF       '消費税
                                     udtUriBd.HosyoLine.ZEI = HideFld.HOSYO_ZEI             '消費税（外税専用）
@@ -315,8 +315,8 @@ Partial Public Class FRM_D11_001
                                         udtUriBd.HosyoLine.IKKATUZEI = 0
                                     End If
 
-                                    udtUriBd.HosyoLine.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(25).Dan, .Fld(25).Retu)    'GENTANKA
-                                    udtUriBd.HosyoLine.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(26).Dan, .Fld(26).Retu)       'GENKA
+                                    udtUriBd.HosyoLine.GENTANKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_GENTANKA).Dan, .Fld(fldId.HOSYO_GENTANKA).Retu)    'GENTANKA
+                                    udtUriBd.HosyoLine.GENKA = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.HOSYO_GENKA).Dan, .Fld(fldId.HOSYO_GENKA).Retu)       'GENKA
                                     udtUriBd.HosyoLine.GEN_ZEIOFF = HideFld.HOSYO_GEN_ZEIOFF       '消費税（原価）
                                     udtUriBd.HosyoLine.GEN_ZEI = HideFld.HOSYO_GEN_ZEI             '消費税（原価外税専用）
 
@@ -418,7 +418,7 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 For i As Integer = 0 To LastRow - .DanSuu + 1 Step .DanSuu
                     lngSpdRow = i
-                    lngRow = GetCellValue_Integer(spd1_Main, lngSpdRow + m_SpdInfo.Fld(46).Dan, m_SpdInfo.Fld(46).Retu)
+                    lngRow = GetCellValue_Integer(spd1_Main, lngSpdRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     HideFld = m_SpdHideFldLst.Item(lngRow)
 
                     lngNewMeiSEQ = HideFld.MEI_SEQ
@@ -447,18 +447,18 @@ Partial Public Class FRM_D11_001
                         udtUriBd = m_UriOld.Bd(lngOldDtlIndex)
                     End If
 
-                    udtUriBd.HIN_NM1 = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(4).Dan, .Fld(4).Retu)           'HIN_NM1
-                    udtUriBd.KIKAKU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(5).Dan, .Fld(5).Retu)           'KIKAKU
+                    udtUriBd.HIN_NM1 = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)           'HIN_NM1
+                    udtUriBd.KIKAKU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)           'KIKAKU
                     ' Field 20 is read as the lump-sum tax here, while ReadSpdToList reads the
                     ' same field as KIN.
-                    udtUriBd.IKKATUZEI = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(20).Dan, .Fld(20).Retu)      'IKKATUZEI
+                    udtUriBd.IKKATUZEI = GetCellValue_Decimal(spd1_Main, lngSpdRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)      'IKKATUZEI
 
                     udtUriBd.ZEIRIT = HideFld.ZEIRIT                               'ZEIRIT
                     udtUriBd.KAZEI_CD = HideFld.KAZEI_CD    'KAZEI_CD
 
-                    udtUriBd.BIKOU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(30).Dan, .Fld(30).Retu)            'BIKOU
+                    udtUriBd.BIKOU = GetCellValue_String(spd1_Main, lngSpdRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)            'BIKOU
                     ' The checkbox is stored as 1 or 0.
-                    If GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(31).Dan, .Fld(31).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, lngSpdRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then
                         udtUriBd.CHECK_MK = 1
                     Else
                         udtUriBd.CHECK_MK = 0
