@@ -40,111 +40,111 @@ Partial Public Class FRM_D11_001
             PO_sErrMsg = ""
 
             With m_SpdInfo
-                With .Fld(3)
+                With .Fld(fldId.HIN_CD)
                     SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 ' Fld(10) and Fld(12) are read before any state is changed, because Fld(14) below
                 ' depends on both.
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     sValue10 = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     sValue12 = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                With .Fld(3)
+                With .Fld(fldId.HIN_CD)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(4)
+                With .Fld(fldId.HIN_NM1)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(5)
+                With .Fld(fldId.KIKAKU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_tSpdHideFld.Hin_TANPIN_FL AndAlso Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(7)
+                With .Fld(fldId.SUR)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(8)
+                With .Fld(fldId.TANI_NM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(9)
+                With .Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(13)
+                With .Fld(fldId.HAIT_KBN_NM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(10)
+                With .Fld(fldId.KIKAN_FROM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                 End With
-                With .Fld(12)
+                With .Fld(fldId.KIKAN_TO)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                 End With
-                With .Fld(14)
+                With .Fld(fldId.OFF_YMD_Btn)
                     ' Fld(14) is editable only when both Fld(10) and Fld(12) hold a value; an
                     ' empty cell in either locks it.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, sValue10 <> "" AndAlso sValue12 <> "")
                 End With
-                With .Fld(16)
+                With .Fld(fldId.NISSU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                 End With
-                With .Fld(19)
+                With .Fld(fldId.TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(20)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(33)
+                With .Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
                 ' These cells follow only display setting 6, not m_bGenkaOnlyEdit, so they stay
                 ' editable in cost-only mode when that setting is on.
-                With .Fld(17)
+                With .Fld(fldId.GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(18)
+                With .Fld(fldId.GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(22)
+                With .Fld(fldId.KIHON_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(23)
+                With .Fld(fldId.KIHON_TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(24)
+                With .Fld(fldId.KIHON_KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit AndAlso MDL_Main.g_Settei.Hyoji_ItemValue(8))
                 End With
-                With .Fld(25)
+                With .Fld(fldId.HOSYO_GENTANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_tSpdHideFld.Hin_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku AndAlso MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(26)
+                With .Fld(fldId.HOSYO_GENKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, MDL_Main.g_Settei.Hyoji_ItemValue(6))
                 End With
-                With .Fld(27)
+                With .Fld(fldId.HOSYO_TANKA)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_tSpdHideFld.Hin_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku AndAlso Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(28)
+                With .Fld(fldId.HOSYO_KIN)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(33)
+                With .Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(34)
+                With .Fld(fldId.HOSYO_KAZEI_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit)
                 End With
-                With .Fld(29)
+                With .Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, Not m_bGenkaOnlyEdit AndAlso MDL_Main.g_Settei.Hyoji_ItemValue(11))
                 End With
                 ' Fld(35) and Fld(37) are only ever switched on here; for other guarantee types
                 ' their current state is left as it was.
-                With .Fld(35)
+                With .Fld(fldId.HOSYO_KIKAN_FROM)
                     If PI_tSpdHideFld.Hin_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku Then
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End If
                 End With
-                With .Fld(37)
+                With .Fld(fldId.HOSYO_KIKAN_TO)
                     If PI_tSpdHideFld.Hin_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku Then
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End If
@@ -182,7 +182,7 @@ Partial Public Class FRM_D11_001
                 ' Visits the first row of each line, e.g. DanSuu = 2, RowCount = 8 with RowAdd:
                 ' iLastRow = 5, so iRow = 0, 2, 4.
                 For iRow As Integer = 0 To iLastRow - .DanSuu + 1 Step .DanSuu
-                    With .Fld(0)
+                    With .Fld(fldId.DelChk)
                         If SpdComm.GetCellValue_Boolean(spd1_Main, iRow + .Dan, .Retu) Then
                             spd1_Main.RowHeader.Cells(iRow, 0).Value = ""
                         Else
@@ -233,38 +233,38 @@ Partial Public Class FRM_D11_001
                 For iRow = 0 To iLastRow - .DanSuu + 1 Step .DanSuu
                     ' Fld(46) holds the index into m_SpdHideFldLst; it is read even for lines
                     ' skipped below, so every line needs a valid index.
-                    With m_SpdInfo.Fld(46)
+                    With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                         iIdx = SpdComm.GetCellValue_Integer(spd1_Main, iRow + .Dan, .Retu)
                     End With
                     tSpdHideFld = m_SpdHideFldLst(iIdx)
 
                     ' Lines with Fld(0) checked add nothing to any total.
-                    If Not SpdComm.GetCellValue_Boolean(spd1_Main, iRow + .Fld(0).Dan, .Fld(0).Retu) Then
-                        With .Fld(18)
+                    If Not SpdComm.GetCellValue_Boolean(spd1_Main, iRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) Then
+                        With .Fld(fldId.GENKA)
                             dGenka = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(20)
+                        With .Fld(fldId.KIN)
                             dKin = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(22)
+                        With .Fld(fldId.KIHON_GENKA)
                             dKihonGenka = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(24)
+                        With .Fld(fldId.KIHON_KIN)
                             dKihonKin = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(26)
+                        With .Fld(fldId.HOSYO_GENKA)
                             dHosyoGenka = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(28)
+                        With .Fld(fldId.HOSYO_KIN)
                             dHosyoKin = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(7)
+                        With .Fld(fldId.SUR)
                             dSuryo = SpdComm.GetCellValue_Decimal(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(33)
+                        With .Fld(fldId.KAZEI_RM)
                             sZeiKbn = SpdComm.GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                         End With
-                        With .Fld(34)
+                        With .Fld(fldId.HOSYO_KAZEI_RM)
                             sHosyoZeiKbn = SpdComm.GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                         End With
 
