@@ -35,17 +35,17 @@ Partial Public Class FRM_D11_001
             ' The row keeps only an index into m_SpdHideFldLst, so Add must come first: with 3
             ' entries already, the new one is at index 3 and the cell gets 3.
             m_SpdHideFldLst.Add(HideFld)
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + m_SpdInfo.Fld(46).Dan, _
-                                             m_SpdInfo.Fld(46).Retu, m_SpdHideFldLst.Count - 1, False)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_RowPos + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, _
+                                             m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu, m_SpdHideFldLst.Count - 1, False)
 
-            SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + m_SpdInfo.Fld(1).Dan, _
-                                        m_SpdInfo.Fld(1).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
+            SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, _
+                                        m_SpdInfo.Fld(fldId.DENKU_RM).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
 
             'スプレッドが新行挿入可なら、
             '新しく挿入された行が最終行の場合、行削除チェックボックスのロックをかける
             If m_GamenKyoka.RowDel AndAlso PI_RowPos < spd1_Main.RowCount - m_SpdInfo.DanSuu Then
 
-                With m_SpdInfo.Fld(0)
+                With m_SpdInfo.Fld(fldId.DelChk)
                     '解除
                     spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = False
                     SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
@@ -53,7 +53,7 @@ Partial Public Class FRM_D11_001
 
             Else
                 '= 行削除操作を行えない
-                With m_SpdInfo.Fld(0)
+                With m_SpdInfo.Fld(fldId.DelChk)
                     '行削除チェックボックスのロック
                     spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                     SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
@@ -62,7 +62,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '== 数量
-            With m_SpdInfo.Fld(31)
+            With m_SpdInfo.Fld(fldId.CHECK_MK)
 
                 ' The quantity lock follows whatever editable state the cell already has.
                 Dim bIsEnable As Boolean = SpdComm.GetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu)
@@ -101,7 +101,7 @@ Partial Public Class FRM_D11_001
 
         Try
 
-            With m_SpdInfo.Fld(0)
+            With m_SpdInfo.Fld(fldId.DelChk)
 
                 '伝見が削除対象なら
                 If SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu) = True Then
@@ -110,25 +110,25 @@ Partial Public Class FRM_D11_001
                     For nRow As Integer = PI_FirstRow To PI_FirstRow + m_SpdInfo.DanSuu - 1
                         ' The loop starts one column right of the delete checkbox, so the checkbox
                         ' stays editable and the mark can be cleared again.
-                        For nCol As Integer = m_SpdInfo.Fld(0).Retu + 1 To _
+                        For nCol As Integer = m_SpdInfo.Fld(fldId.DelChk).Retu + 1 To _
                             m_SpdInfo.ColCnt_Dsp - 1
                             SpdComm.SetCellState_Editable(spd1_Main, nRow, nCol, False)
                         Next
                     Next
 
-                    With m_SpdInfo.Fld(31)
+                    With m_SpdInfo.Fld(fldId.CHECK_MK)
                         ' Quantity also needs Locked set directly; its editable state alone does
                         ' not lock it, as in SpdAddNewRow.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
 
                     '削除対象行の色を変える
-                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
+                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(fldId.DelChk).Retu + 1, PI_FirstRow + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                 Else
 
                     '削除対象外なら、すべての列の状態を設定
-                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(fldId.DelChk).Retu + 1, PI_FirstRow + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
 
                     ' The whole block is reset to the locked colour first, then this row's
                     ' per-column state is applied.
