@@ -63,7 +63,7 @@ Partial Public Class FRM_D11_001
             HideEditor(True)
 
             'シートを元に戻す
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
             '文字サイズ設定
             Dim WW_Font As System.Drawing.Font = Me.Font
