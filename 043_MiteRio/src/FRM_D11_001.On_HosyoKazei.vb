@@ -46,9 +46,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             ' Field 46 of each line holds an index into m_SpdHideFldLst. Every routine in this
             ' region starts this way. An index outside the list throws, and the error ends up in
             ' the warning box shown in Finally.
@@ -152,9 +152,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -218,9 +218,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -294,9 +294,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -365,9 +365,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -436,9 +436,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
@@ -523,9 +523,9 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 隠し情報等取得
             ' ****************************************************************
-            WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main,
+            WW_Row = SpdComm.GetCellValue_Integer(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
-                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu))
+                           m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             WW_SpdHideFld = m_SpdHideFldLst(WW_Row)
 
             ' ****************************************************************
