@@ -577,7 +577,7 @@ Partial Public Class FRM_D11_001
                     blnRowChg = False
 
                     '行No
-                    intRow = CInt(SpdComm.GetCellValue_Integer(spd1_Main, Row + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu))
+                    intRow = SpdComm.GetCellValue_Integer(spd1_Main, Row + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
 
                     '隠し項目の取得
                     tSHIN_DATA = m_SpdHideFldLst(intRow)
