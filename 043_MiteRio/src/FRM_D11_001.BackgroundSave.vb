@@ -150,7 +150,7 @@ Partial Public Class FRM_D11_001
 
         Dim udtUriBd As CLS_D11_Uri.gtypUriBd
         Dim udtUriBd_OLD As CLS_D11_Uri.gtypUriBd
-        Dim enmVorbis As Boolean = False
+        Dim blnFoundOld As Boolean = False
 
         Dim returnVal As Integer = -255
         Dim i As Integer
@@ -186,7 +186,7 @@ Partial Public Class FRM_D11_001
                     ' carrying into a line that has no match.
                     udtUriBd.Initialize()
                     udtUriBd_OLD.Initialize()
-                    enmVorbis = False
+                    blnFoundOld = False
 
                     udtUriBd = .Bd.Item(i)
 
@@ -197,12 +197,12 @@ Partial Public Class FRM_D11_001
                         ' with -255.
                         If udtUriBd.MEI_SEQ = m_UriOld.Bd.Item(intSeekLoop).MEI_SEQ Then
                             udtUriBd_OLD = m_UriOld.Bd.Item(intSeekLoop)
-                            enmVorbis = True
+                            blnFoundOld = True
                             Exit For
                         End If
                     Next
 
-                    If enmVorbis = False Then
+                    If blnFoundOld = False Then
                         PO_ErrMsg = "読込時のボディデータの取得に失敗しました。(" & "一括税)"
                         Return returnVal
                     End If
