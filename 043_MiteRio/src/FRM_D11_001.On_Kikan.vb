@@ -364,8 +364,8 @@ Partial Public Class FRM_D11_001
         Dim WW_SpdHideFld As typSpdHideFld = Nothing
         Try
             Dim WW_Sur As Decimal
-            Dim WW_Hosyo_Tanka As Decimal
-            Dim WW_Sgh As Decimal
+            Dim WW_HosyoGenTanka As Decimal
+            Dim WW_HosyoTanka As Decimal
             Dim WW_HosyoKIKAN_FROM As String
             Dim WW_HosyoKIKAN_TO As String
 
@@ -388,10 +388,10 @@ Partial Public Class FRM_D11_001
                     WW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_GENTANKA)
-                    WW_Hosyo_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_HosyoGenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_TANKA)
-                    WW_Sgh = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_HosyoTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_KIKAN_FROM)
                     WW_HosyoKIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -410,7 +410,7 @@ Partial Public Class FRM_D11_001
                 WW_TUKITANKA = WW_TUKISU
 
                 '見積明細の際に、保守金額の自動設定
-                FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_Hosyo_Tanka, WW_TUKITANKA, FKDef.genmKngHsuFl.UpDown, WW_dblHosyoSubTotal_Min) '2013/02/20 SL
+                FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_HosyoGenTanka, WW_TUKITANKA, FKDef.genmKngHsuFl.UpDown, WW_dblHosyoSubTotal_Min) '2013/02/20 SL
 
                 'Sprend表示
                 With m_SpdInfo.Fld(fldId.HOSYO_GENKA)
@@ -427,7 +427,7 @@ Partial Public Class FRM_D11_001
 
                 Dim WW_dblHosyoSGK As Decimal
 
-                FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_Sgh, WW_TUKITANKA, Me.m_Toksk.KNG_HSU_FL, WW_dblHosyoSGK)
+                FK23Uri.AutoCalc_HosyoKin(WW_SpdHideFld.DENKU_CD, WW_SpdHideFld.HIN_SYU_BNR, WW_Sur, WW_HosyoTanka, WW_TUKITANKA, Me.m_Toksk.KNG_HSU_FL, WW_dblHosyoSGK)
 
                 'Sprend表示
                 With m_SpdInfo.Fld(fldId.HOSYO_KIN)
