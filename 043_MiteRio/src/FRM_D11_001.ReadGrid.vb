@@ -54,12 +54,12 @@ Partial Public Class FRM_D11_001
                         udtUriBd.Initialize()
                     Else
                         '追加明細以外
-                        Dim lngDtlMin As Integer
-                        lngDtlMin = m_UriOld.Bd.Count - 1
+                        Dim lngDtlMax As Integer
+                        lngDtlMax = m_UriOld.Bd.Count - 1
                         lngOldDtlIndex = -1
                         ' The first loaded detail with the same MEI_SEQ wins. With no match, the
                         ' read stops with -255.
-                        For idx As Integer = 0 To lngDtlMin
+                        For idx As Integer = 0 To lngDtlMax
                             If m_UriOld.Bd(idx).MEI_SEQ = lngNewMeiSEQ Then
                                 'New と Old の明細をリンク
                                 lngOldDtlIndex = idx
