@@ -386,10 +386,10 @@ Partial Public Class FRM_D11_001
         Dim nCurRow As Integer
         Dim nRowNo As Integer
         Dim bEnableFlg As Boolean = False   '編集モード判定
-        Dim sDenkuCd As String = ""
+        Dim sHinCd As String = ""
         Dim sSoukoCd As String = ""
         Dim sTekiyouCd As String = ""
-        Dim sSoukoNm As String = ""
+        Dim sBikou As String = ""
 
         Try
             nCurRow = m_curRow
@@ -415,7 +415,7 @@ Partial Public Class FRM_D11_001
 
                                 ' e.Handled is already set, so F3 never reaches FncItiranKeyDown
                                 ' for this editor type, even when no list opens.
-                                sDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+                                sHinCd = SpdComm.GetCellValue_String(spd1_Main, nHidRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
                                 ' Stock lists open only for products flagged Hin_Youhi.
                                 ' Hin_TANPIN_FL picks KickKizaiLst; otherwise KickHinYoteiLst is
                                 ' opened for the row's warehouse.
@@ -423,9 +423,9 @@ Partial Public Class FRM_D11_001
                                     'アクティブシートのデータを保持
                                     sSoukoCd = m_SpdHideFldLst(nRowNo).SOUKO_CD
                                     If m_SpdHideFldLst(nRowNo).Hin_TANPIN_FL Then
-                                        KickKizaiLst(sDenkuCd, txtDenYmd.Text)
+                                        KickKizaiLst(sHinCd, txtDenYmd.Text)
                                     Else
-                                        KickHinYoteiLst(sDenkuCd, sSoukoCd, txtDenYmd.Text)
+                                        KickHinYoteiLst(sHinCd, sSoukoCd, txtDenYmd.Text)
                                     End If
                                 End If
                         End Select
@@ -533,9 +533,9 @@ Partial Public Class FRM_D11_001
                                         'キーイベント却下
                                         e.Handled = True
                                         '詳細
-                                        sSoukoNm = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
+                                        sBikou = SpdComm.GetCellValue_String(spd1_Main, nHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
 
-                                        txtEditorStr_Nm.Text = sSoukoNm
+                                        txtEditorStr_Nm.Text = sBikou
                                         .Modified = True
                                         CellUpdateFromEditor(Nothing)
                                         txtEditorStr_Nm.Modified = False
