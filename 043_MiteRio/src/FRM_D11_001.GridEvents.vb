@@ -36,7 +36,7 @@ Partial Public Class FRM_D11_001
             Dim bikoLst As List(Of String) = New List(Of String)
             Dim gentanka As Decimal = 0
 
-            Dim gyshfl As Integer = 0
+            Dim gnrTukitankaKoteiFl As Integer = 0
 
             ' The site code is refreshed on every key press, so the price lookups always use the
             ' site currently on the header.
@@ -195,7 +195,7 @@ Partial Public Class FRM_D11_001
                                 gnrSagyoTaniCd = m_SpdHideFldLst(spdHideIdx).HIN_SYU_CD
 
                                 '売上roneのの最終単価フラグ(０：最終単価は使用しない１：最終単価は使用する)を取得
-                                gyshfl = m_SpdHideFldLst(spdHideIdx).TUKITANKA_KOTEI_FL
+                                gnrTukitankaKoteiFl = m_SpdHideFldLst(spdHideIdx).TUKITANKA_KOTEI_FL
 
                             End With
 
