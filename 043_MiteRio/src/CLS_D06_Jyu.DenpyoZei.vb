@@ -331,7 +331,7 @@ Partial Public Class CLS_D06_Jyu
                                         , ByRef PO_ErrMsg As String _
                                         ) As Integer
         Dim intRtn As Integer = -255
-        Dim strMimi As String
+        Dim strDenkuCd As String
         Dim i, j As Integer
         Dim intMaxJmeiSeq As Integer = 0
         ' The first tax line gets this number, and each later one is numbered above it.
@@ -460,14 +460,14 @@ Partial Public Class CLS_D06_Jyu
             ' remainder into the rows above and builds no tax line.
             If PI_TaxProcFl = FKDef.genmTaxProcFl.DenSoto OrElse PI_TaxProcFl = FKDef.genmTaxProcFl.DenMeisaiSoto Then
 
-                strMimi = ""
+                strDenkuCd = ""
                 ' Cash orders get a different DENKU_CD on the tax lines than all other payment
                 ' kinds.
                 Select Case PI_GenKakeFl
                     Case FKDef.genmGenKakeFl.Cash
-                        strMimi = "971"
+                        strDenkuCd = "971"
                     Case Else
-                        strMimi = "961"
+                        strDenkuCd = "961"
                 End Select
 
                 If PI_TotalByZeirit.Count > 0 Then
@@ -509,12 +509,12 @@ Partial Public Class CLS_D06_Jyu
                             ' Reuse only happens when the order has been saved before.
                             If PO_Hd_old.JDATA_NO <> 0 AndAlso bolZeiLineFlg <> False Then
                                 typJyuBd.KousinSiji = enmKouSiji.Upd
-                                SetBd_DenSotoLine(strMimi, bytMaxLineNo, arySort(j), typJyuBd)
+                                SetBd_DenSotoLine(strDenkuCd, bytMaxLineNo, arySort(j), typJyuBd)
                             Else
                                 intMaxJmeiSeq += 1
                                 typJyuBd.JMEI_SEQ = intMaxJmeiSeq
                                 typJyuBd.KousinSiji = enmKouSiji.Add
-                                SetBd_DenSotoLine(strMimi, bytMaxLineNo, arySort(j), typJyuBd)
+                                SetBd_DenSotoLine(strDenkuCd, bytMaxLineNo, arySort(j), typJyuBd)
                             End If
 
                             PO_Hd.Bd.Add(typJyuBd)
