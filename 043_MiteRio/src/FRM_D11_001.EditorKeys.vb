@@ -40,7 +40,7 @@ Partial Public Class FRM_D11_001
         Dim nKeyType As Integer = CType(txtEditorStr_Cd.Tag, Integer)
 
         Select Case nKeyType
-            Case 3 '商品コード
+            Case fldId.HIN_CD '商品コード
                 '商品詳細の権限により、ボタン操作か制御する。
                 If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then
                     'EXE起動
@@ -74,7 +74,7 @@ Partial Public Class FRM_D11_001
                 Case Keys.F3
                     Dim nKeyType As Integer = CType(txtEditorStr_Cd.Tag, Integer)
                     Select Case nKeyType
-                        Case 3 '商品コード
+                        Case fldId.HIN_CD '商品コード
                             '商品詳細の権限により、ボタン操作か制御する。
                             If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then
                                 'キーイベント却下
@@ -92,7 +92,7 @@ Partial Public Class FRM_D11_001
                     With txtEditorStr_Cd
                         Dim nKeyType As Integer = CType(txtEditorStr_Cd.Tag, Integer)
                         Select Case nKeyType
-                            Case 3 '商品コード
+                            Case fldId.HIN_CD '商品コード
                                 ' A read-only cell leaves e.Handled False, so the key still
                                 ' reaches FncItiranKeyDown.
                                 If Not .ReadOnly Then
@@ -180,7 +180,7 @@ Partial Public Class FRM_D11_001
 
                             ' The supplier search is limited by the business code held in
                             ' m_sKnskInitJigyouCd.
-                            Case 29 '仕入先
+                            Case fldId.SIRSK_RM '仕入先
                                 If Not .ReadOnly Then
                                     'キーイベント却下
                                     e.Handled = True
@@ -214,7 +214,7 @@ Partial Public Class FRM_D11_001
                         '検索汎用は、検索キー押してエンターのみ検索する仕様なので
                         '検索キー押しての検索と同じ処理をするなら、検索汎用使わなくてはだめ。
                         Select Case nKeyType
-                            Case 3 '商品コード
+                            Case fldId.HIN_CD '商品コード
                                 If Not .ReadOnly Then
                                     ' A direct lookup runs only for a changed, non-empty code. An
                                     ' unchanged code lets Enter pass to FncItiranKeyDown, and an
@@ -311,7 +311,7 @@ Partial Public Class FRM_D11_001
                                 Dim nKeyType As Integer = CType(txtEditorStr_Cd.Tag, Integer)
 
                                 Select Case nKeyType
-                                    Case 29 '(エディタタグ)仕入先コード
+                                    Case fldId.SIRSK_RM '(エディタタグ)仕入先コード
                                         'キーイベント却下
                                         e.Handled = True
 
@@ -409,7 +409,7 @@ Partial Public Class FRM_D11_001
                         Dim nKeyType As Integer = CType(txtEditorStr_Nm.Tag, Integer)
 
                         Select Case nKeyType
-                            Case 6 '倉庫
+                            Case fldId.SOUKO_RM '倉庫
                                 'キーイベント却下
                                 e.Handled = True
 
@@ -436,7 +436,7 @@ Partial Public Class FRM_D11_001
                     '検索汎用を呼ばないタイプの検索キー処理
                     Dim nKeyType As Integer = CType(txtEditorStr_Nm.Tag, Integer)
                     Select Case nKeyType
-                        Case 4  '名称
+                        Case fldId.HIN_NM1  '名称
                             'テーブル入力（汎用）
                             Dim sCondiDenkuCd As String = ""
                             With m_SpdInfo
@@ -461,7 +461,7 @@ Partial Public Class FRM_D11_001
                                 End If
                             End If
 
-                        Case 6  '倉庫
+                        Case fldId.SOUKO_RM  '倉庫
                             'キーイベント却下
                             e.Handled = True
                             sSoukoCd = m_SpdHideFldLst(nRowNo).SOUKO_CD
@@ -485,7 +485,7 @@ Partial Public Class FRM_D11_001
                     With txtEditorStr_Nm
                         Dim nKeyType As Integer = CType(txtEditorStr_Nm.Tag, Integer)
                         Select Case nKeyType
-                            Case 6 '倉庫
+                            Case fldId.SOUKO_RM '倉庫
                                 ' Back or Delete clears the whole warehouse at once together with
                                 ' the held record. On an empty or locked cell the key passes on
                                 ' unchanged.
@@ -519,7 +519,7 @@ Partial Public Class FRM_D11_001
                                 '1行目以外
                                 Dim nKeyType As Integer = CType(txtEditorStr_Nm.Tag, Integer)
                                 Select Case nKeyType
-                                    Case 4 '(エディタタグ)名称
+                                    Case fldId.HIN_NM1 '(エディタタグ)名称
                                         'キーイベント却下
                                         e.Handled = True
                                         '詳細
@@ -529,7 +529,7 @@ Partial Public Class FRM_D11_001
                                         .Modified = True
                                         CellUpdateFromEditor(Nothing)
                                         txtEditorStr_Nm.Modified = False
-                                    Case 30 '(エディタタグ)倉庫
+                                    Case fldId.BIKOU '(エディタタグ)倉庫
                                         'キーイベント却下
                                         e.Handled = True
                                         '詳細
