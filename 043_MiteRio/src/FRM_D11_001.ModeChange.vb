@@ -570,7 +570,7 @@ Partial Public Class FRM_D11_001
 
             ' Focused is part of the test, so the automatic F4 lookup never fires when
             ' PI_EditorFocus is False. IsNumeric guards the CInt on Tag.
-            If g_Settei.Kinou_ItemValue(0) = True AndAlso IsNumeric(m_curEditor.Tag) AndAlso CInt(m_curEditor.Tag) = 19 AndAlso m_curEditor.Focused Then
+            If g_Settei.Kinou_ItemValue(0) = True AndAlso IsNumeric(m_curEditor.Tag) AndAlso CInt(m_curEditor.Tag) = fldId.TANKA AndAlso m_curEditor.Focused Then
                 '原価率を参照で入れる（F4）
                 If PI_AutoSansyo = True Then
                     ' The F4 key press is simulated by calling the handler directly, with
