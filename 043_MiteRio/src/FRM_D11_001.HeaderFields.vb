@@ -219,7 +219,7 @@ Partial Public Class FRM_D11_001
     Private Sub Hyoji_LabelSimeBi()
         Dim s As String
 
-        If CInt(Me.cboSimeType.SelectedItem.Tag) = 2 Then
+        If CInt(Me.cboSimeType.SelectedItem.Tag) = FKDef.genmSimeType.Tudo Then
             Me.lblTokskSime.Text = ""
         Else
             '得意先未設定or締日"0"、得意先情報の締日が"99"（月末）の時
