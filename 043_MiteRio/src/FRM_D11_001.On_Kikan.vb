@@ -106,7 +106,7 @@ Partial Public Class FRM_D11_001
                         ' A Tag of 2 selects the Tudo calculation and any other value the Tuki
                         ' one, here and for Rent_TukigimeKirikae. If cboSimeType has no selected
                         ' item, the exception is caught below and shown as a message.
-                        If CInt(cboSimeType.SelectedItem.Tag) = 2 Then
+                        If CInt(cboSimeType.SelectedItem.Tag) = FKDef.genmSimeType.Tudo Then
                             If FK23Uri.SetNissu_Hiwari_Tudo(WW_KIKAN_FROM, WW_KIKAN_TO, WW_AllOffYmd_Lst, WW_TukiSu, WW_NISSU, WW_ERR_MSG) < 0 Then
                                 Exit Sub
                             End If
@@ -116,7 +116,7 @@ Partial Public Class FRM_D11_001
                             End If
                         End If
                     Case genmHinSyuBnr.Rent_TukigimeKirikae
-                        If CInt(cboSimeType.SelectedItem.Tag) = 2 Then
+                        If CInt(cboSimeType.SelectedItem.Tag) = FKDef.genmSimeType.Tudo Then
                             ' The Kirikae calculations start from m_UriOld.START_YMD, not the
                             ' start date in field 10, and take the off-days as one space-separated
                             ' string rather than the list.
