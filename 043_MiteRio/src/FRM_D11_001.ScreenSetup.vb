@@ -273,8 +273,8 @@ Partial Public Class FRM_D11_001
                 .AddList("税計算なし", FKDef.genmTaxProcFl.Nasi)
                 ' Items 2 and 3 are hidden, not removed, so positions 0 to 4 still match the
                 ' indexes used by SetSelectedIndex_CboTaxProcFl.
-                .Items(2).Visible = False 'コンボから「伝票明細毎外税」を削除
-                .Items(3).Visible = False 'コンボから「行毎外税」を削除
+                .Items(enmCboTaxProcFlLstIdx.DenMeisaiSoto).Visible = False 'コンボから「伝票明細毎外税」を削除
+                .Items(enmCboTaxProcFlLstIdx.GyoSoto).Visible = False 'コンボから「行毎外税」を削除
             End With
 
             '「出荷区分」コンボボックス -------------------------------------------------------
@@ -312,15 +312,15 @@ Partial Public Class FRM_D11_001
         ' hides.
         Select Case PI_TaxProcFl
             Case FKDef.genmTaxProcFl.SeiqSoto
-                cboTaxProcFl.SelectedIndex = 0
+                cboTaxProcFl.SelectedIndex = enmCboTaxProcFlLstIdx.SeiqSoto
             Case FKDef.genmTaxProcFl.DenSoto
-                cboTaxProcFl.SelectedIndex = 1
+                cboTaxProcFl.SelectedIndex = enmCboTaxProcFlLstIdx.DenSoto
             Case FKDef.genmTaxProcFl.DenMeisaiSoto
-                cboTaxProcFl.SelectedIndex = 2
+                cboTaxProcFl.SelectedIndex = enmCboTaxProcFlLstIdx.DenMeisaiSoto
             Case FKDef.genmTaxProcFl.GyoSoto
-                cboTaxProcFl.SelectedIndex = 3
+                cboTaxProcFl.SelectedIndex = enmCboTaxProcFlLstIdx.GyoSoto
             Case Else
-                cboTaxProcFl.SelectedIndex = 4
+                cboTaxProcFl.SelectedIndex = enmCboTaxProcFlLstIdx.Nasi
         End Select
 
     End Sub
