@@ -259,7 +259,7 @@ Partial Public Class CLS_D06_Jyu
             strSQL.AppendLine(" TANI_NM = N'" & Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")
             strSQL.AppendLine(" TANKA = " & PI_BdStruct.TANKA & ", ")
             strSQL.AppendLine(" TANKA_HIWARI = " & PI_BdStruct.TANKA_HIWARI & ", ")
-            '#425 2018/09/12 start
+            '2018/09/12 start
             If PI_BdStruct.TANKA_HIWARI = 0 Then
                 ' A zero daily price stores zero days. It also keeps the division below from ever
                 ' running with a zero divisor.
@@ -269,7 +269,7 @@ Partial Public Class CLS_D06_Jyu
                 ' gives 3.33, which is stored as 4.
                 strSQL.AppendLine(" KIRIKAE_NISSU = " & CInt(Math.Ceiling(PI_BdStruct.TANKA / PI_BdStruct.TANKA_HIWARI)) & ", ")
             End If
-            '#425 2018/09/12 end
+            '2018/09/12 end
             strSQL.AppendLine(" KIN = " & PI_BdStruct.KIN & ", ")
             strSQL.AppendLine(" ZEIOFF = " & PI_BdStruct.ZEIOFF & ", ")
             strSQL.AppendLine(" ZEI = " & PI_BdStruct.ZEI & ", ")
