@@ -5,7 +5,6 @@ Imports System.Text
 
 Partial Public Class CLS_D06_Jyu
 
-    'NO.27 ADD STR
     ''' <summary>
     ''' 見積データヘッダテーブルの排他チェックを行います。
     ''' </summary>
@@ -624,7 +623,6 @@ Partial Public Class CLS_D06_Jyu
     End Function
 
 
-    'NO.32伝票の変更 ADD STR
     Public Function SyukkaTorikesiProc(ByRef PI_clsUri As CLS_D11_Uri,
                                     ByRef PI_HdStruct As gtypJyuHd,
                                     ByVal PI_JyuHdCnter As Integer,
@@ -799,7 +797,6 @@ Partial Public Class CLS_D06_Jyu
 
 
 
-    'NO.32伝票の変更 ADD END
 
 
 End Class
