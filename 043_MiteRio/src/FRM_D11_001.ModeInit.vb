@@ -74,13 +74,13 @@ Partial Public Class FRM_D11_001
                     'FocusをセットするControlのSetFocus
                     FocusCtl = txtDenNo
 
-                    'ADD_START_2011/04/20_No.2529_--------
+                    'ADD_START_2011/04/20_--------
                     If m_bAutoDenpyoBox Then
                         ' Replays an F4 key press through txtDenNo's own handler, only when
                         ' m_bAutoDenpyoBox is set. Add_2 never does this.
                         Me.txtDenNo_KeyDown(Me.txtDenNo, New System.Windows.Forms.KeyEventArgs(Keys.F4))
                     End If
-                    'ADD_END_2011/04/20_No.2529_--------
+                    'ADD_END_2011/04/20_--------
                 Case MyMode.Delete_2
                     ' 削除2 -> 削除1
                     'モード：削除1に戻る
@@ -89,11 +89,11 @@ Partial Public Class FRM_D11_001
                     'FocusをセットするControlのSetFocus
                     FocusCtl = txtDenNo
 
-                    'ADD_START_2011/04/20_No.2529_--------
+                    'ADD_START_2011/04/20_--------
                     If m_bAutoDenpyoBox Then
                         Me.txtDenNo_KeyDown(Me.txtDenNo, New System.Windows.Forms.KeyEventArgs(Keys.F4))
                     End If
-                    'ADD_END_2011/04/20_No.2529_--------
+                    'ADD_END_2011/04/20_--------
             End Select
 
         Catch ex As Exception
