@@ -369,11 +369,11 @@ Partial Public Class FRM_D11_001
             Dim WW_HosyoKIKAN_FROM As String
             Dim WW_HosyoKIKAN_TO As String
 
-            '保守・金額計算（IKN0160 2012/12/27 A）
+            '保守・金額計算（2012/12/27 A）
             Dim WW_dblHosyoSubTotal_Min As Decimal
             Dim WW_TUKISU As Decimal
             Dim WW_TUKITANKA As Decimal
-            '保守・金額計算（IKN0160 2012/12/27 A）
+            '保守・金額計算（2012/12/27 A）
 
             'Spreadから行数を取得
             With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
@@ -401,7 +401,7 @@ Partial Public Class FRM_D11_001
                 End With
             End With
 
-            '保守・金額計算（IKN0160 2012/12/27 A）<START>
+            '保守・金額計算（2012/12/27 A）<START>
             If WW_SpdHideFld.Hin_HOSYO_TYPE_FL = genmHosyoTypeFl.TeiGaku Then
                 '月数算出
                 Call FK21.CalcNobeNissu(WW_HosyoKIKAN_FROM, WW_HosyoKIKAN_TO, WW_TUKISU, 0, 0)
@@ -437,7 +437,7 @@ Partial Public Class FRM_D11_001
                 SpdInput_On_HosyoKin(PI_FirstRow, False)
 
             End If
-            '保守・金額計算（IKN0160 2012/12/27 A）<END>
+            '保守・金額計算（2012/12/27 A）<END>
 
             If PI_RefreshTotal = True Then
                 RefreshTotal(PI_FirstRow)
