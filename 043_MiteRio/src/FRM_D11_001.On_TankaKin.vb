@@ -8,7 +8,7 @@ Partial Public Class FRM_D11_001
 #Region "変数定義"
 #End Region
 
-    '■開始 2022/06/01 13:56:05 【No.4のA】
+    '■開始 2022/06/01 13:56:05
     ''' <summary> 原価単価入力時の動作  </summary>
     ''' <param name="PI_FirstRow">変更行</param>
     ''' <param name="PI_RefreshTotal">計算式再設定フラグ</param>
