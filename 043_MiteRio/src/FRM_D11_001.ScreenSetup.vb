@@ -231,12 +231,12 @@ Partial Public Class FRM_D11_001
             .SetDisplayFields(0, ",")
         End With
 
-        '2021/07/01-1:事例（3973) "出荷区分"項目を追加(B) ------>>>>>
+        '2021/07/01-1:"出荷区分"項目を追加(B) ------>>>>>
         With txtEditorYmd
             .orgMinValue = "1901/01/01"
             .orgMaxValue = "2999/12/31" '2020/06/02-2:datetimerpeter(訂正後)
         End With
-        '2021/07/01-1:事例（3973) "出荷区分"項目を追加(B) <<<<<<------
+        '2021/07/01-1:"出荷区分"項目を追加(B) <<<<<<------
 
         '項目クリア時にDrop用ｲﾍﾞﾝﾄを取り込まないコントロールの設定を行う
         InitChildCtrlAllowDrop(New Control() {grpKey})
