@@ -61,11 +61,11 @@ Partial Public Class FRM_D11_001
                            PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan,
                            m_SpdInfo.Fld(fldId.SUR).Retu)
 
-            Dim WW_SYUKA_DATE As String =
+            Dim WW_KikanFrom As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan,
                            m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
-            Dim WW_TOUTYAKU_DATE As String =
+            Dim WW_KikanTo As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan,
                            m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
@@ -74,12 +74,12 @@ Partial Public Class FRM_D11_001
                            PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_TANKA).Dan,
                            m_SpdInfo.Fld(fldId.HOSYO_TANKA).Retu)
 
-            Dim WW_HOKAN_DATE As String =
+            Dim WW_HosyoKikanFrom As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Dan,
                            m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Retu)
 
-            Dim WW_MODOSI_DATE As String =
+            Dim WW_HosyoKikanTo As String =
                            SpdComm.GetCellValue_Date(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan,
                            m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu)
@@ -87,7 +87,7 @@ Partial Public Class FRM_D11_001
             Dim WW_Nissuu As Decimal
             ' The day count passed to AutoCalc_HosyoKin comes only from fields 35 and 37. The
             ' rounding flag passed with it is the customer's KNG_HSU_FL.
-            FK21.CalcNobeNissu(WW_HOKAN_DATE, WW_MODOSI_DATE, WW_Nissuu, 0, 0)
+            FK21.CalcNobeNissu(WW_HosyoKikanFrom, WW_HosyoKikanTo, WW_Nissuu, 0, 0)
 
             ' ****************************************************************
             ' 自動計算実施
@@ -531,7 +531,7 @@ Partial Public Class FRM_D11_001
             ' ****************************************************************
             ' 情報等取得
             ' ****************************************************************
-            Dim WW_TOKU_KBN As String =
+            Dim WW_HIN_CD As String =
                            SpdComm.GetCellValue_String(spd1_Main,
                            PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan,
                            m_SpdInfo.Fld(fldId.HIN_CD).Retu)
@@ -562,7 +562,7 @@ Partial Public Class FRM_D11_001
                                         m_SpdInfo.Fld(fldId.GYO_ZEI).Retu, _
                                         (m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.GyoSoto) _
                                          AndAlso (WW_SpdHideFld.DENKU_CD <> "590") _
-                                         AndAlso (WW_TOKU_KBN.Trim <> "") AndAlso (Not m_bGenkaOnlyEdit))
+                                         AndAlso (WW_HIN_CD.Trim <> "") AndAlso (Not m_bGenkaOnlyEdit))
 
                 ' Field 44 also needs KEIZOKU_FL = 0 and HIN_SYU_BNR at or above Org_Sonota_1. The
                 ' >= test relies on the member order of genmHinSyuBnr, so inserting or reordering
