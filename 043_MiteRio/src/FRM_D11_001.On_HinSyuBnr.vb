@@ -37,17 +37,17 @@ Partial Public Class FRM_D11_001
             Dim WW_Suryo As Decimal
             Dim WW_GenTnk As Decimal
             Dim WW_UriTnk As Decimal
-            Dim WW_UriTnk_Kbn As Decimal
-            Dim WW_HosTnk_Kbn As Decimal
+            Dim WW_TukiSu As Decimal
+            Dim WW_Nissu As Decimal
             Dim WW_KihonTnk As Decimal
             Dim WW_GenGaka_KIHON As Decimal
             Dim WW_HosTnk As Decimal
             Dim WW_HosGaka As Decimal
             Dim WW_Hin_MESSON_TNK As Decimal
-            Dim WW_HIN_UPD_YMD_From As String
-            Dim WW_HIN_UPD_YMD_To As String
-            Dim WW_KIKAN_From As String
-            Dim WW_KIKAN_To As String
+            Dim WW_KikanFrom As String
+            Dim WW_KikanTo As String
+            Dim WW_HosyoKikanFrom As String
+            Dim WW_HosyoKikanTo As String
             Dim WW_OFF_YMD_Lst As List(Of String)
             Dim WW_Hin_Rec As FK02.gtypHin_Rec
             Dim WW_KAZEI_CD As String
@@ -77,17 +77,17 @@ Partial Public Class FRM_D11_001
                     WW_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.KIKAN_FROM)
-                    WW_HIN_UPD_YMD_From = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_KikanFrom = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.KIKAN_TO)
-                    WW_HIN_UPD_YMD_To = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_KikanTo = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 WW_OFF_YMD_Lst = Com06.Com06_StrToList(WW_HideFld.OFF_YMD, " ")
                 With .Fld(fldId.TUKISU)
-                    WW_UriTnk_Kbn = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_TukiSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.NISSU)
-                    WW_HosTnk_Kbn = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_Nissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.GENTANKA)
                     WW_GenTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -108,10 +108,10 @@ Partial Public Class FRM_D11_001
                     WW_HosTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_KIKAN_FROM)
-                    WW_KIKAN_From = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_HosyoKikanFrom = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_KIKAN_TO)
-                    WW_KIKAN_To = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    WW_HosyoKikanTo = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 WW_Hin_MESSON_TNK = WW_HideFld.Hin_MESSON_TNK_NUKI
 
@@ -189,13 +189,13 @@ Partial Public Class FRM_D11_001
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
-                        WW_UriTnk_Kbn = 0
+                        WW_TukiSu = 0
                         With .Fld(fldId.TUKISU)
-                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriTnk_Kbn, False)
+                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TukiSu, False)
                         End With
-                        WW_HosTnk_Kbn = 0
+                        WW_Nissu = 0
                         With .Fld(fldId.NISSU)
-                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosTnk_Kbn, False)
+                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Nissu, False)
                         End With
                         With .Fld(fldId.HOSYO_NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
@@ -260,13 +260,13 @@ Partial Public Class FRM_D11_001
                             Call SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "", False)
                         End With
 
-                        WW_UriTnk_Kbn = 0
+                        WW_TukiSu = 0
                         With .Fld(fldId.TUKISU)
-                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_UriTnk_Kbn, False)
+                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TukiSu, False)
                         End With
-                        WW_HosTnk_Kbn = 0
+                        WW_Nissu = 0
                         With .Fld(fldId.NISSU)
-                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HosTnk_Kbn, False)
+                            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Nissu, False)
                         End With
                         With .Fld(fldId.HOSYO_NISSU)
                             Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
