@@ -64,8 +64,8 @@ Partial Public Class FRM_D11_001
 
         Dim L_MsgErr As String 'エラー用
 
-        Dim L_KYOTEN_CD As String = ""
-        Dim L_TANTO_CD As String = ""
+        Dim L_ZEN_KIKAN_FROM As String = ""
+        Dim L_ZEN_KIKAN_TO As String = ""
 
 
         L_MsgErr = ""
@@ -90,14 +90,14 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
 
                 Dim L_RowIDX_SyukeiTop As Integer
-                ' The branch-office and staff codes are read from the block just above this row.
+                ' The previous line's period dates are read from the block just above this row.
                 ' For example, with DanSuu = 3 and PI_FirstRow = 6, they come from row 3 plus each
                 ' field's Dan offset. On the first block (row 0) both stay "". They are used only
                 ' by the 512/522 day-count call.
                 If PI_FirstRow > 0 Then
                     L_RowIDX_SyukeiTop = PI_FirstRow - .DanSuu
-                    L_KYOTEN_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
-                    L_TANTO_CD = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
+                    L_ZEN_KIKAN_FROM = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
+                    L_ZEN_KIKAN_TO = SpdComm.GetCellValue_Date(spd1_Main, L_RowIDX_SyukeiTop + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
                 End If
 
                 L_STR_ZEN_DENKU_CD = L_RtnHideFld.DENKU_CD
@@ -482,7 +482,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                         '請求期間日数を取得する
-                        FK21.CalcNobeNissu(L_KYOTEN_CD, L_TANTO_CD, L_NobeNissu, 0, 0)
+                        FK21.CalcNobeNissu(L_ZEN_KIKAN_FROM, L_ZEN_KIKAN_TO, L_NobeNissu, 0, 0)
                         L_Kingaku = L_NobeNissu
 
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, L_Kingaku)
