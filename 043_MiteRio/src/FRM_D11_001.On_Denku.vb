@@ -29,7 +29,7 @@ Partial Public Class FRM_D11_001
             Dim WK_DenkuIdx As Integer
             Dim WK_HinsyuIdx As Integer
             Dim WK_DenkuCD As String
-            Dim WK_JmeiCD As String
+            Dim WK_HinCd As String
             Dim WK_HinsyuCD As String
             Dim WK_KikanFrom As String
             Dim WK_KikanTo As String
@@ -64,7 +64,7 @@ Partial Public Class FRM_D11_001
                 ' The index found here selects the sign factors used for the quantity and every
                 ' unit price below.
                 WK_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WK_DenkuCD)
-                WK_JmeiCD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                WK_HinCd = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                 WK_Su = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 WK_HinsyuCD = typSpdHide.HIN_SYU_CD        '入力されている品種コード
                 WK_HinsyuBNR = typSpdHide.HIN_SYU_BNR      '入力されている品種区分
@@ -116,7 +116,7 @@ Partial Public Class FRM_D11_001
 
                             ' With no item code, each category branch clears only the popup source
                             ' and name cells. No amount field is reset before the recalculation.
-                            If WK_JmeiCD = "" Then
+                            If WK_HinCd = "" Then
                                 '品目未入力の場合
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
@@ -153,7 +153,7 @@ Partial Public Class FRM_D11_001
                         ' are kept.
                         Case "511", "521"       '511:返品　521:仕入値引
 
-                            If WK_JmeiCD = "" Then
+                            If WK_HinCd = "" Then
                                 '品目未入力の場合
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
@@ -218,7 +218,7 @@ Partial Public Class FRM_D11_001
                         ' their tax fields are cleared.
                         Case "512", "522"
 
-                            If WK_JmeiCD = "" Then
+                            If WK_HinCd = "" Then
                                 '品目未入力の場合
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
@@ -281,7 +281,7 @@ Partial Public Class FRM_D11_001
                         ' code is also cleared when warehouses are in use.
                         Case "513", "523"
 
-                            If WK_JmeiCD = "" Then
+                            If WK_HinCd = "" Then
                                 '品目未入力の場合
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
                                 SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
