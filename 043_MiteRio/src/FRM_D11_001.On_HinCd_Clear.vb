@@ -328,8 +328,8 @@ Partial Public Class FRM_D11_001
         Dim hosyoTanka As Decimal
         Dim hosyoGenka As Decimal = 0
         Dim hosyoKin As Decimal = 0
-        Dim kikanFromOff As String
-        Dim kikanToOff As String
+        Dim hosyoKikanFrom As String
+        Dim hosyoKikanTo As String
         Dim kirikaeYmd As String
         Dim outouYmd As String
 
@@ -384,10 +384,10 @@ Partial Public Class FRM_D11_001
                     hosyoTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_KIKAN_FROM)
-                    kikanFromOff = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    hosyoKikanFrom = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.HOSYO_KIKAN_TO)
-                    kikanToOff = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
+                    hosyoKikanTo = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 With .Fld(fldId.KirikaeYmd_addOffYmd)
                     kirikaeYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
