@@ -528,8 +528,8 @@ Partial Public Class FRM_D11_001
         Dim WW_Su As Decimal
         Dim WW_KikanFrom As String
         Dim WW_KikanTo As String
-        Dim WW_KindoFrom As String
-        Dim WW_KindoTo As String
+        Dim WW_HosyoKikanFrom As String
+        Dim WW_HosyoKikanTo As String
         Dim WW_HosyoGenTanka As Decimal
         Dim WW_HosyoGenka As Decimal
         Dim WW_HosyoGenkaNo As Boolean = False
@@ -553,9 +553,9 @@ Partial Public Class FRM_D11_001
 
             ' The guarantee period comes from the fields at index 35 and 37, not from DATE_KIKAN_F
             ' and DATE_KIKAN_T.
-            WW_KindoFrom = SpdComm.GetCellValue_Date(spd1_Main,
+            WW_HosyoKikanFrom = SpdComm.GetCellValue_Date(spd1_Main,
                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_FROM).Retu)
-            WW_KindoTo = SpdComm.GetCellValue_Date(spd1_Main,
+            WW_HosyoKikanTo = SpdComm.GetCellValue_Date(spd1_Main,
                                                  PI_FirstRow + m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.HOSYO_KIKAN_TO).Retu)
             WW_HosyoGenka = 0
 
@@ -563,7 +563,7 @@ Partial Public Class FRM_D11_001
             Dim WW_Nissu As Decimal = 0
             ' WW_Nissu starts at 0, so if CalcNobeNissu leaves it unset, the guarantee cost below
             ' is calculated with zero days.
-            FK21.CalcNobeNissu(WW_KindoFrom, WW_KindoTo, WW_Nissu, 0, 0)
+            FK21.CalcNobeNissu(WW_HosyoKikanFrom, WW_HosyoKikanTo, WW_Nissu, 0, 0)
 
             '補正原価自動計算
             FK23Uri.AutoCalc_HosyoKin(WW_Hide.DENKU_CD, WW_Hide.HIN_SYU_BNR, WW_Su, WW_HosyoGenTanka, WW_Nissu, FKDef.genmKngHsuFl.UpDown, WW_HosyoGenka)
