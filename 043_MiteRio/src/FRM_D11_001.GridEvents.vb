@@ -333,14 +333,14 @@ Partial Public Class FRM_D11_001
             Dim shtRow As Integer = m_curRow - m_curRow Mod m_SpdInfo.DanSuu        'シートの行Index
             Dim spdHideIdx As Integer
 
-            Dim sysyukkasursum As Decimal
-            Dim jyutyusur As Decimal
+            Dim syukkaSur As Decimal
+            Dim syukkaSurOther As Decimal
             Dim jyusur As Decimal
 
             spdHideIdx = SpdComm.GetCellValue_Integer(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
-            sysyukkasursum = SpdComm.GetCellValue_Decimal(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
-            jyutyusur = m_SpdHideFldLst(spdHideIdx).SyukkaSur_Other
+            syukkaSur = SpdComm.GetCellValue_Decimal(spd1_Main, shtRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+            syukkaSurOther = m_SpdHideFldLst(spdHideIdx).SyukkaSur_Other
             jyusur = m_SpdHideFldLst(spdHideIdx).JyuSur
 
             ' The combo items are ordered so that SelectedIndex + 1 equals the genmShukkaFl value.
@@ -350,7 +350,7 @@ Partial Public Class FRM_D11_001
                     ' quantity. For example, with 10 ordered, 4 on this slip and 3 elsewhere, 7 <
                     ' 10, so the user is asked. Answering No switches the line back to partial
                     ' shipment.
-                    If sysyukkasursum + jyutyusur < jyusur AndAlso jyusur <> 0 AndAlso MessageBox.Show("この行は全数出荷していません。" & vbCrLf & "全数出荷扱いにしますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
+                    If syukkaSur + syukkaSurOther < jyusur AndAlso jyusur <> 0 AndAlso MessageBox.Show("この行は全数出荷していません。" & vbCrLf & "全数出荷扱いにしますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
                         ' Setting SelectedIndex here raises this handler again. The Part branch
                         ' then finds the quantity short, so no second prompt appears.
                         cboEditor_Syukka.SelectedIndex = CInt(FKDef.genmShukkaFl.Part) - 1
@@ -358,7 +358,7 @@ Partial Public Class FRM_D11_001
                 Case FKDef.genmShukkaFl.Part
                     ' A zero ordered quantity always counts as fully shipped, so choosing partial
                     ' shipment for it always asks for confirmation.
-                    If sysyukkasursum + jyutyusur >= jyusur OrElse jyusur = 0 Then
+                    If syukkaSur + syukkaSurOther >= jyusur OrElse jyusur = 0 Then
                         If MessageBox.Show("この行は全数出荷しています。" & vbCrLf & "一部出荷扱いにしますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
                             ' This re-raises the handler too. The All branch then finds the line
                             ' fully shipped, so it does not prompt again.
