@@ -635,7 +635,7 @@ Partial Public Class CLS_D06_Jyu
         Dim intRtn As Integer
         Dim blnDoTransaction As Boolean = False 'トランザクション処理フラグ
 
-        Dim wrkStbd As New CLS_D11_Uri.gtypUriHd
+        Dim wrkUriHd As New CLS_D11_Uri.gtypUriHd
 
         Try
             Dim intCnt As Integer
@@ -721,13 +721,13 @@ Partial Public Class CLS_D06_Jyu
 
             '売上削除
             For intCnt = 0 To PI_DeleteUriDenLst.Count - 1
-                wrkStbd = PI_DeleteUriDenLst(intCnt)
-                wrkStbd.CNTER = -1
-                wrkStbd.CNTER_Jyu = -1
-                wrkStbd.M32_CNTER = -1
-                wrkStbd.KousinSiji = CLS_D11_Uri.enmKouSiji.Del
+                wrkUriHd = PI_DeleteUriDenLst(intCnt)
+                wrkUriHd.CNTER = -1
+                wrkUriHd.CNTER_Jyu = -1
+                wrkUriHd.M32_CNTER = -1
+                wrkUriHd.KousinSiji = CLS_D11_Uri.enmKouSiji.Del
 
-                intRtn = PI_clsUri.DeleteOneDenpyo(wrkStbd,
+                intRtn = PI_clsUri.DeleteOneDenpyo(wrkUriHd,
                                                  PI_MntYmd,
                                                  False,
                                                  PO_ErrMsg,
