@@ -13,7 +13,7 @@ Partial Public Class FRM_D11_001
     ''' 一覧のキー操作処理
     ''' </summary>
     Private Function FncItiranKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
-        Dim ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim NowRow As Integer
         Dim NowCol As Integer
 
@@ -175,7 +175,7 @@ Partial Public Class FRM_D11_001
                         e.Handled = True
                         ' ChangeMenuEnabled runs before the Enabled check, so the check sees menu
                         ' states for the current row. A nonzero result ends the shortcut.
-                        If Me.ChangeMenuEnabled(m_curRow, ProcName) <> 0 Then
+                        If Me.ChangeMenuEnabled(m_curRow, strErrMsg) <> 0 Then
                             Exit Try
                         End If
                         If mnuRowIns.Enabled = True Then
@@ -185,7 +185,7 @@ Partial Public Class FRM_D11_001
                 Case Keys.U
                     If e.Control = True And e.Alt = False And e.Shift = False Then
                         e.Handled = True
-                        If Me.ChangeMenuEnabled(m_curRow, ProcName) <> 0 Then
+                        If Me.ChangeMenuEnabled(m_curRow, strErrMsg) <> 0 Then
                             Exit Try
                         End If
                         If mnuRowUp.Enabled = True Then
@@ -195,7 +195,7 @@ Partial Public Class FRM_D11_001
                 Case Keys.D
                     If e.Control = True And e.Alt = False And e.Shift = False Then
                         e.Handled = True
-                        If Me.ChangeMenuEnabled(m_curRow, ProcName) <> 0 Then
+                        If Me.ChangeMenuEnabled(m_curRow, strErrMsg) <> 0 Then
                             Exit Try
                         End If
                         If mnuRowDown.Enabled = True Then
@@ -209,12 +209,12 @@ Partial Public Class FRM_D11_001
             ' and method.
             Dim st As New System.Diagnostics.StackTrace
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
-            ProcName = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
-            ' ProcName is shown only if it holds text. Moves and shortcuts that finish normally
+            ' strErrMsg is shown only if it holds text. Moves and shortcuts that finish normally
             ' show nothing.
-            If ProcName <> "" Then
-                MessageBox.Show(ProcName, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return e.Handled
@@ -408,14 +408,14 @@ Partial Public Class FRM_D11_001
     ''' <remarks></remarks>
     Private Sub SubModeAdd_1()
 
-        Dim ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim DenNo As String = ""
         Dim objNextControl As Control = Nothing
 
         Try
             '採番取得データ削除
             If FK01_GetSaiban(False, "5", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU,
-                        m_Saiban.DATA_NO, m_Saiban.DEN_NO, ProcName, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
+                        m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
                 'error
                 Exit Try
             End If
@@ -482,9 +482,9 @@ Partial Public Class FRM_D11_001
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
-            ProcName = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
-            ' Focus errors are swallowed here, so they cannot stop the ProcName message below from
+            ' Focus errors are swallowed here, so they cannot stop the strErrMsg message below from
             ' being shown.
             Try
                 Me.Show()
@@ -500,8 +500,8 @@ Partial Public Class FRM_D11_001
             Catch ex As Exception
             End Try
 
-            If ProcName <> "" Then
-                MessageBox.Show(ProcName, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -513,7 +513,7 @@ Partial Public Class FRM_D11_001
     ''' <remarks></remarks>
     Private Sub SubModeEdit_1(ByVal PI_Mode As MyMode)
 
-        Dim ProcName As String = ""
+        Dim strErrMsg As String = ""
         Dim objNextControl As Control = Nothing
 
         Try
@@ -570,7 +570,7 @@ Partial Public Class FRM_D11_001
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
-            ProcName = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Try
                 Me.Show()
@@ -584,8 +584,8 @@ Partial Public Class FRM_D11_001
             Catch ex As Exception
             End Try
 
-            If ProcName <> "" Then
-                MessageBox.Show(ProcName, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
