@@ -17,7 +17,7 @@ Partial Public Class FRM_LZ12_001
         Const THIS_METHOD_NAME As String = "ShowData"
         Dim strErrMsg As String = ""
         Dim lngRtn As Integer
-        Dim packet() As DataRow = Nothing
+        Dim drHasseiArr() As DataRow = Nothing
         ShowData = -255
 
         Try
@@ -35,7 +35,7 @@ Partial Public Class FRM_LZ12_001
                 strHinCd = row("HIN_CD")
                 ' A result of 100 skips the row: no tab is created, but the progress bar still
                 ' counts it at Next_Row. A negative result leaves with -255.
-                lngRtn = HasseiSum(strSoukoCd, strHinCd, row("START_ZAN_SUR"), packet, strErrMsg)
+                lngRtn = HasseiSum(strSoukoCd, strHinCd, row("START_ZAN_SUR"), drHasseiArr, strErrMsg)
                 If lngRtn = 100 Then
                     GoTo Next_Row
                 ElseIf lngRtn < 0 Then
@@ -112,8 +112,8 @@ Partial Public Class FRM_LZ12_001
                         m_tanpinKei.CurrentZan = m_tanpinKei.StartZan
 
                         'データＳＥＬＥＣＴ＆在高計算
-                        Dim packetTanpin() As DataRow = Nothing
-                        lngRtn = HasseiSum_Tanpin(m_tanpinKei, m_tanpinKei.StartZan, packetTanpin, strErrMsg)
+                        Dim drHasseiArrTanpin() As DataRow = Nothing
+                        lngRtn = HasseiSum_Tanpin(m_tanpinKei, m_tanpinKei.StartZan, drHasseiArrTanpin, strErrMsg)
                         If lngRtn = 100 Then
                             ' A KANRI_NO with no movements gets neither a carry-over row nor a
                             ' subtotal row.
@@ -127,19 +127,19 @@ Partial Public Class FRM_LZ12_001
                         If lngRtn < 0 Then
                             GoTo Err_Exit
                         End If
-                        For ii3 = 0 To packetTanpin.Length - 1
-                            AddKei_HasseiSur(packetTanpin(ii3))
+                        For ii3 = 0 To drHasseiArrTanpin.Length - 1
+                            AddKei_HasseiSur(drHasseiArrTanpin(ii3))
 
-                            ' Each flag starts True. HyojiHantei receives the whole packet and the
+                            ' Each flag starts True. HyojiHantei receives the whole row array and the
                             ' current index, so it can clear a flag based on the neighbouring
                             ' entries.
                             Dim blnHyoji_LayawaySur As Boolean = True
                             Dim blnHyoji_CancelSur As Boolean = True
                             Dim blnHyoji_Hikiate As Boolean = True
-                            HyojiHantei(packetTanpin, ii3, blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate)
+                            HyojiHantei(drHasseiArrTanpin, ii3, blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate)
 
                             'データ出力
-                            lngRtn = AddRowMeisai(packetTanpin(ii3), blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate, strErrMsg)
+                            lngRtn = AddRowMeisai(drHasseiArrTanpin(ii3), blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate, strErrMsg)
                             If lngRtn < 0 Then
                                 GoTo Err_Exit
                             End If
@@ -151,16 +151,16 @@ Partial Public Class FRM_LZ12_001
                             GoTo Err_Exit
                         End If
                     Next
-                ElseIf packet.Length <> 0 Then
-                    For ii2 = 0 To packet.Length - 1
-                        AddKei_HasseiSur(packet(ii2))
+                ElseIf drHasseiArr.Length <> 0 Then
+                    For ii2 = 0 To drHasseiArr.Length - 1
+                        AddKei_HasseiSur(drHasseiArr(ii2))
                         Dim blnHyoji_LayawaySur As Boolean = True
                         Dim blnHyoji_CancelSur As Boolean = True
                         Dim blnHyoji_Hikiate As Boolean = True
-                        HyojiHantei(packet, ii2, blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate)
+                        HyojiHantei(drHasseiArr, ii2, blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate)
 
                         'データ出力
-                        lngRtn = AddRowMeisai(packet(ii2), blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate, strErrMsg)
+                        lngRtn = AddRowMeisai(drHasseiArr(ii2), blnHyoji_LayawaySur, blnHyoji_CancelSur, blnHyoji_Hikiate, strErrMsg)
                         If lngRtn < 0 Then
                             GoTo Err_Exit
                         End If
