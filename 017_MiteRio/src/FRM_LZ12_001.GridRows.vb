@@ -96,12 +96,12 @@ Partial Public Class FRM_LZ12_001
                     ' The report type picks which totals to use, not the row. Per-item reports
                     ' take the balance of the current managed item, and others take the product
                     ' balance.
-                    Dim hoke As KeiStruct = IIf(m_Joken.Tyohyo = TyohyoSyu.CdTanpin, m_tanpinKei, m_hinKei)
+                    Dim kei As KeiStruct = IIf(m_Joken.Tyohyo = TyohyoSyu.CdTanpin, m_tanpinKei, m_hinKei)
                     ' The running balance is read from the totals, so the current row must already
                     ' be added to them; PrintData calls AddKei_HasseiSur before printing each
                     ' detail row. For example, start 10 − lent 3 + returned 1 − sold 2 + purchased
                     ' 0 + received 5 − issued 1 = 10.
-                    .Cells(rno, 14).Value = hoke.StartZan - hoke.KasiSur + hoke.HenkSur - hoke.UriSur + hoke.SirSur + hoke.NyuSur - hoke.SyuSur
+                    .Cells(rno, 14).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
                 End If
 
                 .Cells(rno, 15).Text = CStr(PI_row!JYU_NO_LINE_NO)            '受注No
@@ -169,25 +169,25 @@ Partial Public Class FRM_LZ12_001
 
                 End If
 
-                Dim hoke As KeiStruct = IIf(PI_IsTanpin = True, m_tanpinKei, m_hinKei)
+                Dim kei As KeiStruct = IIf(PI_IsTanpin = True, m_tanpinKei, m_hinKei)
 
                 ''摘要フィールドに計を表示
                 If m_Joken.Tyohyo = TyohyoSyu.CdTanpin Then
                     ' The label follows the report type, not PI_IsTanpin. In per-item mode the
                     ' product total also shows the KanriNo held in its totals.
-                    .Cells(rno, 1).Value = "＊　" + hoke.KanriNo + "計　＊"
+                    .Cells(rno, 1).Value = "＊　" + kei.KanriNo + "計　＊"
                 Else
-                    .Cells(rno, 1).Value = "＊　" + hoke.HinRm + "計　＊"
+                    .Cells(rno, 1).Value = "＊　" + kei.HinRm + "計　＊"
                 End If
 
-                .Cells(rno, 8).Value = hoke.KasiSur
-                .Cells(rno, 9).Value = hoke.HenkSur
-                .Cells(rno, 11).Value = hoke.SirSur
-                .Cells(rno, 10).Value = hoke.UriSur
-                .Cells(rno, 12).Value = hoke.NyuSur
-                .Cells(rno, 13).Value = hoke.SyuSur
+                .Cells(rno, 8).Value = kei.KasiSur
+                .Cells(rno, 9).Value = kei.HenkSur
+                .Cells(rno, 11).Value = kei.SirSur
+                .Cells(rno, 10).Value = kei.UriSur
+                .Cells(rno, 12).Value = kei.NyuSur
+                .Cells(rno, 13).Value = kei.SyuSur
                 ' Same balance formula as the detail rows, taken from the final totals.
-                .Cells(rno, 14).Value = hoke.StartZan - hoke.KasiSur + hoke.HenkSur - hoke.UriSur + hoke.SirSur + hoke.NyuSur - hoke.SyuSur
+                .Cells(rno, 14).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
 
                 ''ダブルクリックを実行すると落ちるんで……
                 .Cells(rno, C_DSN_COLS_EIGYO).Value = ""
