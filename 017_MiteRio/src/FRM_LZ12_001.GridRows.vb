@@ -48,14 +48,14 @@ Partial Public Class FRM_LZ12_001
 
                 ''データセット
                 If PI_IsPrintYmd = True Then
-                    .Cells(rno, 0).Text = Com06_DayFmt(CStr(PI_row!YMD))           '年月日
+                    .Cells(rno, enmCol.Ymd).Text = Com06_DayFmt(CStr(PI_row!YMD))           '年月日
                 End If
 
                 ' The second name is added in parentheses only when it is not blank.
                 If CStr(PI_row!SAKI_NM2).Trim() = "" Then
-                    .Cells(rno, 1).Text = CStr(PI_row!SAKI_NM).Trim()         '取引先
+                    .Cells(rno, enmCol.SakiRm).Text = CStr(PI_row!SAKI_NM).Trim()         '取引先
                 Else
-                    .Cells(rno, 1).Text = CStr(PI_row!SAKI_NM).Trim() + "(" + CStr(PI_row!SAKI_NM2).Trim() + ")"         '取引先
+                    .Cells(rno, enmCol.SakiRm).Text = CStr(PI_row!SAKI_NM).Trim() + "(" + CStr(PI_row!SAKI_NM2).Trim() + ")"         '取引先
                 End If
 
                 If PI_IsPrintDenNo = True Then
@@ -64,31 +64,31 @@ Partial Public Class FRM_LZ12_001
                         ' other types show them.
                         Case MDL_LZ12_001.denTypeNo.KaisiZaiko, MDL_LZ12_001.denTypeNo.Henk, MDL_LZ12_001.denTypeNo.HenkChoboSyu, MDL_LZ12_001.denTypeNo.HenkChoboNyu, MDL_LZ12_001.denTypeNo.KokanNyuko, MDL_LZ12_001.denTypeNo.KokanChoboNyu, MDL_LZ12_001.denTypeNo.Kasi, MDL_LZ12_001.denTypeNo.KokanSyukko, MDL_LZ12_001.denTypeNo.Jokyaku
                         Case Else
-                            .Cells(rno, 2).Text = CStr(PI_row!DEN_NO)               '伝票No
-                            .Cells(rno, 3).Value = PI_row!LINE_NO                  '行No
+                            .Cells(rno, enmCol.DenNo).Text = CStr(PI_row!DEN_NO)               '伝票No
+                            .Cells(rno, enmCol.LineNo).Value = PI_row!LINE_NO                  '行No
                     End Select
                 End If
 
-                .Cells(rno, 4).Text = CStr(PI_row!DENKU_RM)                '摘要
-                .Cells(rno, 5).Text = CStr(PI_row!HIN_SYU_RM)               '品種
-                .Cells(rno, 6).Value = CStr(PI_row!KANRI_NO)                 ''管理№
-                .Cells(rno, 7).Value = PI_row!TANKA                     '単価
+                .Cells(rno, enmCol.DenkuRm).Text = CStr(PI_row!DENKU_RM)                '摘要
+                .Cells(rno, enmCol.Syubetu).Text = CStr(PI_row!HIN_SYU_RM)               '品種
+                .Cells(rno, enmCol.KanriNo).Value = CStr(PI_row!KANRI_NO)                 ''管理№
+                .Cells(rno, enmCol.Tanka).Value = PI_row!TANKA                     '単価
 
                 ' Only the quantity column matching the slip type is filled. Types not listed here
                 ' show no quantity.
                 Select Case CType(PI_row!DENPYO_TYPE, MDL_LZ12_001.denTypeNo)
                     Case MDL_LZ12_001.denTypeNo.Kasi, MDL_LZ12_001.denTypeNo.KokanSyukko         '貸出、貸出交換で数量表示
-                        .Cells(rno, 8).Value = PI_row!KASI_SUR                '貸出数
+                        .Cells(rno, enmCol.KasiSur).Value = PI_row!KASI_SUR                '貸出数
                     Case MDL_LZ12_001.denTypeNo.Henk, MDL_LZ12_001.denTypeNo.KokanNyuko          '返却、返却交換で数量表示
-                        .Cells(rno, 9).Value = PI_row!HENK_SUR               '返却数
+                        .Cells(rno, enmCol.HenkSur).Value = PI_row!HENK_SUR               '返却数
                     Case MDL_LZ12_001.denTypeNo.Uri                                              '売上のみで数量表示
-                        .Cells(rno, 10).Value = PI_row!URI_SUR                '売上数
+                        .Cells(rno, enmCol.UriSur).Value = PI_row!URI_SUR                '売上数
                     Case MDL_LZ12_001.denTypeNo.Sir                                              '仕入のみで数量表示
-                        .Cells(rno, 11).Value = PI_row!SIR_SUR                '仕入数
+                        .Cells(rno, enmCol.SirSur).Value = PI_row!SIR_SUR                '仕入数
                     Case MDL_LZ12_001.denTypeNo.KaisiZaiko, MDL_LZ12_001.denTypeNo.Nyuko, MDL_LZ12_001.denTypeNo.HenkChoboNyu, MDL_LZ12_001.denTypeNo.KokanChoboNyu, MDL_LZ12_001.denTypeNo.RepareIn  '入庫で数量表示
-                        .Cells(rno, 12).Value = PI_row!NYU_SUR                '入庫数
+                        .Cells(rno, enmCol.NyuSur).Value = PI_row!NYU_SUR                '入庫数
                     Case MDL_LZ12_001.denTypeNo.HenkChoboSyu, MDL_LZ12_001.denTypeNo.KokanChoboSyu, MDL_LZ12_001.denTypeNo.Syukko, MDL_LZ12_001.denTypeNo.RepareOut, MDL_LZ12_001.denTypeNo.Jokyaku '出庫、補修出庫で数量表示
-                        .Cells(rno, 13).Value = PI_row!SYU_SUR                '出庫数
+                        .Cells(rno, enmCol.SyuSur).Value = PI_row!SYU_SUR                '出庫数
                 End Select
 
                 '残数
@@ -101,17 +101,17 @@ Partial Public Class FRM_LZ12_001
                     ' be added to them; PrintData calls AddKei_HasseiSur before printing each
                     ' detail row. For example, start 10 − lent 3 + returned 1 − sold 2 + purchased
                     ' 0 + received 5 − issued 1 = 10.
-                    .Cells(rno, 14).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
+                    .Cells(rno, enmCol.ZanSur).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
                 End If
 
-                .Cells(rno, 15).Text = CStr(PI_row!JYU_NO_LINE_NO)            '受注No
+                .Cells(rno, enmCol.JyuNo).Text = CStr(PI_row!JYU_NO_LINE_NO)            '受注No
 
                 '開始日
                 If Trim(PI_row!START_YMD) <> "" Then
-                    .Cells(rno, 16).Text = Com06_DayFmt(CStr(PI_row!START_YMD))          '使用開始日
+                    .Cells(rno, enmCol.StartYmd).Text = Com06_DayFmt(CStr(PI_row!START_YMD))          '使用開始日
                 End If
 
-                .Cells(rno, 17).Text = CStr(PI_row!BIKOU)                ''備考
+                .Cells(rno, enmCol.Bikou).Text = CStr(PI_row!BIKOU)                ''備考
 
                 '営業／経理キーセット
                 Dim i As Integer
@@ -119,8 +119,8 @@ Partial Public Class FRM_LZ12_001
                 ' picked, the record's keys are still there.
                 For i = 0 To m_spdRows - 1
                     .Cells(rno + i, C_DSN_COLS_EIGYO).Value = PI_row!DATA_TYPE
-                    .Cells(rno + i, 19).Value = PI_row!DATA_NO                                       '連番
-                    .Cells(rno + i, 20).Value = PI_row!MEI_SEQ                                       '明細No
+                    .Cells(rno + i, enmCol.DataNo).Value = PI_row!DATA_NO                                       '連番
+                    .Cells(rno + i, enmCol.MeiSeq).Value = PI_row!MEI_SEQ                                       '明細No
                 Next
 
             End With
@@ -175,26 +175,26 @@ Partial Public Class FRM_LZ12_001
                 If m_Joken.Tyohyo = TyohyoSyu.CdTanpin Then
                     ' The label follows the report type, not PI_IsTanpin. In per-item mode the
                     ' product total also shows the KanriNo held in its totals.
-                    .Cells(rno, 1).Value = "＊　" + kei.KanriNo + "計　＊"
+                    .Cells(rno, enmCol.SakiRm).Value = "＊　" + kei.KanriNo + "計　＊"
                 Else
-                    .Cells(rno, 1).Value = "＊　" + kei.HinRm + "計　＊"
+                    .Cells(rno, enmCol.SakiRm).Value = "＊　" + kei.HinRm + "計　＊"
                 End If
 
-                .Cells(rno, 8).Value = kei.KasiSur
-                .Cells(rno, 9).Value = kei.HenkSur
-                .Cells(rno, 11).Value = kei.SirSur
-                .Cells(rno, 10).Value = kei.UriSur
-                .Cells(rno, 12).Value = kei.NyuSur
-                .Cells(rno, 13).Value = kei.SyuSur
+                .Cells(rno, enmCol.KasiSur).Value = kei.KasiSur
+                .Cells(rno, enmCol.HenkSur).Value = kei.HenkSur
+                .Cells(rno, enmCol.SirSur).Value = kei.SirSur
+                .Cells(rno, enmCol.UriSur).Value = kei.UriSur
+                .Cells(rno, enmCol.NyuSur).Value = kei.NyuSur
+                .Cells(rno, enmCol.SyuSur).Value = kei.SyuSur
                 ' Same balance formula as the detail rows, taken from the final totals.
-                .Cells(rno, 14).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
+                .Cells(rno, enmCol.ZanSur).Value = kei.StartZan - kei.KasiSur + kei.HenkSur - kei.UriSur + kei.SirSur + kei.NyuSur - kei.SyuSur
 
                 ''ダブルクリックを実行すると落ちるんで……
                 .Cells(rno, C_DSN_COLS_EIGYO).Value = ""
                 ' Total rows get an empty key and zero numbers rather than leaving these columns
                 ' unset.
-                .Cells(rno, 19).Value = 0
-                .Cells(rno, 20).Value = 0
+                .Cells(rno, enmCol.DataNo).Value = 0
+                .Cells(rno, enmCol.MeiSeq).Value = 0
 
             End With
 
@@ -246,17 +246,17 @@ Partial Public Class FRM_LZ12_001
 
                 ''摘要フィールドに繰越を表示
                 If PI_IsTanpin Then
-                    .Cells(rno, 1).Value = "【繰越 " + m_tanpinKei.KanriNo + "】"
-                    .Cells(rno, 14).Value = m_tanpinKei.StartZan
+                    .Cells(rno, enmCol.SakiRm).Value = "【繰越 " + m_tanpinKei.KanriNo + "】"
+                    .Cells(rno, enmCol.ZanSur).Value = m_tanpinKei.StartZan
                 Else
-                    .Cells(rno, 1).Value = "【繰越】"
-                    .Cells(rno, 14).Value = m_hinKei.StartZan
+                    .Cells(rno, enmCol.SakiRm).Value = "【繰越】"
+                    .Cells(rno, enmCol.ZanSur).Value = m_hinKei.StartZan
                 End If
 
                 ''ダブルクリックを実行すると落ちるんで……
                 .Cells(rno, C_DSN_COLS_EIGYO).Value = ""
-                .Cells(rno, 19).Value = 0
-                .Cells(rno, 20).Value = 0
+                .Cells(rno, enmCol.DataNo).Value = 0
+                .Cells(rno, enmCol.MeiSeq).Value = 0
 
             End With
 
