@@ -78,7 +78,7 @@ Partial Public Class FRM_LZ12_001
                 spdMain.ActiveSheet = spdMain.Sheets(spdMain.Sheets.Count - 1)
 
                 '品名・規格市名が変わるときの見出しを設定
-                spdMain.ActiveSheet.Columns(6).Label = gstrKIKAKU_TITLE
+                spdMain.ActiveSheet.Columns(enmCol.KanriNo).Label = gstrKIKAKU_TITLE
                 ' Clears any rows carried over from the template before the carry-over row is
                 ' written.
                 spdMain.ActiveSheet.RowCount = 0
@@ -86,12 +86,12 @@ Partial Public Class FRM_LZ12_001
                 '在庫数表示を付ける
                 If m_Joken.ZaikoHyoji = 0 Then
                     ''表示
-                    spdMain.ActiveSheet.Columns(7).Visible = False
+                    spdMain.ActiveSheet.Columns(enmCol.Tanka).Visible = False
                 Else
                     ''非表示
-                    spdMain.ActiveSheet.Columns(8).Visible = False
-                    spdMain.ActiveSheet.Columns(9).Visible = False
-                    spdMain.ActiveSheet.Columns(16).Visible = False
+                    spdMain.ActiveSheet.Columns(enmCol.KasiSur).Visible = False
+                    spdMain.ActiveSheet.Columns(enmCol.HenkSur).Visible = False
+                    spdMain.ActiveSheet.Columns(enmCol.StartYmd).Visible = False
                 End If
 
                 lngRtn = AddRowKurikosi(False, strErrMsg)
@@ -349,7 +349,7 @@ Err_Exit:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Dim strDsn As String = spdMain.ActiveSheet.Cells(e.Row, 19).Text
+            Dim strDsn As String = spdMain.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text
             If strDsn = "" Or strDsn = "0" Then Exit Sub
 
             ' Arguments are space-separated in this order: company, user, terminal, terminal name,
@@ -358,7 +358,7 @@ Err_Exit:
             '拡張低追加：'処理区分     20070312
             If strPgId = C_HENINP_PGID Or strPgId = C_SHEINP_PGID Then
                 ' The purchase-return program also gets hidden column 20 as an extra argument.
-                cmdLine = cmdLine & " " & spdMain.ActiveSheet.Cells(e.Row, 20).Text
+                cmdLine = cmdLine & " " & spdMain.ActiveSheet.Cells(e.Row, enmCol.MeiSeq).Text
             End If
 
             '--- 多重起動チェック  ---
@@ -496,18 +496,18 @@ Err_Exit:
                 ' iRow equals the first added row. With m_spdRows = 1 that is the only new row, so
                 ' every listed column gets its specific style.
                 Dim iRow As Integer = .RowCount - Me.m_spdRows
-                .Cells(iRow, 3).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(iRow, 2).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(iRow, 15).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(iRow, enmCol.LineNo).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(iRow, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(iRow, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
                 ' Column 7 is unit price, and columns 8 to 14 are quantities.
-                .Cells(iRow, 7).StyleName = C_STYLENAME_TANKA
-                .Cells(iRow, 8).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 9).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 10).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 11).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 12).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 13).StyleName = C_STYLENAME_SUR
-                .Cells(iRow, 14).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.Tanka).StyleName = C_STYLENAME_TANKA
+                .Cells(iRow, enmCol.KasiSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.HenkSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.UriSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.SirSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.NyuSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.SyuSur).StyleName = C_STYLENAME_SUR
+                .Cells(iRow, enmCol.ZanSur).StyleName = C_STYLENAME_SUR
 
                 '新規行に罫線を引く。
                 If SpdWriteKeisen _
