@@ -56,20 +56,20 @@ Partial Public Class FRM_F32_001
                 If GetCellState_Editable(spd1_Main, i, colChk.ColIndex) AndAlso CBool(spd1_Main.Cells(i, colChk.ColIndex).Value) = True Then
                     '出荷にチェックがある場合は対象のデータをDataTableにコピー(同一伝票データ)→(明細データ)
                     Dim intJdataNo As Integer
-                    Dim sEraDays() As DataRow
+                    Dim drJyuMeisai() As DataRow
 
                     intJdataNo = CInt(spd1_Main.Cells(i, colJdataNo.ColIndex).Value)
                     ' Only detail rows (GYO_SYU_FL = 0) are copied. The tax-rate price rows (1 and
                     ' 2) are left out of the shipment table.
-                    sEraDays = m_ds.Tables(0).Select("JDATA_NO = " & CStr(CInt(intJdataNo)) & " AND GYO_SYU_FL = " & CStr(0))
+                    drJyuMeisai = m_ds.Tables(0).Select("JDATA_NO = " & CStr(CInt(intJdataNo)) & " AND GYO_SYU_FL = " & CStr(0))
                     ' A checked slip with no detail rows stops the whole run, and nothing is
                     ' shipped.
-                    If sEraDays.Length = 0 Then
+                    If drJyuMeisai.Length = 0 Then
                         m_JikkouResult.ErrMsg = "システムエラーです。出荷対象のデータが見つかりません"
                         Exit Sub
                     Else
-                        For IntRcount = 0 To sEraDays.Length - 1
-                            tblSyukkaData.ImportRow(sEraDays(IntRcount))
+                        For IntRcount = 0 To drJyuMeisai.Length - 1
+                            tblSyukkaData.ImportRow(drJyuMeisai(IntRcount))
                         Next
 
                     End If
