@@ -61,7 +61,7 @@ Partial Public Class FRM_F32_001
                     intJdataNo = CInt(spd1_Main.Cells(i, colJdataNo.ColIndex).Value)
                     ' Only detail rows (GYO_SYU_FL = 0) are copied. The tax-rate price rows (1 and
                     ' 2) are left out of the shipment table.
-                    drJyuMeisai = m_ds.Tables(0).Select("JDATA_NO = " & CStr(CInt(intJdataNo)) & " AND GYO_SYU_FL = " & CStr(0))
+                    drJyuMeisai = m_ds.Tables(0).Select("JDATA_NO = " & CStr(intJdataNo) & " AND GYO_SYU_FL = " & CStr(0))
                     ' A checked slip with no detail rows stops the whole run, and nothing is
                     ' shipped.
                     If drJyuMeisai.Length = 0 Then
@@ -451,7 +451,7 @@ Partial Public Class FRM_F32_001
 
                         ' Only rental rows reach the stock check. Sales rows fall through to the
                         ' next row.
-                        intRtn = ZaikoCheck(CStr(CType(dataRow.Item("SOUKO_CD"), String)).Trim, CStr(CType(dataRow.Item("HIN_CD"), String)).Trim, CStr(CType(dataRow.Item("KIKAKU"), String)).Trim, CDec(dataRow.Item("SUR")), CStr(CType(dataRow.Item("HAIT_YMD"), String)).Trim, PO_ErrMsg)
+                        intRtn = ZaikoCheck(CType(dataRow.Item("SOUKO_CD"), String).Trim, CType(dataRow.Item("HIN_CD"), String).Trim, CType(dataRow.Item("KIKAKU"), String).Trim, CDec(dataRow.Item("SUR")), CType(dataRow.Item("HAIT_YMD"), String).Trim, PO_ErrMsg)
                         ' 0 passes. 100, 200 and 300 mean stock is missing or short; in Warning
                         ' mode the user may go on. Any other code, Error mode, or a No answer ends
                         ' the check with RTN_NG.
