@@ -563,8 +563,8 @@ Partial Public Class FRM_F32_001
         For intCnt As Integer = 0 To spd1_Main.Rows.Count - 1
             ' Only editable check cells are changed, so locked rows keep their current state. An
             ' empty grid does nothing.
-            If SpdComm.GetCellState_Editable(spd1_Main, intCnt, 3) Then
-                spd1_Main.Cells(intCnt, 3).Value = True
+            If SpdComm.GetCellState_Editable(spd1_Main, intCnt, fldIdJyu.SyuukaSiji) Then
+                spd1_Main.Cells(intCnt, fldIdJyu.SyuukaSiji).Value = True
             End If
         Next
 
@@ -575,8 +575,8 @@ Partial Public Class FRM_F32_001
     Private Sub btnAllClear_Click(sender As Object, e As EventArgs) Handles btnAllClear.Click
         For intCnt As Integer = 0 To spd1_Main.Rows.Count - 1
             ' As with select-all, rows whose check cell is not editable are left as they are.
-            If SpdComm.GetCellState_Editable(spd1_Main, intCnt, 3) Then
-                spd1_Main.Cells(intCnt, 3).Value = False
+            If SpdComm.GetCellState_Editable(spd1_Main, intCnt, fldIdJyu.SyuukaSiji) Then
+                spd1_Main.Cells(intCnt, fldIdJyu.SyuukaSiji).Value = False
             End If
         Next
 
@@ -931,10 +931,10 @@ Partial Public Class FRM_F32_001
             '列数、行数はリサイズ時に再設定を行いますので、ここで設定してもかまいません
             '見出し行に固定行数を含めた場合リサイズ時に変更を行いません
             '表示列数のセット
-            spd1_Main.Columns.Count = 16
+            spd1_Main.Columns.Count = fldIdJyu.ColEnd
 
-            spd1_Main.Columns(1).Visible = False
-            spd1_Main.Columns(2).Visible = False
+            spd1_Main.Columns(fldIdJyu.JDataNo).Visible = False
+            spd1_Main.Columns(fldIdJyu.JMeiSeq).Visible = False
 
 
             ret = 0
