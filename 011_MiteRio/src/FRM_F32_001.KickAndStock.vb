@@ -196,7 +196,7 @@ Partial Public Class FRM_F32_001
             e.Result = enmKickResult.Err_Unknown
             m_BgKick_NoWait.ErrMsg = ""
 
-            Dim records As Integer = 0
+            Dim iTimeOutCount As Integer = 0
 
             While True
                 Sleep(100)
@@ -204,10 +204,10 @@ Partial Public Class FRM_F32_001
                 ' after this handler ends.
                 Select Case ReadPgHandle(m_BgKick_NoWait.TargetPgId, m_BgKick_NoWait.ErrMsg)
                     Case enmKickResult.Err_NotExist
-                        records = records + 1
+                        iTimeOutCount = iTimeOutCount + 1
                         ' Gives up after 501 misses, that is 501 calls of Sleep(100) plus the
                         ' queries. A timeout is reported as Complete, not as an error.
-                        If records > 500 Then
+                        If iTimeOutCount > 500 Then
                             Exit While
                         End If
                     Case enmKickResult.Complete
@@ -350,15 +350,15 @@ Partial Public Class FRM_F32_001
             e.Result = enmKickResult.Err_Unknown
             m_BgKick_NoWait2.ErrMsg = ""
 
-            Dim records As Integer = 0
+            Dim iTimeOutCount As Integer = 0
 
             While True
                 Sleep(100)
                 Select Case ReadPgHandle(m_BgKick_NoWait2.TargetPgId, m_BgKick_NoWait2.ErrMsg)
                     Case enmKickResult.Err_NotExist
-                        records = records + 1
+                        iTimeOutCount = iTimeOutCount + 1
                         ' Same limit as the lending-slip watch: 501 misses, then Complete.
-                        If records > 500 Then
+                        If iTimeOutCount > 500 Then
                             Exit While
                         End If
                     Case enmKickResult.Complete
