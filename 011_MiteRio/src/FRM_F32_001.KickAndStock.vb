@@ -689,7 +689,7 @@ Exit_Sub:
         Dim intRtn As Integer = enmKickResult.Err_Unknown
         Dim intRead As Integer
         Dim objZaikoM As New FK11.gtypFK11ZaikoM
-        Dim objMstGenTanka As FKDef.genmZaikoYouhi
+        Dim objZaikoYouhi As FKDef.genmZaikoYouhi
         Dim objRuikeiSur As New FK11.gtypFK11RuikeiSum
 
         Try
@@ -718,7 +718,7 @@ Exit_Sub:
 
             If PI_Kikaku.Trim = "" Then
                 '// M53読込***
-                intRead = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, objZaikoM, objMstGenTanka, PO_ErrMsg)
+                intRead = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, objZaikoM, objZaikoYouhi, PO_ErrMsg)
                 Select Case intRead
                     ' Inv (no M53 row) is accepted, and the levels come from the freshly
                     ' created objZaikoM.
