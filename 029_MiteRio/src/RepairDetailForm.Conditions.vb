@@ -163,7 +163,7 @@ Partial Public Class RepairDetailForm
 
             '並べ替え条件１，２，３の重複チェック
             If cboKey1.SelectedIndex = cboKey2.SelectedIndex - 1 Then
-                tab1.SelectTab(0)
+                tab1.SelectTab(enmTab.General)
                 Me.ActiveControl = cboKey2
                 MessageBox.Show("並べ替えの選択が重複しています。", "修理明細表", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -174,7 +174,7 @@ Partial Public Class RepairDetailForm
             If cboKey1.SelectedIndex = cboKey3.SelectedIndex - 1 Or _
                 cboKey2.SelectedIndex <> 0 And _
                 cboKey2.SelectedIndex = cboKey3.SelectedIndex Then
-                tab1.SelectTab(0)
+                tab1.SelectTab(enmTab.General)
                 Me.ActiveControl = cboKey3
                 MessageBox.Show("並べ替えの選択が重複しています。", "修理明細表", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -183,7 +183,7 @@ Partial Public Class RepairDetailForm
 
             ' Key 3 requires key 2. Key 2 without key 3 is allowed.
             If cboKey2.SelectedIndex = 0 And cboKey3.SelectedIndex <> 0 Then
-                tab1.SelectTab(0)
+                tab1.SelectTab(enmTab.General)
                 Me.ActiveControl = cboKey2
                 MessageBox.Show("並べ替え３を指定する場合は並べ替え２を指定してください", "修理明細表", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -196,7 +196,7 @@ Partial Public Class RepairDetailForm
                 ' Compared as text, not as numbers, so the order holds only when both values have
                 ' the same length, e.g. "00123" < "00200".
                 If txtDataNoFr.Text > txtDataNoTo.Text Then
-                    tab1.SelectTab(2)
+                    tab1.SelectTab(enmTab.Kihon)
                     Me.ActiveControl = txtDataNoTo
                     MessageBox.Show("伝票Noの範囲指定が不正です", "修理明細表", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -208,7 +208,7 @@ Partial Public Class RepairDetailForm
             If Trim(txtUriDenNoFr.Text) <> "" And _
                 Trim(txtUriDenNoTo.Text) <> "" Then
                 If txtUriDenNoFr.Text > txtUriDenNoTo.Text Then
-                    tab1.SelectTab(2)
+                    tab1.SelectTab(enmTab.Kihon)
                     Me.ActiveControl = txtUriDenNoTo
                     MessageBox.Show("売上伝票Noの範囲指定が不正です", "修理明細表", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -220,7 +220,7 @@ Partial Public Class RepairDetailForm
             If Trim(txtDenYmdFr.Text) <> "" And _
                 Trim(txtDenYmdTo.Text) <> "" Then
                 If txtDenYmdFr.Text > txtDenYmdTo.Text Then
-                    tab1.SelectTab(2)
+                    tab1.SelectTab(enmTab.Kihon)
                     Me.ActiveControl = txtDenYmdTo
                     MessageBox.Show("伝票日付の範囲指定が不正です", "修理明細表", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -230,7 +230,7 @@ Partial Public Class RepairDetailForm
 
             '状況のチェック
             If chkSyuriState_Yoyaku.Checked = False And chkSyuriState_Syuri.Checked = False And chkSyuriState_Maintenance.Checked = False And chkSyuriState_Sumi.Checked = False Then
-                tab1.SelectTab(2)
+                tab1.SelectTab(enmTab.Kihon)
                 Me.ActiveControl = chkSyuriState_Yoyaku
                 MessageBox.Show("状況はどれか１つ以上チェックを付けてください", "修理明細表", _
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -242,7 +242,7 @@ Partial Public Class RepairDetailForm
                 ' Checked only when both boxes have text, so Value is not read while empty. This
                 ' is a numeric comparison, unlike the text comparisons around it.
                 If txtKinFr.Value.Value > txtKinTo.Value.Value Then
-                    tab1.SelectTab(2)
+                    tab1.SelectTab(enmTab.Kihon)
                     Me.ActiveControl = txtKinTo
                     MessageBox.Show("修理費用の範囲指定が不正です", "修理明細表", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -254,7 +254,7 @@ Partial Public Class RepairDetailForm
             If Trim(txtChgYmdFr.Text) <> "" And _
                 Trim(txtChgYmdTo.Text) <> "" Then
                 If txtChgYmdFr.Text > txtChgYmdTo.Text Then
-                    tab1.SelectTab(2)
+                    tab1.SelectTab(enmTab.Kihon)
                     Me.ActiveControl = txtChgYmdTo
                     MessageBox.Show("更新日の範囲指定が不正です", "修理明細表", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
