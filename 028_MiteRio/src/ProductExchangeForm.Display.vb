@@ -114,13 +114,13 @@ Partial Public Class ProductExchangeForm
             End If
 
             '非表示項目
-            Me.spd1_Sheet1.Columns(0).Visible = False
-            Me.spd1_Sheet1.Columns(1).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.HenkoFlg).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.SoukoCd_MaeSyukko).Visible = False
             ' CrLf splits the header into two lines, with before or after on the first. The
             ' spec title is taken from the global.
-            Me.spd1_Sheet1.Columns(5).Label = "交換前" + ControlChars.CrLf + MainGlobals.gstrKIKAKU_TITLE
-            Me.spd1_Sheet1.Columns(6).Label = "交換前" + ControlChars.CrLf + "出庫倉庫"
-            Me.spd1_Sheet1.Columns(11).Label = "交換後" + ControlChars.CrLf + MainGlobals.gstrKIKAKU_TITLE
+            Me.spd1_Sheet1.Columns(enmCol.KanriNo_Mae).Label = "交換前" + ControlChars.CrLf + MainGlobals.gstrKIKAKU_TITLE
+            Me.spd1_Sheet1.Columns(enmCol.SoukoRm_MaeSyukko).Label = "交換前" + ControlChars.CrLf + "出庫倉庫"
+            Me.spd1_Sheet1.Columns(enmCol.KanriNo_Ato).Label = "交換後" + ControlChars.CrLf + MainGlobals.gstrKIKAKU_TITLE
 
 
             intNowColumn = 0
@@ -322,27 +322,27 @@ ExitRtn:
                 For ii As Integer = 0 To ProductExchangeModule.KokanDataSet.Tables("kokan").Rows.Count - 1
                     dr = ProductExchangeModule.KokanDataSet.Tables("kokan").Rows(ii)
 
-                    .Cells(ii, 0).Value = 0
+                    .Cells(ii, enmCol.HenkoFlg).Value = 0
 
                     ' A DBNull in any of these columns makes CStr throw, and loading ends in
                     ' the Catch message.
-                    .Cells(ii, 1).Text = CStr(dr.Item("SOUKO_CD_MAE_SYUKKO"))
-                    .Cells(ii, 3).Text = Com06_DayFmt(CStr(dr.Item("KOKAN_YMD_MAE")))
-                    .Cells(ii, 7).Text = Com06_DayFmt(CStr(dr.Item("KOKAN_YMD_ATO")))
+                    .Cells(ii, enmCol.SoukoCd_MaeSyukko).Text = CStr(dr.Item("SOUKO_CD_MAE_SYUKKO"))
+                    .Cells(ii, enmCol.KokanYmd_Mae).Text = Com06_DayFmt(CStr(dr.Item("KOKAN_YMD_MAE")))
+                    .Cells(ii, enmCol.KokanYmd).Text = Com06_DayFmt(CStr(dr.Item("KOKAN_YMD_ATO")))
 
-                    .Cells(ii, 4).Text = CStr(dr.Item("HIN_CD_MAE"))
+                    .Cells(ii, enmCol.HinCd_Mae).Text = CStr(dr.Item("HIN_CD_MAE"))
 
-                    .Cells(ii, 5).Text = CStr(dr.Item("KIKAKU_MAE"))
-                    .Cells(ii, 6).Text = CStr(dr.Item("SOUKO_RM_MAE_SYUKKO"))
-                    .Cells(ii, 8).Text = CStr(dr.Item("SOUKO_CD_MAE_NYUKO"))
-                    .Cells(ii, 9).Text = CStr(dr.Item("SOUKO_RM_MAE_NYUKO"))
+                    .Cells(ii, enmCol.KanriNo_Mae).Text = CStr(dr.Item("KIKAKU_MAE"))
+                    .Cells(ii, enmCol.SoukoRm_MaeSyukko).Text = CStr(dr.Item("SOUKO_RM_MAE_SYUKKO"))
+                    .Cells(ii, enmCol.SoukoCd_MaeNyuko).Text = CStr(dr.Item("SOUKO_CD_MAE_NYUKO"))
+                    .Cells(ii, enmCol.SoukoRm_MaeNyuko).Text = CStr(dr.Item("SOUKO_RM_MAE_NYUKO"))
 
-                    .Cells(ii, 10).Text = CStr(dr.Item("HIN_CD_ATO"))
-                    .Cells(ii, 11).Text = CStr(dr.Item("KIKAKU_ATO"))
-                    .Cells(ii, 12).Text = CStr(dr.Item("SOUKO_CD_ATO_SYUKKO"))
-                    .Cells(ii, 13).Text = CStr(dr.Item("SOUKO_RM_ATO_SYUKKO"))
+                    .Cells(ii, enmCol.HinCd_Ato).Text = CStr(dr.Item("HIN_CD_ATO"))
+                    .Cells(ii, enmCol.KanriNo_Ato).Text = CStr(dr.Item("KIKAKU_ATO"))
+                    .Cells(ii, enmCol.SoukoCd_AtoSyukko).Text = CStr(dr.Item("SOUKO_CD_ATO_SYUKKO"))
+                    .Cells(ii, enmCol.SoukoRm_AtoSyukko).Text = CStr(dr.Item("SOUKO_RM_ATO_SYUKKO"))
 
-                    .Cells(ii, 14).Text = CStr(dr.Item("MEMO"))
+                    .Cells(ii, enmCol.Memo).Text = CStr(dr.Item("MEMO"))
 
 
                     ' This is the inverse of the office check above. Only the most recent
@@ -355,7 +355,7 @@ ExitRtn:
 
                         If ii = ProductExchangeModule.KokanDataSet.Tables("kokan").Rows.Count - 1 Then
                             SpdComm.SetCellState(Me.spd1_Sheet1, ii, 2, SpdComm.genmCellState.Editable_NoSkip)
-                            .Cells(ii, 2).StyleName = C_STYLENAME_DELCHK
+                            .Cells(ii, enmCol.DelChk).StyleName = C_STYLENAME_DELCHK
                         End If
 
                     End If
@@ -384,33 +384,33 @@ ExitRtn:
                 usrWHin = FK02.gusrFK02_Hin
 
 
-                .Cells(.RowCount - 1, 0).Value = 0
-                .Cells(.RowCount - 1, 1).Text = _orderDetail.SOUKO_CD
+                .Cells(.RowCount - 1, enmCol.HenkoFlg).Value = 0
+                .Cells(.RowCount - 1, enmCol.SoukoCd_MaeSyukko).Text = _orderDetail.SOUKO_CD
                 ' The new swap starts where the last one ended. The first swap takes the
                 ' order's delivery date, and later ones copy the after-swap date in column 7
                 ' of the previous row.
                 If .RowCount - 1 = 0 Then
-                    .Cells(.RowCount - 1, 3).Text = Com06_DayFmt(_orderHeader.HAIT_YMD)
+                    .Cells(.RowCount - 1, enmCol.KokanYmd_Mae).Text = Com06_DayFmt(_orderHeader.HAIT_YMD)
                 Else
-                    .Cells(.RowCount - 1, 3).Text = .Cells(.RowCount - 2, 7).Text
+                    .Cells(.RowCount - 1, enmCol.KokanYmd_Mae).Text = .Cells(.RowCount - 2, enmCol.KokanYmd).Text
                 End If
                 ' The invariant culture keeps the slash separators no matter what the regional
                 ' settings are.
-                .Cells(.RowCount - 1, 7).Text = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                .Cells(.RowCount - 1, enmCol.KokanYmd).Text = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
-                .Cells(.RowCount - 1, 4).Text = strDummy2
-                .Cells(.RowCount - 1, 5).Text = strDummy1
+                .Cells(.RowCount - 1, enmCol.HinCd_Mae).Text = strDummy2
+                .Cells(.RowCount - 1, enmCol.KanriNo_Mae).Text = strDummy1
                 ' The return warehouse defaults to the detail's own warehouse, with both its
                 ' code and name taken from this lookup.
-                FK02.FK02_Search_Souko(.Cells(.RowCount - 1, 1).Text, False, FK02.FK02Siyokbn.SiyoAll)
-                .Cells(.RowCount - 1, 6).Text = FK02.gusrFK02_Souko.SOUKO_RM
-                .Cells(.RowCount - 1, 8).Text = FK02.gusrFK02_Souko.SOUKO_CD
-                .Cells(.RowCount - 1, 9).Text = FK02.gusrFK02_Souko.SOUKO_RM
+                FK02.FK02_Search_Souko(.Cells(.RowCount - 1, enmCol.SoukoCd_MaeSyukko).Text, False, FK02.FK02Siyokbn.SiyoAll)
+                .Cells(.RowCount - 1, enmCol.SoukoRm_MaeSyukko).Text = FK02.gusrFK02_Souko.SOUKO_RM
+                .Cells(.RowCount - 1, enmCol.SoukoCd_MaeNyuko).Text = FK02.gusrFK02_Souko.SOUKO_CD
+                .Cells(.RowCount - 1, enmCol.SoukoRm_MaeNyuko).Text = FK02.gusrFK02_Souko.SOUKO_RM
                 ' The after-swap stock-out warehouse defaults to the warehouse of the
                 ' logged-in person.
                 FK02.FK02_Search_Tanto(MainGlobals.gstrInpMan, False, FK02.FK02Siyokbn.SiyoAll, "", "")
-                .Cells(.RowCount - 1, 12).Text = FK02.gusrFK02_Tanto.SOUKO_CD
-                .Cells(.RowCount - 1, 13).Text = FK02.gusrFK02_Tanto.SOUKO_RM
+                .Cells(.RowCount - 1, enmCol.SoukoCd_AtoSyukko).Text = FK02.gusrFK02_Tanto.SOUKO_CD
+                .Cells(.RowCount - 1, enmCol.SoukoRm_AtoSyukko).Text = FK02.gusrFK02_Tanto.SOUKO_RM
 
 
                 SpdComm.SetCellState(Me.spd1_Sheet1, .RowCount - 1, 7, SpdComm.genmCellState.Editable_NoSkip)
