@@ -203,8 +203,8 @@ ExitRtn:
         Dim strMsg As String = ""
         Dim intNowColumn As Integer = -255
 
-        Dim strDummy1 As String = ""
-        Dim strDummy2 As String = ""
+        Dim strKikaku As String = ""
+        Dim strHinCd As String = ""
 
         Try
 
@@ -295,8 +295,8 @@ ExitRtn:
             '前に出庫書処理で書かれている、出庫データを探す（複数存在するはず）
             '***************************************************************************
             If Read_D08_JYU_SYUKKA(_orderHeader.JDATA_NO, _orderDetail.JMEI_SEQ, m_SyukkaDataNo _
-                                    , strDummy2 _
-                                    , strDummy1 _
+                                    , strHinCd _
+                                    , strKikaku _
                                     , m_SyukkaDataCnter, strMsg) < 0 Then
                 GoTo ExitRtn
             End If
@@ -380,7 +380,7 @@ ExitRtn:
                 ' read straight after the call. Its ZAIKO_YOUHI decides whether column 8 may
                 ' be edited.
                 Dim usrWHin As FK02.gtypHin_Rec
-                FK02.FK02_Search_Hin(strDummy2, False, Nothing, FK02.FK02Siyokbn.SiyoAll)
+                FK02.FK02_Search_Hin(strHinCd, False, Nothing, FK02.FK02Siyokbn.SiyoAll)
                 usrWHin = FK02.gusrFK02_Hin
 
 
@@ -398,8 +398,8 @@ ExitRtn:
                 ' settings are.
                 .Cells(.RowCount - 1, enmCol.KokanYmd).Text = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
-                .Cells(.RowCount - 1, enmCol.HinCd_Mae).Text = strDummy2
-                .Cells(.RowCount - 1, enmCol.KanriNo_Mae).Text = strDummy1
+                .Cells(.RowCount - 1, enmCol.HinCd_Mae).Text = strHinCd
+                .Cells(.RowCount - 1, enmCol.KanriNo_Mae).Text = strKikaku
                 ' The return warehouse defaults to the detail's own warehouse, with both its
                 ' code and name taken from this lookup.
                 FK02.FK02_Search_Souko(.Cells(.RowCount - 1, enmCol.SoukoCd_MaeSyukko).Text, False, FK02.FK02Siyokbn.SiyoAll)
