@@ -61,7 +61,7 @@ Partial Public Class ProductExchangeForm
             For R As Integer = 0 To spd1_Sheet1.RowCount - 1
                 ' When column 2 is checked, only that row is collected and the loop stops, so rows
                 ' after it are neither checked nor sent.
-                If CBool(spd1_Sheet1.Cells(R, 2).Value) Then
+                If CBool(spd1_Sheet1.Cells(R, enmCol.DelChk).Value) Then
                     usrTanpinKokan.Initialize()
                     Call SetToStruct(R, usrTanpinKokan)
                     ListTanpinKokan.Add(usrTanpinKokan)
@@ -70,18 +70,18 @@ Partial Public Class ProductExchangeForm
                     ' Only the last row is validated; earlier rows go into the list unchecked
                     ' through the Else branch below.
                     If R = spd1_Sheet1.RowCount - 1 Then
-                        If spd1_Sheet1.Cells(R, 7).Text.Trim = "" Then
+                        If spd1_Sheet1.Cells(R, enmCol.KokanYmd).Text.Trim = "" Then
                             '交換日未入力
                             strErrMsg = "交換日を入力してください"
                             intErrRow = R
-                            intErrClm = 7
+                            intErrClm = enmCol.KokanYmd
                             ' Exit Sub inside Try still runs Finally, which reopens the editor on
                             ' intErrRow and intErrClm and shows strErrMsg.
                             Exit Sub
                         End If
 
                         '返却倉庫の必須チェック
-                        Dim strSearchHinCdBefore As String = spd1_Sheet1.Cells(R, 4).Text.Trim
+                        Dim strSearchHinCdBefore As String = spd1_Sheet1.Cells(R, enmCol.HinCd_Mae).Text.Trim
                         Dim strTanpinFl_BEFORE As Boolean = False
                         ' Both product records are read back from FK02.gusrFK02_Hin, each right
                         ' after its own search, so keep each read directly after its call.
@@ -91,30 +91,30 @@ Partial Public Class ProductExchangeForm
                         ' 4) has ZAIKO_YOUHI = 1.
                         If usrHin_Rec.ZAIKO_YOUHI = 1 Then
                             'ZAIKO_YOUHI[在庫管理要否]が1:在庫管理ありの場合
-                            If spd1_Sheet1.Cells(R, 8).Text.Trim = "" Then
+                            If spd1_Sheet1.Cells(R, enmCol.SoukoCd_MaeNyuko).Text.Trim = "" Then
                                 '返却倉庫未入力
                                 strErrMsg = "返却倉庫を入力してください"
                                 intErrRow = R
-                                intErrClm = 8
+                                intErrClm = enmCol.SoukoCd_MaeNyuko
                                 Exit Sub
                             End If
                         End If
 
-                        If spd1_Sheet1.Cells(R, 10).Text.Trim = "" Then
+                        If spd1_Sheet1.Cells(R, enmCol.HinCd_Ato).Text.Trim = "" Then
                             '交換後商品ｺｰﾄﾞ
                             strErrMsg = "交換後商品ｺｰﾄﾞを入力してください"
                             intErrRow = R
-                            intErrClm = 10
+                            intErrClm = enmCol.HinCd_Ato
                             Exit Sub
                         End If
 
                         'スプレッド交換後のチェック
-                        Dim strSearchHinCdPost As String = spd1_Sheet1.Cells(R, 10).Text.Trim
+                        Dim strSearchHinCdPost As String = spd1_Sheet1.Cells(R, enmCol.HinCd_Ato).Text.Trim
                         Dim strTanpinFl_POST As Boolean = False
                         Call FK02_Search_Hin(strSearchHinCdPost, strTanpinFl_POST, Nothing, FK02.FK02Siyokbn.SiyoAll)
                         usrHin_Rec_zenn = FK02.gusrFK02_Hin
 
-                        Dim strKikakuKanriNo_POST As String = spd1_Sheet1.Cells(R, C_DSN_START_ROW).Text.Trim
+                        Dim strKikakuKanriNo_POST As String = spd1_Sheet1.Cells(R, enmCol.KanriNo_Ato).Text.Trim
                         ' For a TANPIN_FL product the replacement management number is required;
                         ' the message takes its label from MainGlobals.gstrKIKAKU_TITLE.
                         If usrHin_Rec_zenn.TANPIN_FL = True Then
@@ -123,7 +123,7 @@ Partial Public Class ProductExchangeForm
                                 '単品未入力
                                 strErrMsg = "交換後" & MainGlobals.gstrKIKAKU_TITLE & "を入力してください"
                                 intErrRow = R
-                                intErrClm = C_DSN_START_ROW
+                                intErrClm = enmCol.KanriNo_Ato
                                 Exit Sub
                             End If
                         End If
@@ -132,21 +132,21 @@ Partial Public Class ProductExchangeForm
                         If usrHin_Rec_zenn.ZAIKO_YOUHI = 1 Then
                             '交換後の商品が在庫管理ありの場合、出庫倉庫の必須
 
-                            If spd1_Sheet1.Cells(R, 12).Text.Trim = "" Then
+                            If spd1_Sheet1.Cells(R, enmCol.SoukoCd_AtoSyukko).Text.Trim = "" Then
                                 '出庫倉庫未入力
                                 strErrMsg = "出庫倉庫を入力してください"
                                 intErrRow = R
-                                intErrClm = 12
+                                intErrClm = enmCol.SoukoCd_AtoSyukko
                                 Exit Sub
                             End If
                         End If
 
                         '***************************************************
                         '交換前交換後の商品がいっしょだった場合、アラート表示でエラー
-                        strHinCd_Before = spd1_Sheet1.Cells(R, 4).Text.Trim
-                        strKikakuKanrNo_Before = spd1_Sheet1.Cells(R, 5).Text.Trim
-                        strHinCd_post = spd1_Sheet1.Cells(R, 10).Text.Trim
-                        strKikakuKanrNo_Post = spd1_Sheet1.Cells(R, C_DSN_START_ROW).Text.Trim
+                        strHinCd_Before = spd1_Sheet1.Cells(R, enmCol.HinCd_Mae).Text.Trim
+                        strKikakuKanrNo_Before = spd1_Sheet1.Cells(R, enmCol.KanriNo_Mae).Text.Trim
+                        strHinCd_post = spd1_Sheet1.Cells(R, enmCol.HinCd_Ato).Text.Trim
+                        strKikakuKanrNo_Post = spd1_Sheet1.Cells(R, enmCol.KanriNo_Ato).Text.Trim
                         ' The exchange is refused only when the product code and the management
                         ' number both match after Trim. Example: "A100"/"" to "A100"/"" is
                         ' refused, while "A100"/"" to "A100"/"7" is allowed.
@@ -154,7 +154,7 @@ Partial Public Class ProductExchangeForm
                             '交換前と交換後の商品が同じです。
                             strErrMsg = "交換前と交換後の商品が同じです。違う商品または単品を指定してください"
                             intErrRow = R
-                            intErrClm = 10
+                            intErrClm = enmCol.HinCd_Ato
                             Exit Sub
                         End If
                         '***************************************************
@@ -254,7 +254,7 @@ Partial Public Class ProductExchangeForm
                     '前回の最終セル位置を取得
                     If m_curRow < 0 Then
                         ' With no recorded cell, the editor returns to row 0, column 11.
-                        Call ShowEditor(0, C_DSN_START_ROW)
+                        Call ShowEditor(0, enmCol.KanriNo_Ato)
                     Else
                         Call ShowEditor(m_curRow, m_curCol)
                     End If
@@ -371,11 +371,11 @@ Partial Public Class ProductExchangeForm
         Dim intNextRow As Integer = e.Row + 1
 
         ' Column 0 set to 1 and the row header colour mark the row as changed.
-        spd1_Sheet1.Cells(e.Row, 0).Value = 1
+        spd1_Sheet1.Cells(e.Row, enmCol.HenkoFlg).Value = 1
         spd1_Sheet1.RowHeader.Rows(e.Row).BackColor = gcolorChangeRow
 
         '削除行はスキップ
-        If CBool(spd1_Sheet1.Cells(e.Row, 2).Value) Then
+        If CBool(spd1_Sheet1.Cells(e.Row, enmCol.DelChk).Value) Then
             ' For a row with column 2 checked, the following row is locked entirely and both rows
             ' are painted in the deleted-row colour.
             Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 0, intNextRow, spd1_Sheet1.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
@@ -387,11 +387,11 @@ Partial Public Class ProductExchangeForm
             ' locked except for columns 7, 8, 11, 12 and 14.
             Call SpdComm.SetCellState(spd1_Sheet1, e.Row, 3, e.Row, spd1_Sheet1.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 0, intNextRow, spd1_Sheet1.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
-            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 7, SpdComm.genmCellState.Editable_NoSkip)
-            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 8, SpdComm.genmCellState.Editable_NoSkip)
-            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, C_DSN_START_ROW, SpdComm.genmCellState.Editable_NoSkip)
-            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 12, SpdComm.genmCellState.Editable_NoSkip)
-            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, 14, SpdComm.genmCellState.Editable_NoSkip)
+            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, enmCol.KokanYmd, SpdComm.genmCellState.Editable_NoSkip)
+            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, enmCol.SoukoCd_MaeNyuko, SpdComm.genmCellState.Editable_NoSkip)
+            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, enmCol.KanriNo_Ato, SpdComm.genmCellState.Editable_NoSkip)
+            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, enmCol.SoukoCd_AtoSyukko, SpdComm.genmCellState.Editable_NoSkip)
+            Call SpdComm.SetCellState(spd1_Sheet1, intNextRow, enmCol.Memo, SpdComm.genmCellState.Editable_NoSkip)
         End If
         ' Enabling F5 also makes F6 ask before discarding entries.
         Call SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
@@ -598,17 +598,17 @@ Partial Public Class ProductExchangeForm
             Exit Sub
         End If
 
-        strLotNo = spd1_Sheet1.Cells(m_curRow, 7).Text.Trim.Replace("/", "")
-        strKanriNo_BEFORE = spd1_Sheet1.Cells(m_curRow, 5).Text.Trim
-        strHinCd_POST = spd1_Sheet1.Cells(m_curRow, 10).Text.Trim()
-        strKanriNo = spd1_Sheet1.Cells(m_curRow, C_DSN_START_ROW).Text.Trim
+        strLotNo = spd1_Sheet1.Cells(m_curRow, enmCol.KokanYmd).Text.Trim.Replace("/", "")
+        strKanriNo_BEFORE = spd1_Sheet1.Cells(m_curRow, enmCol.KanriNo_Mae).Text.Trim
+        strHinCd_POST = spd1_Sheet1.Cells(m_curRow, enmCol.HinCd_Ato).Text.Trim()
+        strKanriNo = spd1_Sheet1.Cells(m_curRow, enmCol.KanriNo_Ato).Text.Trim
 
         Select Case m_curCol
-            Case 7
+            Case enmCol.KokanYmd
                 '交換日
                 m_curEditor = Me.txtItiranYmd
 
-            Case 10
+            Case enmCol.HinCd_Ato
                 '交換後商品ｺｰﾄﾞ
                 With Me.txtItiranCd
                     ' txtItiranCd is shared by columns 8, 10 and 12, so its master type is set
@@ -619,7 +619,7 @@ Partial Public Class ProductExchangeForm
                 End With
                 m_curEditor = Me.txtItiranCd
 
-            Case 11
+            Case enmCol.KanriNo_Ato
                 With CType(Me.cboItiranKanriNo, Ctl_GcColorCombo)
                     .MaxLength = 20
                     .ContentAlignment = ContentAlignment.MiddleLeft
@@ -647,7 +647,7 @@ Partial Public Class ProductExchangeForm
                 m_curEditor = Me.cboItiranKanriNo
 
 
-            Case 8, 12
+            Case enmCol.SoukoCd_MaeNyuko, enmCol.SoukoCd_AtoSyukko
                 '返却倉庫、出庫倉庫
                 With CType(Me.txtItiranCd, Ctl_GcCdBox)
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
@@ -655,7 +655,7 @@ Partial Public Class ProductExchangeForm
                 End With
                 m_curEditor = Me.txtItiranCd
 
-            Case 14
+            Case enmCol.Memo
                 With Me.txtItiranMemo
                     .ImeMode = System.Windows.Forms.ImeMode.Hiragana
                     .MaxLength = 40
