@@ -586,7 +586,7 @@ Partial Public Class ProductExchangeForm
     End Sub
 
     Private Sub SetEditor()
-        Dim strLotNo As String
+        Dim strKokanYmd As String
         Dim strHinCd_POST As String = ""
         Dim strKanriNo As String = ""
         Dim strKanriNo_BEFORE As String
@@ -598,7 +598,7 @@ Partial Public Class ProductExchangeForm
             Exit Sub
         End If
 
-        strLotNo = spd1_Sheet1.Cells(m_curRow, enmCol.KokanYmd).Text.Trim.Replace("/", "")
+        strKokanYmd = spd1_Sheet1.Cells(m_curRow, enmCol.KokanYmd).Text.Trim.Replace("/", "")
         strKanriNo_BEFORE = spd1_Sheet1.Cells(m_curRow, enmCol.KanriNo_Mae).Text.Trim
         strHinCd_POST = spd1_Sheet1.Cells(m_curRow, enmCol.HinCd_Ato).Text.Trim()
         strKanriNo = spd1_Sheet1.Cells(m_curRow, enmCol.KanriNo_Ato).Text.Trim
@@ -632,7 +632,7 @@ Partial Public Class ProductExchangeForm
                     ' The list depends on the replacement code (column 10) and the exchange date
                     ' (column 7) with slashes removed, so it is reloaded each time the cell is
                     ' entered.
-                    Call FK04_SetCombo_KanriNo(strHinCd_POST, strLotNo, cboItiranKanriNo, Nothing, "")
+                    Call FK04_SetCombo_KanriNo(strHinCd_POST, strKokanYmd, cboItiranKanriNo, Nothing, "")
                     ' The item matching the current column 11 text is selected; with no match
                     ' SelectedIndex stays -1.
                     If Me.cboItiranKanriNo.Items.Count > 0 Then
