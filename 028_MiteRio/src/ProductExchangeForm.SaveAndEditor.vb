@@ -35,7 +35,7 @@ Partial Public Class ProductExchangeForm
         '変数定義
         Dim ListTanpinKokan As New List(Of ProductExchangeModule.typHinKokan)
         Dim usrTanpinKokan As New ProductExchangeModule.typHinKokan
-        Dim usrHin_Rec_zenn As New FK02.gtypHin_Rec
+        Dim usrHin_Rec_Ato As New FK02.gtypHin_Rec
 
         Dim usrHin_Rec As FK02.gtypHin_Rec
 
@@ -112,12 +112,12 @@ Partial Public Class ProductExchangeForm
                         Dim strSearchHinCdPost As String = spd1_Sheet1.Cells(R, enmCol.HinCd_Ato).Text.Trim
                         Dim strTanpinFl_POST As Boolean = False
                         Call FK02_Search_Hin(strSearchHinCdPost, strTanpinFl_POST, Nothing, FK02.FK02Siyokbn.SiyoAll)
-                        usrHin_Rec_zenn = FK02.gusrFK02_Hin
+                        usrHin_Rec_Ato = FK02.gusrFK02_Hin
 
                         Dim strKikakuKanriNo_POST As String = spd1_Sheet1.Cells(R, enmCol.KanriNo_Ato).Text.Trim
                         ' For a TANPIN_FL product the replacement management number is required;
                         ' the message takes its label from MainGlobals.gstrKIKAKU_TITLE.
-                        If usrHin_Rec_zenn.TANPIN_FL = True Then
+                        If usrHin_Rec_Ato.TANPIN_FL = True Then
                             '単品商品「TANPIN_FL：単品商品フラグ ◇=1」の場合
                             If strKikakuKanriNo_POST = "" Then
                                 '単品未入力
@@ -129,7 +129,7 @@ Partial Public Class ProductExchangeForm
                         End If
                         ' Unlike the return warehouse check, this one uses the replacement
                         ' product's record.
-                        If usrHin_Rec_zenn.ZAIKO_YOUHI = 1 Then
+                        If usrHin_Rec_Ato.ZAIKO_YOUHI = 1 Then
                             '交換後の商品が在庫管理ありの場合、出庫倉庫の必須
 
                             If spd1_Sheet1.Cells(R, enmCol.SoukoCd_AtoSyukko).Text.Trim = "" Then
