@@ -40,9 +40,9 @@ Partial Public Class ProductExchangeForm
                         Select Case m_curCol
                             ' The warehouse codes in columns 8 and 12 carry their name in the next
                             ' column, 9 and 13, taken from the code box's looked-up warehouse.
-                            Case 8 '運転_出荷倉庫名
+                            Case enmCol.SoukoCd_MaeNyuko '運転_出荷倉庫名
                                 I_spdSheet.Cells(m_curRow, m_curCol + 1).Text = DirectCast(m_curEditor, Ctl_GcCdBox).usrSouko.SOUKO_RM
-                            Case 12 '戻り倉庫名
+                            Case enmCol.SoukoCd_AtoSyukko '戻り倉庫名
                                 I_spdSheet.Cells(m_curRow, m_curCol + 1).Text = DirectCast(m_curEditor, Ctl_GcCdBox).usrSouko.SOUKO_RM
                         End Select
                     Case TypeOf m_curEditor Is GrapeCity.Win.Editors.GcComboBox
@@ -51,7 +51,7 @@ Partial Public Class ProductExchangeForm
                             ' The constant 11 is matched against the column here, so this branch
                             ' handles column 11, the same column opened or locked by the TANPIN_FL
                             ' check further down.
-                            Case C_DSN_START_ROW
+                            Case enmCol.KanriNo_Ato
                                 Dim rowTanpin As DataRow = Nothing
 
                                 If Me.cboItiranKanriNo.DataSource IsNot Nothing Then
@@ -108,7 +108,7 @@ Partial Public Class ProductExchangeForm
                 '行に1レコード目をセット
                 If blnModify Then
                     ' Column 0 set to "1" together with the header colour marks the row as edited.
-                    I_spdSheet.Cells(m_curRow, 0).Value = "1"
+                    I_spdSheet.Cells(m_curRow, enmCol.HenkoFlg).Value = "1"
                     I_spdSheet.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
                     '他事業の明細の編集が許可されていないか他事業なし の時、
                     '同一事業なら「確定」ボタンを可能とする
@@ -119,7 +119,7 @@ Partial Public Class ProductExchangeForm
                     ' The row is already flagged, and F5 possibly enabled, before this check, so
                     ' an item rejected below as a vehicle still leaves the row marked as changed.
                     Select Case m_curCol
-                        Case 10
+                        Case enmCol.HinCd_Ato
                             Dim strKanriNo As String = Microsoft.VisualBasic.Trim(m_curEditor.Text)
                             Dim usrHinWk As FK02.gtypFK02_SearchCondHin = Nothing
                             '品名情報の検索
@@ -138,15 +138,15 @@ Partial Public Class ProductExchangeForm
                             ' found when one is returned; other items lock and blank it so no
                             ' stale number remains.
                             If gusrFK02_Hin.TANPIN_FL Then
-                                SpdComm.SetCellState(I_spdSheet, m_curRow, Me.C_DSN_START_ROW, SpdComm.genmCellState.Editable_NoSkip)
+                                SpdComm.SetCellState(I_spdSheet, m_curRow, enmCol.KanriNo_Ato, SpdComm.genmCellState.Editable_NoSkip)
                                 Call FK02.FK02_Search_Tanpin(Microsoft.VisualBasic.Trim(m_curEditor.Text), "", False)
                                 '20170420　管理NO初期表示
                                 If gusrFK02_Tanpin.KANRI_NO.Trim <> "" Then
-                                    I_spdSheet.Cells(m_curRow, Me.C_DSN_START_ROW).Text = gusrFK02_Tanpin.KANRI_NO
+                                    I_spdSheet.Cells(m_curRow, enmCol.KanriNo_Ato).Text = gusrFK02_Tanpin.KANRI_NO
                                 End If
                             Else
-                                SpdComm.SetCellState(I_spdSheet, m_curRow, Me.C_DSN_START_ROW, SpdComm.genmCellState.UnEditable_Skip)
-                                I_spdSheet.Cells(m_curRow, Me.C_DSN_START_ROW).Text = ""
+                                SpdComm.SetCellState(I_spdSheet, m_curRow, enmCol.KanriNo_Ato, SpdComm.genmCellState.UnEditable_Skip)
+                                I_spdSheet.Cells(m_curRow, enmCol.KanriNo_Ato).Text = ""
                             End If
 
                             ' When ZAIKO_YOUHI is 1 the return warehouse in columns 12 and 13
@@ -154,16 +154,16 @@ Partial Public Class ProductExchangeForm
                             ' warehouse of gstrInpMan, so an existing entry is kept. Otherwise
                             ' both are locked and cleared.
                             If gusrFK02_Hin.ZAIKO_YOUHI = 1 Then
-                                SpdComm.SetCellState(I_spdSheet, m_curRow, 12, SpdComm.genmCellState.Editable_NoSkip)
-                                If I_spdSheet.Cells(m_curRow, 12).Text = "" Then
+                                SpdComm.SetCellState(I_spdSheet, m_curRow, enmCol.SoukoCd_AtoSyukko, SpdComm.genmCellState.Editable_NoSkip)
+                                If I_spdSheet.Cells(m_curRow, enmCol.SoukoCd_AtoSyukko).Text = "" Then
                                     Call FK02.FK02_Search_Tanto(gstrInpMan, False, FK02.FK02Siyokbn.SiyoAll, "", "")
-                                    I_spdSheet.Cells(m_curRow, 12).Text = gusrFK02_Tanto.SOUKO_CD
-                                    I_spdSheet.Cells(m_curRow, 13).Text = gusrFK02_Tanto.SOUKO_RM
+                                    I_spdSheet.Cells(m_curRow, enmCol.SoukoCd_AtoSyukko).Text = gusrFK02_Tanto.SOUKO_CD
+                                    I_spdSheet.Cells(m_curRow, enmCol.SoukoRm_AtoSyukko).Text = gusrFK02_Tanto.SOUKO_RM
                                 End If
                             Else
-                                SpdComm.SetCellState(I_spdSheet, m_curRow, 12, SpdComm.genmCellState.UnEditable_Skip)
-                                I_spdSheet.Cells(m_curRow, 12).Text = ""
-                                I_spdSheet.Cells(m_curRow, 13).Text = ""
+                                SpdComm.SetCellState(I_spdSheet, m_curRow, enmCol.SoukoCd_AtoSyukko, SpdComm.genmCellState.UnEditable_Skip)
+                                I_spdSheet.Cells(m_curRow, enmCol.SoukoCd_AtoSyukko).Text = ""
+                                I_spdSheet.Cells(m_curRow, enmCol.SoukoRm_AtoSyukko).Text = ""
                             End If
                     End Select
                 End If
