@@ -120,10 +120,10 @@ Partial Public Class ProductExchangeForm
                     ' an item rejected below as a vehicle still leaves the row marked as changed.
                     Select Case m_curCol
                         Case enmCol.HinCd_Ato
-                            Dim strKanriNo As String = Microsoft.VisualBasic.Trim(m_curEditor.Text)
+                            Dim strHinCd As String = Microsoft.VisualBasic.Trim(m_curEditor.Text)
                             Dim usrHinWk As FK02.gtypFK02_SearchCondHin = Nothing
                             '品名情報の検索
-                            Call FK02.FK02_Search_Hin(strKanriNo, False, usrHinWk, FK02.FK02Siyokbn.SiyoAll)
+                            Call FK02.FK02_Search_Hin(strHinCd, False, usrHinWk, FK02.FK02Siyokbn.SiyoAll)
 
                             If gusrFK02_Hin.KIZAI_FL = SalesDefinitions.genmKizaiFl.Car Then
                                 strErrMsg = "機材タイプが車両の交換入力はできません"
