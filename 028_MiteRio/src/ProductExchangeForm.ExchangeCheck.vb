@@ -268,7 +268,6 @@ Partial Public Class ProductExchangeForm
 
     End Function
 
-    '#159
     ''' <summary>
     ''' スプレッドのシートからログパラメータを作成する
     ''' </summary>
@@ -309,11 +308,11 @@ Partial Public Class ProductExchangeForm
         ' search overwrites them.
         FK02_Search_Hin(PO_struct.ProductCodeBefore, False, New FK02.gtypFK02_SearchCondHin, FK02.FK02Siyokbn.SiyoAll)
         PO_struct.StockRequirementBefore = gusrFK02_Hin.ZAIKO_YOUHI
-        PO_struct.TANPIN_FL_MAE = gusrFK02_Hin.TANPIN_FL '#1220
+        PO_struct.TANPIN_FL_MAE = gusrFK02_Hin.TANPIN_FL
 
         FK02_Search_Hin(PO_struct.ProductCodeAfter, False, New FK02.gtypFK02_SearchCondHin, FK02.FK02Siyokbn.SiyoAll)
         PO_struct.StockRequirementAfter = gusrFK02_Hin.ZAIKO_YOUHI
-        PO_struct.TANPIN_FL_ATO = gusrFK02_Hin.TANPIN_FL '#1220
+        PO_struct.TANPIN_FL_ATO = gusrFK02_Hin.TANPIN_FL
     End Sub
 
     ''' <summary>
