@@ -45,19 +45,19 @@ Partial Public Class RentalEquipmentCheckForm
             _itemSheet.Cells(nsIdx, 5, nsIdx, 6).StyleName = C_STYLENAME_KIN
             _itemSheet.Cells(nsIdx, 7, nsIdx, 7).StyleName = C_STYLENAME_TEXT_RIGHT
             _itemSheet.Cells(nsIdx, START_COLIDX, nsIdx, END_COLIDX).StyleName = C_STYLENAME_TEXT_CENTER
-            _itemSheet.Cells(nsIdx, 0).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 1).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 2).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 3).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 4).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 5).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 6).RowSpan = 2
-            _itemSheet.Cells(nsIdx, 7).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.HinCd).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.HinNm1).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.KanriNo).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.SoukoRm_Now).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.SyutokuYmd).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.SyutokuKin).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.KaisyuKin).RowSpan = 2
+            _itemSheet.Cells(nsIdx, enmColHin.KaisyuRitu).RowSpan = 2
 
-            _itemSheet.Cells(nsIdx, 0).Text = PI_rowHin.Item("HIN_CD")
-            _itemSheet.Cells(nsIdx, 1).Text = PI_rowHin.Item("HIN_NM")
-            _itemSheet.Cells(nsIdx, 2).Text = PI_rowHin.Item("KANRI_NO")
-            _itemSheet.Cells(nsIdx, 3).Text = PI_rowHin.Item("SOUKO_RM_NOW")
+            _itemSheet.Cells(nsIdx, enmColHin.HinCd).Text = PI_rowHin.Item("HIN_CD")
+            _itemSheet.Cells(nsIdx, enmColHin.HinNm1).Text = PI_rowHin.Item("HIN_NM")
+            _itemSheet.Cells(nsIdx, enmColHin.KanriNo).Text = PI_rowHin.Item("KANRI_NO")
+            _itemSheet.Cells(nsIdx, enmColHin.SoukoRm_Now).Text = PI_rowHin.Item("SOUKO_RM_NOW")
 
             Dim strColorCd As String = CType(PI_rowHin.Item("SOUKO_COLOR"), String).Trim
             If strColorCd <> "" Then
@@ -65,33 +65,33 @@ Partial Public Class RentalEquipmentCheckForm
                 ' SOUKO_COLOR must be "R,G,B" with three integers from 0 to 255, e.g. "255,200,0".
                 ' Fewer parts or an out-of-range value throws, and the Catch turns that into a
                 ' message and a -255 result.
-                _itemSheet.Cells(nsIdx, 3).BackColor = Color.FromArgb(CInt(strColors(0)), CInt(strColors(1)), CInt(strColors(2)))
+                _itemSheet.Cells(nsIdx, enmColHin.SoukoRm_Now).BackColor = Color.FromArgb(CInt(strColors(0)), CInt(strColors(1)), CInt(strColors(2)))
             End If
 
             ' Columns 4–7 are filled only when m_Joken.IsDisplayed is set. Otherwise they stay empty.
             If m_Joken.IsDisplayed = True Then
                 '商品情報の詳細
                 If CType(PI_rowHin.Item("SYUTOKU_YMD"), String).Trim <> "" Then
-                    _itemSheet.Cells(nsIdx, 4).Text = CommonDateUtil.Com06_DayFmt(PI_rowHin.Item("SYUTOKU_YMD"))
+                    _itemSheet.Cells(nsIdx, enmColHin.SyutokuYmd).Text = CommonDateUtil.Com06_DayFmt(PI_rowHin.Item("SYUTOKU_YMD"))
                 Else
-                    _itemSheet.Cells(nsIdx, 4).Text = ""
+                    _itemSheet.Cells(nsIdx, enmColHin.SyutokuYmd).Text = ""
                 End If
-                _itemSheet.Cells(nsIdx, 5).Value = CDec(PI_rowHin.Item("SYUTOKU_KIN"))
+                _itemSheet.Cells(nsIdx, enmColHin.SyutokuKin).Value = CDec(PI_rowHin.Item("SYUTOKU_KIN"))
                 If PI_UriKin.Length > 0 Then
-                    _itemSheet.Cells(nsIdx, 6).Value = CStr(PI_UriKin(0).Item("ZEIOFF"))
+                    _itemSheet.Cells(nsIdx, enmColHin.KaisyuKin).Value = CStr(PI_UriKin(0).Item("ZEIOFF"))
                     ' If either amount is zero the cell shows "0%", which also keeps the division
                     ' below from dividing by zero. Or evaluates both sides, so both fields must
                     ' convert to Decimal.
                     If (CDec(PI_rowHin.Item("SYUTOKU_KIN")) = 0) Or (CDec(PI_UriKin(0).Item("ZEIOFF")) = 0) Then
-                        _itemSheet.Cells(nsIdx, 7).Text = "0" + "%"
+                        _itemSheet.Cells(nsIdx, enmColHin.KaisyuRitu).Text = "0" + "%"
                     Else
                         ' This is ZEIOFF as a percentage of SYUTOKU_KIN, to one decimal place. For
                         ' example, 15,000 / 200,000 × 100 gives "7.5%".
-                        _itemSheet.Cells(nsIdx, 7).Text = Com07_RoundDecimal((CDec(PI_UriKin(0).Item("ZEIOFF")) / CDec(PI_rowHin.Item("SYUTOKU_KIN"))) * 100, 1, Com07_RoundKbn.UpDown, False) & "%"
+                        _itemSheet.Cells(nsIdx, enmColHin.KaisyuRitu).Text = Com07_RoundDecimal((CDec(PI_UriKin(0).Item("ZEIOFF")) / CDec(PI_rowHin.Item("SYUTOKU_KIN"))) * 100, 1, Com07_RoundKbn.UpDown, False) & "%"
                     End If
                 Else
-                    _itemSheet.Cells(nsIdx, 6).Value = 0
-                    _itemSheet.Cells(nsIdx, 7).Text = "0" + "%"
+                    _itemSheet.Cells(nsIdx, enmColHin.KaisyuKin).Value = 0
+                    _itemSheet.Cells(nsIdx, enmColHin.KaisyuRitu).Text = "0" + "%"
                 End If
             End If
             ' On failure SetSpdHin_UriSide has already shown its message, so leaving here keeps
@@ -377,7 +377,7 @@ Partial Public Class RentalEquipmentCheckForm
             ' Column 2 holds the slip kind. Repair kinds open repair entry, "返却済" opens sales
             ' entry, and every other kind opens order entry. Each branch checks its own permission
             ' before the form is disabled.
-            Select Case _slipSheet.Cells(nRow, 2).Text
+            Select Case _slipSheet.Cells(nRow, enmColDen.DenpyoSyurui).Text
                 Case "修理予", "修理中", "ﾒﾝﾃ中", "修理済"
                     If FK01_Kengen_CanUse(_permissionKindSyu) = False Then Exit Sub
                     strPGID = C_SYU_PGID
@@ -397,7 +397,7 @@ Partial Public Class RentalEquipmentCheckForm
                     strPGTitle = "受注入力"
             End Select
 
-            Dim nDenNo As Integer = CInt(_slipSheet.Cells(nRow, 0).Value)
+            Dim nDenNo As Integer = CInt(_slipSheet.Cells(nRow, enmColDen.DataNo).Value)
             ' Zero means the row carries no slip, so nothing is launched.
             If nDenNo = 0 Then Exit Sub
 
