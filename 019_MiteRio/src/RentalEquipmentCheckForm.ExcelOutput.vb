@@ -221,15 +221,15 @@ Partial Public Class RentalEquipmentCheckForm
                     ' the even row, and that row is merged with the next one in every fixed
                     ' column. For example, grid rows 4 and 5 become sheet rows 13 and 14.
                     If i1 Mod 2 = 0 Then
-                        .Cell("**商品コード", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 0).Text
-                        .Cell("**商品名１", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 1).Text
-                        .Cell("**単品管理番号", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 2).Text
-                        .Cell("**倉庫", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 3).Text
+                        .Cell("**商品コード", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.HinCd).Text
+                        .Cell("**商品名１", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.HinNm1).Text
+                        .Cell("**単品管理番号", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.KanriNo).Text
+                        .Cell("**倉庫", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.SoukoRm_Now).Text
                         If m_Joken.IsDisplayed = True Then
-                            .Cell("**取得日", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 4).Text
-                            .Cell("**取得価格", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 5).Text
-                            .Cell("**回収額", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 6).Text
-                            .Cell("**回収率", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, 7).Text
+                            .Cell("**取得日", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.SyutokuYmd).Text
+                            .Cell("**取得価格", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.SyutokuKin).Text
+                            .Cell("**回収額", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.KaisyuKin).Text
+                            .Cell("**回収率", 0, WW_YColorBarCol).Value = _itemSheet.Cells(i1, enmColHin.KaisyuRitu).Text
                         End If
                         .Pos(1, 9 + WW_YColorBarCol, 1, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
                         .Pos(2, 9 + WW_YColorBarCol, 2, 9 + WW_YColorBarCol + 1).Attr.MergeCells = True
