@@ -113,7 +113,7 @@ Partial Public Class RentalEquipmentCheckForm
             ' defined only on the main grid.
             If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_KIN, 0, -99999999999, 99999999999, True, strErrInfo, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Function
 
-            spdMain.ActiveSheet.ColumnHeader.Cells(0, 2).Text = gstrKIKAKU_TITLE
+            spdMain.ActiveSheet.ColumnHeader.Cells(0, enmColHin.KanriNo).Text = gstrKIKAKU_TITLE
 
             SetSpdDefine_Hin = 0
 
@@ -175,8 +175,8 @@ Partial Public Class RentalEquipmentCheckForm
 
             With _slipSheet
                 ' The key columns stay in the row for lookups but are not shown.
-                .Columns(0).Visible = False 'Key
-                .Columns(1).Visible = False 'DtlKey
+                .Columns(enmColDen.DataNo).Visible = False 'Key
+                .Columns(enmColDen.EndYmd).Visible = False 'DtlKey
             End With
 
             SetSpdDefine_Den = 0
