@@ -103,13 +103,13 @@ Partial Public Class FRM_M57_001
                 .ColumnCount = 36
                 .RowCount = 0
 
-                .Columns(2).Label = FK01.gstrKIKAKU_TITLE
+                .Columns(enmCol.KanriNo).Label = FK01.gstrKIKAKU_TITLE
 
                 '非表示列
-                .Columns(0).Visible = False
+                .Columns(enmCol.HenkoFlg).Visible = False
                 ' Columns 20 and 22 are hidden and have no case in SetEditor.
-                .Columns(20).Visible = False
-                .Columns(22).Visible = False
+                .Columns(enmCol.CarSyuFl).Visible = False
+                .Columns(enmCol.CarKeiFl).Visible = False
             End With
 
             SetSpdDefine = 0
@@ -144,23 +144,23 @@ Partial Public Class FRM_M57_001
             PO_ErrMsg = ""
 
             '削除フラグのセル編集可能制御
-            If m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, 32).Text = "" Then
+            If m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "" Then
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.Editable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = False
+                spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = False
             Else
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = True
+                spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = True
             End If
 
             '単品管理項目制御
-            If (m_kengenAdd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, 32).Text = "") Or
-                (m_kengenEdt = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, 32).Text <> "") Then
+            If (m_kengenAdd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "") Or
+                (m_kengenEdt = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "") Then
 
                 ' Order matters here: the whole row is opened first and the narrower locks below
                 ' override it. Running them before this call would unlock them again.
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
 
-                If spdMaster.ActiveSheet.Cells(PI_FirstRow, 32).Text <> "" Then
+                If spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "" Then
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, 2, SpdComm.genmCellState.UnEditable_Skip)
                 End If
 
@@ -351,10 +351,10 @@ Partial Public Class FRM_M57_001
     Private Sub spdMaster_ButtonClicked(sender As Object, e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles spdMaster.ButtonClicked
         spdMaster.ActiveSheet.RowHeader.Rows(e.Row).BackColor = FK01.gcolorChangeRow
         ' Column 0 is hidden and holds the per-row change flag.
-        spdMaster.ActiveSheet.Cells(e.Row, 0).Value = "1"   '書き換えをした場合、処理フラグに1を設定
+        spdMaster.ActiveSheet.Cells(e.Row, enmCol.HenkoFlg).Value = "1"   '書き換えをした場合、処理フラグに1を設定
 
         ' Column 1 is the delete checkbox, so toggling it also recolours the whole line.
-        If e.Column = 1 Then
+        If e.Column = enmCol.DelBtn Then
             SetLineBackColor(e.Row)
         End If
 
@@ -507,7 +507,7 @@ Partial Public Class FRM_M57_001
             spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
             '権限チェック
-            If spdMaster.ActiveSheet.Cells(PI_Row, 32).Text = "" Then
+            If spdMaster.ActiveSheet.Cells(PI_Row, enmCol.TrkYmd).Text = "" Then
                 'ないとき
                 If m_kengenAdd = False Then Exit Sub
             Else
@@ -515,7 +515,7 @@ Partial Public Class FRM_M57_001
                 If m_kengenEdt = False Then Exit Sub
                 '修正権限があったとしても、企画書内項目は書き換えできない
                 '企画書内項目へ移動はありうる
-                If PI_Col = 2 Then
+                If PI_Col = enmCol.KanriNo Then
                     Exit Sub
                 End If
             End If
@@ -630,7 +630,7 @@ Partial Public Class FRM_M57_001
 
         '入力規制セット
         Select Case m_curCol
-            Case 2
+            Case enmCol.KanriNo
                 With txtItiranCd
                     .AllowSpace = GrapeCity.Win.Editors.AllowSpace.Both
                     .MaxLength = 20
@@ -641,16 +641,16 @@ Partial Public Class FRM_M57_001
 
                 ' Column 2 gets an editor only on rows whose column 32 is blank, even if the cell
                 ' state says it is editable.
-                If spdMaster.ActiveSheet.Cells(m_curRow, 32).Text = "" Then
+                If spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
                     m_curEditor = txtItiranCd
                 Else
                     m_curEditor = Nothing
                 End If
 
-            Case 3, 6, 7, 9, 12
+            Case enmCol.StKaznYmd, enmCol.KensaYmdZenkai, enmCol.KensaYmdYotei, enmCol.SyutokuYmd, enmCol.JokyakuYmd
                 m_curEditor = txtItiranDate
 
-            Case 14, 15, 16, 17
+            Case enmCol.MakerNm, enmCol.ModelNm, enmCol.SerialNo, enmCol.ShopNm
                 With txtItiranStr
                     .MaxLength = 20
                     .ImeMode = Windows.Forms.ImeMode.Hiragana
@@ -658,19 +658,19 @@ Partial Public Class FRM_M57_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 18
+            Case enmCol.SyozokuJigyouCd
                 ' Columns 4 and 18 share one code box, so the target master must be reset each
                 ' time.
                 txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Jigyou
                 m_curEditor = txtItiranMstCd
 
-            Case 4
+            Case enmCol.SoukoCd
                 txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
                 m_curEditor = txtItiranMstCd
 
             ' SetInputFields(11, 0) allows 11 integer digits and no decimals, up to
             ' 99,999,999,999. This matches orgMaxValue and the C_STYLENAME_KIN cell style.
-            Case 8
+            Case enmCol.ZaikoKin
                 With txtItiranNum
                     .orgMaxValue = 99999999999
                     .orgMinValue = 0
@@ -681,7 +681,7 @@ Partial Public Class FRM_M57_001
                 m_curEditor = txtItiranNum
             ' Nine digits allow up to 999,999,999, in step with the C_STYLENAME_SYUTOKU_KIN and
             ' C_STYLENAME_INTEGER styles.
-            Case 10
+            Case enmCol.SyutokuKin
                 With txtItiranNum
                     .orgMaxValue = 999999999
                     .orgMinValue = 0
@@ -693,7 +693,7 @@ Partial Public Class FRM_M57_001
 
             ' Three digits are needed to reach 100, and orgMaxValue caps it there, matching
             ' C_STYLENAME_TAIYONEN.
-            Case 11
+            Case enmCol.TaiyoNensu
                 With txtItiranNum
                     .orgMaxValue = 100
                     .orgMinValue = 0
@@ -705,24 +705,24 @@ Partial Public Class FRM_M57_001
 
 
             ' The list is rebuilt for this row before the combo is shown.
-            Case 21
+            Case enmCol.CarSyuFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
 
-            Case 23
+            Case enmCol.CarKeiFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
 
             ' ImeMode is not set here, so this column keeps whatever mode the previous string
             ' column left on txtItiranStr.
-            Case 24
+            Case enmCol.CarLisenceNo
                 With txtItiranStr
                     .MaxLength = 20
                     .Format = ""
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 25
+            Case enmCol.CarName
                 With txtItiranStr
                     .MaxLength = 20
                     .ImeMode = Windows.Forms.ImeMode.Hiragana
@@ -730,7 +730,7 @@ Partial Public Class FRM_M57_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 26
+            Case enmCol.CarColor
                 With txtItiranStr
                     .MaxLength = C_NEW_ROW_COUNT
                     .ImeMode = Windows.Forms.ImeMode.Hiragana
@@ -738,7 +738,7 @@ Partial Public Class FRM_M57_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 27
+            Case enmCol.Comment
                 With txtItiranStr
                     .MaxLength = 500
                     .ImeMode = Windows.Forms.ImeMode.Hiragana
