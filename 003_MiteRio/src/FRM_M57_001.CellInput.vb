@@ -115,7 +115,7 @@ Partial Public Class FRM_M57_001
                     '値が変わったら、変更フラグON
 
                     '1:ﾃﾞｰﾀあり
-                    .Cells(m_curRow, 0).Value = "1"
+                    .Cells(m_curRow, enmCol.HenkoFlg).Value = "1"
 
                     '色変更
                     .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
@@ -177,7 +177,7 @@ Partial Public Class FRM_M57_001
                 ' A row whose column 1 value is True gets columns 2 to the last locked, skipped
                 ' and painted with spdDeathRowBackColor. Any other row gets only the normal
                 ' locking of fixed cells.
-                If CBool(.Cells(PI_Row, 1).Value) = True Then
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) = True Then
                     '処理済行の場合
 
                     'スプレッド セル状態設定
@@ -258,33 +258,33 @@ Partial Public Class FRM_M57_001
 
                 '指定された範囲の行のスタイルをセット
 
-                .Cells(iStartRow, 1, iEndRow, 1).StyleName = C_STYLENAME_DELCHK
+                .Cells(iStartRow, enmCol.DelBtn, iEndRow, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
 
                 ' The text style is applied to columns 2 to the last first, then overridden per
                 ' column below. Reversing this order would wipe out the specific styles.
                 .Cells(iStartRow, 2, iEndRow, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-                .Cells(iStartRow, 8, iEndRow, 8).StyleName = C_STYLENAME_KIN
-                .Cells(iStartRow, 10, iEndRow, 10).StyleName = C_STYLENAME_SYUTOKU_KIN
-                .Cells(iStartRow, 11, iEndRow, 11).StyleName = C_STYLENAME_TAIYONEN
+                .Cells(iStartRow, enmCol.ZaikoKin, iEndRow, enmCol.ZaikoKin).StyleName = C_STYLENAME_KIN
+                .Cells(iStartRow, enmCol.SyutokuKin, iEndRow, enmCol.SyutokuKin).StyleName = C_STYLENAME_SYUTOKU_KIN
+                .Cells(iStartRow, enmCol.TaiyoNensu, iEndRow, enmCol.TaiyoNensu).StyleName = C_STYLENAME_TAIYONEN
 
-                .Cells(iStartRow, 35, iEndRow, 35).StyleName = C_STYLENAME_INTEGER
+                .Cells(iStartRow, enmCol.Cnter, iEndRow, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
                 ' Column 13, sold, uses the same check style as the delete column.
-                .Cells(iStartRow, 13, iEndRow, 13).StyleName = C_STYLENAME_DELCHK
+                .Cells(iStartRow, enmCol.UriSumiFl, iEndRow, enmCol.UriSumiFl).StyleName = C_STYLENAME_DELCHK
 
                 'なにも入っていないデータを挿入
-                .Cells(iStartRow, 3, iEndRow, 3).Value = ""                 '在庫登録日
+                .Cells(iStartRow, enmCol.StKaznYmd, iEndRow, enmCol.StKaznYmd).Value = ""                 '在庫登録日
                 ' New rows start in the warehouse held in m_initSoukoCd and m_initSoukoRm at the
                 ' time they are added.
-                .Cells(iStartRow, 4, iEndRow, 4).Value = m_initSoukoCd      '登録時初期倉庫コードセット
-                .Cells(iStartRow, 5, iEndRow, 5).Value = m_initSoukoRm      '登録時初期倉庫名セット
-                .Cells(iStartRow, 6, iEndRow, 6).Value = ""                 '前回検査日
-                .Cells(iStartRow, 7, iEndRow, 7).Value = ""                 '検査予定日
-                .Cells(iStartRow, 8, iEndRow, 8).Value = 0                  '在庫金額
-                .Cells(iStartRow, 10, iEndRow, 10).Value = 0                '取得価格
+                .Cells(iStartRow, enmCol.SoukoCd, iEndRow, enmCol.SoukoCd).Value = m_initSoukoCd      '登録時初期倉庫コードセット
+                .Cells(iStartRow, enmCol.SoukoRm, iEndRow, enmCol.SoukoRm).Value = m_initSoukoRm      '登録時初期倉庫名セット
+                .Cells(iStartRow, enmCol.KensaYmdZenkai, iEndRow, enmCol.KensaYmdZenkai).Value = ""                 '前回検査日
+                .Cells(iStartRow, enmCol.KensaYmdYotei, iEndRow, enmCol.KensaYmdYotei).Value = ""                 '検査予定日
+                .Cells(iStartRow, enmCol.ZaikoKin, iEndRow, enmCol.ZaikoKin).Value = 0                  '在庫金額
+                .Cells(iStartRow, enmCol.SyutokuKin, iEndRow, enmCol.SyutokuKin).Value = 0                '取得価格
                 ' New rows default to a useful life of 4 and to zero stock and acquisition
                 ' amounts.
-                .Cells(iStartRow, 11, iEndRow, 11).Value = 4                '耐用年数
+                .Cells(iStartRow, enmCol.TaiyoNensu, iEndRow, enmCol.TaiyoNensu).Value = 4                '耐用年数
 
                 ' 車両対応
                 '機材区分FLに応じて項目のDEFを設定
@@ -297,10 +297,10 @@ Partial Public Class FRM_M57_001
                     strJutyuSitei = CStr(0)
                 End If
                 '車種車両FL
-                .Cells(iStartRow, 20, iEndRow, 20).Value = strJutyuSitei '車両（車両と非車両が共通）
+                .Cells(iStartRow, enmCol.CarSyuFl, iEndRow, enmCol.CarSyuFl).Value = strJutyuSitei '車両（車両と非車両が共通）
 
                 '車種車両(コード)
-                .Cells(iStartRow, 21, iEndRow, 21).Value =
+                .Cells(iStartRow, enmCol.CarSyuFlNm, iEndRow, enmCol.CarSyuFlNm).Value =
                     MstDef.GetValListNm(m_listCarSyuFl, strJutyuSitei)
 
                 '軽自動車FL(仮)
@@ -311,14 +311,14 @@ Partial Public Class FRM_M57_001
                     strJutyuSitei = CStr(0)
                 End If
 
-                .Cells(iStartRow, 22, iEndRow, 22).Value = strJutyuSitei
+                .Cells(iStartRow, enmCol.CarKeiFl, iEndRow, enmCol.CarKeiFl).Value = strJutyuSitei
 
                 '軽自動車(コード)
-                .Cells(iStartRow, 23, iEndRow, 23).Value = _
+                .Cells(iStartRow, enmCol.CarKeiFlNm, iEndRow, enmCol.CarKeiFlNm).Value = _
                     MstDef.GetValListNm(m_listCarKeiFl, strJutyuSitei)
 
                 ' The update count starts at "0" for rows not yet saved.
-                .Cells(iStartRow, 35, iEndRow, 35).Text = "0"               '更新回数
+                .Cells(iStartRow, enmCol.Cnter, iEndRow, enmCol.Cnter).Text = "0"               '更新回数
 
                 'スプレッド表示設定
 
@@ -367,92 +367,92 @@ Partial Public Class FRM_M57_001
         ' and 22 have no text and clear the label.
         Select Case PI_Col
 
-            Case 1
+            Case enmCol.DelBtn
                 Me.lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
 
-            Case 2
+            Case enmCol.KanriNo
                 Me.lblSetumei.Text = "【単品管理番号】この商品の管理番号（枝番など）を指定してください。入力必須項目です"
 
-            Case 3
+            Case enmCol.StKaznYmd
                 Me.lblSetumei.Text = "【在庫登録日】この商品が在庫した日を指定します。新規登録時に指定なしまたは運用設定の在庫開始日より過去日付を指定した場合は、運用設定の在庫開始日が自動設定されます"
 
-            Case 4, 5
+            Case enmCol.SoukoCd, enmCol.SoukoRm
                 Me.lblSetumei.Text = "【初期倉庫】この商品を在庫登録する倉庫を指定します。入力必須項目です。ログイン担当者の事業所の倉庫が初期表示されます"
 
-            Case 6
+            Case enmCol.KensaYmdZenkai
                 Me.lblSetumei.Text = "【前回検査日】この商品の前回検査日を入力します。検査予定・実施表で確認できます"
                 
-            Case 7
+            Case enmCol.KensaYmdYotei
                 Me.lblSetumei.Text = "【検査予定日】この商品の検査予定日を入力します。検査予定・実施表で確認できます"
 
-            Case 8
+            Case enmCol.ZaikoKin
                 Me.lblSetumei.Text = "【在庫金額】帳簿別在庫一覧表などで商品の在庫金額の集計に使用します"
 
-            Case 9
+            Case enmCol.SyutokuYmd
                 Me.lblSetumei.Text = "【取得日】この商品の取得日を入力します。貸渡実績報告書で車両の保有数算出に使用します"
 
-            Case 10
+            Case enmCol.SyutokuKin
                 Me.lblSetumei.Text = "【取得価格】この商品の取得価格を入力します。稼働率回収率表で確認できます"
 
-            Case 11
+            Case enmCol.TaiyoNensu
                 Me.lblSetumei.Text = "【耐用年数】この商品の耐用年数を入力します。帳票などでこの項目が使われるところはありません"
 
-            Case 12
+            Case enmCol.JokyakuYmd
                 Me.lblSetumei.Text = "【除却日】この商品の除却日を入力します。貸渡実績報告書で車両の保有数算出に使用します"
 
-            Case 13
+            Case enmCol.UriSumiFl
                 Me.lblSetumei.Text = "【売上済み】既に売上済み（売却済み）でシステム上に在庫がない場合にチェックONにしてください。チェックONで更新すると除却日を入力しても在庫がさらに減ることはありません"
 
-            Case 14
+            Case enmCol.MakerNm
                 Me.lblSetumei.Text = "【メーカー】必要に応じて入力してください。この画面以外で表示される個所はありません。全角10文字、半角20文字まで指定できます。"
 
-            Case 15
+            Case enmCol.ModelNm
                 Me.lblSetumei.Text = "【型式】必要に応じて入力してください。この画面以外で表示される個所はありません。全角10文字、半角20文字まで指定できます。"
 
-            Case 16
+            Case enmCol.SerialNo
                 Me.lblSetumei.Text = "【シリアルNo】必要に応じて入力してください。この画面以外で表示される個所はありません。全角10文字、半角20文字まで指定できます。"
 
-            Case 17
+            Case enmCol.ShopNm
 
                 Me.lblSetumei.Text = "【販売店】必要に応じて入力してください。この画面以外で表示される個所はありません。全角10文字、半角20文字まで指定できます。"
 
-            Case 18
+            Case enmCol.SyozokuJigyouCd
                 Me.lblSetumei.Text = "【所属事業所】貸渡実績報告書から出力する「事業所別車種別配置車両一覧表」での集計に使用されます"
 
-            Case 21
+            Case enmCol.CarSyuFlNm
                 Me.lblSetumei.Text = "【車種】リストから選択します。自動車貸渡証などに出力されます。機材タイプが「車両」の場合のみ設定は有効です"
 
-            Case 23
+            Case enmCol.CarKeiFlNm
                 Me.lblSetumei.Text = "【軽自動車】軽自動車かどうかを選択します。機材タイプが「車両」の場合のみ設定は有効です"
 
-            Case 24
+            Case enmCol.CarLisenceNo
                 Me.lblSetumei.Text = "【ﾅﾝﾊﾞｰﾌﾟﾚｰﾄ】この商品のﾅﾝﾊﾞｰﾌﾟﾚｰﾄを入力します。自動車貸渡証に印字されます。半角" & 20 & "文字まで指定できます。全角文字も入力できます"
 
-            Case 25
+            Case enmCol.CarName
                 Me.lblSetumei.Text = "【車名】この商品の車名を入力します。自動車貸渡証に印字されます。全角" & 10.0 & "文字、半角" & 20 & "文字まで指定できます"
 
-            Case 26
+            Case enmCol.CarColor
                 Me.lblSetumei.Text = "【車色】この商品の車色を入力します。自動車貸渡契約書に印字されます。全角" & 5.0 & "文字、半角" & C_NEW_ROW_COUNT & "文字まで指定できます"
 
-            Case 27
+            Case enmCol.Comment
                 Me.lblSetumei.Text = "【コメント】備考などを入力します。全角" & 250.0 & "文字、半角" & 500 & "文字まで指定できます"
 
-            Case 28, 29
+            Case enmCol.SoukoCdNow, enmCol.SoukoRmNow
                 Me.lblSetumei.Text = "【現在倉庫】現在在庫中の倉庫です。伝票登録時に設定されます"
 
-            Case 30, 31
+            Case enmCol.SoukoCdSeki, enmCol.SoukoRmSeki
                 Me.lblSetumei.Text = "【在籍倉庫】現在在庫中の倉庫または、現在の出庫直前の倉庫です。商品参照の事業所指定時や貸出機材確認表、検査予定・実施表の検索で利用されます"
 
-            Case 32
+            Case enmCol.TrkYmd
                 Me.lblSetumei.Text = "【登録日時】登録日時です"
 
-            Case 33
+            Case enmCol.MntYmd
                 Me.lblSetumei.Text = "【更新日時】最終更新日時です"
 
-            Case 34
+            Case enmCol.Inpman
                 Me.lblSetumei.Text = "【登録担当者】このデータを登録した担当者のコードです"
 
-            Case 35
+            Case enmCol.Cnter
                 Me.lblSetumei.Text = "【更新回数】更新された回数です"
 
             Case Else
@@ -535,11 +535,11 @@ Partial Public Class FRM_M57_001
 
             '列から選択項目を定義
             Select Case m_curCol
-                Case 21
+                Case enmCol.CarSyuFlNm
                     '車両FL
                     xListYomi = m_listCarSyuFl
 
-                Case 23
+                Case enmCol.CarKeiFlNm
 
                     '車型
                     xListYomi = m_listCarKeiFl
@@ -556,7 +556,7 @@ Partial Public Class FRM_M57_001
 
                         ' Value 0 is left out of both lists, so the non-vehicle default that
                         ' SpdAddRow sets cannot be picked here.
-                        Case 21
+                        Case enmCol.CarSyuFlNm
 
                             '車両FL
 
@@ -566,7 +566,7 @@ Partial Public Class FRM_M57_001
 
                             End If
 
-                        Case 23
+                        Case enmCol.CarKeiFlNm
 
                             '車型
 
