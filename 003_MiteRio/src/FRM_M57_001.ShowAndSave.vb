@@ -149,8 +149,8 @@ Partial Public Class FRM_M57_001
                         .Columns(18, 26).Visible = True
 
                         '保険、点検を隠す
-                        .Columns(20).Visible = False
-                        .Columns(22).Visible = False
+                        .Columns(enmCol.CarSyuFl).Visible = False
+                        .Columns(enmCol.CarKeiFl).Visible = False
 
                     End If
 
@@ -158,67 +158,67 @@ Partial Public Class FRM_M57_001
 
                     If .RowCount <> 0 Then
 
-                        .Cells(0, 1, .RowCount - 1, 1).StyleName = C_STYLENAME_DELCHK
+                        .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
 
                         ' The text style first covers every column from 2. The assignments below
                         ' override it for amounts, duration, the sold check and the counter, so
                         ' this line must stay before them.
                         .Cells(0, 2, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-                        .Cells(0, 8, .RowCount - 1, 8).StyleName = C_STYLENAME_KIN
+                        .Cells(0, enmCol.ZaikoKin, .RowCount - 1, enmCol.ZaikoKin).StyleName = C_STYLENAME_KIN
                         .Cells(0, C_NEW_ROW_COUNT, .RowCount - 1, C_NEW_ROW_COUNT).StyleName = C_STYLENAME_SYUTOKU_KIN
-                        .Cells(0, 11, .RowCount - 1, 11).StyleName = C_STYLENAME_TAIYONEN
+                        .Cells(0, enmCol.TaiyoNensu, .RowCount - 1, enmCol.TaiyoNensu).StyleName = C_STYLENAME_TAIYONEN
 
-                        .Cells(0, 35, .RowCount - 1, 35).StyleName = C_STYLENAME_INTEGER
+                        .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
 
-                        .Cells(0, 13, .RowCount - 1, 13).StyleName = C_STYLENAME_DELCHK
+                        .Cells(0, enmCol.UriSumiFl, .RowCount - 1, enmCol.UriSumiFl).StyleName = C_STYLENAME_DELCHK
 
                         For intRow As Integer = 0 To m_TpData.Count - 1
 
                             '基本情報部分
-                            .Cells(intRow, 2).Text = Trim(m_TpData(intRow).KANRI_NO)
-                            .Cells(intRow, 3).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).ST_KAZN_YMD))
-                            .Cells(intRow, 4).Text = Trim(m_TpData(intRow).SOUKO_CD)
-                            .Cells(intRow, 5).Text = Trim(m_TpData(intRow).SOUKO_RM)
-                            .Cells(intRow, 6).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).KENSA_YMD_ZENKAI))
-                            .Cells(intRow, 7).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).KENSA_YMD_YOTEI))
-                            .Cells(intRow, 8).Value = CType(m_TpData(intRow).ZAIKO_KIN, Decimal)
-                            .Cells(intRow, 9).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).SYUTOKU_YMD))
+                            .Cells(intRow, enmCol.KanriNo).Text = Trim(m_TpData(intRow).KANRI_NO)
+                            .Cells(intRow, enmCol.StKaznYmd).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).ST_KAZN_YMD))
+                            .Cells(intRow, enmCol.SoukoCd).Text = Trim(m_TpData(intRow).SOUKO_CD)
+                            .Cells(intRow, enmCol.SoukoRm).Text = Trim(m_TpData(intRow).SOUKO_RM)
+                            .Cells(intRow, enmCol.KensaYmdZenkai).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).KENSA_YMD_ZENKAI))
+                            .Cells(intRow, enmCol.KensaYmdYotei).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).KENSA_YMD_YOTEI))
+                            .Cells(intRow, enmCol.ZaikoKin).Value = CType(m_TpData(intRow).ZAIKO_KIN, Decimal)
+                            .Cells(intRow, enmCol.SyutokuYmd).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).SYUTOKU_YMD))
                             .Cells(intRow, C_NEW_ROW_COUNT).Value = m_TpData(intRow).SYUTOKU_KIN
-                            .Cells(intRow, 11).Value = CType(m_TpData(intRow).TAIYO_NENSU, Decimal)
-                            .Cells(intRow, 12).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).JOKYAKU_YMD))
-                            .Cells(intRow, 13).Value = m_TpData(intRow).URI_SUMI_FL
+                            .Cells(intRow, enmCol.TaiyoNensu).Value = CType(m_TpData(intRow).TAIYO_NENSU, Decimal)
+                            .Cells(intRow, enmCol.JokyakuYmd).Text = Com06.Com06_DayFmt(Trim(m_TpData(intRow).JOKYAKU_YMD))
+                            .Cells(intRow, enmCol.UriSumiFl).Value = m_TpData(intRow).URI_SUMI_FL
 
-                            .Cells(intRow, 14).Text = m_TpData(intRow).MAKER_NM
-                            .Cells(intRow, 15).Text = m_TpData(intRow).MODEL_NM
-                            .Cells(intRow, 16).Text = m_TpData(intRow).SERIAL_NO
-                            .Cells(intRow, 17).Text = m_TpData(intRow).SHOP_NM
+                            .Cells(intRow, enmCol.MakerNm).Text = m_TpData(intRow).MAKER_NM
+                            .Cells(intRow, enmCol.ModelNm).Text = m_TpData(intRow).MODEL_NM
+                            .Cells(intRow, enmCol.SerialNo).Text = m_TpData(intRow).SERIAL_NO
+                            .Cells(intRow, enmCol.ShopNm).Text = m_TpData(intRow).SHOP_NM
 
-                            .Cells(intRow, 18).Text = m_TpData(intRow).SYOZOKU_JIGYOU_CD
-                            .Cells(intRow, 19).Text = m_TpData(intRow).SYOZOKU_JIGYOU_RM
+                            .Cells(intRow, enmCol.SyozokuJigyouCd).Text = m_TpData(intRow).SYOZOKU_JIGYOU_CD
+                            .Cells(intRow, enmCol.SyozokuJigyouRm).Text = m_TpData(intRow).SYOZOKU_JIGYOU_RM
 
                             '車
-                            .Cells(intRow, 20).Text = CStr(m_TpData(intRow).CAR_SYU_FL)
-                            .Cells(intRow, 21).Text = MstDef.GetValListNm(MDL_M57_Main.m_listCarSyuFl, CInt(m_TpData(intRow).CAR_SYU_FL))
+                            .Cells(intRow, enmCol.CarSyuFl).Text = CStr(m_TpData(intRow).CAR_SYU_FL)
+                            .Cells(intRow, enmCol.CarSyuFlNm).Text = MstDef.GetValListNm(MDL_M57_Main.m_listCarSyuFl, CInt(m_TpData(intRow).CAR_SYU_FL))
 
-                            .Cells(intRow, 22).Text = CStr(m_TpData(intRow).CAR_KEI_FL)
-                            .Cells(intRow, 23).Text = MstDef.GetValListNm(MDL_M57_Main.m_listCarKeiFl, CInt(m_TpData(intRow).CAR_KEI_FL))
+                            .Cells(intRow, enmCol.CarKeiFl).Text = CStr(m_TpData(intRow).CAR_KEI_FL)
+                            .Cells(intRow, enmCol.CarKeiFlNm).Text = MstDef.GetValListNm(MDL_M57_Main.m_listCarKeiFl, CInt(m_TpData(intRow).CAR_KEI_FL))
 
-                            .Cells(intRow, 24).Text = Trim(m_TpData(intRow).CAR_LISENCE_NO)
-                            .Cells(intRow, 25).Text = Trim(m_TpData(intRow).CAR_NAME)
-                            .Cells(intRow, 26).Text = Trim(m_TpData(intRow).CAR_COLOR)
+                            .Cells(intRow, enmCol.CarLisenceNo).Text = Trim(m_TpData(intRow).CAR_LISENCE_NO)
+                            .Cells(intRow, enmCol.CarName).Text = Trim(m_TpData(intRow).CAR_NAME)
+                            .Cells(intRow, enmCol.CarColor).Text = Trim(m_TpData(intRow).CAR_COLOR)
 
-                            .Cells(intRow, 27).Text = Trim(m_TpData(intRow).COMMENT)
+                            .Cells(intRow, enmCol.Comment).Text = Trim(m_TpData(intRow).COMMENT)
 
-                            .Cells(intRow, 28).Text = Trim(m_TpData(intRow).SOUKO_CD_NOW)
-                            .Cells(intRow, 29).Text = Trim(m_TpData(intRow).SOUKO_RM_NOW)
-                            .Cells(intRow, 30).Text = Trim(m_TpData(intRow).SOUKO_CD_SEKI)
-                            .Cells(intRow, 31).Text = Trim(m_TpData(intRow).SOUKO_RM_SEKI)
+                            .Cells(intRow, enmCol.SoukoCdNow).Text = Trim(m_TpData(intRow).SOUKO_CD_NOW)
+                            .Cells(intRow, enmCol.SoukoRmNow).Text = Trim(m_TpData(intRow).SOUKO_RM_NOW)
+                            .Cells(intRow, enmCol.SoukoCdSeki).Text = Trim(m_TpData(intRow).SOUKO_CD_SEKI)
+                            .Cells(intRow, enmCol.SoukoRmSeki).Text = Trim(m_TpData(intRow).SOUKO_RM_SEKI)
 
-                            .Cells(intRow, 32).Value = m_TpData(intRow).TRK_YMD
-                            .Cells(intRow, 33).Value = m_TpData(intRow).MNT_YMD
-                            .Cells(intRow, 34).Text = Trim(m_TpData(intRow).INPMAN)
-                            .Cells(intRow, 35).Value = m_TpData(intRow).CNTER
+                            .Cells(intRow, enmCol.TrkYmd).Value = m_TpData(intRow).TRK_YMD
+                            .Cells(intRow, enmCol.MntYmd).Value = m_TpData(intRow).MNT_YMD
+                            .Cells(intRow, enmCol.Inpman).Text = Trim(m_TpData(intRow).INPMAN)
+                            .Cells(intRow, enmCol.Cnter).Value = m_TpData(intRow).CNTER
 
                         Next
 
@@ -482,11 +482,11 @@ Partial Public Class FRM_M57_001
                 'まず選択されている行があればそれは未削除とみなし削除されている場合は削除
                 For intRow As Integer = 0 To .RowCount - 1
                     'フォーカスが外れて選択されている行の処理
-                    If .Cells(intRow, 32).Text = "" AndAlso .Cells(intRow, 2).Text.Trim = "" Then
+                    If .Cells(intRow, enmCol.TrkYmd).Text = "" AndAlso .Cells(intRow, enmCol.KanriNo).Text.Trim = "" Then
                         ' A new row (column 32, the registration date, empty) whose code is blank
                         ' is forced to deleted. This keeps the blank input rows appended after
                         ' loading from failing the required-field checks below.
-                        .Cells(intRow, 1).Value = True
+                        .Cells(intRow, enmCol.DelBtn).Value = True
                         Call SetLineBackColor(intRow)
                     End If
                 Next
@@ -496,9 +496,9 @@ Partial Public Class FRM_M57_001
                     blnMst = False
                     blnFlgCheck = False
 
-                    If .Cells(intRow, 32).Text = "" Then
+                    If .Cells(intRow, enmCol.TrkYmd).Text = "" Then
                         '新規登録用の行
-                        If CType(.Cells(intRow, 1).Value, Boolean) = True Then
+                        If CType(.Cells(intRow, enmCol.DelBtn).Value, Boolean) = True Then
                             '新規行はまだ登録されていないので、
                             '削除された場合はエラーチェックは行わない
                         Else
@@ -506,15 +506,15 @@ Partial Public Class FRM_M57_001
                             blnMst = True
 
                             '登録日が入っておらず、さらに値が入っている分はマスタの検索が必要
-                            If .Cells(intRow, 2).Text = "" Then
+                            If .Cells(intRow, enmCol.KanriNo).Text = "" Then
                                 strMsg = FK01.gstrKIKAKU_TITLE & "を入力して下さい。"
                                 intDspRow = intRow
-                                intDspCol = 2
+                                intDspCol = enmCol.KanriNo
 
                                 GoTo END_PROC
                             Else
                                 '一旦削除した後に同じコードにした場合の存在チェック
-                                intReturn = MDL_M57_Main.m_clsTanpin.GetOneTanpin(Me.txtHinCd.Text, .Cells(intRow, 2).Text, aTanpin, strMsg)
+                                intReturn = MDL_M57_Main.m_clsTanpin.GetOneTanpin(Me.txtHinCd.Text, .Cells(intRow, enmCol.KanriNo).Text, aTanpin, strMsg)
                                 ' GetOneTanpin returning 0 means this code already exists for the
                                 ' product. A negative value is a lookup failure whose message
                                 ' comes back in strMsg with no cell to focus, and any other value
@@ -529,13 +529,13 @@ Partial Public Class FRM_M57_001
                                               "一旦取り消しを行い、再度表示をしてください"
 
                                     intDspRow = intRow
-                                    intDspCol = 2
+                                    intDspCol = enmCol.KanriNo
                                     GoTo END_PROC
                                 End If
 
                                 '2重登録チェック 関数追加 大文字小文字が違うだけで同じ物を登録済みならエラーとする
 
-                                intReturn = MDL_M57_Main.m_clsTanpin.CheckCd_Lower(Me.txtHinCd.Text, .Cells(intRow, 2).Text, strMsg)
+                                intReturn = MDL_M57_Main.m_clsTanpin.CheckCd_Lower(Me.txtHinCd.Text, .Cells(intRow, enmCol.KanriNo).Text, strMsg)
                                 If intReturn < 0 Then
                                     ' Only -100 means a match that differs in case alone. Other
                                     ' negatives keep the callee's message and open no cell.
@@ -543,7 +543,7 @@ Partial Public Class FRM_M57_001
                                         '大文字・小文字が異なる場合のエラーに戻ったら表示を行う
                                         strMsg = "大文字・小文字違いの同じ" & FK01.gstrKIKAKU_TITLE & "が登録済みのため、この値は登録できません"
                                         intDspRow = intRow
-                                        intDspCol = 2
+                                        intDspCol = enmCol.KanriNo
                                     End If
                                     GoTo END_PROC
                                 End If
@@ -555,27 +555,27 @@ Partial Public Class FRM_M57_001
                                     ' trimmed and case-insensitive: "ab1 " after "AB1" is
                                     ' rejected. A code joins the list only after passing, so the
                                     ' first occurrence is accepted and the later one flagged.
-                                    If lstNewRow(intdCheck).Trim.ToLower = .Cells(intRow, 2).Text.Trim.ToLower Then
+                                    If lstNewRow(intdCheck).Trim.ToLower = .Cells(intRow, enmCol.KanriNo).Text.Trim.ToLower Then
                                         strMsg = "指定されたｺｰﾄﾞの前に同じ" & FK01.gstrKIKAKU_TITLE & "が指定されています。" & vbCrLf & "同じ値で登録する事は出来ません。"
 
                                         intDspRow = intRow
-                                        intDspCol = 2
+                                        intDspCol = enmCol.KanriNo
                                         GoTo END_PROC
                                     End If
                                 Next
-                                lstNewRow.Add(.Cells(intRow, 2).Text)
+                                lstNewRow.Add(.Cells(intRow, enmCol.KanriNo).Text)
                             End If
                         End If
 
                     Else
 
-                        If CType(.Cells(intRow, 1).Value, Boolean) = True Then
+                        If CType(.Cells(intRow, enmCol.DelBtn).Value, Boolean) = True Then
 
                             '既存行、削除の状態
 
                         Else
 
-                            If CInt(.Cells(intRow, 0).Value) = 1 Then
+                            If CInt(.Cells(intRow, enmCol.HenkoFlg).Value) = 1 Then
                                 '値が更新されていた場合は0:何もしない、１：更新の状態のため
                                 '全項目の入力チェックを行う
 
@@ -595,19 +595,19 @@ Partial Public Class FRM_M57_001
                         '必須項目の入力チェックをする
 
                         '版管理番号入力チェック
-                        If .Cells(intRow, 2).Text = "" Then
+                        If .Cells(intRow, enmCol.KanriNo).Text = "" Then
                             strMsg = FK01.gstrKIKAKU_TITLE & "を指定してください"
                             intDspRow = intRow
-                            intDspCol = 4
+                            intDspCol = enmCol.SoukoCd
                             GoTo END_PROC
                         End If
 
 
                         ' ①初期倉庫
-                        If .Cells(intRow, 4).Text = "" Then
+                        If .Cells(intRow, enmCol.SoukoCd).Text = "" Then
                             strMsg = "初期倉庫を指定してください"
                             intDspRow = intRow
-                            intDspCol = 4
+                            intDspCol = enmCol.SoukoCd
                             GoTo END_PROC
                         End If
 
@@ -615,42 +615,42 @@ Partial Public Class FRM_M57_001
                         ' ③検査予定日
 
                         ' ②＜③のチェック
-                        If .Cells(intRow, 6).Text <> "" And .Cells(intRow, 7).Text <> "" Then
+                        If .Cells(intRow, enmCol.KensaYmdZenkai).Text <> "" And .Cells(intRow, enmCol.KensaYmdYotei).Text <> "" Then
 
                             ' Dates are compared as text, which orders them correctly only while
                             ' both cells carry the same fixed-width, year-first format.
-                            If .Cells(intRow, 6).Text > .Cells(intRow, 7).Text Then
+                            If .Cells(intRow, enmCol.KensaYmdZenkai).Text > .Cells(intRow, enmCol.KensaYmdYotei).Text Then
 
                                 ' Yes continues the check. No stops with the date cell opened and
                                 ' no further message, since strMsg stays empty.
                                 If MessageBox.Show("前回検査日が検査予定日を超えています。" & vbCrLf & vbCrLf & "このまま続行してもよろしいですか？", "単品登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.No Then
                                     'デフォルトは「はい」
                                     intDspRow = intRow
-                                    intDspCol = 6
+                                    intDspCol = enmCol.KensaYmdZenkai
                                     GoTo END_PROC
                                 End If
                             End If
                         End If
 
                         ' ⑨取得日
-                        If .Cells(intRow, 9).Text.Trim <> "" Then
+                        If .Cells(intRow, enmCol.SyutokuYmd).Text.Trim <> "" Then
                             ' ④開始稼働日
-                            If .Cells(intRow, 3).Text < .Cells(intRow, 9).Text Then
+                            If .Cells(intRow, enmCol.StKaznYmd).Text < .Cells(intRow, enmCol.SyutokuYmd).Text Then
                                 ' This is also a text comparison. An empty start date in column 3
                                 ' sorts before any acquisition date, so a row with an acquisition
                                 ' date but no start date is rejected here.
                                 strMsg = "取得日は倉庫登録日以前の日付を指定してください"
                                 intDspRow = intRow
-                                intDspCol = 9
+                                intDspCol = enmCol.SyutokuYmd
                                 GoTo END_PROC
                             End If
 
                             ' ⑫除却日
-                            If .Cells(intRow, 12).Text.Trim <> "" Then
-                                If .Cells(intRow, 12).Text < .Cells(intRow, 9).Text Then
+                            If .Cells(intRow, enmCol.JokyakuYmd).Text.Trim <> "" Then
+                                If .Cells(intRow, enmCol.JokyakuYmd).Text < .Cells(intRow, enmCol.SyutokuYmd).Text Then
                                     strMsg = "除却日は取得日以降の日付を指定してください"
                                     intDspRow = intRow
-                                    intDspCol = 9
+                                    intDspCol = enmCol.SyutokuYmd
                                     GoTo END_PROC
                                 End If
 
@@ -658,13 +658,13 @@ Partial Public Class FRM_M57_001
 
                         End If
                         ' ⑭売上済
-                        If CType(.Cells(intRow, 13).Value, Boolean) = True Then
+                        If CType(.Cells(intRow, enmCol.UriSumiFl).Value, Boolean) = True Then
                             ' ⑫除却日
-                            If .Cells(intRow, 12).Text.Trim = "" Then
+                            If .Cells(intRow, enmCol.JokyakuYmd).Text.Trim = "" Then
                                 ' A unit marked sold must carry a disposal date.
                                 strMsg = "売上済をチェックONで更新するときは除却日を指定してください"
                                 intDspRow = intRow
-                                intDspCol = 12
+                                intDspCol = enmCol.JokyakuYmd
                                 GoTo END_PROC
                             End If
                         End If
@@ -735,10 +735,10 @@ END_PROC:
 
                     ' An empty column 32 marks a row never saved. Such a row checked for deletion
                     ' is dropped, as there is nothing in the database to remove.
-                    If .Cells(intRow, 32).Text = "" Then
+                    If .Cells(intRow, enmCol.TrkYmd).Text = "" Then
                         '新規(仮)行の場合 取消だけは行わない
 
-                        If CType(.Cells(intRow, 1).Value, Boolean) = True Then
+                        If CType(.Cells(intRow, enmCol.DelBtn).Value, Boolean) = True Then
                             'すぐ削除の場合
 
                         Else
@@ -749,7 +749,7 @@ END_PROC:
                         End If
 
                     Else
-                        If CType(.Cells(intRow, 1).Value, Boolean) = True Then
+                        If CType(.Cells(intRow, enmCol.DelBtn).Value, Boolean) = True Then
                             '削除ならフラグを立てる
                             aTanpin.KousinSiji = MstDef.defKousin.Del
 
@@ -757,7 +757,7 @@ END_PROC:
 
                             ' Column 0 holds 1 only for rows edited since loading. Unedited
                             ' existing rows get no instruction and are skipped below.
-                            If CInt(.Cells(intRow, 0).Value) = 1 Then
+                            If CInt(.Cells(intRow, enmCol.HenkoFlg).Value) = 1 Then
                                 '値が更新されていた場合は0:何もしない、１：更新の状態のため
 
                                 aTanpin.KousinSiji = MstDef.defKousin.Upd
@@ -780,74 +780,74 @@ END_PROC:
                         aTanpin.HIN_CD = Me.txtHinCd.Text
 
                         '管理番号(キー)1
-                        aTanpin.KANRI_NO = .Cells(intRow, 2).Text
+                        aTanpin.KANRI_NO = .Cells(intRow, enmCol.KanriNo).Text
 
                         '更新の時と新規の時に書き込む項目
                         If aTanpin.KousinSiji = MstDef.defKousin.Add Or
                            aTanpin.KousinSiji = MstDef.defKousin.Upd Then
 
                             '開始稼働日
-                            aTanpin.ST_KAZN_YMD = CStr(.Cells(intRow, 3).Text).Replace("/", "")
+                            aTanpin.ST_KAZN_YMD = CStr(.Cells(intRow, enmCol.StKaznYmd).Text).Replace("/", "")
 
                             '初期倉庫CD
-                            aTanpin.SOUKO_CD = CStr(.Cells(intRow, 4).Text)
+                            aTanpin.SOUKO_CD = CStr(.Cells(intRow, enmCol.SoukoCd).Text)
 
                             '前回検査日
-                            aTanpin.KENSA_YMD_ZENKAI = CStr(.Cells(intRow, 6).Text).Replace("/", "")
+                            aTanpin.KENSA_YMD_ZENKAI = CStr(.Cells(intRow, enmCol.KensaYmdZenkai).Text).Replace("/", "")
 
                             '検査予定日
-                            aTanpin.KENSA_YMD_YOTEI = CStr(.Cells(intRow, 7).Text).Replace("/", "")
+                            aTanpin.KENSA_YMD_YOTEI = CStr(.Cells(intRow, enmCol.KensaYmdYotei).Text).Replace("/", "")
 
                             '在庫金額
-                            aTanpin.ZAIKO_KIN = CDec(.Cells(intRow, 8).Value)
+                            aTanpin.ZAIKO_KIN = CDec(.Cells(intRow, enmCol.ZaikoKin).Value)
 
                             '取得日
-                            aTanpin.SYUTOKU_YMD = CStr(.Cells(intRow, 9).Text).Replace("/", "")
+                            aTanpin.SYUTOKU_YMD = CStr(.Cells(intRow, enmCol.SyutokuYmd).Text).Replace("/", "")
 
                             '取得金額
-                            aTanpin.SYUTOKU_KIN = CDec(.Cells(intRow, 10).Value)
+                            aTanpin.SYUTOKU_KIN = CDec(.Cells(intRow, enmCol.SyutokuKin).Value)
 
                             '耐用年数
-                            aTanpin.TAIYO_NENSU = CInt(.Cells(intRow, 11).Value)
+                            aTanpin.TAIYO_NENSU = CInt(.Cells(intRow, enmCol.TaiyoNensu).Value)
 
                             '除却日
-                            aTanpin.JOKYAKU_YMD = CStr(.Cells(intRow, 12).Text).Replace("/", "")
+                            aTanpin.JOKYAKU_YMD = CStr(.Cells(intRow, enmCol.JokyakuYmd).Text).Replace("/", "")
 
                             '売上済FLG
-                            aTanpin.URI_SUMI_FL = CType(.Cells(intRow, 13).Value, Boolean)
+                            aTanpin.URI_SUMI_FL = CType(.Cells(intRow, enmCol.UriSumiFl).Value, Boolean)
 
                             'メーカー名
-                            aTanpin.MAKER_NM = CStr(.Cells(intRow, 14).Text)
+                            aTanpin.MAKER_NM = CStr(.Cells(intRow, enmCol.MakerNm).Text)
 
                             '型式
-                            aTanpin.MODEL_NM = CStr(.Cells(intRow, 15).Text)
+                            aTanpin.MODEL_NM = CStr(.Cells(intRow, enmCol.ModelNm).Text)
 
                             'シリアル番号
-                            aTanpin.SERIAL_NO = CStr(.Cells(intRow, 16).Text)
+                            aTanpin.SERIAL_NO = CStr(.Cells(intRow, enmCol.SerialNo).Text)
 
                             '販売会社
-                            aTanpin.SHOP_NM = CStr(.Cells(intRow, 17).Text)
+                            aTanpin.SHOP_NM = CStr(.Cells(intRow, enmCol.ShopNm).Text)
 
                             '事業所コード
-                            aTanpin.SYOZOKU_JIGYOU_CD = CStr(.Cells(intRow, 18).Text)
+                            aTanpin.SYOZOKU_JIGYOU_CD = CStr(.Cells(intRow, enmCol.SyozokuJigyouCd).Text)
 
                             '車種区分
-                            aTanpin.CAR_SYU_FL = CType(.Cells(intRow, 20).Value, FKDef.genmCarSyuFl)
+                            aTanpin.CAR_SYU_FL = CType(.Cells(intRow, enmCol.CarSyuFl).Value, FKDef.genmCarSyuFl)
 
                             '形態
-                            aTanpin.CAR_KEI_FL = CType(.Cells(intRow, 22).Value, FKDef.genmCarKeiFl)
+                            aTanpin.CAR_KEI_FL = CType(.Cells(intRow, enmCol.CarKeiFl).Value, FKDef.genmCarKeiFl)
 
                             'ナンバー
-                            aTanpin.CAR_LISENCE_NO = CStr(.Cells(intRow, 24).Text)
+                            aTanpin.CAR_LISENCE_NO = CStr(.Cells(intRow, enmCol.CarLisenceNo).Text)
 
                             '呼称
-                            aTanpin.CAR_NAME = CStr(.Cells(intRow, 25).Text)
+                            aTanpin.CAR_NAME = CStr(.Cells(intRow, enmCol.CarName).Text)
 
                             '色
-                            aTanpin.CAR_COLOR = CStr(.Cells(intRow, 26).Text)
+                            aTanpin.CAR_COLOR = CStr(.Cells(intRow, enmCol.CarColor).Text)
 
                             '情報備考
-                            aTanpin.COMMENT = CStr(.Cells(intRow, 27).Text)
+                            aTanpin.COMMENT = CStr(.Cells(intRow, enmCol.Comment).Text)
 
                             '登録日時は現在
                             aTanpin.MNT_YMD = ""
@@ -856,7 +856,7 @@ END_PROC:
                             aTanpin.INPMAN = FK01.gstrInpMan
 
                             'データベースから読んだコンカレンシーコントロール
-                            aTanpin.CNTER = CInt(.Cells(intRow, 35).Value)
+                            aTanpin.CNTER = CInt(.Cells(intRow, enmCol.Cnter).Value)
                         End If
 
                         ' The operation log entry is written while rows are still being collected,
