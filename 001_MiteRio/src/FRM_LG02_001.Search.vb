@@ -109,13 +109,13 @@ Partial Public Class FRM_LG02_001
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strErr, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then GoTo EXT
 
             ' 画面初期表示設定
-            Me.spd1_Sheet1.Columns(0).Visible = False
-            Me.spd1_Sheet1.Columns(1).Visible = False
-            Me.spd1_Sheet1.Columns(2).Visible = False
-            Me.spd1_Sheet1.Columns(3).Visible = False
-            Me.spd1_Sheet1.Columns(4).Visible = False
-            Me.spd1_Sheet1.Columns(8).Visible = False
-            Me.spd1_Sheet1.Columns(16).Label = gstrKIKAKU_TITLE
+            Me.spd1_Sheet1.Columns(enmCol.HenkoFlg).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.JDataNo).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.JMeiSeq).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.OutIn).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.Ymd).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.UnsoTanCd).Visible = False
+            Me.spd1_Sheet1.Columns(enmCol.Kikaku).Label = gstrKIKAKU_TITLE
 
             rtn = 0
 
@@ -422,11 +422,11 @@ EXT:
 
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' Column 11 holds JYU_NO and is right-aligned.
-                .Cells(0, C_DSN_START_ROW, .RowCount - 1, C_DSN_START_ROW).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(0, enmCol.JyuNo, .RowCount - 1, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
-                .Cells(0, 5, .RowCount - 1, 5).StyleName = C_STYLENAME_TEXT_CENTER
+                .Cells(0, enmCol.OutInNm, .RowCount - 1, enmCol.OutInNm).StyleName = C_STYLENAME_TEXT_CENTER
 
-                .Cells(0, 17, .RowCount - 1, 17).StyleName = C_STYLENAME_SUR
+                .Cells(0, enmCol.Sur, .RowCount - 1, enmCol.Sur).StyleName = C_STYLENAME_SUR
 
                 SetCellState(spd1_Sheet1, 0, 0, .RowCount - 1, .ColumnCount - 1, genmCellState.UnEditable_Skip)
                 SetCellState(spd1_Sheet1, 0, 10, .RowCount - 1, 10, genmCellState.Editable_NoSkip)
@@ -464,65 +464,65 @@ EXT:
 
                     ' Hidden columns 0 to 4 carry the row's keys and direction, and column 8
                     ' carries the carrier code, for use after editing.
-                    .Cells(intRecIdx, 0).Value = 0
-                    .Cells(intRecIdx, 1).Value = CInt(dr("JDATA_NO"))
-                    .Cells(intRecIdx, 2).Value = CInt(dr("JMEI_SEQ"))
-                    .Cells(intRecIdx, 3).Value = CInt(dr("OUT_IN"))
-                    .Cells(intRecIdx, 4).Text = dr("YMD")
-                    .Cells(intRecIdx, 5).Text = dr("OUT_IN_NM")
+                    .Cells(intRecIdx, enmCol.HenkoFlg).Value = 0
+                    .Cells(intRecIdx, enmCol.JDataNo).Value = CInt(dr("JDATA_NO"))
+                    .Cells(intRecIdx, enmCol.JMeiSeq).Value = CInt(dr("JMEI_SEQ"))
+                    .Cells(intRecIdx, enmCol.OutIn).Value = CInt(dr("OUT_IN"))
+                    .Cells(intRecIdx, enmCol.Ymd).Text = dr("YMD")
+                    .Cells(intRecIdx, enmCol.OutInNm).Text = dr("OUT_IN_NM")
                     If CInt(dr("OUT_IN")) = 0 Then
-                        .Cells(intRecIdx, 5).BackColor = Color.Blue
-                        .Cells(intRecIdx, 5).ForeColor = Color.White
+                        .Cells(intRecIdx, enmCol.OutInNm).BackColor = Color.Blue
+                        .Cells(intRecIdx, enmCol.OutInNm).ForeColor = Color.White
                     Else
-                        .Cells(intRecIdx, 5).BackColor = Color.Khaki
-                        .Cells(intRecIdx, 5).ForeColor = Color.Black
+                        .Cells(intRecIdx, enmCol.OutInNm).BackColor = Color.Khaki
+                        .Cells(intRecIdx, enmCol.OutInNm).ForeColor = Color.Black
                     End If
-                    .Cells(intRecIdx, 6).Text = dr("HAIHEN_NM")
-                    .Cells(intRecIdx, 7).Text = dr("UNSO_TIME")
-                    .Cells(intRecIdx, 8).Text = dr("UNSO_TAN_CD")
-                    .Cells(intRecIdx, 9).Text = dr("UNSO_TAN_RM")
-                    .Cells(intRecIdx, 10).Text = dr("UNSO_MEMO")
-                    .Cells(intRecIdx, C_DSN_START_ROW).Text = dr("JYU_NO")
+                    .Cells(intRecIdx, enmCol.HaihenKbn).Text = dr("HAIHEN_NM")
+                    .Cells(intRecIdx, enmCol.UnsoTime).Text = dr("UNSO_TIME")
+                    .Cells(intRecIdx, enmCol.UnsoTanCd).Text = dr("UNSO_TAN_CD")
+                    .Cells(intRecIdx, enmCol.UnsoTanRm).Text = dr("UNSO_TAN_RM")
+                    .Cells(intRecIdx, enmCol.Memo).Text = dr("UNSO_MEMO")
+                    .Cells(intRecIdx, enmCol.JyuNo).Text = dr("JYU_NO")
 
                     ' For outgoing rows (OUT_IN = 0), any SYUKKA_FL other than 1 counts as not
                     ' shipped. For returns, the row is unprocessed only when both HENK_SUR and
                     ' HEN_SUMI_FL are zero. Either one being nonzero shows it as returned.
                     If CInt(dr("OUT_IN")) = 0 Then
                         If CInt(dr("SYUKKA_FL")) <> 1 Then
-                            .Cells(intRecIdx, 12).Text = "未出荷"
-                            .Cells(intRecIdx, 12).BackColor = Color.Pink
+                            .Cells(intRecIdx, enmCol.Status).Text = "未出荷"
+                            .Cells(intRecIdx, enmCol.Status).BackColor = Color.Pink
                         Else
-                            .Cells(intRecIdx, 12).Text = "出荷済"
+                            .Cells(intRecIdx, enmCol.Status).Text = "出荷済"
                         End If
                     Else
                         If CDec(dr("HENK_SUR")) = 0 AndAlso CDec(dr("HEN_SUMI_FL")) = 0 Then
-                            .Cells(intRecIdx, 12).Text = "未処理"
-                            .Cells(intRecIdx, 12).BackColor = Color.Pink
+                            .Cells(intRecIdx, enmCol.Status).Text = "未処理"
+                            .Cells(intRecIdx, enmCol.Status).BackColor = Color.Pink
                         Else
-                            .Cells(intRecIdx, 12).Text = "返却済"
+                            .Cells(intRecIdx, enmCol.Status).Text = "返却済"
                         End If
                     End If
 
-                    .Cells(intRecIdx, 13).Text = dr("TOKSK_NM")
-                    .Cells(intRecIdx, 14).Text = CStr(dr("GENBA_NM")).Trim
-                    .Cells(intRecIdx, 15).Text = dr("HIN_NM1")
-                    .Cells(intRecIdx, 16).Text = dr("KIKAKU")
-                    .Cells(intRecIdx, 17).Value = CDec(dr("SUR"))
+                    .Cells(intRecIdx, enmCol.TokskNm).Text = dr("TOKSK_NM")
+                    .Cells(intRecIdx, enmCol.GenbaNm).Text = CStr(dr("GENBA_NM")).Trim
+                    .Cells(intRecIdx, enmCol.HinNm1).Text = dr("HIN_NM1")
+                    .Cells(intRecIdx, enmCol.Kikaku).Text = dr("KIKAKU")
+                    .Cells(intRecIdx, enmCol.Sur).Value = CDec(dr("SUR"))
 
                     ' The two address parts are trimmed and joined with no separator.
-                    .Cells(intRecIdx, 18).Text = CStr(dr("ADR1")).Trim & CStr(dr("ADR2")).Trim
-                    .Cells(intRecIdx, 19).Text = dr("SOUKO_RM")
-                    .Cells(intRecIdx, 20).Text = CStr(dr("SIRSK_RM")).Trim
+                    .Cells(intRecIdx, enmCol.GenbaAdr).Text = CStr(dr("ADR1")).Trim & CStr(dr("ADR2")).Trim
+                    .Cells(intRecIdx, enmCol.SoukoRm).Text = dr("SOUKO_RM")
+                    .Cells(intRecIdx, enmCol.SirskRm).Text = CStr(dr("SIRSK_RM")).Trim
                     '---------------------------------20110526---帰り日
-                    .Cells(intRecIdx, 21).Text = Com06_DayFmt(dr("HENK_YMD"))
+                    .Cells(intRecIdx, enmCol.HenkYmd).Text = Com06_DayFmt(dr("HENK_YMD"))
                     '---------------------------------20110526---帰り日
-                    .Cells(intRecIdx, 22).Text = dr("BIKOU")
+                    .Cells(intRecIdx, enmCol.Bikou).Text = dr("BIKOU")
 
                     ' 運送会社以外はセルの編集を不可とする
                     If CStr(dr("HAIHEN_CD")) = "2000" Then
                         SetCellState(spd1_Sheet1, intRecIdx, 9, genmCellState.Editable_NoSkip)
-                        If .Cells(intRecIdx, 9).Text.Trim = "" Then
-                            .Cells(intRecIdx, 9).Text = "未設定"
+                        If .Cells(intRecIdx, enmCol.UnsoTanRm).Text.Trim = "" Then
+                            .Cells(intRecIdx, enmCol.UnsoTanRm).Text = "未設定"
                         End If
                     Else
                         SetCellState(spd1_Sheet1, intRecIdx, 9, genmCellState.UnEditable_Skip)
