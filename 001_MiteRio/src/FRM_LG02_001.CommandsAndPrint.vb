@@ -104,7 +104,7 @@ Partial Public Class FRM_LG02_001
 
             ' Column 1 holds the order data number, which is passed as the last launch argument. A
             ' row without one is ignored.
-            strPgPrm = Trim$(spd1_Sheet1.Cells(e.Row, 1).Text)
+            strPgPrm = Trim$(spd1_Sheet1.Cells(e.Row, enmCol.JDataNo).Text)
             If strPgPrm = "" Then
                 Exit Sub
             End If
@@ -301,15 +301,15 @@ PROC_EXIT:
                 reccData.Initialize()
 
                 '選択されたデータのみセット
-                If CInt(spd1_Sheet1.Cells(intRow, 0).Value) = 1 Then
-                    reccData.JDATA_NO = CInt(spd1_Sheet1.Cells(intRow, 1).Value)
-                    reccData.JMEI_SEQ = CInt(spd1_Sheet1.Cells(intRow, 2).Value)
-                    reccData.OUT_IN = CInt(spd1_Sheet1.Cells(intRow, 3).Value)
-                    reccData.UNSO_NYUUKA_TIME = spd1_Sheet1.Cells(intRow, 7).Text
-                    reccData.UNSO_TAN_CD = spd1_Sheet1.Cells(intRow, 8).Text
-                    reccData.UNSO_MEMO = spd1_Sheet1.Cells(intRow, 10).Text
+                If CInt(spd1_Sheet1.Cells(intRow, enmCol.HenkoFlg).Value) = 1 Then
+                    reccData.JDATA_NO = CInt(spd1_Sheet1.Cells(intRow, enmCol.JDataNo).Value)
+                    reccData.JMEI_SEQ = CInt(spd1_Sheet1.Cells(intRow, enmCol.JMeiSeq).Value)
+                    reccData.OUT_IN = CInt(spd1_Sheet1.Cells(intRow, enmCol.OutIn).Value)
+                    reccData.UNSO_NYUUKA_TIME = spd1_Sheet1.Cells(intRow, enmCol.UnsoTime).Text
+                    reccData.UNSO_TAN_CD = spd1_Sheet1.Cells(intRow, enmCol.UnsoTanCd).Text
+                    reccData.UNSO_MEMO = spd1_Sheet1.Cells(intRow, enmCol.Memo).Text
                     If reccData.OUT_IN = 1 Then
-                        reccData.UNSO_NYUUKA_TIME = spd1_Sheet1.Cells(intRow, 7).Text
+                        reccData.UNSO_NYUUKA_TIME = spd1_Sheet1.Cells(intRow, enmCol.UnsoTime).Text
                     End If
                     lstData.Add(reccData)
                 End If
