@@ -336,7 +336,7 @@ NextStep:
 
     ' スプレッドクリック時（ボタン押下）
     Private Sub spdMaster_ButtonClicked(sender As Object, e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles spd1.ButtonClicked
-        spd1_Sheet1.Cells(e.Row, 0).Value = 1                                        '変更FLG
+        spd1_Sheet1.Cells(e.Row, enmCol.HenkoFlg).Value = 1                                        '変更FLG
         spd1_Sheet1.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow               '変更行の色
         '登録ボタン有効化
         Me.SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
@@ -499,14 +499,14 @@ NextStep:
 
         '次のアクティブコントロールを設定
         Select Case m_curCol
-            Case 9
+            Case enmCol.UnsoTanRm
                 ' Column 9 is the transport staff combo. Its selection is looked up from the staff
                 ' code in column 8.
                 Call FK04_GetComboSelectIndex(CObj(Me.cboItiranUnsoTanto), Me.spd1.ActiveSheet.Cells(m_curRow, m_curCol - 1).Text, True, 0, 0)  '運搬担当者
                 m_curEditor = Me.cboItiranUnsoTanto
-            Case 7
+            Case enmCol.UnsoTime
                 m_curEditor = Me.txtItiranTime          '配送時刻
-            Case 10
+            Case enmCol.Memo
                 Me.txtItiranMemo.ImeMode = Windows.Forms.ImeMode.Hiragana     'IMEモード設定
                 ' Memo input is limited to 40 characters and opens the IME in hiragana.
                 Me.txtItiranMemo.MaxLength = 40
@@ -597,7 +597,7 @@ NextStep:
             If flg_changed Then
                 ' Any change sets the column 0 flag to "1", colors the row header and enables the
                 ' F5 register button.
-                shWk.Cells(m_curRow, 0).Value = "1"                                 '変更FLG
+                shWk.Cells(m_curRow, enmCol.HenkoFlg).Value = "1"                                 '変更FLG
                 shWk.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow           '変更行の色
                 '登録ボタン有効化
                 Me.SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
