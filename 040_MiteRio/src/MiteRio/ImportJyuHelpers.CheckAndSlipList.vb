@@ -370,7 +370,7 @@ Namespace MiteRio
             Dim drSelected As DataRow()
             Dim ds_ImpJyu_sameIMP_KEY As New DataTable
 
-            Dim Sure_Flag As Boolean = False
+            Dim blnBdErr As Boolean = False
 
 
             Try
@@ -446,7 +446,7 @@ Namespace MiteRio
 
                         wIMP_KEY = ds_ImpJyu_sameIMP_KEY.Rows(i)("IMP_KEY").ToString
                         wDetailNo = 1
-                        Sure_Flag = False
+                        blnBdErr = False
 
                         ' Quotes are doubled for the DataTable filter syntax. Example: key O'K
                         ' becomes IMP_KEY = 'O''K'. Without this, a key containing a quote breaks
@@ -475,7 +475,7 @@ Namespace MiteRio
                             ' and the slip is handled after the totals are updated. Any other
                             ' non-zero code ends the whole import with -255.
                             If ret = -50 Then
-                                Sure_Flag = True
+                                blnBdErr = True
                             ElseIf ret <> 0 Then
                                 GoTo ExitFunction
                             End If
@@ -492,7 +492,7 @@ Namespace MiteRio
                             GoTo ExitFunction
                         End If
 
-                        If Sure_Flag Then
+                        If blnBdErr Then
                             For count As Integer = 0 To ds_ImpJyu_sameIMP_KEY.Rows.Count - 1
                                 If ds_ImpJyu_sameIMP_KEY.Rows(count)("IMP_KEY").ToString = wIMP_KEY Then
                                     If PI_IsIncludeHeader = True AndAlso m_ImpDataErrLst.Count = 0 Then
