@@ -139,10 +139,10 @@ Partial Module ImportJyuHelpers
                           ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim WW_DenYmd As String = ""                            '伝票日付
-        Dim WW_NebiLayer As Decimal                             '経過月数
+        Dim WW_NobeNissu As Decimal                             '経過月数
         Dim WW_TUKISU As Decimal                                '月数
         Dim WW_NISSU As Decimal                                 '日数
-        Dim WW_HosyoLayer As Decimal                            '保証期間
+        Dim WW_HosyoKikan As Decimal                            '保証期間
         Dim WW_Ret As Integer
         Dim ErrFlg As Boolean = False
 
@@ -153,7 +153,7 @@ Partial Module ImportJyuHelpers
             PO_ErrMsg = ""
             '経過日数/月数計算
             If PO_ImpData("HENK_YMD").ToString.Trim <> "" Then
-                RentalDayCalc.CalcNobeNissu(PO_HdStruct.START_YMD, PO_ImpData("HENK_YMD").ToString.Trim, WW_NebiLayer, 0, 0)
+                RentalDayCalc.CalcNobeNissu(PO_HdStruct.START_YMD, PO_ImpData("HENK_YMD").ToString.Trim, WW_NobeNissu, 0, 0)
             End If
 
             '------------------------------------------------------------------------------------------
@@ -213,10 +213,10 @@ Partial Module ImportJyuHelpers
             ' selected. Otherwise both are recalculated from the start date, return date and the
             ' customer's SIME_YMD1. HIN_SYU_BNR must already be set, because it is passed in.
             If IsKoumokuSelected("TUKISU") = False AndAlso IsKoumokuSelected("NISSU") = False Then
-                Dim WW_DmyRemarks As Decimal = 0
+                Dim WW_DmyNobeNissu As Decimal = 0
                 RentalDayCalc.CalcYoteiNissu(PO_BdStruct.HIN_SYU_BNR, PO_HdStruct.START_YMD,
                                     PO_BdStruct.HENK_YMD,
-                                    PO_BdStruct.TUKISU, PO_BdStruct.NISSU, WW_DmyRemarks,
+                                    PO_BdStruct.TUKISU, PO_BdStruct.NISSU, WW_DmyNobeNissu,
                                     g_TokskLst(CType(PO_ImpData("TokskLstIdx"), Integer)).TokskMst.SIME_YMD1)
             End If
 
@@ -239,7 +239,7 @@ Partial Module ImportJyuHelpers
             Else
                 If FK22_AutoCalc_Kin_Jyu(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.SUR, PO_BdStruct.TANKA,
                                        PO_BdStruct.TANKA_HIWARI, PO_BdStruct.TUKISU, PO_BdStruct.NISSU,
-                                       WW_NebiLayer, PO_BdStruct.HOSYO_NISSU, PO_HdStruct.M32_KNG_HSU_FL,
+                                       WW_NobeNissu, PO_BdStruct.HOSYO_NISSU, PO_HdStruct.M32_KNG_HSU_FL,
                                        PO_BdStruct.KIN, PO_ErrMsg) <> 0 Then
                     ' A failed calculation does not stop the row. Each failure adds its own entry
                     ' under the same file row index, and ErrFlg makes the function return -50.
@@ -276,7 +276,7 @@ Partial Module ImportJyuHelpers
             Else
                 If FK22_AutoCalc_Genka(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.SUR, PO_BdStruct.GENTANKA,
                                        PO_BdStruct.TUKISU, PO_BdStruct.NISSU,
-                                       WW_NebiLayer, PO_BdStruct.HOSYO_NISSU,
+                                       WW_NobeNissu, PO_BdStruct.HOSYO_NISSU,
                                        PO_BdStruct.GENKA, PO_ErrMsg) <> 0 Then
 
                     AddToImpErrLst(m_ImpErrLst, CType(PO_ImpData("RowIdxInTxtFile"), Integer), PO_ErrMsg)
