@@ -105,9 +105,9 @@ Partial Public Class FRM_LG05_001
                 If AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, strERR_Where, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then GoTo PROC_EXIT
 
                 ' Columns 0 to 2 hold the record keys that ShowData writes and are never shown.
-                .Sheets(0).Columns(0).Visible = False
-                .Sheets(0).Columns(1).Visible = False
-                .Sheets(0).Columns(2).Visible = False
+                .Sheets(0).Columns(enmCol.JdataNo).Visible = False
+                .Sheets(0).Columns(enmCol.JmeiSeq).Visible = False
+                .Sheets(0).Columns(enmCol.SyukkaNo).Visible = False
 
                 intREC = 0
             End With
@@ -457,8 +457,8 @@ CheckExit:
                     ' A customer row colors the whole row; a site-only row colors only columns 5
                     ' to the last. In both, the site name spans 8 columns, 5 through 12.
                     If sdr.Item("TOKSK_CD").ToString.Trim <> "" Then
-                        spdMain.ActiveSheet.Cells(iRowIndex, 3).Text = sdr.Item("TOKSK_CD").ToString.Trim
-                        spdMain.ActiveSheet.Cells(iRowIndex, 4).Text = sdr.Item("TOKSK_RM").ToString.Trim
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.TokskCd).Text = sdr.Item("TOKSK_CD").ToString.Trim
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.TokskRm).Text = sdr.Item("TOKSK_RM").ToString.Trim
                         spdMain.ActiveSheet.Cells(iRowIndex, 5).Text = sdr.Item("GENBA_NM1_2").ToString.Trim
                         spdMain.ActiveSheet.Cells(iRowIndex, 5).ColumnSpan = 8
                         spdMain.ActiveSheet.Rows(iRowIndex).BackColor = Color.Lavender
@@ -472,38 +472,38 @@ CheckExit:
                     End If
 
                     If sdr.Item("HIN_CD").ToString.Trim <> "" Then
-                        spdMain.ActiveSheet.Cells(iRowIndex, 5).Text = sdr.Item("HIN_CD").ToString.Trim
-                        spdMain.ActiveSheet.Cells(iRowIndex, 6).Text = sdr.Item("HIN_NM1").ToString.Trim
-                        spdMain.ActiveSheet.Cells(iRowIndex, 7).Text = sdr.Item("SUM_HENK_ZAN").ToString         '残有数
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HinCd).Text = sdr.Item("HIN_CD").ToString.Trim
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HinRm).Text = sdr.Item("HIN_NM1").ToString.Trim
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.ZanSur).Text = sdr.Item("SUM_HENK_ZAN").ToString         '残有数
                     End If
 
                     ' Record keys go in columns 0 to 2, which SetSpdDefine hides, so each grid row
                     ' keeps its keys.
-                    spdMain.ActiveSheet.Cells(iRowIndex, 0).Text = sdr.Item("JDATA_NO").ToString          'JDATA_NO
-                    spdMain.ActiveSheet.Cells(iRowIndex, 1).Text = sdr.Item("JMEI_SEQ").ToString          'JMEI_SEQ
-                    spdMain.ActiveSheet.Cells(iRowIndex, 2).Text = sdr.Item("SYUKKA_DATA_NO").ToString    'SYUKKA_DATA_NO
+                    spdMain.ActiveSheet.Cells(iRowIndex, enmCol.JdataNo).Text = sdr.Item("JDATA_NO").ToString          'JDATA_NO
+                    spdMain.ActiveSheet.Cells(iRowIndex, enmCol.JmeiSeq).Text = sdr.Item("JMEI_SEQ").ToString          'JMEI_SEQ
+                    spdMain.ActiveSheet.Cells(iRowIndex, enmCol.SyukkaNo).Text = sdr.Item("SYUKKA_DATA_NO").ToString    'SYUKKA_DATA_NO
 
                     ' CStr throws on DBNull, so START_YMD and END_YMD must hold a value on every
                     ' row, even if blank. The exception is caught below and ends the fill.
                     If Com06_DayFmt(CStr(sdr.Item("START_YMD"))).Trim() <> "" Then
-                        spdMain.ActiveSheet.Cells(iRowIndex, 8).Text = Com06_DayFmt(CStr(sdr.Item("START_YMD")))        '開始日
-                        spdMain.ActiveSheet.Cells(iRowIndex, 9).Text = sdr.Item("SYUKKA_SUR").ToString        '搬出数
-                        spdMain.ActiveSheet.Cells(iRowIndex, 10).Text = sdr.Item("SYUKKA_HENKZAN").ToString         '返却残
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.StartYmd).Text = Com06_DayFmt(CStr(sdr.Item("START_YMD")))        '開始日
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.SyukkaSur).Text = sdr.Item("SYUKKA_SUR").ToString        '搬出数
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkZan_Syukka).Text = sdr.Item("SYUKKA_HENKZAN").ToString         '返却残
                         ' C_COL_TANKA is column 11, the unit column, which gets the centered
                         ' style; the price goes in column 13.
                         spdMain.ActiveSheet.Cells(iRowIndex, C_COL_TANKA).Text = sdr.Item("HIN_SYU_RM").ToString        '単位
-                        spdMain.ActiveSheet.Cells(iRowIndex, 12).Text = sdr.Item("SOUKO_RM").ToString        '倉庫
-                        spdMain.ActiveSheet.Cells(iRowIndex, 13).Text = sdr.Item("TANKA").ToString        '単価
-                        spdMain.ActiveSheet.Cells(iRowIndex, 14).Text = sdr.Item("URI_ZEIOFF").ToString            '金額
-                        spdMain.ActiveSheet.Cells(iRowIndex, 15).Text = Com06_DayFmt(CStr(sdr.Item("HENK_YOTEI_YMD")))       '返却予定日
-                        spdMain.ActiveSheet.Cells(iRowIndex, 16).Text = sdr.Item("JYU_NO").ToString                '受注番号
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.SoukoRm).Text = sdr.Item("SOUKO_RM").ToString        '倉庫
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.Tanka).Text = sdr.Item("TANKA").ToString        '単価
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.UriZeioff).Text = sdr.Item("URI_ZEIOFF").ToString            '金額
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkYoteiYmd).Text = Com06_DayFmt(CStr(sdr.Item("HENK_YOTEI_YMD")))       '返却予定日
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.JyuNo).Text = sdr.Item("JYU_NO").ToString                '受注番号
                     End If
 
                     If Com06_DayFmt(CStr(sdr.Item("END_YMD"))).Trim() <> "" Then
                         ' C_DSN_COLS (17) is used here as the end-date column index.
                         spdMain.ActiveSheet.Cells(iRowIndex, C_DSN_COLS).Text = Com06_DayFmt(CStr(sdr.Item("END_YMD")))       '終了日
-                        spdMain.ActiveSheet.Cells(iRowIndex, 18).Text = Com06_DayFmt(CStr(sdr.Item("HENK_YMD")))      '返却日
-                        spdMain.ActiveSheet.Cells(iRowIndex, 19).Text = sdr.Item("HENK_SUR").ToString     '返却数
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkYmd).Text = Com06_DayFmt(CStr(sdr.Item("HENK_YMD")))      '返却日
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkSur).Text = sdr.Item("HENK_SUR").ToString     '返却数
                     End If
 
                     iRowIndex += 1
@@ -543,14 +543,14 @@ CheckExit:
         Try
             With spdMain.ActiveSheet
                 .Cells(PI_row1, 0, PI_row2, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                .Cells(PI_row1, 16, PI_row2, 16).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(PI_row1, enmCol.JyuNo, PI_row2, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
                 .Cells(PI_row1, C_COL_TANKA, PI_row2, C_COL_TANKA).StyleName = C_STYLENAME_TEXT_CENTER
-                .Cells(PI_row1, 7, PI_row2, 7).StyleName = C_STYLENAME_SUR              '残有数
-                .Cells(PI_row1, 9, PI_row2, 9).StyleName = C_STYLENAME_SUR              '搬出数
-                .Cells(PI_row1, 10, PI_row2, 10).StyleName = C_STYLENAME_SUR              '返却残
-                .Cells(PI_row1, 19, PI_row2, 19).StyleName = C_STYLENAME_SUR              '返却数
-                .Cells(PI_row1, 13, PI_row2, 13).StyleName = C_STYLENAME_TANKA              '単価
-                .Cells(PI_row1, 14, PI_row2, 14).StyleName = C_STYLENAME_KIN              '金額
+                .Cells(PI_row1, enmCol.ZanSur, PI_row2, enmCol.ZanSur).StyleName = C_STYLENAME_SUR              '残有数
+                .Cells(PI_row1, enmCol.SyukkaSur, PI_row2, enmCol.SyukkaSur).StyleName = C_STYLENAME_SUR              '搬出数
+                .Cells(PI_row1, enmCol.HenkZan_Syukka, PI_row2, enmCol.HenkZan_Syukka).StyleName = C_STYLENAME_SUR              '返却残
+                .Cells(PI_row1, enmCol.HenkSur, PI_row2, enmCol.HenkSur).StyleName = C_STYLENAME_SUR              '返却数
+                .Cells(PI_row1, enmCol.Tanka, PI_row2, enmCol.Tanka).StyleName = C_STYLENAME_TANKA              '単価
+                .Cells(PI_row1, enmCol.UriZeioff, PI_row2, enmCol.UriZeioff).StyleName = C_STYLENAME_KIN              '金額
             End With
         Catch ex As Exception
             Dim st As New StackTrace()
