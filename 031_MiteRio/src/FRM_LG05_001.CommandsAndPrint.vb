@@ -201,7 +201,7 @@ Partial Public Class FRM_LG05_001
             End If
 
             '読込データがある時のみ
-            strJyuNo = spdMain.ActiveSheet.Cells(e.Row, 0).Text.Trim()
+            strJyuNo = spdMain.ActiveSheet.Cells(e.Row, enmCol.JdataNo).Text.Trim()
             ' Column 0 of the clicked row is sent as the order number. A value of "0" launches
             ' nothing.
             If strJyuNo = "0" Then
