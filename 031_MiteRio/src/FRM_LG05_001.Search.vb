@@ -489,9 +489,7 @@ CheckExit:
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.StartYmd).Text = Com06_DayFmt(CStr(sdr.Item("START_YMD")))        '開始日
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.SyukkaSur).Text = sdr.Item("SYUKKA_SUR").ToString        '搬出数
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkZan_Syukka).Text = sdr.Item("SYUKKA_HENKZAN").ToString         '返却残
-                        ' C_COL_TANKA is column 11, the unit column, which gets the centered
-                        ' style; the price goes in column 13.
-                        spdMain.ActiveSheet.Cells(iRowIndex, C_COL_TANKA).Text = sdr.Item("HIN_SYU_RM").ToString        '単位
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HinSyuRm).Text = sdr.Item("HIN_SYU_RM").ToString        '単位
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.SoukoRm).Text = sdr.Item("SOUKO_RM").ToString        '倉庫
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.Tanka).Text = sdr.Item("TANKA").ToString        '単価
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.UriZeioff).Text = sdr.Item("URI_ZEIOFF").ToString            '金額
@@ -500,8 +498,7 @@ CheckExit:
                     End If
 
                     If Com06_DayFmt(CStr(sdr.Item("END_YMD"))).Trim() <> "" Then
-                        ' C_DSN_COLS (17) is used here as the end-date column index.
-                        spdMain.ActiveSheet.Cells(iRowIndex, C_DSN_COLS).Text = Com06_DayFmt(CStr(sdr.Item("END_YMD")))       '終了日
+                        spdMain.ActiveSheet.Cells(iRowIndex, enmCol.EndYmd).Text = Com06_DayFmt(CStr(sdr.Item("END_YMD")))       '終了日
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkYmd).Text = Com06_DayFmt(CStr(sdr.Item("HENK_YMD")))      '返却日
                         spdMain.ActiveSheet.Cells(iRowIndex, enmCol.HenkSur).Text = sdr.Item("HENK_SUR").ToString     '返却数
                     End If
@@ -544,7 +541,7 @@ CheckExit:
             With spdMain.ActiveSheet
                 .Cells(PI_row1, 0, PI_row2, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(PI_row1, enmCol.JyuNo, PI_row2, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(PI_row1, C_COL_TANKA, PI_row2, C_COL_TANKA).StyleName = C_STYLENAME_TEXT_CENTER
+                .Cells(PI_row1, enmCol.HinSyuRm, PI_row2, enmCol.HinSyuRm).StyleName = C_STYLENAME_TEXT_CENTER
                 .Cells(PI_row1, enmCol.ZanSur, PI_row2, enmCol.ZanSur).StyleName = C_STYLENAME_SUR              '残有数
                 .Cells(PI_row1, enmCol.SyukkaSur, PI_row2, enmCol.SyukkaSur).StyleName = C_STYLENAME_SUR              '搬出数
                 .Cells(PI_row1, enmCol.HenkZan_Syukka, PI_row2, enmCol.HenkZan_Syukka).StyleName = C_STYLENAME_SUR              '返却残
