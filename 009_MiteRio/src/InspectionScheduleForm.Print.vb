@@ -379,17 +379,17 @@ Partial Public Class InspectionScheduleForm
             'Iniファイルから前回のプリンタ名を取得
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, strIniPrinterNm)
 
-            Dim strErrMsg As String = ""
+            Dim strUsePrinterNm As String = ""
             '2020/12/17 変更履歴#551
-            strErrMsg = Com02_CheckWanPrinter(strIniPrinterNm, strPrinterNm, WanPrinter)
+            strUsePrinterNm = Com02_CheckWanPrinter(strIniPrinterNm, strPrinterNm, WanPrinter)
 
-            ' From here strErrMsg holds the resolved printer name, not an error message, and it is
+            ' From here strUsePrinterNm holds the resolved printer name, and it is
             ' returned through PO_PrinterNm.
-            If strErrMsg = "" Then
-                strErrMsg = strPrinterNm
+            If strUsePrinterNm = "" Then
+                strUsePrinterNm = strPrinterNm
                 ' An empty printer name only stops the job when printing directly; with preview
                 ' checked it continues and the preview form gets an empty name.
-                If chkPreview.Checked = False And strErrMsg = "" Then
+                If chkPreview.Checked = False And strUsePrinterNm = "" Then
                     ' The message is shown here and PO_ErrMsg stays empty, so the caller exits
                     ' quietly without a second box.
                     MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbCrLf &
@@ -399,7 +399,7 @@ Partial Public Class InspectionScheduleForm
             End If
 
 
-            PO_PrinterNm = strErrMsg
+            PO_PrinterNm = strUsePrinterNm
 
             RtnInt = 0
         Catch ex As Exception
