@@ -380,7 +380,6 @@ Partial Public Class InspectionScheduleForm
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm, strIniPrinterNm)
 
             Dim strUsePrinterNm As String = ""
-            '2020/12/17 変更履歴#551
             strUsePrinterNm = Com02_CheckWanPrinter(strIniPrinterNm, strPrinterNm, WanPrinter)
 
             ' From here strUsePrinterNm holds the resolved printer name, and it is
