@@ -288,7 +288,6 @@ Err_Exit:
                         strPgNm = "受注入力"
                         strPath = m_exePath_JyuInp
                     End If
-                    '== 20051129 == UPDATE E == 【DK2005012903】
 
                 Case "5", "8" '売上、外税売
                     If (FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) = False Then
