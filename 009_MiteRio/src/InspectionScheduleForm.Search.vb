@@ -80,8 +80,8 @@ Partial Public Class InspectionScheduleForm
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
             ' Frame 0 is this method itself, so the message names this class and method.
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "検査予定・実施表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -149,8 +149,8 @@ Partial Public Class InspectionScheduleForm
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            PO_ErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            PO_ErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, "検査予定・実施表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -177,8 +177,8 @@ Partial Public Class InspectionScheduleForm
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
             Me.Enabled = True
             Me.Cursor = Cursors.Default
         Finally
@@ -253,8 +253,8 @@ Partial Public Class InspectionScheduleForm
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             'コントロール初期化
             Try
@@ -367,8 +367,8 @@ JUMP_FncErrCheck:
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "検査予定・実施表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -437,8 +437,8 @@ JUMP_FncErrCheck_CMP:
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "検査予定・実施表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -592,8 +592,8 @@ JUMP_FncErrCheck_CMP:
         Catch ex As Exception
             Dim objST As New StackTrace()
             Dim objSF As StackFrame = objST.GetFrame(0)
-            Dim strErameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
-            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strErameNm)
+            Dim strFrameNm As String = String.Concat(objSF.GetMethod().ReflectedType.ToString(), vbCrLf, objSF.GetMethod().Name)
+            strErrMsg = String.Concat(ex.Message, vbCrLf, vbCrLf, strFrameNm)
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "検査予定・実施表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
