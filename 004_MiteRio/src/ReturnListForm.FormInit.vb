@@ -221,12 +221,12 @@ Partial Public Class ReturnListForm
         Dim nI As Integer
 
         For nI = 0 To PI_Container.Length - 1
-            For Each neo As Control In PI_Container(nI).Controls
+            For Each ctl As Control In PI_Container(nI).Controls
                 Select Case True
 
 
-                    Case TypeOf neo Is Ctl_GcColorText
-                        With DirectCast(neo, Ctl_GcColorText)
+                    Case TypeOf ctl Is Ctl_GcColorText
+                        With DirectCast(ctl, Ctl_GcColorText)
                             ' The count check stops an out-of-range access on a box with no side
                             ' buttons; only boxes whose first side button is shown accept drops.
                             If .SideButtons.Count > 0 AndAlso .SideButtons.Item(0).Visible <> ButtonVisibility.NotShown Then
@@ -234,9 +234,9 @@ Partial Public Class ReturnListForm
                             End If
                         End With
 
-                    Case TypeOf neo Is Panel, TypeOf neo Is GroupBox
-                        If neo.HasChildren Then
-                            Me.InitChildCtrlAllowDrop(neo)
+                    Case TypeOf ctl Is Panel, TypeOf ctl Is GroupBox
+                        If ctl.HasChildren Then
+                            Me.InitChildCtrlAllowDrop(ctl)
                         End If
                 End Select
             Next
