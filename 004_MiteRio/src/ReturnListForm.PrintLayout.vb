@@ -151,7 +151,7 @@ Partial Public Class ReturnListForm
     '   ※Return値　0 = 正常終了、0以外 = 異常終了
     '---------------------------------------------------------------------------
     Private Function PrintData(PI_ForExcel As Boolean) As Integer
-        Dim rySt As String = ""
+        Dim strErrMsg As String = ""
         Dim dtData As DataTable
         Dim cel As Integer '出力先のCELL行列Index
         Dim rtn As Integer = -255
@@ -234,7 +234,7 @@ Partial Public Class ReturnListForm
                     ' therefore stops after at most one more record.
                     Application.DoEvents()
                     If MDL_LU05_Main.m_frmSyori.CancelClicked Then
-                        rySt = "処理を中止しました。"
+                        strErrMsg = "処理を中止しました。"
                         GoTo PrintData_Exit
                     End If
                 Next
@@ -250,7 +250,7 @@ PrintData_Exit:
         Catch ex As Exception
             Dim ST As New System.Diagnostics.StackTrace
             Dim SF As System.Diagnostics.StackFrame = ST.GetFrame(0)
-            rySt = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
         Finally
             '---------------------------------------------
             ' 帳票終端処理
@@ -265,8 +265,8 @@ PrintData_Exit:
             Finally
             End Try
 
-            If rySt <> "" Then
-                MessageBox.Show(rySt, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return rtn
@@ -316,7 +316,7 @@ PrintData_Exit:
     '   ※Return値　0 = 正常終了、0以外 = 異常終了
     '---------------------------------------------------------------------------
     Private Function PrintKeisen() As Integer
-        Dim rySt As String = ""
+        Dim strErrMsg As String = ""
         Dim rtn As Integer = -255
         Try
             '列数分の罫線を引く
@@ -337,16 +337,16 @@ PrintData_Exit:
             End With
 
             ' On an exception this returns -255 after showing its own message. PrintData then
-            ' stops without a second message, because its rySt is still empty.
+            ' stops without a second message, because its strErrMsg is still empty.
             rtn = 0
         Catch ex As Exception
             Dim ST As New System.Diagnostics.StackTrace
             Dim SF As System.Diagnostics.StackFrame = ST.GetFrame(0)
-            rySt = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
 
         Finally
-            If rySt <> "" Then
-                MessageBox.Show(rySt, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return rtn
@@ -362,7 +362,7 @@ PrintData_Exit:
         txtJyuNo_KeyDown(sender, New KeyEventArgs(Keys.F4))
     End Sub
     Private Sub txtJyuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtJyuNo.KeyDown
-        Dim rySt As String = ""
+        Dim strErrMsg As String = ""
         Try
             With CType(sender, Ctl_GcColorText)
                 ' Read-only boxes ignore Space and F4, so no lookup opens.
@@ -386,11 +386,11 @@ PrintData_Exit:
         Catch ex As Exception
             Dim ST As New System.Diagnostics.StackTrace
             Dim SF As System.Diagnostics.StackFrame = ST.GetFrame(0)
-            rySt = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & SF.GetMethod.ReflectedType.ToString & vbCrLf & SF.GetMethod.Name
 
         Finally
-            If rySt <> "" Then
-                MessageBox.Show(rySt, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
