@@ -16,7 +16,7 @@ namespace MiteRio
         {
             // Holds any error text for the finally block. The message box appears only when this
             // is non-empty, whether it was set by SetSpdCellLock or by the catch block.
-            string strmp_Msg = "";
+            string strErrMsg = "";
             // The failure code -255 stays the result unless a success path replaces it. The
             // cell-lock failure path and the catch path both fall through to it.
             int SpdAddRow = -255;
@@ -254,7 +254,7 @@ namespace MiteRio
                 _with1.Cells[tmpRow, 41].Text = MstDef.GetValListNm(ref MDL_M32_Main.m_listKngHsuFl, (int)tmp_Toksk.KNG_HSU_FL);
 
                 // スプレッドのセルロック
-                if (SetSpdCellLock(tmpRow, tmpRow, ref strmp_Msg) < 0)
+                if (SetSpdCellLock(tmpRow, tmpRow, ref strErrMsg) < 0)
                 {
                     return SpdAddRow;
                 }
@@ -274,7 +274,7 @@ namespace MiteRio
 
                 // The message is laid out as the exception text, a blank line, the declaring type,
                 // and then the method name, one per line.
-                strmp_Msg = ex2.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
+                strErrMsg = ex2.Message + "\r\n" + "\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
             }
@@ -282,9 +282,9 @@ namespace MiteRio
             {
                 // This runs on every exit path, including the early returns, so a lock failure
                 // message and an exception message are both shown here, with the same title.
-                if ((Operators.CompareString(strmp_Msg, "", false) != 0))
+                if ((Operators.CompareString(strErrMsg, "", false) != 0))
                 {
-                    _ = MessageBox.Show(strmp_Msg, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    _ = MessageBox.Show(strErrMsg, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 }
             }
             // This is reached only after an exception, so the caller gets -255.
