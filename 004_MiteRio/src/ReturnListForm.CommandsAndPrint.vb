@@ -329,16 +329,16 @@ Partial Public Class ReturnListForm
 
             '****高速作成印刷****
             Dim zenkaiPrinterName As String = ""
-            Dim notfoundPn As Boolean = False
-            Dim notfoundMsg As String = ""
+            Dim zenkaiFound As Boolean = False
+            Dim defPrinterName As String = ""
             ' The printer used last time is read from the program ini, keyed by this form's name.
             IniFileUtil.Com05_IniGet(SessionContext.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", zenkaiPrinterName)
             Dim selPrinterName As String = ""
-            selPrinterName = PrinterUtil.Com02_CheckWanPrinter(zenkaiPrinterName, notfoundMsg, notfoundPn)
+            selPrinterName = PrinterUtil.Com02_CheckWanPrinter(zenkaiPrinterName, defPrinterName, zenkaiFound)
 
             '選択されたプリンタがなければメッセージ表示して終了
             If selPrinterName = "" Then
-                selPrinterName = notfoundMsg
+                selPrinterName = defPrinterName
                 ' With preview on, the run continues even when no printer was found; only direct
                 ' printing is stopped.
                 If chkPreview.Checked = False And selPrinterName = "" Then
