@@ -787,22 +787,22 @@ END_PROC:
                            aTanpin.KousinSiji = MstDef.defKousin.Upd Then
 
                             '開始稼働日
-                            aTanpin.ST_KAZN_YMD = CStr(.Cells(intRow, enmCol.StKaznYmd).Text).Replace("/", "")
+                            aTanpin.ST_KAZN_YMD = .Cells(intRow, enmCol.StKaznYmd).Text.Replace("/", "")
 
                             '初期倉庫CD
-                            aTanpin.SOUKO_CD = CStr(.Cells(intRow, enmCol.SoukoCd).Text)
+                            aTanpin.SOUKO_CD = .Cells(intRow, enmCol.SoukoCd).Text
 
                             '前回検査日
-                            aTanpin.KENSA_YMD_ZENKAI = CStr(.Cells(intRow, enmCol.KensaYmdZenkai).Text).Replace("/", "")
+                            aTanpin.KENSA_YMD_ZENKAI = .Cells(intRow, enmCol.KensaYmdZenkai).Text.Replace("/", "")
 
                             '検査予定日
-                            aTanpin.KENSA_YMD_YOTEI = CStr(.Cells(intRow, enmCol.KensaYmdYotei).Text).Replace("/", "")
+                            aTanpin.KENSA_YMD_YOTEI = .Cells(intRow, enmCol.KensaYmdYotei).Text.Replace("/", "")
 
                             '在庫金額
                             aTanpin.ZAIKO_KIN = CDec(.Cells(intRow, enmCol.ZaikoKin).Value)
 
                             '取得日
-                            aTanpin.SYUTOKU_YMD = CStr(.Cells(intRow, enmCol.SyutokuYmd).Text).Replace("/", "")
+                            aTanpin.SYUTOKU_YMD = .Cells(intRow, enmCol.SyutokuYmd).Text.Replace("/", "")
 
                             '取得金額
                             aTanpin.SYUTOKU_KIN = CDec(.Cells(intRow, enmCol.SyutokuKin).Value)
@@ -811,25 +811,25 @@ END_PROC:
                             aTanpin.TAIYO_NENSU = CInt(.Cells(intRow, enmCol.TaiyoNensu).Value)
 
                             '除却日
-                            aTanpin.JOKYAKU_YMD = CStr(.Cells(intRow, enmCol.JokyakuYmd).Text).Replace("/", "")
+                            aTanpin.JOKYAKU_YMD = .Cells(intRow, enmCol.JokyakuYmd).Text.Replace("/", "")
 
                             '売上済FLG
                             aTanpin.URI_SUMI_FL = CType(.Cells(intRow, enmCol.UriSumiFl).Value, Boolean)
 
                             'メーカー名
-                            aTanpin.MAKER_NM = CStr(.Cells(intRow, enmCol.MakerNm).Text)
+                            aTanpin.MAKER_NM = .Cells(intRow, enmCol.MakerNm).Text
 
                             '型式
-                            aTanpin.MODEL_NM = CStr(.Cells(intRow, enmCol.ModelNm).Text)
+                            aTanpin.MODEL_NM = .Cells(intRow, enmCol.ModelNm).Text
 
                             'シリアル番号
-                            aTanpin.SERIAL_NO = CStr(.Cells(intRow, enmCol.SerialNo).Text)
+                            aTanpin.SERIAL_NO = .Cells(intRow, enmCol.SerialNo).Text
 
                             '販売会社
-                            aTanpin.SHOP_NM = CStr(.Cells(intRow, enmCol.ShopNm).Text)
+                            aTanpin.SHOP_NM = .Cells(intRow, enmCol.ShopNm).Text
 
                             '事業所コード
-                            aTanpin.SYOZOKU_JIGYOU_CD = CStr(.Cells(intRow, enmCol.SyozokuJigyouCd).Text)
+                            aTanpin.SYOZOKU_JIGYOU_CD = .Cells(intRow, enmCol.SyozokuJigyouCd).Text
 
                             '車種区分
                             aTanpin.CAR_SYU_FL = CType(.Cells(intRow, enmCol.CarSyuFl).Value, FKDef.genmCarSyuFl)
@@ -838,16 +838,16 @@ END_PROC:
                             aTanpin.CAR_KEI_FL = CType(.Cells(intRow, enmCol.CarKeiFl).Value, FKDef.genmCarKeiFl)
 
                             'ナンバー
-                            aTanpin.CAR_LISENCE_NO = CStr(.Cells(intRow, enmCol.CarLisenceNo).Text)
+                            aTanpin.CAR_LISENCE_NO = .Cells(intRow, enmCol.CarLisenceNo).Text
 
                             '呼称
-                            aTanpin.CAR_NAME = CStr(.Cells(intRow, enmCol.CarName).Text)
+                            aTanpin.CAR_NAME = .Cells(intRow, enmCol.CarName).Text
 
                             '色
-                            aTanpin.CAR_COLOR = CStr(.Cells(intRow, enmCol.CarColor).Text)
+                            aTanpin.CAR_COLOR = .Cells(intRow, enmCol.CarColor).Text
 
                             '情報備考
-                            aTanpin.COMMENT = CStr(.Cells(intRow, enmCol.Comment).Text)
+                            aTanpin.COMMENT = .Cells(intRow, enmCol.Comment).Text
 
                             '登録日時は現在
                             aTanpin.MNT_YMD = ""
