@@ -52,7 +52,7 @@ Public Class FRM_LG06_001
         InitializeComponent()
 
         'インスタンスの生成
-        Dim strKey1 As String = ""
+        Dim strErrMsg As String = ""
         Dim strKey2 As String = ""
         Dim intRetCD As Integer
 
@@ -153,10 +153,10 @@ Public Class FRM_LG06_001
             '初期モードの設定
             SubChangeMode(MyMode.Init)
         Catch ex As Exception
-            strKey1 = ex.Message & vbCrLf & vbCrLf & CType(New StackTrace, StackTrace).GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & CType(New StackTrace, StackTrace).GetFrame(0).GetMethod().Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & CType(New StackTrace, StackTrace).GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & CType(New StackTrace, StackTrace).GetFrame(0).GetMethod().Name
         Finally
-            If strKey1 <> "" Then
-                MessageBox.Show(strKey1, C_XLS_SHEET_JISSKIHOUKOKU, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_XLS_SHEET_JISSKIHOUKOKU, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' Any setup failure sets DialogResult to Abort, but the form object is still
                 ' created.
                 Me.DialogResult = DialogResult.Abort
