@@ -822,16 +822,16 @@ Public Class FRM_LG06_001
                 .Report.File()
 
                 '事業所数取得用
-                Dim col2 As New List(Of String)
+                Dim lstJigyouCd As New List(Of String)
                 ' Only distinct, non-blank JIGYOU_CD values are counted. For example, codes A, A,
                 ' B and blank give 2 offices. A row with a blank code still prints an office line
                 ' in the loop below; it just is not counted here.
                 For i As Integer = 0 To m_ds.Tables("Tbl_HaitiItiran").Rows.Count - 1
                     '存在チェック
-                    If Not col2.IndexOf(CType(m_ds.Tables("Tbl_HaitiItiran").Rows(i)("JIGYOU_CD"), String)) <> -1 Then
+                    If Not lstJigyouCd.IndexOf(CType(m_ds.Tables("Tbl_HaitiItiran").Rows(i)("JIGYOU_CD"), String)) <> -1 Then
                         '存在しない　かつNULLではない
                         If Not CType(m_ds.Tables("Tbl_HaitiItiran").Rows(i)("JIGYOU_CD"), String).Trim = "" Then
-                            col2.Add(CType(m_ds.Tables("Tbl_HaitiItiran").Rows(i)("JIGYOU_CD"), String))
+                            lstJigyouCd.Add(CType(m_ds.Tables("Tbl_HaitiItiran").Rows(i)("JIGYOU_CD"), String))
                         End If
                     End If
                 Next
@@ -1004,7 +1004,7 @@ Public Class FRM_LG06_001
 
                 '総計行
                 '総事業所数
-                .Cell("**事業所数", 0, 0).Value = col2.Count
+                .Cell("**事業所数", 0, 0).Value = lstJigyouCd.Count
 
                 ' A grand total is written only when it is nonzero. A zero total leaves the
                 ' template's cell unchanged instead of printing 0.
