@@ -156,7 +156,7 @@ Public Class FRM_LG10_002
 
         Try
             Dim wIniPrinter As String = "" '前回印刷時のプリンタ
-            Dim wWadaPrinter As String = "" '既定のプリンタ
+            Dim wDefPrinter As String = "" '既定のプリンタ
 
             'iniファイルから前回のプリンタを取得
             If IniFileHelper.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strErrInfo) = 0 And strErrInfo <> "" Then
@@ -167,13 +167,13 @@ Public Class FRM_LG10_002
             Dim wStrBuf As String = Com02.Com02_CheckWanPrinter(wIniPrinter, "", False)
 
             'プリンタ一覧と既定のプリンタ名の取得
-            Dim wDefPrinter As String() = ComboHelper.FK04_GetPrinter(wWadaPrinter)
+            Dim wPrinterLst As String() = ComboHelper.FK04_GetPrinter(wDefPrinter)
 
             'プリンタ設定
             Dim loopm2 As Integer
-            For loopm2 = 0 To wDefPrinter.Length - 1
+            For loopm2 = 0 To wPrinterLst.Length - 1
 
-                cboPrinter.AddList(wDefPrinter(loopm2), wDefPrinter(loopm2))
+                cboPrinter.AddList(wPrinterLst(loopm2), wPrinterLst(loopm2))
 
             Next
 
@@ -184,7 +184,7 @@ Public Class FRM_LG10_002
 
             Else
                 'Windowsで指定されているプリンタを設定する
-                ComboHelper.FK04_GetComboSelectIndex(cboPrinter, wWadaPrinter, True, 0, 1)
+                ComboHelper.FK04_GetComboSelectIndex(cboPrinter, wDefPrinter, True, 0, 1)
 
                 'それでもプリンタが設定されてない時は１番目のプリンタを設定
                 If cboPrinter.SelectedIndex = -1 And cboPrinter.Items.Count > 0 Then
