@@ -170,10 +170,10 @@ Public Class FRM_LG10_002
             Dim wPrinterLst As String() = ComboHelper.FK04_GetPrinter(wDefPrinter)
 
             'プリンタ設定
-            Dim loopm2 As Integer
-            For loopm2 = 0 To wPrinterLst.Length - 1
+            Dim intIdx As Integer
+            For intIdx = 0 To wPrinterLst.Length - 1
 
-                cboPrinter.AddList(wPrinterLst(loopm2), wPrinterLst(loopm2))
+                cboPrinter.AddList(wPrinterLst(intIdx), wPrinterLst(intIdx))
 
             Next
 
