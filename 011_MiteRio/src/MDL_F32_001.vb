@@ -1553,21 +1553,21 @@ Module MDL_F32_001
 
                     strDenkuCd = CStr(.Item("DENKU_CD")).Trim
 
-                    Dim dcmRtn As genmHinSyuBnr = CInt(.Item("M62_HIN_SYU_BNR"))
+                    Dim enmHinSyuBnr As genmHinSyuBnr = CInt(.Item("M62_HIN_SYU_BNR"))
                     ' Shipment records are made only for main lines with denku 410 or 420 and
                     ' classification 101 or above, excluding the two lump rental kinds.
                     ' Classifications 111 and above can get a shipment record here but no sales
                     ' line.
                     If CInt(.Item("GYO_SYU_FL")) <> genmGyoSyuFl.Honline Then GoTo NEXT_D07
-                    If dcmRtn = genmHinSyuBnr.Rent_Ikkatu OrElse _
-                        dcmRtn = genmHinSyuBnr.Rent_HigimeIkkatu Then GoTo NEXT_D07
+                    If enmHinSyuBnr = genmHinSyuBnr.Rent_Ikkatu OrElse _
+                        enmHinSyuBnr = genmHinSyuBnr.Rent_HigimeIkkatu Then GoTo NEXT_D07
 
                     '受注の伝区が通常出荷のみ
 
                     If strDenkuCd <> "410" AndAlso _
                         strDenkuCd <> "420" Then GoTo NEXT_D07
                     '通常出荷品種以下の場合は対象外
-                    If dcmRtn < 101 Then GoTo NEXT_D07
+                    If enmHinSyuBnr < 101 Then GoTo NEXT_D07
 
                     Dim SyukkaData_Add As New CLS_D11_Uri.gtypJyuSyukka       '出荷データ１行
                     SyukkaData_Add.Initialize()
@@ -2141,17 +2141,17 @@ NEXT_D07:
                     strDenkuCd = CType(.Item("DENKU_CD"), String).Trim
 
                     '明細行の内容をデータ更新情報リストに追加
-                    Dim dcmRtn As genmHinSyuBnr = CInt(.Item("M62_HIN_SYU_BNR"))
+                    Dim enmHinSyuBnr As genmHinSyuBnr = CInt(.Item("M62_HIN_SYU_BNR"))
                     ' Classifications 111 and above and the three system-use kinds get no sales
                     ' line.
-                    If dcmRtn < 111 AndAlso _
-                        dcmRtn <> genmHinSyuBnr.SystemUse AndAlso _
-                        dcmRtn <> genmHinSyuBnr.SystemUse_KaisiZai AndAlso _
-                        dcmRtn <> genmHinSyuBnr.SystemUse_Jokyaku Then
+                    If enmHinSyuBnr < 111 AndAlso _
+                        enmHinSyuBnr <> genmHinSyuBnr.SystemUse AndAlso _
+                        enmHinSyuBnr <> genmHinSyuBnr.SystemUse_KaisiZai AndAlso _
+                        enmHinSyuBnr <> genmHinSyuBnr.SystemUse_Jokyaku Then
 
                         Dim drUriBdData_Add As New CLS_D11_Uri.gtypUriBd
-                        If dcmRtn = genmHinSyuBnr.Rent_Ikkatu Or _
-                            dcmRtn = genmHinSyuBnr.Rent_HigimeIkkatu Then
+                        If enmHinSyuBnr = genmHinSyuBnr.Rent_Ikkatu Or _
+                            enmHinSyuBnr = genmHinSyuBnr.Rent_HigimeIkkatu Then
 
                             If SetUriBdStruct_Ikkatu(dr, UriData_Add, drUriBdData_Add, PO_ErrMsg) < 0 Then
                                 Exit Function
