@@ -1032,7 +1032,7 @@ Module MDL_F32_001
                                 ByRef PO_ErrMsg As String) As Integer
         Dim lngSts As Integer
         Dim iSeqskIdx As Integer = -1
-        Dim iSumeIdx As Integer = -1
+        Dim iSimeIdx As Integer = -1
         Dim findSeqsk As New typSeqskChk
         Dim findSJ As New typSimeYmdChk
         Dim sWrnMsg As String = ""
@@ -1079,12 +1079,12 @@ Module MDL_F32_001
                 For i As Integer = 0 To findSeqsk.SimeYmdLst.Count - 1
 
                     If findSeqsk.SimeYmdLst.Item(i).SIME_YMD = sSimeDt Then
-                        iSumeIdx = i
+                        iSimeIdx = i
                         Exit For
                     End If
                 Next
 
-                If iSumeIdx < 0 Then
+                If iSimeIdx < 0 Then
                     findSJ.Initialize()
                     findSJ.SIME_YMD = sSimeDt
                     ' The check runs only on the first row for each billing-to code and closing
