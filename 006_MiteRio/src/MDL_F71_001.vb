@@ -916,9 +916,9 @@ PROC_EXIT:
                     End If
                 End If
 
-                ' btunagiDay is the number of days charged for insurance. HOSYO_FROM_FL decides
+                ' lngHosyoNissu is the number of days charged for insurance. HOSYO_FROM_FL decides
                 ' whether it counts from START_YMD or HAIT_YMD.
-                Dim btunagiDay As Long = 0
+                Dim lngHosyoNissu As Long = 0
                 '補償料設定
                 '日数計算
                 If PI_JyuDen.HOSYO_FROM_FL = genmHosyoFromFl.Kaishi_Bi Then '_73 = 補償料基本料請求開始日付区分  1:開始日付 0:入荷日付
@@ -927,33 +927,33 @@ PROC_EXIT:
                     If PO_UriDen.SIME_TYPE = genmSimeType.Tudo Then
                         ' Inclusive count from the shipment start. For example, a start on the 5th
                         ' and KIKAN_TO on the 31st give 27 days.
-                        btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
+                        lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                     Else    '月次決算のケース
                         If strMonPreTangetu < CStr(PI_SyukkaDr("START_YMD")) Then
                             'd06_jyalitの作成日付があっても始まりはd06.開始日付からにする
-                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
+                            lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("START_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                         Else
                             ' No +1 here, because the period runs from the day after the previous
                             ' close through KIKAN_TO inclusive. For example, a previous close on
                             ' the 20th and KIKAN_TO on the 31st give 11 days, the 21st to the
                             ' 31st.
-                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
+                            lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
                         End If
                     End If
                 Else
                     '入荷日付で期間計算
                     '随時決算のケース
                     If PO_UriDen.SIME_TYPE = genmSimeType.Tudo Then
-                        btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
+                        lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                     Else '月次決算のケース
                         If strMonPreTangetu < CStr(PI_SyukkaDr("HAIT_YMD")) Then
                             ' The item arrived after the previous close, so the count starts on
                             ' HAIT_YMD inclusive.
-                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
+                            lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(CStr(PI_SyukkaDr("HAIT_YMD")))), CDate(Com06_DayFmt(.KIKAN_TO))) + 1
                         Else
                             ' The item arrived on or before the previous close, so only the days
                             ' after the previous close are counted.
-                            btunagiDay = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
+                            lngHosyoNissu = DateDiff(DateInterval.Day, CDate(Com06_DayFmt(strMonPreTangetu)), CDate(Com06_DayFmt(.KIKAN_TO)))
                         End If
                     End If
                 End If
@@ -966,9 +966,9 @@ PROC_EXIT:
                         ' For a fixed-rate item, insurance is quantity × days × daily rate. For
                         ' example, 2 × 11 × 50 = 1100. UriBdVB is named explicitly because inside
                         ' this With block a leading dot refers to HosyoLine.
-                        .KIN = Com07_RoundDecimal(UriBdVB.SUR * CDec(btunagiDay) * .TANKA, 0, KingakuHasuuCD, False)
+                        .KIN = Com07_RoundDecimal(UriBdVB.SUR * CDec(lngHosyoNissu) * .TANKA, 0, KingakuHasuuCD, False)
                         .GENTANKA = PI_JyuMei.HosyoLine.GENTANKA '80 = 補償料原価目安金額
-                        .GENKA = Com07_RoundDecimal(UriBdVB.SUR * CDec(btunagiDay) * .GENTANKA, 0, KingakuHasuuCD, False)
+                        .GENKA = Com07_RoundDecimal(UriBdVB.SUR * CDec(lngHosyoNissu) * .GENTANKA, 0, KingakuHasuuCD, False)
                     Else
                         .TANKA = 0
                         ' For a ratio item, insurance is HOSYO_RITU percent of the rental line's
