@@ -1700,14 +1700,14 @@ Module MDL_LZ16_001
                     kadoRitu = 0
                 Else
                     wk_Kin = CDec(drFrom.Item("KADO_NISSU")) / CDec(drFrom.Item("TYOBO_NISSU")) * 100
-                    kadoRitu = CDec(COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False))
+                    kadoRitu = COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False)
                 End If
 
                 If CDec(drFrom.Item("KAISYU_KIN_ZEN")) = 0 Then
                     zennenHi = 0
                 Else
                     wk_Kin = CDec(drFrom.Item("KAISYU_KIN")) / CDec(drFrom.Item("KAISYU_KIN_ZEN")) * 100
-                    zennenHi = CDec(COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False))
+                    zennenHi = COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False)
                 End If
 
                 If CDec(drFrom.Item("SYUTOKU_KIN")) = 0 Then
@@ -1715,7 +1715,7 @@ Module MDL_LZ16_001
                 Else
                     ' Lifetime sales against acquisition cost: 55000 over 50000 gives 110.00.
                     wk_Kin = CDec(drFrom.Item("KAISYU_KIN_ALL")) / CDec(drFrom.Item("SYUTOKU_KIN")) * 100
-                    kaisyuRitu = CDec(COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False))
+                    kaisyuRitu = COM07_RoundDecimal(wk_Kin, 2, Com07_RoundKbn.UpDown, False)
                 End If
 
                 drFrom.Item("KADO_RITU") = kadoRitu
@@ -1806,21 +1806,21 @@ Module MDL_LZ16_001
                 KadoRitu = 0
             Else
                 KadoRitu = _
-                    CDec(COM07_RoundDecimal(m_kadoNissu(PI_keiIdx) / m_tyoboNissu(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False))
+                    COM07_RoundDecimal(m_kadoNissu(PI_keiIdx) / m_tyoboNissu(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False)
             End If
 
             If m_kaisyuKinZen(PI_keiIdx) = 0 Then
                 zennenHi = 0
             Else
                 zennenHi = _
-                        CDec(COM07_RoundDecimal(m_kaisyuKin(PI_keiIdx) / m_kaisyuKinZen(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False))
+                        COM07_RoundDecimal(m_kaisyuKin(PI_keiIdx) / m_kaisyuKinZen(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False)
             End If
 
             If m_syutokuKin(PI_keiIdx) = 0 Then
                 kaisyuRitu = 0
             Else
                 kaisyuRitu = _
-                        CDec(COM07_RoundDecimal(m_kaisyuKinAll(PI_keiIdx) / m_syutokuKin(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False))
+                        COM07_RoundDecimal(m_kaisyuKinAll(PI_keiIdx) / m_syutokuKin(PI_keiIdx) * 100, 1, Com07_RoundKbn.UpDown, False)
             End If
 
             drNewGroup.Item("KADO_RITU") = KadoRitu
