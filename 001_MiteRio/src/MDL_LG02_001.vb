@@ -350,7 +350,7 @@ Module MDL_LG02_001
         Try
             PO_ErrMsg = ""
 
-            ' Lock_D07_JYU_HD relies on this transaction to keep its update lock until Commit or
+            ' Lock_D07_JYU_BD relies on this transaction to keep its update lock until Commit or
             ' RollBack.
             If gcnnMain.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -360,7 +360,7 @@ Module MDL_LG02_001
 
             ' An empty list skips the loop, commits an empty transaction and returns 0.
             For intCnt As Integer = 0 To PI_List.Count - 1
-                If Lock_D07_JYU_HD(PI_List(intCnt).JDATA_NO, PO_ErrMsg) < 0 Then
+                If Lock_D07_JYU_BD(PI_List(intCnt).JDATA_NO, PO_ErrMsg) < 0 Then
                     Exit Try
                 End If
 
@@ -418,7 +418,7 @@ Module MDL_LG02_001
     ''' SELECT with UPDLOCK takes update locks on every body row of the slip. SQL Server holds them
     ''' to the end of the enclosing transaction, so this must run inside the caller's transaction.
     ''' </summary>
-    Private Function Lock_D07_JYU_HD(ByVal PI_JDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
+    Private Function Lock_D07_JYU_BD(ByVal PI_JDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New StringBuilder
         Dim lngErr As Com01Def.Com01Err
         Dim ds As System.Data.DataSet = Nothing
@@ -426,7 +426,7 @@ Module MDL_LG02_001
         Try
             ' The default is set inside the Try so that every Exit Try below returns -255 unless
             ' it sets 0 itself.
-            Lock_D07_JYU_HD = -255
+            Lock_D07_JYU_BD = -255
             PO_ErrMsg = ""
 
             strSQL.Length = 0
@@ -443,7 +443,7 @@ Module MDL_LG02_001
                 PO_ErrMsg = "他の処理で処理中のためロックできません"
                 Exit Try
             ElseIf lngErr = Com01Def.Com01Err.Inv Then
-                Lock_D07_JYU_HD = 0
+                Lock_D07_JYU_BD = 0
                 Exit Try
             ElseIf lngErr <> 0 Then
                 PO_ErrMsg = "ロックに失敗しました。"
@@ -452,7 +452,7 @@ Module MDL_LG02_001
 
             ds.Dispose()
             ds = Nothing
-            Lock_D07_JYU_HD = 0
+            Lock_D07_JYU_BD = 0
 
         Catch ex As Exception
             Dim st As StackFrame = (New StackTrace).GetFrame(0)
