@@ -67,7 +67,7 @@ Module ReturnListQueries
             strSQL.AppendLine("INNER JOIN D11_URI_HD AS UH ON ")  '売上HD
             strSQL.AppendLine(" HEN.HENK_DATA_NO = UH.HENK_DATA_NO AND UH.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN D12_URI_BD AS UB ON ")  '売上BD
-            strSQL.AppendLine(" UB.GYO_SYU_FL = " & CInt(0) & " AND ")
+            strSQL.AppendLine(" UB.GYO_SYU_FL = " & 0 & " AND ")
             strSQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND ")
             strSQL.AppendLine(" UB.HENK_DATA_NO = UH.HENK_DATA_NO AND ")
             strSQL.AppendLine(" UH.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -80,15 +80,15 @@ Module ReturnListQueries
             ' A LEFT JOIN keeps the row when there is no order detail line; the return type name
             ' then comes back as '' through IsNull.
             strSQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON ")          '受注BD
-            strSQL.AppendLine(" SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND JB.GYO_SYU_FL = " & CInt(0) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine(" SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND JB.GYO_SYU_FL = " & 0 & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("INNER JOIN M32_TOKSK AS TK ON ")          '得意先マスタ
             strSQL.AppendLine(" TK.TOKSK_CD = SYUKKA.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HENKBN ON ")
-            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & CInt(1) & " AND HENKBN.HAIHEN_CD = JB.HENK_KBN AND HENKBN.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & 1 & " AND HENKBN.HAIHEN_CD = JB.HENK_KBN AND HENKBN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             ' Only product categories whose class value is 101 or above are listed.
-            strSQL.AppendLine(" HNS.HIN_SYU_BNR >= " & CInt(101) & " AND ")
+            strSQL.AppendLine(" HNS.HIN_SYU_BNR >= " & 101 & " AND ")
             ' Each filter fragment ends in " AND", so it must sit between an AND-terminated
             ' predicate and the company-code predicate that closes the chain.
             strSQL.Append(m_JokenSql)
@@ -193,7 +193,7 @@ Module ReturnListQueries
             strSQL.AppendLine("INNER JOIN D06_JYU_HD AS JH ON ")          '受注HD
             strSQL.AppendLine(" SYUKKA.JDATA_NO = JH.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN D07_JYU_BD AS JB ON ")          '受注BD
-            strSQL.AppendLine(" JB.GYO_SYU_FL = " & CInt(0) & " AND ")
+            strSQL.AppendLine(" JB.GYO_SYU_FL = " & 0 & " AND ")
             strSQL.AppendLine(" SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND ")
             strSQL.AppendLine(" JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -204,11 +204,11 @@ Module ReturnListQueries
             strSQL.AppendLine(" HNS.HIN_SYU_CD = SYUKKA.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("LEFT JOIN M37_HAIHEN AS HENKBN ON ")
-            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & CInt(1) & " AND HENKBN.HAIHEN_CD = JB.HENK_KBN AND HENKBN.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine(" HENKBN.HAIHEN_FL = " & 1 & " AND HENKBN.HAIHEN_CD = JB.HENK_KBN AND HENKBN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             ' HNS is LEFT JOINed, but a row without a category has NULL here and fails this test,
             ' so it is dropped.
-            strSQL.AppendLine(" HNS.HIN_SYU_BNR >= " & CInt(101) & " AND ")
+            strSQL.AppendLine(" HNS.HIN_SYU_BNR >= " & 101 & " AND ")
             ' Only shipments not yet marked as fully returned.
             strSQL.AppendLine(" SYUKKA.HEN_SUMI_FL = 0 AND ")  '返却済で無い
             strSQL.Append(m_JokenSql)
