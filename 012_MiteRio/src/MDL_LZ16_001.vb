@@ -958,10 +958,10 @@ Module MDL_LZ16_001
 
     ''' <summary>
     ''' Builds one output table for a group from HIN_MST: sorted, filtered, and with a subtotal row
-    ''' when PI_GropuCd is set. Kept rows are added to both totals.
+    ''' when PI_GroupCd is set. Kept rows are added to both totals.
     ''' </summary>
-    Public Function MakeDt_HyojiGroup(ByVal PI_GropuCd As String, _
-                                      ByVal PI_GropuNm As String, _
+    Public Function MakeDt_HyojiGroup(ByVal PI_GroupCd As String, _
+                                      ByVal PI_GroupNm As String, _
                                       ByRef PO_ErrMsg As String) As Integer
 
 
@@ -980,7 +980,7 @@ Module MDL_LZ16_001
 
             dtNow = m_dsTmp.Tables("HIN_MST").Clone
             ' The group code becomes the table name, so codes must be unique within one m_ds.
-            dtNow.TableName = PI_GropuCd
+            dtNow.TableName = PI_GroupCd
 
             hinSortStr = ""
             ' HIN_CD and KANRI_NO follow the chosen rate so rows with equal rates keep a fixed
@@ -1003,7 +1003,7 @@ Module MDL_LZ16_001
                     ' In category mode only rows whose GROUP_CD matches a GROUP row are picked. A
                     ' product whose category is missing from GROUP appears in no table and no
                     ' total.
-                    arrHinMst = m_dsTmp.Tables("HIN_MST").Select("GROUP_CD = '" & PI_GropuCd & "'", hinSortStr)
+                    arrHinMst = m_dsTmp.Tables("HIN_MST").Select("GROUP_CD = '" & PI_GroupCd & "'", hinSortStr)
             End Select
 
             For i = 0 To arrHinMst.Length - 1
@@ -1043,8 +1043,8 @@ Module MDL_LZ16_001
 
             ' A group with no rows left adds no table.
             If dtNow.Rows.Count <> 0 Then
-                If PI_GropuCd <> "" Then
-                    If AddDr_Gokei(PI_GropuCd, PI_GropuNm, enmKei.GrpKei, dtNow, PO_ErrMsg) < 0 Then
+                If PI_GroupCd <> "" Then
+                    If AddDr_Gokei(PI_GroupCd, PI_GroupNm, enmKei.GrpKei, dtNow, PO_ErrMsg) < 0 Then
                         Exit Try
                     End If
                 End If
