@@ -1785,7 +1785,7 @@ rtnError:
 
             '請求確定済みの伝票がある場合
             If g_Toksk.SEIQ_KAKUTEI_YMD.Trim <> "" Then
-                Dim strMinKekin As String = ""
+                Dim strMinUriSimeYmd As String = ""
                 ' Dates are compared as strings, so both sides are converted by Com06_99toDD into
                 ' the same form first.
                 Dim strSeqKakuteiYmd As String = Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD)
@@ -1799,13 +1799,13 @@ rtnError:
                         ' block the cancel. The earliest such date is kept, although only the
                         ' confirmed date is shown.
                         If strUriSimeYmd <= strSeqKakuteiYmd Then
-                            If strMinKekin = "" OrElse strMinKekin > strUriSimeYmd Then
-                                strMinKekin = strUriSimeYmd
+                            If strMinUriSimeYmd = "" OrElse strMinUriSimeYmd > strUriSimeYmd Then
+                                strMinUriSimeYmd = strUriSimeYmd
                             End If
                         End If
                     End If
                 Next
-                If strMinKekin <> "" Then
+                If strMinUriSimeYmd <> "" Then
                     If PO_SyukkaTorikesiWrnMsg <> "" Then PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & vbCrLf & vbCrLf
 
                     PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & strKakuteiYmd & "の請求確定済みのため、出荷取消はできません。"
@@ -1840,30 +1840,30 @@ rtnError:
                 ' Finds the earliest Tuki closing date on or before the customer's last closing,
                 ' so the message can name the range of closings to redo.
                 If g_Toksk.SEIQ_SIM_YMD.Trim <> "" Then
-                    Dim strMinKekin As String = ""
+                    Dim strMinUriSimeYmd As String = ""
                     Dim strSeqSimeYmd As String = Com06_99toDD(g_Toksk.SEIQ_SIM_YMD)
                     Dim strSimeYmd As String = Com06.ToYMDFormat(strSeqSimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     For i As Integer = 0 To PI_DeleteUriDenLst.Count - 1
                         Dim strUriSimeYmd As String = Com06_99toDD(PI_DeleteUriDenLst(i).SIME_YMD)
                         If PI_DeleteUriDenLst(i).SIME_TYPE = FKDef.genmSimeType.Tuki Then
                             If strUriSimeYmd <= strSeqSimeYmd Then
-                                If strMinKekin = "" OrElse strMinKekin > strUriSimeYmd Then
-                                    strMinKekin = strUriSimeYmd
+                                If strMinUriSimeYmd = "" OrElse strMinUriSimeYmd > strUriSimeYmd Then
+                                    strMinUriSimeYmd = strUriSimeYmd
                                 End If
                             End If
                         End If
                     Next
-                    If strMinKekin <> "" Then
+                    If strMinUriSimeYmd <> "" Then
                         If PO_SyukkaTorikesiWrnMsg <> "" Then PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & vbCrLf & vbCrLf
 
                         PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & strSimeYmd & _
                                         "の請求締切済みです。" & vbCrLf & "（[はい]を押下した場合は、再度"
                         ' When the earliest date equals the last closing, the message names one
                         ' date instead of a range.
-                        If strMinKekin = strSeqSimeYmd Then
+                        If strMinUriSimeYmd = strSeqSimeYmd Then
                             PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & strSimeYmd
                         Else
-                            PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & Com06.ToYMDFormat(strMinKekin, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
+                            PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & Com06.ToYMDFormat(strMinUriSimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                                 "～" & strSimeYmd & "の各締日"
                         End If
                         PO_SyukkaTorikesiWrnMsg = PO_SyukkaTorikesiWrnMsg & "の請求締切処理"
