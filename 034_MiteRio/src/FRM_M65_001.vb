@@ -1336,7 +1336,7 @@ Public Class FRM_M65_001
         Dim strErrdMsg As String = ""
         Dim intRet As Integer
         Dim strInputGenbaCd As String
-        Dim typDummy As New CLS_M65_GenbaTnk.gtypGenbaTnk
+        Dim typTargetGenbaTnk As New CLS_M65_GenbaTnk.gtypGenbaTnk
 
         Try
 
@@ -1416,7 +1416,7 @@ Public Class FRM_M65_001
                     ' so the row is inserted. A found record supplies its counter, so the row
                     ' updates that record, which is how existing prices at the target get
                     ' overwritten.
-                    intRet = m_clsGenbaTnk.GetOneGenbaTnk(m_tokskCd, m_genbaCd, .Cells(i, enmCol.HinCd).Text, typDummy, strErrdMsg)
+                    intRet = m_clsGenbaTnk.GetOneGenbaTnk(m_tokskCd, m_genbaCd, .Cells(i, enmCol.HinCd).Text, typTargetGenbaTnk, strErrdMsg)
 
                     If intRet <> 0 Then
                         If intRet = 15 Then
@@ -1425,7 +1425,7 @@ Public Class FRM_M65_001
                             Exit Try
                         End If
                     Else
-                        .Cells(i, enmCol.Cnter).Text = typDummy.CNTER.ToString
+                        .Cells(i, enmCol.Cnter).Text = typTargetGenbaTnk.CNTER.ToString
                     End If
 
                 Next i
