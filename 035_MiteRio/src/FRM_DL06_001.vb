@@ -63,7 +63,7 @@ Public Class FRM_DL06_001
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Dim wkMSG As String = ""
-        Dim wkPath As String = ""
+        Dim wkIniValue As String = ""
         Try
             Me.Text = lblFrmTitle.Text
 
@@ -75,22 +75,22 @@ Public Class FRM_DL06_001
             Me.pnl1.Dock = DockStyle.Fill
 
             '画面サイズ調整 
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkPath) = 0 And wkPath <> "" Then
-                If (wkPath = CStr(FormWindowState.Maximized)) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkIniValue) = 0 And wkIniValue <> "" Then
+                If (wkIniValue = CStr(FormWindowState.Maximized)) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf (wkPath = CStr(FormWindowState.Minimized)) Then
+                ElseIf (wkIniValue = CStr(FormWindowState.Minimized)) Then
                 Else
-                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkPath) = 0 And wkPath <> "" Then
-                        Me.Width = CInt(wkPath)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkIniValue) = 0 And wkIniValue <> "" Then
+                        Me.Width = CInt(wkIniValue)
                     End If
-                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkPath) = 0 And wkPath <> "" Then
-                        Me.Height = CInt(wkPath)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkIniValue) = 0 And wkIniValue <> "" Then
+                        Me.Height = CInt(wkIniValue)
                     End If
-                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkPath) = 0 And wkPath <> "" Then
-                        Me.Top = CInt(wkPath)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkIniValue) = 0 And wkIniValue <> "" Then
+                        Me.Top = CInt(wkIniValue)
                     End If
-                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkPath) = 0 And wkPath <> "" Then
-                        Me.Left = CInt(wkPath)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkIniValue) = 0 And wkIniValue <> "" Then
+                        Me.Left = CInt(wkIniValue)
                     End If
                 End If
 
@@ -99,8 +99,8 @@ Public Class FRM_DL06_001
             ' Preview is on unless the INI holds exactly "0", so a missing key or an empty
             ' value means preview.
             chkPreview.Checked = True
-            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wkPath)
-            If wkPath = "0" Then
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wkIniValue)
+            If wkIniValue = "0" Then
                 chkPreview.Checked = False
             End If
 
