@@ -203,7 +203,7 @@ Public Class ShippingDetailSettingsForm
             Dim strPrinterFormal As String = wPrinterName_Zenkai
 
             'WANプリンタの確認
-            Dim strIsNetworkPrinter As String = Com02.Com02_CheckWanPrinter(strPrinterFormal, "", False)
+            Dim strMatchPrinter As String = Com02.Com02_CheckWanPrinter(strPrinterFormal, "", False)
 
             'プリンタ一覧を取得する
             Dim arrPrinterList As String()
@@ -216,8 +216,8 @@ Public Class ShippingDetailSettingsForm
             Next
 
             '初期選択するプリンタ
-            If strIsNetworkPrinter <> "" Then
-                FK04.FK04_GetComboSelectIndex(cboPrinter_Kasi, strIsNetworkPrinter, True, 0, 1)
+            If strMatchPrinter <> "" Then
+                FK04.FK04_GetComboSelectIndex(cboPrinter_Kasi, strMatchPrinter, True, 0, 1)
             Else
                 FK04.FK04_GetComboSelectIndex(cboPrinter_Kasi, strDefPrinterName, True, 0, 1)
                 ' Only the default-printer branch falls back to the first entry when nothing
