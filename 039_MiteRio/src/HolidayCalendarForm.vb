@@ -733,7 +733,7 @@ Public Class HolidayCalendarForm
         ' displayed range.
         Dim wErr_Message As String = ""
         Dim wRtn As Integer = -255
-        Dim wListSelling As New List(Of String)
+        Dim wListSelectedYmd As New List(Of String)
         Try
             ' -255 remains the result if anything below throws. RunWorkerCompleted treats -255 as
             ' the signal to go to the top screen.
@@ -743,13 +743,13 @@ Public Class HolidayCalendarForm
             For wRow As Integer = 0 To m_CellDefArr.GetLength(0) - 1
                 For wCol As Integer = 0 To m_CellDefArr.GetLength(1) - 1
                     If m_CellDefArr(wRow, wCol).Sellected = True Then
-                        wListSelling.Add(m_CellDefArr(wRow, wCol).Ymd)
+                        wListSelectedYmd.Add(m_CellDefArr(wRow, wCol).Ymd)
                     End If
                 Next
             Next
 
             ' Both bounds use the same invariant yyyyMMdd form as the Ymd keys in the list.
-            wRtn = HolidayRepository.FncWrite_M25_HOLIDAY(m_firstDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), m_lastDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), wListSelling, wErr_Message)
+            wRtn = HolidayRepository.FncWrite_M25_HOLIDAY(m_firstDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), m_lastDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), wListSelectedYmd, wErr_Message)
             e.Result = CInt(wRtn)
 
         Catch ex As Exception
