@@ -12,9 +12,9 @@ Public Class FRM_LG05_002
         Dim iniMsg As String = ""
 
         Dim RtnPrinterName As String
-        Dim strBeforePrinterName As String = ""
+        Dim strDefPrinterName As String = ""
         Dim strSavePrinterName As String = ""
-        Dim strPrinterNameErr As String = ""
+        Dim strWanDefPrinterName As String = ""
         Dim blnWanPrinter As Boolean = False
         Dim strPrinterNames() As String
 
@@ -30,8 +30,8 @@ Public Class FRM_LG05_002
             End If
 
             ' プリンタリストのセット
-            RtnPrinterName = Com02.Com02_CheckWanPrinter(strSavePrinterName, strPrinterNameErr, blnWanPrinter)
-            strPrinterNames = FK04.FK04_GetPrinter(strBeforePrinterName)
+            RtnPrinterName = Com02.Com02_CheckWanPrinter(strSavePrinterName, strWanDefPrinterName, blnWanPrinter)
+            strPrinterNames = FK04.FK04_GetPrinter(strDefPrinterName)
             For i As Integer = 0 To strPrinterNames.Length - 1
                 cboPrinter.AddList(strPrinterNames(i), strPrinterNames(i))
             Next
@@ -39,10 +39,10 @@ Public Class FRM_LG05_002
             ' コンボにデフォルトプリンタをセット
             If RtnPrinterName <> "" Then
                 ' The saved printer, once passed through Com02_CheckWanPrinter, takes priority
-                ' over strBeforePrinterName.
+                ' over strDefPrinterName.
                 FK04.FK04_GetComboSelectIndex(cboPrinter, RtnPrinterName, True, 0, 1)
             Else
-                FK04.FK04_GetComboSelectIndex(cboPrinter, strBeforePrinterName, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strDefPrinterName, True, 0, 1)
                 ' When nothing matched, the first printer is selected. An empty list leaves
                 ' nothing selected, so OK will refuse.
                 If cboPrinter.SelectedIndex = -1 And cboPrinter.Items.Count > 0 Then
