@@ -106,7 +106,7 @@ Public Class FRM_LG05_002
                 Exit Try
             End If
             ' The same key and section are read back by New.
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", CStr(cboPrinter.SelectedItem.Text))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
