@@ -737,8 +737,8 @@ Public Class HolidayCalendarForm
         Try
             ' -255 remains the result if anything below throws. RunWorkerCompleted treats -255 as
             ' the signal to go to the top screen.
-            e.Result = CInt(-255)
-            wRtn = CInt(-255)
+            e.Result = -255
+            wRtn = -255
 
             For wRow As Integer = 0 To m_CellDefArr.GetLength(0) - 1
                 For wCol As Integer = 0 To m_CellDefArr.GetLength(1) - 1
@@ -750,7 +750,7 @@ Public Class HolidayCalendarForm
 
             ' Both bounds use the same invariant yyyyMMdd form as the Ymd keys in the list.
             wRtn = HolidayRepository.FncWrite_M25_HOLIDAY(m_firstDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), m_lastDay.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), wListSelectedYmd, wErr_Message)
-            e.Result = CInt(wRtn)
+            e.Result = wRtn
 
         Catch ex As Exception
             wErr_Message = ex.Message + vbCrLf + vbCrLf _
@@ -788,7 +788,7 @@ Public Class HolidayCalendarForm
             ' Only -255 leads to the top screen. Any other value, including other negative codes
             ' from the repository, returns the form to the Init state. DoWork catches its own
             ' exceptions, so reading e.Result here does not rethrow one.
-            If wRtn = CInt(-255) Then
+            If wRtn = -255 Then
                 'トップ画面へ遷移
                 AppGlobals.FK01_FncToTopGamenEx(Me.Handle, wErr_Message)
             Else
