@@ -465,7 +465,7 @@ rtnError:
             PO_UriHd.HAIT_TIME = CStr(PI_dr("HAIT_TIME")).Trim
             ' Comes from g_Toksk, not from the row. g_Toksk must already hold this order's
             ' customer before SyukkaProc is called.
-            PO_UriHd.SEQSK_CD = g_Toksk.SEQSK_CD            'Mod_No.1304 2016/07/04 GUI修正
+            PO_UriHd.SEQSK_CD = g_Toksk.SEQSK_CD            '2016/07/04 GUI修正
 
             PO_UriHd.TOKSK_CD = CStr(PI_dr("TOKSK_CD")).Trim
             PO_UriHd.TOKSK_NM1 = CStr(PI_dr("TOKSK_NM1")).Trim
@@ -486,7 +486,7 @@ rtnError:
             End If
             PO_UriHd.JDATA_NO = CInt(PI_dr("JDATA_NO"))
             PO_UriHd.JYU_NO = CStr(PI_dr("JYU_NO")).Trim
-            PO_UriHd.TOKSK_TNO = CStr(PI_dr("TOKSK_TNO")).Trim      'Mod_No.1320 2016/07/19 追加
+            PO_UriHd.TOKSK_TNO = CStr(PI_dr("TOKSK_TNO")).Trim      '2016/07/19 追加
             PO_UriHd.TAN_CD = CStr(PI_dr("TAN_CD")).Trim
             PO_UriHd.BUKA_CD = CStr(PI_dr("BUKA_CD")).Trim
             PO_UriHd.JIGYOU_CD = CStr(PI_dr("JIGYOU_CD")).Trim
@@ -604,9 +604,9 @@ rtnError:
             PO_UriBd.ODOMETER_START = CInt(PI_dr("ODOMETER_START"))
             PO_UriBd.SIRSK_CD = CStr(PI_dr("SIRSK_CD")).Trim
             PO_UriBd.CHECK_MK = CInt(PI_dr("CHECK_MK"))
-            'Mod_No.1439 2017/01/04 Start
+            '2017/01/04 Start
             PO_UriBd.KAZEI_CD = CStr(PI_dr("KAZEI_CD")).Trim
-            'Mod_No.1439 2017/01/04 End
+            '2017/01/04 End
             PO_UriBd.TANKA = CDec(PI_dr("TANKA"))
             PO_UriBd.SUR = CDec(PI_dr("SUR"))
             PO_UriBd.GENTANKA = CDec(PI_dr("GENTANKA"))
@@ -659,9 +659,9 @@ rtnError:
             PO_UriBd.TUKISU = CDec(PI_dr("TUKISU"))
             PO_UriBd.NISSU = CDec(PI_dr("NISSU"))
 
-            'Mod_No.1439 2017/01/04 Start
+            '2017/01/04 Start
             PO_UriBd.ZEIRIT = FK14_GetZeirit(g_Kazei, PO_UriBd.KAZEI_CD, PI_UriHd.DEN_YMD)
-            'Mod_No.1439 2017/01/04 End
+            '2017/01/04 End
 
             'Modify 20150901
             PO_UriBd.KIN = AutoCalc_Kin(PO_UriBd.DENKU_CD, PO_UriBd.HIN_SYU_BNR, _
@@ -799,9 +799,9 @@ rtnError:
                     PO_UriBd.NISSU = CDec(PI_dr("NISSU"))
             End Select
 
-            'Mod_No.1439 2017/01/04 Start
+            '2017/01/04 Start
             PO_UriBd.ZEIRIT = FK14_GetZeirit(g_Kazei, PO_UriBd.KAZEI_CD, PI_UriHd.DEN_YMD)
-            'Mod_No.1439 2017/01/04 End
+            '2017/01/04 End
 
             'Modify 20150901	---	Start
             PO_UriBd.KIN = AutoCalc_Kin(PO_UriBd.DENKU_CD, PO_UriBd.HIN_SYU_BNR,
