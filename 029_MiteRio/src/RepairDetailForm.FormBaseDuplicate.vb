@@ -1,4 +1,0 @@
-Partial Class RepairDetailForm
-    Inherits System.Windows.Forms.Form
-
-End Class
