@@ -21,7 +21,7 @@ namespace MiteRio
 		//********************************************************************************
 		private void SetEditor()
 		{
-			string w_GokiNm = "";
+			string w_ErrMsg = "";
 
 			int w_FldIdx = 0;
 			int w_DanPos;
@@ -315,17 +315,17 @@ namespace MiteRio
 									// The shared day count is the fallback when the contract unit
 									// price is zero. This also keeps the division below from
 									// dividing by zero.
-									int PostValue = FK01.gunyTUKI_KIRIKAE_NISSU;
+									int w_KirikaeNissu = FK01.gunyTUKI_KIRIKAE_NISSU;
 									if ((w_TANKA != Convert.ToDecimal(0)))
 									{
 										//区分が月極切替品の場合、契約電力を契約単価用に計算する
-										PostValue = Convert.ToInt32(Math.Ceiling(w_SURYO / w_TANKA));
+										w_KirikaeNissu = Convert.ToInt32(Math.Ceiling(w_SURYO / w_TANKA));
 									}
 									// The maximum is one less than the computed count. For
 									// example, quantity 100 and unit price 30 give ceiling(3.33) =
 									// 4, so the maximum is 3. A count of zero or less gives a
 									// maximum of 0.
-									_with61.MaxValue = PostValue > 0 ? PostValue - 1 : 0;
+									_with61.MaxValue = w_KirikaeNissu > 0 ? w_KirikaeNissu - 1 : 0;
 								}
 								else
 								{
@@ -542,15 +542,15 @@ namespace MiteRio
 				ProjectData.SetProjectError(_ex);
 				Exception ex = _ex;
 				StackFrame st = new StackTrace().GetFrame(0);
-				w_GokiNm = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType + "\r\n" + st.GetMethod().Name;
+				w_ErrMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType + "\r\n" + st.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
 			{
 				// The message box appears only when the catch filled in the text.
-				if (Operators.CompareString(w_GokiNm, "", false) != 0)
+				if (Operators.CompareString(w_ErrMsg, "", false) != 0)
 				{
-					MessageBox.Show(w_GokiNm, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					MessageBox.Show(w_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		} //End SetEditor
@@ -563,14 +563,14 @@ namespace MiteRio
 		//********************************************************************************
 		private void EditorUpdateFromCell()
 		{
-			string w_GokiNm = "";
+			string w_ErrMsg = "";
 
 			int w_FldIdx = 0;
 			int w_GyoIdx = 0;
 
 			int w_Idx;
 
-			decimal Suryo;
+			decimal w_CellValue;
 			GrapeCity.Win.Editors.ValueSignControl ValueSign = GrapeCity.Win.Editors.ValueSignControl.Default;
 			string wk_chrKeisiki;
 			string wk_chrKazeiUriKbn;
@@ -626,14 +626,14 @@ namespace MiteRio
 				}
 				else if ((m_curEditor is Ctl_GcColorNum))
 				{
-					Suryo = SpdComm.GetCellValue_Decimal(ref w_Spd, m_curRow, m_curCol);
+					w_CellValue = SpdComm.GetCellValue_Decimal(ref w_Spd, m_curRow, m_curCol);
 					switch (w_FldIdx)
 					{
 						case (int)FRM_D01_001.enmMeisaiRetuList.Enm_Keiyaku_Ryoryo:
 							// The quantity is forced negative only when the type's quantity sign
 							// is -1 and the cell holds zero or less. A positive value already in
 							// the cell keeps the default sign.
-							if (Convert.ToInt32(MitData[wk_Idx].SUR_FUGO) == -1 && Suryo <= 0)
+							if (Convert.ToInt32(MitData[wk_Idx].SUR_FUGO) == -1 && w_CellValue <= 0)
 							{//数量の符号変更(1:-1)
 								ValueSign = GrapeCity.Win.Editors.ValueSignControl.Negative;
 							}
@@ -694,7 +694,7 @@ namespace MiteRio
 					// ValueSign is set before Value so the loaded number is shown under the rule
 					// for this field. Fields not listed above keep Default.
 					_with72.ValueSign = ValueSign;
-					_with72.Value = Suryo;
+					_with72.Value = w_CellValue;
 					_with72.Modified = false;
 				}
 				else if ((m_curEditor is Ctl_GcColorDate))
@@ -789,14 +789,14 @@ namespace MiteRio
 				ProjectData.SetProjectError(_ex);
 				Exception ex = _ex;
 				StackFrame st = new StackTrace().GetFrame(0);
-				w_GokiNm = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType + "\r\n" + st.GetMethod().Name;
+				w_ErrMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType + "\r\n" + st.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
 			{
-				if (Operators.CompareString(w_GokiNm, "", false) != 0)
+				if (Operators.CompareString(w_ErrMsg, "", false) != 0)
 				{
-					MessageBox.Show(w_GokiNm, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					MessageBox.Show(w_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		} //End EditorUpdateFromCell
