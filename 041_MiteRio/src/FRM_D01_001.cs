@@ -171,7 +171,7 @@ namespace MiteRio
 								// The range of ±9999999 fits the 7 integer digits given to
 								// SetInputFields. The decimal places come from the shared quantity
 								// setting.
-								_with58.MinValue = (decimal)-9999999;
+								_with58.MinValue = -9999999;
 								_with58.MaxValue = 9999999;
 								_with58.SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "");
 								_with58.SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",");
