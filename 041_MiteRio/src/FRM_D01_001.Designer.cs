@@ -16,7 +16,7 @@ namespace MiteRio
 			int curRow = 0, curCol = 0;
 			bool blnMove;
 			FarPoint.Win.Spread.SheetView sheet;
-			string msgTitle = "";
+			string errMsg = "";
 			try {
 				if (! CtlDef.GetCustomControlIsDroppedDown(RuntimeHelpers.GetObjectValue(sender))) {
 					switch (e.KeyCode) {
@@ -143,7 +143,7 @@ namespace MiteRio
 						case Keys.I:
 							if (e.Control && !e.Alt && !e.Shift) {
 								e.Handled = true;
-								if (ChangeMenuEnabled(m_curRow, ref msgTitle) == 0) {
+								if (ChangeMenuEnabled(m_curRow, ref errMsg) == 0) {
 									if (mnuRowIns.Enabled) {
 										mnuRowIns_Click(mnuRowIns, null);
 									}
@@ -153,7 +153,7 @@ namespace MiteRio
 						case Keys.U:
 							if (e.Control && !e.Alt && !e.Shift) {
 								e.Handled = true;
-								if (ChangeMenuEnabled(m_curRow, ref msgTitle) == 0) {
+								if (ChangeMenuEnabled(m_curRow, ref errMsg) == 0) {
 									if (mnuRowUp.Enabled) {
 										mnuRowUp_Click(mnuRowUp, null);
 									}
@@ -163,7 +163,7 @@ namespace MiteRio
 						case Keys.D:
 							if (e.Control && !e.Alt && !e.Shift) {
 								e.Handled = true;
-								if (ChangeMenuEnabled(m_curRow, ref msgTitle) == 0) {
+								if (ChangeMenuEnabled(m_curRow, ref errMsg) == 0) {
 									if (mnuRowDown.Enabled) {
 										mnuRowDown_Click(mnuRowUp, null);
 									}
@@ -177,12 +177,12 @@ namespace MiteRio
 				ProjectData.SetProjectError(ex);
 				Exception exCatch2 = ex;
 				StackFrame st = new StackTrace().GetFrame(0);
-				msgTitle = exCatch2.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+				errMsg = exCatch2.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally {
-				if (Operators.CompareString(msgTitle, "", false) != 0) {
-					MessageBox.Show(msgTitle, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				if (Operators.CompareString(errMsg, "", false) != 0) {
+					MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 			return e.Handled;
@@ -421,7 +421,7 @@ namespace MiteRio
 		void SubModeAdd_1()
 		{
 			
-			string msgTitle = "";
+			string errMsg = "";
 			string denpNo = "";
 			Control ctlRet = null;
 			
@@ -431,7 +431,7 @@ namespace MiteRio
 					// 1:自動採番 との場合は次番を取得し枠内に表示する
 					
 					if (FK01.FK01_GetSaiban(false, "C", m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, 
-						ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref msgTitle, ref m_Saiban.MIN_NO, 
+						ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref errMsg, ref m_Saiban.MIN_NO, 
 						ref m_Saiban.MAX_NO) != 0) {
 						return;
 					}
@@ -468,7 +468,7 @@ namespace MiteRio
 				ProjectData.SetProjectError(ex);
 				Exception exCatch = ex;
 				StackFrame st = new StackTrace().GetFrame(0);
-				msgTitle = exCatch.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+				errMsg = exCatch.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally {
@@ -489,8 +489,8 @@ namespace MiteRio
 					Exception exCatch = ex; //全てのエラーは無視
 					ProjectData.ClearProjectError();
 				}
-				if (Operators.CompareString(msgTitle, "", false) != 0) {
-					MessageBox.Show(msgTitle, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				if (Operators.CompareString(errMsg, "", false) != 0) {
+					MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
@@ -503,7 +503,7 @@ namespace MiteRio
 		void SubModeEdit_1(MyMode PI_Mode)
 		{
 			
-			string msgTitle = "";
+			string errMsg = "";
 			Control ctlRet = null;
 			
 			try {
@@ -529,7 +529,7 @@ namespace MiteRio
 				ProjectData.SetProjectError(ex);
 				Exception exCatch = ex;
 				StackFrame st = new StackTrace().GetFrame(0);
-				msgTitle = exCatch.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+				errMsg = exCatch.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally {
@@ -550,8 +550,8 @@ namespace MiteRio
 					Exception exCatch = ex; //全てのエラーは無視
 					ProjectData.ClearProjectError();
 				}
-				if (Operators.CompareString(msgTitle, "", false) != 0) {
-					MessageBox.Show(msgTitle, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				if (Operators.CompareString(errMsg, "", false) != 0) {
+					MessageBox.Show(errMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
