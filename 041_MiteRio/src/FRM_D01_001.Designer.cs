@@ -15,7 +15,6 @@ namespace MiteRio
 		{
 			int curRow = 0, curCol = 0;
 			bool blnMove;
-			FarPoint.Win.Spread.SheetView sheet;
 			string errMsg = "";
 			try {
 				if (! CtlDef.GetCustomControlIsDroppedDown(RuntimeHelpers.GetObjectValue(sender))) {
@@ -24,10 +23,8 @@ namespace MiteRio
 							if (e.Control || e.Shift) {
 								//前のセルへ移動
 								CellUpdateFromEditor(null);
-								sheet = spd1_Main;
-								SpdComm2.SearcBackCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, ref curRow, 
+								SpdComm2.SearcBackCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, ref curRow, 
 									ref curCol);
-								spd1_Main = sheet;
 								if (curRow != m_curRow || curCol != m_curCol) {
 									e.Handled = true;
 									HideEditor(true);
@@ -38,10 +35,8 @@ namespace MiteRio
 							else {
 								//次のセルへ移動
 								CellUpdateFromEditor(null);
-								sheet = spd1_Main;
-								SpdComm2.SearchNextCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, SpdComm2.SearchDirection.NextEditableNoSkip, ref curRow, 
+								SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.NextEditableNoSkip, ref curRow, 
 									ref curCol);
-								spd1_Main = sheet;
 								if (curRow != m_curRow || curCol != m_curCol) {
 									e.Handled = true;
 									HideEditor(true);
@@ -53,10 +48,8 @@ namespace MiteRio
 						case Keys.Up:
 							if (!e.Control && !e.Alt && !e.Shift) {
 								if (m_curRow != 0) {
-									sheet = spd1_Main;
-									SpdComm2.SearchNextCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, SpdComm2.SearchDirection.Up, ref curRow, 
+									SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Up, ref curRow, 
 										ref curCol);
-									spd1_Main = sheet;
 									if (curRow != m_curRow || curCol != m_curCol) {
 										e.Handled = true;
 										HideEditor(true);
@@ -69,10 +62,8 @@ namespace MiteRio
 						case Keys.Down:
 							if (!e.Control && !e.Alt && !e.Shift) {
 								if (m_curRow != spd1_Main.RowCount - 1) {
-									sheet = spd1_Main;
-									SpdComm2.SearchNextCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, SpdComm2.SearchDirection.Down, ref curRow, 
+									SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Down, ref curRow, 
 										ref curCol);
-									spd1_Main = sheet;
 									if (curRow != m_curRow || curCol != m_curCol) {
 										e.Handled = true;
 										HideEditor(true);
@@ -97,10 +88,8 @@ namespace MiteRio
 										&& ((GrapeCity.Win.Editors.GcNumber)sender).SelectionLength == 0);
 									}
 									if (blnMove) {
-										sheet = spd1_Main;
-										SpdComm2.SearchNextCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, SpdComm2.SearchDirection.Left, ref curRow, 
+										SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Left, ref curRow, 
 											ref curCol);
-										spd1_Main = sheet;
 										if (curRow != m_curRow || curCol != m_curCol) {
 											e.Handled = true;
 											HideEditor(true);
@@ -126,10 +115,8 @@ namespace MiteRio
 										&& ((GrapeCity.Win.Editors.GcNumber)sender).SelectionLength == 0);
 									}
 									if (blnMove) {
-										sheet = spd1_Main;
-										SpdComm2.SearchNextCell(ref m_SpdInfo, ref sheet, m_curRow, m_curCol, SpdComm2.SearchDirection.Right, ref curRow, 
+										SpdComm2.SearchNextCell(ref m_SpdInfo, ref spd1_Main, m_curRow, m_curCol, SpdComm2.SearchDirection.Right, ref curRow, 
 											ref curCol);
-										spd1_Main = sheet;
 										if (curRow != m_curRow || curCol != m_curCol) {
 											e.Handled = true;
 											HideEditor(true);
