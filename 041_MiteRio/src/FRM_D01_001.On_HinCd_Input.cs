@@ -53,14 +53,14 @@ namespace MiteRio
                 // 伝区データワーク検索
                 ref var with_1 = ref m_SpdInfo;
                 SheetView sheet = spd1_Main;
-                int dt;
+                int prevRow;
                 if (PI_FirstRow > 0)
                 {
                     // The line above starts DanSuu rows earlier. Its delivery date is the default
                     // for rental lines and the end date for C12 days. On the first line,
                     // PI_FirstRow is 0 and the default stays empty.
-                    dt = PI_FirstRow - with_1.DanSuu;
-                    prevChakunouDt = SpdComm.GetCellValue_Date(ref sheet, dt + with_1.Fld[(int)eSpdFld.HENK_YMD].Dan, with_1.Fld[(int)eSpdFld.HENK_YMD].Retu);
+                    prevRow = PI_FirstRow - with_1.DanSuu;
+                    prevChakunouDt = SpdComm.GetCellValue_Date(ref sheet, prevRow + with_1.Fld[(int)eSpdFld.HENK_YMD].Dan, with_1.Fld[(int)eSpdFld.HENK_YMD].Retu);
                 }
 
                 denkuCd = SpdComm.GetCellValue_String(ref sheet, PI_FirstRow + with_1.Fld[(int)eSpdFld.DENKU_CD].Dan, with_1.Fld[(int)eSpdFld.DENKU_CD].Retu);
@@ -98,8 +98,8 @@ namespace MiteRio
                 if (PI_HinStruct.HIN_SYU_BNR == FKDef.genmHinSyuBnr.Rent_Uri)
                 {
                     hinSyuCd = string.Empty;
-                    int UBO_BG = m_Hinsyu.Length - 1;
-                    for (int io = 0, loopTo = UBO_BG; io <= loopTo; io++)
+                    int hinsyuUbound = m_Hinsyu.Length - 1;
+                    for (int io = 0, loopTo = hinsyuUbound; io <= loopTo; io++)
                     {
                         if (m_Hinsyu[io].HIN_SYU_BNR == FKDef.genmHinSyuBnr.Rent_Higime)
                         {
