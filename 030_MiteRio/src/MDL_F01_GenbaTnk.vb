@@ -7,8 +7,7 @@ Module MDL_F01_GenbaTnk
 
         ''' <summary>
         ''' These values are the IDs held in m_arrID, TOKSK_CD = 0 through URI_TNK_NUKI_HOSYO = 8.
-        ''' Reordering the members changes what each ID means, and also changes the literal 3 used
-        ''' for the sales price check.
+        ''' Reordering the members changes what each ID means.
         ''' </summary>
         TOKSK_CD                            '得意先コード
 
@@ -121,7 +120,7 @@ Module MDL_F01_GenbaTnk
 
             ' 0 selects code page 932 (Shift_JIS). Any other value reads the file as UTF-8
             ' (65001).
-            If m_txtCharactorCode = 0 Then
+            If m_txtCharactorCode = enmTextCharactorCode.Sjis Then
 
                 arrAll = System.IO.File.ReadAllLines(PI_FilePath, System.Text.Encoding.GetEncoding(932))
 
@@ -150,9 +149,8 @@ Module MDL_F01_GenbaTnk
 
             m_existIdNuki = False
             For ii As Integer = 0 To m_arrID.Count - 1
-                ' 3 is the value of ImportColumn.URI_TNK_NUKI, so the flag records whether the
-                ' tax-exclusive sales price column was selected.
-                If CInt(m_arrID(ii)) = 3 Then
+                ' The flag records whether the tax-exclusive sales price column was selected.
+                If m_arrID(ii) = ImportColumn.URI_TNK_NUKI Then
                     m_existIdNuki = True
                 End If
             Next
@@ -364,7 +362,7 @@ Module MDL_F01_GenbaTnk
             '---------------------------------------------------------------------------
             Dim arrData() As String = Nothing
 
-            If m_txtSeparator = 0 Then
+            If m_txtSeparator = enmTextSeparator.Tab Then
                 ' Every separator splits the line, including one inside a quoted value, because
                 ' quotes are only stripped afterwards.
                 arrData = PI_Line.Split(vbTab)                          'タブ区切り
