@@ -415,7 +415,7 @@ Module MDL_F01_GenbaTnk
                 '------------------------------------------------------------------------
                 'データ内容チェック
                 '------------------------------------------------------------------------
-                Select Case CInt(m_arrID.Item(ii))
+                Select Case m_arrID.Item(ii)
 
                     Case ImportColumn.TOKSK_CD                          '得意先コード
 
@@ -538,7 +538,7 @@ Module MDL_F01_GenbaTnk
                     ' the inner Case Else branches.
                     Case ImportColumn.URI_TNK_NUKI To ImportColumn.URI_TNK_NUKI_HOSYO  '販売単価 (範囲: 3-8)
 
-                        Select Case CInt(m_arrID.Item(ii))
+                        Select Case m_arrID.Item(ii)
                             Case ImportColumn.URI_TNK_NUKI_RENT
                                 strName = "一括単価単価(税抜) (" & CStr(ii + 1) & "列目) "
 
@@ -576,7 +576,7 @@ Module MDL_F01_GenbaTnk
                         End If
 
                         'M65_GenbaTnk用 
-                        Select Case CInt(m_arrID.Item(ii))
+                        Select Case m_arrID.Item(ii)
                             Case ImportColumn.URI_TNK_NUKI_RENT
                                 PO_Struct.URI_TNK_NUKI_RENT = CDec(strTrimData)
 
@@ -725,7 +725,7 @@ Module MDL_F01_GenbaTnk
             '---------------------------------------------------------------------------
             ' IDを順番に見てListに設定していく
             '---------------------------------------------------------------------------
-            For ii As Integer = 0 To CInt(ImportColumn.ListEnd) - 1
+            For ii As Integer = 0 To ImportColumn.ListEnd - 1
 
                 Dim objLvi As New ListViewItem
 
