@@ -91,7 +91,7 @@ Module MDL_F01_TokskTnk
             Dim Lines As String()
             ' 0 reads the file as Shift_JIS (code page 932), and any other value as UTF-8 (65001).
             ' The whole file is held in memory.
-            If m_txtCharactorCode = 0 Then
+            If m_txtCharactorCode = enmTextCharactorCode.Sjis Then
                 Lines = File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(932))
             Else
                 Lines = File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(65001))
@@ -117,10 +117,8 @@ Module MDL_F01_TokskTnk
             '種別ID
             '---------------------------------------------------------------
             m_existIdNuki = False
-            ' The value 2 is ColumnId.URI_TNK_NUKI by its position in the enum, so reordering the
-            ' enum changes what this detects.
             For i As Integer = 0 To m_arrID.Count - 1
-                If m_arrID(i) = 2 Then
+                If m_arrID(i) = ColumnId.URI_TNK_NUKI Then
                     m_existIdNuki = True
                 End If
             Next
@@ -287,7 +285,7 @@ Module MDL_F01_TokskTnk
 
             Dim arrLine As String() = Nothing
 
-            If m_txtSeparator = 0 Then
+            If m_txtSeparator = enmTextSeparator.Tab Then
                 ' Every separator splits the line, including one inside quotes. Quotes are only
                 ' stripped from the ends of each field below.
                 arrLine = PI_Line.Split(CChar(vbTab))
