@@ -270,12 +270,12 @@ Module MDL_F01_TokskTnk
     Private Function CheckDataLine(ByVal PI_Line As String,
                                    ByRef PO_Struct As CLS_M54_TokskTnk.gtypTokskTnk,
                                    ByRef PO_ErrMsg As String) As Integer
-        Dim RtnCount As Integer
+        Dim intRtn As Integer
 
-        Dim RetLeng As Integer = -255
-        Dim thisJpn As Encoding
+        Dim Ret As Integer = -255
+        Dim sjisEnc As Encoding
 
-        thisJpn = Encoding.GetEncoding("Shift_JIS")
+        sjisEnc = Encoding.GetEncoding("Shift_JIS")
         Try
             PO_ErrMsg = ""
 
@@ -377,17 +377,17 @@ Module MDL_F01_TokskTnk
                         ' in m_arrID, or the check runs against the initialized value. A return of
                         ' 0 means the record exists, -150 means it does not, and any other value
                         ' aborts the row.
-                        RtnCount = m_clsTokskTnk.FncLockMyRec(PO_Struct, PO_ErrMsg, -1)
-                        If RtnCount = 0 Then
+                        intRtn = m_clsTokskTnk.FncLockMyRec(PO_Struct, PO_ErrMsg, -1)
+                        If intRtn = 0 Then
                             m_existMyRec = True
                             ' PO_Struct is passed here to receive the stored record, so price
                             ' columns read before the product column are subject to whatever this
                             ' call writes into PO_Struct.
-                            RtnCount = m_clsTokskTnk.GetOneTokskTnk(PO_Struct.TOKSK_CD, PO_Struct.HIN_CD, PO_Struct, PO_ErrMsg)
-                            If RtnCount < 0 Then
+                            intRtn = m_clsTokskTnk.GetOneTokskTnk(PO_Struct.TOKSK_CD, PO_Struct.HIN_CD, PO_Struct, PO_ErrMsg)
+                            If intRtn < 0 Then
                                 Exit Try
                             End If
-                        ElseIf RtnCount = -150 Then
+                        ElseIf intRtn = -150 Then
                             m_existMyRec = False
                         Else
                             Exit Try
@@ -447,7 +447,7 @@ Module MDL_F01_TokskTnk
                 PO_Struct.INPMAN = gstrInpMan
             End If
 
-            RetLeng = 0
+            Ret = 0
 
         Catch ex As Exception
             Dim SF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -456,7 +456,7 @@ Module MDL_F01_TokskTnk
             & SF.GetMethod.Name
         End Try
 
-        Return RetLeng
+        Return Ret
 
     End Function
 
