@@ -69,7 +69,7 @@ Module MDL_F01_Tanpin
 
             ' 0 reads the file as code page 932 (Shift_JIS); any other value reads it as 65001
             ' (UTF-8).
-            If m_txtCharactorCode = 0 Then
+            If m_txtCharactorCode = enmTextCharactorCode.Sjis Then
                 strLines = System.IO.File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(932))
             Else
                 strLines = System.IO.File.ReadAllLines(PI_FilePath, Encoding.GetEncoding(65001))
@@ -380,7 +380,7 @@ exit_:
 
             Dim strTokens() As String = Nothing
 
-            If m_txtSeparator = 0 Then
+            If m_txtSeparator = enmTextSeparator.Tab Then
                 strTokens = PI_Line.Split(vbTab)   ''タブ
             Else
                 strTokens = PI_Line.Split(",")     ''カンマ
