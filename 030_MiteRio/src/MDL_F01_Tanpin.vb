@@ -259,12 +259,12 @@ exit_:
             For i As Integer = 0 To m_arrID.Count - 1
                 Select Case m_arrID(i)
 
-                    Case (CInt(ImportColumn.SOUKO_CD))
+                    Case ImportColumn.SOUKO_CD
 
                         m_clsSouko = New CLS_M50_Souko(gcnnMain)
                         If m_clsSouko.GetSouko(m_lstSouko, PO_ErrMsg) < 0 Then GoTo exit_
 
-                    Case (CInt(ImportColumn.OwnerOfficeCode))
+                    Case ImportColumn.OwnerOfficeCode
                         m_clsJigyou = New OfficeStore(gcnnMain)
                         If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < 0 Then GoTo exit_
 
@@ -416,7 +416,7 @@ exit_:
 
                 Select Case m_arrID(i)
 
-                    Case (CInt(ImportColumn.ProductCode))
+                    Case ImportColumn.ProductCode
 
                         ''チェック・セット
                         itemErr = "商品コード(" + (i + 1).ToString + "列目)  "
@@ -460,7 +460,7 @@ exit_:
                         ' existence lookup keys on it.
                         PO_Struct.HIN_CD = strValue
 
-                    Case (CInt(ImportColumn.KANRI_NO))
+                    Case ImportColumn.KANRI_NO
 
                         ''チェック・セット
                         itemErr = AppContext.gstrKIKAKU_TITLE + "(" + (i + 1).ToString + "列目)  "
@@ -506,7 +506,7 @@ exit_:
 
                         End If
 
-                    Case (CInt(ImportColumn.StockStartDate))
+                    Case ImportColumn.StockStartDate
                         ''チェック・セット
                         If strValue <> "" Then
                             If Com06_CheckYmd(strValue) <> 0 Then
@@ -517,7 +517,7 @@ exit_:
 
                         PO_Struct.ST_KAZN_YMD = strValue
 
-                    Case (CInt(ImportColumn.SOUKO_CD))
+                    Case ImportColumn.SOUKO_CD
                         ''チェック・セット
 
                         If strValue <> "" Then
@@ -542,7 +542,7 @@ exit_:
 
                         PO_Struct.SOUKO_CD = strValue
 
-                    Case (CInt(ImportColumn.KENSA_YMD_ZENKAI))
+                    Case ImportColumn.KENSA_YMD_ZENKAI
                         ''チェック・セット
 
                         If strValue <> "" Then
@@ -553,7 +553,7 @@ exit_:
                         End If
 
                         PO_Struct.KENSA_YMD_ZENKAI = strValue
-                    Case (CInt(ImportColumn.KENSA_YMD_YOTEI))
+                    Case ImportColumn.KENSA_YMD_YOTEI
                         ''チェック・セット
 
                         If strValue <> "" Then
@@ -564,7 +564,7 @@ exit_:
                         End If
 
                         PO_Struct.KENSA_YMD_YOTEI = strValue
-                    Case (CInt(ImportColumn.StockAmount))
+                    Case ImportColumn.StockAmount
                         ''チェック・セット
 
                         itemErr = "在庫金額 (" + (i + 1).ToString + "列目)  "
@@ -583,7 +583,7 @@ exit_:
                         End If
 
                         PO_Struct.ZAIKO_KIN = CDec(strValue)
-                    Case (CInt(ImportColumn.SYUTOKU_YMD))
+                    Case ImportColumn.SYUTOKU_YMD
                         ''チェック・セット
                         If strValue <> "" Then
                             If Com06_CheckYmd(strValue) <> 0 Then
@@ -593,7 +593,7 @@ exit_:
                         End If
 
                         PO_Struct.SYUTOKU_YMD = strValue
-                    Case (CInt(ImportColumn.SYUTOKU_KIN))
+                    Case ImportColumn.SYUTOKU_KIN
                         ''チェック・セット
 
                         itemErr = "取得価格 (" + (i + 1).ToString + "列目)  "
@@ -609,7 +609,7 @@ exit_:
                         End If
 
                         PO_Struct.SYUTOKU_KIN = CDec(strValue)
-                    Case (CInt(ImportColumn.TAIYO_NENSU))
+                    Case ImportColumn.TAIYO_NENSU
                         ''チェック・セット
 
                         itemErr = "耐用年数 (" + (i + 1).ToString + "列目)  "
@@ -625,7 +625,7 @@ exit_:
                         End If
 
                         PO_Struct.TAIYO_NENSU = CInt(strValue)
-                    Case (CInt(ImportColumn.DisposalDate))
+                    Case ImportColumn.DisposalDate
                         ''チェック・セット
                         If strValue <> "" Then
                             If Com06_CheckYmd(strValue) <> 0 Then
@@ -635,7 +635,7 @@ exit_:
                         End If
 
                         PO_Struct.JOKYAKU_YMD = strValue
-                    Case (CInt(ImportColumn.URI_SUMI_FL))
+                    Case ImportColumn.URI_SUMI_FL
                         ''チェック・セット
                         itemErr = "売上済み (" + (i + 1).ToString + "列目)  "
 
@@ -651,7 +651,7 @@ exit_:
 
                         ' Range was checked as 0 or 1 above, so True means exactly 1.
                         PO_Struct.URI_SUMI_FL = (CInt(strValue) = 1)
-                    Case (CInt(ImportColumn.MAKER_NM))
+                    Case ImportColumn.MAKER_NM
                         ''チェック・セット
                         strValue = strValue.Replace("'", "’")
                         ' The quote is replaced before cutting, so the cut applies to the stored
@@ -660,25 +660,25 @@ exit_:
 
                         PO_Struct.MAKER_NM = strValue
 
-                    Case (CInt(ImportColumn.MODEL_NM))
+                    Case ImportColumn.MODEL_NM
                         ''チェック・セット
                         strValue = strValue.Replace("'", "’")
                         strValue = Com06_StrCut(strValue, 20, "L", False)
 
                         PO_Struct.MODEL_NM = strValue
-                    Case (CInt(ImportColumn.SERIAL_NO))
+                    Case ImportColumn.SERIAL_NO
                         ''チェック・セット
                         strValue = strValue.Replace("'", "’")
                         strValue = Com06_StrCut(strValue, 20, "L", False)
 
                         PO_Struct.SERIAL_NO = strValue
-                    Case (CInt(ImportColumn.SHOP_NM))
+                    Case ImportColumn.SHOP_NM
                         ''チェック・セット
                         strValue = strValue.Replace("'", "’")
                         strValue = Com06_StrCut(strValue, 20, "L", False)
 
                         PO_Struct.SHOP_NM = strValue
-                    Case (CInt(ImportColumn.OwnerOfficeCode))
+                    Case ImportColumn.OwnerOfficeCode
                         ''チェック・セット
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
 
@@ -707,7 +707,7 @@ exit_:
                             PO_Struct.SYOZOKU_JIGYOU_CD = strValue
 
                         End If
-                    Case (CInt(ImportColumn.VehicleTypeFlag))
+                    Case ImportColumn.VehicleTypeFlag
                         ''チェック・セット
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
 
@@ -724,7 +724,7 @@ exit_:
                             PO_Struct.CAR_SYU_FL = CInt(strValue)
                         End If
 
-                    Case (CInt(ImportColumn.LightVehicleFlag))
+                    Case ImportColumn.LightVehicleFlag
                         ''チェック・セット
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
 
@@ -735,7 +735,7 @@ exit_:
 
                             PO_Struct.CAR_KEI_FL = CInt(strValue)
                         End If
-                    Case (CInt(ImportColumn.CAR_LISENCE_NO))
+                    Case ImportColumn.CAR_LISENCE_NO
                         ''チェック・セット
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
 
@@ -744,7 +744,7 @@ exit_:
 
                             PO_Struct.CAR_LISENCE_NO = strValue
                         End If
-                    Case (CInt(ImportColumn.CAR_NAME))
+                    Case ImportColumn.CAR_NAME
                         ''チェック・セット
 
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
@@ -754,7 +754,7 @@ exit_:
 
                             PO_Struct.CAR_NAME = strValue
                         End If
-                    Case (CInt(ImportColumn.CAR_COLOR))
+                    Case ImportColumn.CAR_COLOR
                         ''チェック・セット
                         If PO_Struct.KIZAI_FL = Definitions.genmKizaiFl.Car Then
 
@@ -763,7 +763,7 @@ exit_:
 
                             PO_Struct.CAR_COLOR = strValue
                         End If
-                    Case (CInt(ImportColumn.COMMENT))
+                    Case ImportColumn.COMMENT
                         ''チェック・セット
 
                         strValue = strValue.Replace("'", "’")
@@ -948,113 +948,113 @@ exit_:
 
                     ' ProductCode and KANRI_NO are not offered in the list; CheckDataLine still
                     ' handles them whenever they appear in m_arrID.
-                    Case (CInt(ImportColumn.ProductCode))
+                    Case ImportColumn.ProductCode
                         Continue For
 
-                    Case (CInt(ImportColumn.KANRI_NO))
+                    Case ImportColumn.KANRI_NO
                         Continue For
 
-                    Case (CInt(ImportColumn.StockStartDate))
+                    Case ImportColumn.StockStartDate
                         newItem.Text = "在庫登録日"
                         newItem.ToolTipText += vbNewLine + "yyyyMMddで指定"
                         newItem.ToolTipText += vbNewLine + "指定なしまたは運用設定の在庫開始日（" + Com06_DayFmt(gunyZAIKO_KAISI_YMD) + "）より過去日付の場合、運用設定の在庫開始日が設定されます"
 
-                    Case (CInt(ImportColumn.SOUKO_CD))
+                    Case ImportColumn.SOUKO_CD
                         newItem.Text = "初期倉庫コード"
                         newItem.ToolTipText += vbNewLine + "倉庫マスタに登録済みのコードを指定"
                         newItem.ToolTipText += vbNewLine + "新規登録の場合は指定必須"
 
-                    Case (CInt(ImportColumn.KENSA_YMD_ZENKAI))
+                    Case ImportColumn.KENSA_YMD_ZENKAI
                         newItem.Text = "前回検査日"
                         newItem.ToolTipText = vbNewLine + "yyyyMMddで指定"
 
-                    Case (CInt(ImportColumn.KENSA_YMD_YOTEI))
+                    Case ImportColumn.KENSA_YMD_YOTEI
                         newItem.Text = "検査予定日"
                         newItem.ToolTipText = vbNewLine + "yyyyMMddで指定"
 
-                    Case (CInt(ImportColumn.StockAmount))
+                    Case ImportColumn.StockAmount
                         newItem.Text = "在庫金額"
                         newItem.ToolTipText += vbNewLine + "数値を指定"
                         newItem.ToolTipText += vbNewLine + "0～" + 99999999999D.ToString
 
-                    Case (CInt(ImportColumn.SYUTOKU_YMD))
+                    Case ImportColumn.SYUTOKU_YMD
                         newItem.Text = "取得日"
                         newItem.ToolTipText = vbNewLine + "yyyyMMddで指定"
 
-                    Case (CInt(ImportColumn.SYUTOKU_KIN))
+                    Case ImportColumn.SYUTOKU_KIN
                         newItem.Text = "取得価格"
                         newItem.ToolTipText += vbNewLine + "数値を指定"
                         newItem.ToolTipText += vbNewLine + "0～" + 99999999999D.ToString
 
-                    Case (CInt(ImportColumn.TAIYO_NENSU))
+                    Case ImportColumn.TAIYO_NENSU
                         newItem.Text = "耐用年数"
                         newItem.ToolTipText += vbNewLine + "数値を指定"
                         newItem.ToolTipText += vbNewLine + "0～100"
 
-                    Case (CInt(ImportColumn.DisposalDate))
+                    Case ImportColumn.DisposalDate
                         newItem.Text = "除却日"
                         newItem.ToolTipText += vbNewLine + "yyyyMMddで指定"
 
-                    Case (CInt(ImportColumn.URI_SUMI_FL))
+                    Case ImportColumn.URI_SUMI_FL
                         newItem.Text = "売上済み"
                         newItem.ToolTipText += vbNewLine + "数値を指定"
                         newItem.ToolTipText += vbNewLine + "0 または 1（1=売上済。除却日の設定ありの場合のみ、1を指定可能）"
 
-                    Case (CInt(ImportColumn.MAKER_NM))
+                    Case ImportColumn.MAKER_NM
                         newItem.Text = "メーカー"
                         newItem.ToolTipText = vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
 
-                    Case (CInt(ImportColumn.MODEL_NM))
+                    Case ImportColumn.MODEL_NM
                         newItem.Text = "型式"
                         newItem.ToolTipText = vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
 
-                    Case (CInt(ImportColumn.SERIAL_NO))
+                    Case ImportColumn.SERIAL_NO
                         newItem.Text = "シリアルNo"
                         newItem.ToolTipText = vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
 
-                    Case (CInt(ImportColumn.SHOP_NM))
+                    Case ImportColumn.SHOP_NM
                         newItem.Text = "販売店"
                         newItem.ToolTipText = vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
 
-                    Case (CInt(ImportColumn.OwnerOfficeCode))
+                    Case ImportColumn.OwnerOfficeCode
                         newItem.Text = "所属事業所コード"
                         newItem.ToolTipText += vbNewLine + 2.ToString + " ﾊﾞｲﾄまで"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.VehicleTypeFlag))
+                    Case ImportColumn.VehicleTypeFlag
                         newItem.Text = "車種"
                         newItem.ToolTipText += vbNewLine + "数字を指定"
                         newItem.ToolTipText += vbNewLine + "0:関係なし（建機等の場合に指定）　1:乗用車　2:マイクロバス　3:トラック　4:特殊用途車　5:二輪車"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.LightVehicleFlag))
+                    Case ImportColumn.LightVehicleFlag
                         newItem.Text = "軽自動車フラグ"
                         newItem.ToolTipText += vbNewLine + "数字を指定"
                         newItem.ToolTipText += vbNewLine + "0:その他　1:普通　2:軽自動車"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.CAR_LISENCE_NO))
+                    Case ImportColumn.CAR_LISENCE_NO
                         newItem.Text = "ﾅﾝﾊﾞｰﾌﾟﾚｰﾄ"
                         newItem.ToolTipText += vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.CAR_NAME))
+                    Case ImportColumn.CAR_NAME
                         newItem.Text = "車名"
                         newItem.ToolTipText += vbNewLine + 20.ToString + " ﾊﾞｲﾄまで"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.CAR_COLOR))
+                    Case ImportColumn.CAR_COLOR
                         newItem.Text = "車色"
                         newItem.ToolTipText += vbNewLine + 10.ToString + " ﾊﾞｲﾄまで"
                         newItem.ToolTipText += vbNewLine + ""
                         newItem.ToolTipText += vbNewLine + "※　車両のみ必須。建機・その他指定無効"
 
-                    Case (CInt(ImportColumn.COMMENT))
+                    Case ImportColumn.COMMENT
                         newItem.Text = "コメント"
                         newItem.ToolTipText = vbNewLine + 500.ToString + " ﾊﾞｲﾄまで"
 
