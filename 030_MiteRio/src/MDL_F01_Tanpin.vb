@@ -360,7 +360,7 @@ exit_:
 
         Dim intRtn As Integer = -255
 
-        Dim uniJis As Encoding = Encoding.GetEncoding("Shift_JIS")
+        Dim sjisEnc As Encoding = Encoding.GetEncoding("Shift_JIS")
 
         Dim itemExistFlg As Boolean
 
