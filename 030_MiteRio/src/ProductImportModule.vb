@@ -266,15 +266,15 @@ Module ProductImportModule
             For ii As Integer = PI_IdLineNo To strReadLine.Length - 1
                 ' A new structure per line ensures no field carries over from the previous
                 ' product.
-                Dim strHin As New CLS_M52_Hin.gtypHin
-                If CheckDataLine(strReadLine(ii), strHin, PO_ErrMsg) <> 0 Then
+                Dim udtHin As New CLS_M52_Hin.gtypHin
+                If CheckDataLine(strReadLine(ii), udtHin, PO_ErrMsg) <> 0 Then
                     PO_ErrMsg = (ii + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
                 End If
                 ' Each line is validated and then written at once. A lookup in a later line
                 ' therefore sees rows written by earlier lines of the same transaction through
                 ' m_clsHin, but not through lists loaded earlier.
-                If Kousin(strHin, PO_ErrMsg) <> 0 Then                                      '一行データを処理する
+                If Kousin(udtHin, PO_ErrMsg) <> 0 Then                                      '一行データを処理する
                     PO_ErrMsg = (ii + 1) & "行目" & vbCrLf & PO_ErrMsg
                     Exit Try
                 End If
@@ -399,8 +399,8 @@ Module ProductImportModule
 
             m_defaultHinBnrCd1 = m_lstHinBnr1(0).CD.Trim     '登録されている商品分類コード１のデフォルト(先頭)を取得
             'インボイス対応課税区分変更に伴い追加 Start
-            Dim blnKariKari As Boolean = False
-            Dim blnKariHari As Boolean = False
+            Dim blnExistUriCd As Boolean = False
+            Dim blnExistSirCd As Boolean = False
             ' The defaults are reset on every import, so a changed value from an earlier run does
             ' not carry over.
             m_defaultKazeiUriCd = "A2"                       'デフォルトコード
@@ -410,20 +410,20 @@ Module ProductImportModule
             ' stops as soon as both are seen.
             For ii As Integer = 0 To m_lstKazei.Count - 1
                 If m_lstKazei(ii).ZEIBUN = 1 And m_lstKazei(ii).KAZEI.Trim = m_defaultKazeiUriCd Then
-                    blnKariKari = True
+                    blnExistUriCd = True
                 End If
                 If m_lstKazei(ii).ZEIBUN = 2 And m_lstKazei(ii).KAZEI.Trim = m_defaultKazeiSirCd Then
-                    blnKariHari = True
+                    blnExistSirCd = True
                 End If
-                If blnKariKari = True And blnKariHari = True Then
+                If blnExistUriCd = True And blnExistSirCd = True Then
                     Exit For
                 End If
             Next
-            If blnKariKari = False Then
+            If blnExistUriCd = False Then
                 PO_ErrMsg = "課税マスタにA2が登録されていません"
                 Exit Try
             End If
-            If blnKariHari = False Then
+            If blnExistSirCd = False Then
                 PO_ErrMsg = "課税マスタにQ2が登録されていません"
                 Exit Try
             End If
@@ -1491,8 +1491,8 @@ Module ProductImportModule
                     FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
                     ' The name is read from gusrFK02_HinBnr, which holds the result of the search
                     ' just made, only to build the message.
-                    Dim excName1 As String = gusrFK02_HinBnr.BNR_NM
-                    PO_ErrMsg = gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & "] は " & gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & excName1 & "] に属していません"
+                    Dim strBnrNm1 As String = gusrFK02_HinBnr.BNR_NM
+                    PO_ErrMsg = gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & "] は " & gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & strBnrNm1 & "] に属していません"
                     Exit Try
                 End If
             End If
@@ -1501,12 +1501,12 @@ Module ProductImportModule
                 intResult = FK02_Search_HinBnr3(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, PO_Struct.HIN_BNR_CD3, False)
                 If intResult <> 0 Then
                     FK02_Search_HinBnr1(PO_Struct.HIN_BNR_CD1, False)
-                    Dim excName1 As String = gusrFK02_HinBnr.BNR_NM
+                    Dim strBnrNm1 As String = gusrFK02_HinBnr.BNR_NM
                     FK02_Search_HinBnr2(PO_Struct.HIN_BNR_CD1, PO_Struct.HIN_BNR_CD2, False)
-                    Dim excName2 As String = gusrFK02_HinBnr.BNR_NM
+                    Dim strBnrNm2 As String = gusrFK02_HinBnr.BNR_NM
                     PO_ErrMsg = gstrHIN_BNR3 & " [" & PO_Struct.HIN_BNR_CD3 & "] は " & vbCrLf &
-                                gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & excName1 & "] " &
-                                gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & " " & excName2 & "] に属していません"
+                                gstrHIN_BNR1 & " [" & PO_Struct.HIN_BNR_CD1 & " " & strBnrNm1 & "] " &
+                                gstrHIN_BNR2 & " [" & PO_Struct.HIN_BNR_CD2 & " " & strBnrNm2 & "] に属していません"
                     Exit Try
                 End If
             End If
