@@ -1226,11 +1226,11 @@ EndRoutine:
                                      ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer
-        Dim strTaxProcFL As DomainDefs.genmTaxProcFl
-        Dim intHousiki As DomainDefs.genmTaxHsuFl
-        Dim strGenkakeFl As DomainDefs.genmGenKakeFl
-        Dim bln_kesengenkake As Boolean
-        Dim bytTotalKake As List(Of DomainDefs.gtypTotalByZeirit)
+        Dim enmTaxProcFl As DomainDefs.genmTaxProcFl
+        Dim enmTaxHsuFl As DomainDefs.genmTaxHsuFl
+        Dim enmGenKakeFl As DomainDefs.genmGenKakeFl
+        Dim blnZeiCyoseiAri As Boolean
+        Dim lstTotalByZeirit As List(Of DomainDefs.gtypTotalByZeirit)
         Dim typTotalHd As New OrderService.gtypJyuHd
 
         UpdateJyuStruct = -255
@@ -1240,16 +1240,16 @@ EndRoutine:
 
             With g_clsJyu
 
-                strTaxProcFL = PO_HdStruct.TAX_PROC_FL
-                intHousiki = PO_HdStruct.M32_TAX_HSU_FL
-                strGenkakeFl = PO_HdStruct.GENKAKE_FL
-                bln_kesengenkake = False
-                bytTotalKake = Nothing
+                enmTaxProcFl = PO_HdStruct.TAX_PROC_FL
+                enmTaxHsuFl = PO_HdStruct.M32_TAX_HSU_FL
+                enmGenKakeFl = PO_HdStruct.GENKAKE_FL
+                blnZeiCyoseiAri = False
+                lstTotalByZeirit = Nothing
 
                 ' typTotalHd is local to this call, so only changes made to PO_HdStruct itself are
                 ' kept.
-                intRtn = .SetBdList_DenpyoZei(strTaxProcFL, intHousiki, strGenkakeFl, _
-                                              bln_kesengenkake, bytTotalKake, _
+                intRtn = .SetBdList_DenpyoZei(enmTaxProcFl, enmTaxHsuFl, enmGenKakeFl, _
+                                              blnZeiCyoseiAri, lstTotalByZeirit, _
                                               PO_HdStruct, typTotalHd, PO_ErrMsg)
                 If intRtn <> 0 Then
                     GoTo ExitSub
