@@ -1227,7 +1227,7 @@ Public Class OrderImportForm
         Dim iRtn As Integer = -255
 
         Try
-            Dim FmData As MyMode
+            Dim newMode As MyMode
 
             ' Each range is checked only when both ends are filled. The comparison is on text, so
             ' customer code "9" counts as greater than "10".
@@ -1330,11 +1330,11 @@ Public Class OrderImportForm
 
             '一覧表示成否により、モードを変更する（0件の場合は抽出処理を再実行可能にする）
             If Me.spdMain.ActiveSheet.RowCount = 0 Then
-                FmData = MyMode.Init
+                newMode = MyMode.Init
             Else
-                FmData = MyMode.Display
+                newMode = MyMode.Display
             End If
-            SubChangeMode(FmData)
+            SubChangeMode(newMode)
 
             iRtn = 0
 
@@ -1428,12 +1428,12 @@ Public Class OrderImportForm
                         End If
 
                         ' ★要求された配達日
-                        Dim iYmd As Date
+                        Dim dtHtuYmd As Date
                         ' The delivery date starts out as the order date. A blank HTU_YMD leaves
                         ' the order date cell empty, CDate then throws, and the whole listing ends
                         ' with an error message.
-                        iYmd = CDate(.Cells(i, enmCol.HtuYmd).Text)
-                        .Cells(i, enmCol.HaitYmd).Text = iYmd                                                                 '回答納期(配達日)
+                        dtHtuYmd = CDate(.Cells(i, enmCol.HtuYmd).Text)
+                        .Cells(i, enmCol.HaitYmd).Text = dtHtuYmd                                                                 '回答納期(配達日)
 
                         .Cells(i, enmCol.DeliveryTypeName).Text = m_ds.Tables(0).Rows(i).Item("HAIT_KBN_NM")        '配達区分
                         .Cells(i, enmCol.RecNo).Text = m_ds.Tables(0).Rows(i).Item("RECORD_NO")        'レコードNo
