@@ -240,19 +240,19 @@ Module StockScheduleData
                 ' first day of each group carries its length as ColSpan, and every other day keeps
                 ' -1.
                 If sv_month <> dte_.Month Then
-                    Dim NextMonth = (New DateTime(dte_.AddMonths(1).Year, dte_.AddMonths(1).Month, 1)).
+                    Dim MonthEnd = (New DateTime(dte_.AddMonths(1).Year, dte_.AddMonths(1).Month, 1)).
                         AddDays(-1)
 
-                    ' NextMonth is the last day of dte_'s month. If that day lies before
+                    ' MonthEnd is the last day of dte_'s month. If that day lies before
                     ' dateKikanTo, the rest of the month is listed in full, so the day count
                     ' includes it (+1). Otherwise the list stops the day before dateKikanTo, so
                     ' there is no +1. For example, a group opening on day 20 of a 31-day month
                     ' that the range runs past gets 31 - 20 + 1 = 12, and a group opening on day
                     ' 25 with dateKikanTo on day 28 gets 3 (days 25, 26 and 27).
-                    If NextMonth < MDL_LG01_Main.m_Joken.dateKikanTo Then
+                    If MonthEnd < MDL_LG01_Main.m_Joken.dateKikanTo Then
                         Dat_Add.Initialize(dte_, DateDiff(DateInterval.Day,
                                                           dte_,
-                                                          NextMonth,
+                                                          MonthEnd,
                                                           DayOfWeek:=FirstDayOfWeek.Sunday, WeekOfYear:=FirstWeekOfYear.Jan1) + 1)
                     Else
                         Dat_Add.Initialize(dte_, DateDiff(DateInterval.Day,
@@ -799,34 +799,34 @@ Module StockScheduleData
             dtRows = m_ds.Tables(C_TABLE_UNIT).Select("HIN_SYU_BNR >= " & FKDef.genmHinSyu_BunruiRec.Rental & " ", "HAIT_YMD ASC, JYU_URI_FL ASC, JYU_NO ASC, DATA_NO ASC")
             'データ抽出　処理----------------------------------------------------------------------
             For dr = 0 To dtRows.Length - 1
-                Dim m_sLng As OneLine = Nothing
-                m_sLng.Initialize("")
+                Dim udtLine As OneLine = Nothing
+                udtLine.Initialize("")
 
                 '01.データ情報
-                m_sLng.DATA_SYU = CStr(dtRows(dr)("DATA_SYU"))
-                m_sLng.DATA_NO = CInt(dtRows(dr)("DATA_NO"))
-                Select Case m_sLng.DATA_SYU
+                udtLine.DATA_SYU = CStr(dtRows(dr)("DATA_SYU"))
+                udtLine.DATA_NO = CInt(dtRows(dr)("DATA_NO"))
+                Select Case udtLine.DATA_SYU
                     Case "残", "見", "出"
-                        m_sLng.DEN_NO = CStr(dtRows(dr)("JYU_NO")).Trim
+                        udtLine.DEN_NO = CStr(dtRows(dr)("JYU_NO")).Trim
                     Case "売"
-                        m_sLng.DEN_NO = CStr(dtRows(dr)("DEN_NO"))
+                        udtLine.DEN_NO = CStr(dtRows(dr)("DEN_NO"))
                     Case Else
-                        m_sLng.DEN_NO = ""
+                        udtLine.DEN_NO = ""
                 End Select
 
                 '02.得意先
-                m_sLng.TOKSK_CD = CStr(dtRows(dr)("TOKSK_CD"))
-                m_sLng.TOKSK_RM = CStr(dtRows(dr)("TOKSK_RM"))
+                udtLine.TOKSK_CD = CStr(dtRows(dr)("TOKSK_CD"))
+                udtLine.TOKSK_RM = CStr(dtRows(dr)("TOKSK_RM"))
 
                 '03.配達日
                 '04.配達時間
-                m_sLng.HAIT_YMD = CStr(dtRows(dr)("HAIT_YMD"))
-                m_sLng.HAIT_TIME = CStr(dtRows(dr)("HAIT_TIME"))
+                udtLine.HAIT_YMD = CStr(dtRows(dr)("HAIT_YMD"))
+                udtLine.HAIT_TIME = CStr(dtRows(dr)("HAIT_TIME"))
                 '05.返却日
-                m_sLng.HENK_YMD = CStr(dtRows(dr)("HENK_YMD"))
+                udtLine.HENK_YMD = CStr(dtRows(dr)("HENK_YMD"))
 
-                m_sLng.SOUKO_CD = CStr(dtRows(dr)("SOUKO_CD"))
-                m_sLng.SOUKO_RM = CStr(dtRows(dr)("SOUKO_RM"))
+                udtLine.SOUKO_CD = CStr(dtRows(dr)("SOUKO_CD"))
+                udtLine.SOUKO_RM = CStr(dtRows(dr)("SOUKO_RM"))
 
                 '期間情報
                 For k As Integer = 0 To m_kikanList.Count - 1
@@ -841,29 +841,29 @@ Module StockScheduleData
                     ) Then
                         ' Each row gets one SUR entry per listed day, aligned with m_kikanList.
                         ' Every day the row is out is also added to m_ftRent.
-                        m_sLng.SUR.Add(CDec(dtRows(dr)("SUR")))
+                        udtLine.SUR.Add(CDec(dtRows(dr)("SUR")))
 
                         m_ftRent.SUR(k) += CDec(dtRows(dr)("SUR"))
 
                     Else
-                        m_sLng.SUR.Add(0)
+                        udtLine.SUR.Add(0)
                     End If
                 Next
 
 
-                m_meiRent.Add(m_sLng)
+                m_meiRent.Add(udtLine)
 
                 ' The carry-over is taken from shipments delivered before KikanFr that are not
                 ' returned before it. These rows are also in m_ftRent for every day they are out,
                 ' and SetYoteiZaiko subtracts that; adding them here to the start quantity offsets
                 ' the subtraction. SUR(0) equals the row quantity because the row is out on the
                 ' first day. An empty m_kikanList makes this index throw.
-                If m_sLng.DATA_SYU = "出" And
-                    m_sLng.HAIT_YMD < MDL_LG01_Main.m_Joken.KikanFr And
-                    (m_sLng.HENK_YMD.Trim() = "" Or
-                    MDL_LG01_Main.m_Joken.KikanFr <= m_sLng.HENK_YMD) Then
+                If udtLine.DATA_SYU = "出" And
+                    udtLine.HAIT_YMD < MDL_LG01_Main.m_Joken.KikanFr And
+                    (udtLine.HENK_YMD.Trim() = "" Or
+                    MDL_LG01_Main.m_Joken.KikanFr <= udtLine.HENK_YMD) Then
                     '繰越用賃貸出荷数
-                    m_keizokuUri += m_sLng.SUR(0)
+                    m_keizokuUri += udtLine.SUR(0)
                 End If
             Next
             '-------------------------------------------------------------------------
@@ -898,12 +898,12 @@ Module StockScheduleData
                 For k As Integer = 0 To m_kikanList.Count - 1
                     If m_kikanList(k).Ymd = CStr(dtRows(dr)("HAIT_YMD")) Then
                         m_ftSale.memo(k) &= "(" & CStr(dtRows(dr)("DATA_SYU")) & " No" & CStr(dtRows(dr)("DATA_NO")) & ")" & CStr(dtRows(dr)("TOKSK_RM")) & " " & CDec(dtRows(dr)("SUR")).ToString(gstrFmtSurSyosuDisp) & "個" & " " & vbCrLf
-                        Dim amm_ = CDec(dtRows(dr)("SUR"))
+                        Dim decSur = CDec(dtRows(dr)("SUR"))
                         ' A sale reduces stock for good, so its quantity is added to its own day
                         ' and to every later day. For example, 2 units sold on the third of five
                         ' days give 0, 0, 2, 2, 2.
                         For i = k To m_kikanList.Count - 1
-                            m_ftSale.SUR(i) += amm_
+                            m_ftSale.SUR(i) += decSur
                         Next
                     End If
                 Next
