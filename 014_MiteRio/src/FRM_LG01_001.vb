@@ -890,7 +890,7 @@ Public Class FRM_LG01_001
         '----------------------------------------------------------------------
         Dim strMsg As String = ""
         Dim intRtn As Integer = -255
-        Dim hd As IntPtr
+        Dim objHwnd As IntPtr
         Dim strNextGamenID As String
         Dim strNextGamenNM As String
         Dim strExeFileNm As String
@@ -929,7 +929,7 @@ Public Class FRM_LG01_001
             strParam = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " " & "0" & " " & "即時修正" & " " & intDENPNO
 
             '表示中かどうか調べる
-            intRtn = FK01_FncCheckHyojiPG(strNextGamenID, hd, strMsg) '既に表示されている場合は数値を設定されます
+            intRtn = FK01_FncCheckHyojiPG(strNextGamenID, objHwnd, strMsg) '既に表示されている場合は数値を設定されます
             If intRtn < 0 Then Exit Sub
             ' 15 means the target program already shows a window on this terminal.
             If intRtn = 15 Then
@@ -1245,30 +1245,30 @@ Public Class FRM_LG01_001
                 .Cell("**得意先コード", 0, m_xlsOutRowCount - 1).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
 
                 '合計色を付ける
-                Dim rowGkFr As Integer
+                Dim rowGkTo As Integer
                 Dim colGkTo As Integer
-                ' rowGkFr is the zero-based sheet row of the last row written. Output rows start
+                ' rowGkTo is the zero-based sheet row of the last row written. Output rows start
                 ' at row index 9 (sheet row 10, C_DSN_START_ROW). With 10 detail rows plus the 6
-                ' footer rows, m_xlsOutRowCount is 16 and rowGkFr is 24.
-                rowGkFr = 9 + m_xlsOutRowCount - 1
+                ' footer rows, m_xlsOutRowCount is 16 and rowGkTo is 24.
+                rowGkTo = 9 + m_xlsOutRowCount - 1
                 ' Last period column. Periods start at column index 9, so a 30-day period ends at
                 ' column 38.
                 colGkTo = 9 + StockScheduleData.m_kikanList.Count - 1
-                ' With rowGkFr at 24, this colours rows 21 to 24. These are the total, repair,
+                ' With rowGkTo at 24, this colours rows 21 to 24. These are the total, repair,
                 ' other and projected stock rows, the same four rows ShowData colours at the
                 ' bottom of the grid.
-                .Pos(1, rowGkFr - C_LINES_GOKEI + 3, colGkTo, rowGkFr).Attr.BackColor = gcolorGokeiBack
-                ' With rowGkFr at 24, this colours rows 19 and 20, the rental and sales footer
+                .Pos(1, rowGkTo - C_LINES_GOKEI + 3, colGkTo, rowGkTo).Attr.BackColor = gcolorGokeiBack
+                ' With rowGkTo at 24, this colours rows 19 and 20, the rental and sales footer
                 ' rows.
-                .Pos(1, rowGkFr - C_LINES_GOKEI + 1, colGkTo, rowGkFr - C_LINES_GOKEI + 2).Attr.BackColor = Color.Khaki
-                .Pos(1, 9, colGkTo, rowGkFr).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Hair, AdvanceSoftware.VBReport.xlColor.Black)
-                .Pos(1, 9, colGkTo, rowGkFr).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Hair, AdvanceSoftware.VBReport.xlColor.Black)
-                .Pos(1, 9, 1, rowGkFr).Attr.LineLeft(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black)
-                .Pos(colGkTo, 9, colGkTo, rowGkFr).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(1, rowGkTo - C_LINES_GOKEI + 1, colGkTo, rowGkTo - C_LINES_GOKEI + 2).Attr.BackColor = Color.Khaki
+                .Pos(1, 9, colGkTo, rowGkTo).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Hair, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(1, 9, colGkTo, rowGkTo).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Hair, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(1, 9, 1, rowGkTo).Attr.LineLeft(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(colGkTo, 9, colGkTo, rowGkTo).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black)
 
                 ' Draws a double line under the last detail row (row 18 in the same example). It
                 ' separates the details from the six footer rows.
-                .Pos(1, rowGkFr - C_LINES_GOKEI, colGkTo, rowGkFr - C_LINES_GOKEI).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Double, AdvanceSoftware.VBReport.xlColor.Black)
+                .Pos(1, rowGkTo - C_LINES_GOKEI, colGkTo, rowGkTo - C_LINES_GOKEI).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Double, AdvanceSoftware.VBReport.xlColor.Black)
 
                 .Page.End() 'ページを終了
                 .Report.End() 'レポートの出力を終了
