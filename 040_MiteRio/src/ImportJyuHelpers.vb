@@ -10,7 +10,7 @@ Partial Module ImportJyuHelpers
     Private Function SetJyuBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strHenkYmd As String = ""
         Dim blnCalcError As Boolean = False
-        Dim curSIRSK_CD As Decimal = CDec(0)
+        Dim decHosyoNissuNasi As Decimal = CDec(0)
 
         SetJyuBdStructForAdd_Nebiki = -255
 
@@ -55,7 +55,7 @@ Partial Module ImportJyuHelpers
             If ImportCommon.IsKoumokuSelected("KIN") = True Then
                 PO_BdStruct.KIN = CDec(PO_ImpData.Item("KIN"))
             Else
-                ' curSIRSK_CD is always 0 here.
+                ' decHosyoNissuNasi is always 0 here.
                 If AmountCalculator.FK22_AutoCalc_Kin_Jyu(PO_BdStruct.DENKU_CD,
                                               PO_BdStruct.HIN_SYU_BNR,
                                               PO_BdStruct.SUR,
@@ -63,7 +63,7 @@ Partial Module ImportJyuHelpers
                                               PO_BdStruct.TANKA_HIWARI,
                                               PO_BdStruct.TUKISU,
                                               PO_BdStruct.NISSU,
-                                              curSIRSK_CD,
+                                              decHosyoNissuNasi,
                                               PO_BdStruct.HOSYO_NISSU,
                                               PO_HdStruct.M32_KNG_HSU_FL,
                                               PO_BdStruct.KIN,
@@ -122,7 +122,7 @@ Partial Module ImportJyuHelpers
     Private Function SetJyuBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim strHenkYmd As String = ""
         Dim blnCalcError As Boolean = False
-        Dim curSIRSK_CD As Decimal = CDec(0)
+        Dim decHosyoNissuNasi As Decimal = CDec(0)
 
         SetJyuBdStructForAdd_Keihi = -255
 
@@ -156,8 +156,7 @@ Partial Module ImportJyuHelpers
             If ImportCommon.IsKoumokuSelected("KIN") = True Then
                 PO_BdStruct.KIN = CDec(PO_ImpData.Item("KIN"))
             Else
-                ' curSIRSK_CD is always 0 here, even though the line's own SIRSK_CD is read from
-                ' the file below.
+                ' decHosyoNissuNasi is always 0 here.
                 If AmountCalculator.FK22_AutoCalc_Kin_Jyu(PO_BdStruct.DENKU_CD,
                                               PO_BdStruct.HIN_SYU_BNR,
                                               PO_BdStruct.SUR,
@@ -165,7 +164,7 @@ Partial Module ImportJyuHelpers
                                               PO_BdStruct.TANKA_HIWARI,
                                               PO_BdStruct.TUKISU,
                                               PO_BdStruct.NISSU,
-                                              curSIRSK_CD,
+                                              decHosyoNissuNasi,
                                               PO_BdStruct.HOSYO_NISSU,
                                               PO_HdStruct.M32_KNG_HSU_FL,
                                               PO_BdStruct.KIN,
