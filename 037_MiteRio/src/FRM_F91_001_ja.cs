@@ -347,7 +347,7 @@ public partial class FRM_F91_001 : MiteRio.FRM_COM01_001
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            var msg = ex.Message.ToString();
+            var msg = ex.Message;
             // Frame 0 is this method, so the message names this form type and FncItiranKeyDown.
             System.Diagnostics.StackFrame sf = new System.Diagnostics.StackTrace().GetFrame(0);
             errmsg = msg + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
@@ -512,7 +512,7 @@ public partial class FRM_F91_001 : MiteRio.FRM_COM01_001
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            var msg = ex.Message.ToString();
+            var msg = ex.Message;
             System.Diagnostics.StackFrame sf = new System.Diagnostics.StackTrace().GetFrame(0);
             errmsg = msg + "\r\n\r\n" + sf.GetMethod().ReflectedType.ToString() + "\r\n" + sf.GetMethod().Name;
 
