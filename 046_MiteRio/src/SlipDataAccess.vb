@@ -645,7 +645,7 @@ Exit_Function:
     Public Function GetData_Meisai_KihonHosyo(ByVal PI_dataNo As Integer, ByVal PI_meiSeqList As List(Of Integer), ByRef PO_DataTable As DataTable, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New System.Text.StringBuilder
         Dim iRtn As Integer = -255
-        Dim PO_ds As DataSet
+        Dim dsKihonHosyo As DataSet
         Try
             PO_ErrMsg = ""
             strSQL.Length = 0
@@ -713,12 +713,12 @@ Exit_Function:
 
             strSQL.AppendLine(" B.KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            PO_ds = New DataSet
-            If gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "Meisai_KihonHosyo") < 0 Then
+            dsKihonHosyo = New DataSet
+            If gcnnMain.ExecuteAdapter(strSQL.ToString, dsKihonHosyo, "Meisai_KihonHosyo") < 0 Then
                 PO_ErrMsg = "明細データの読み込みに失敗しました（基本料、補償料）"
                 GoTo Exit_Function
             End If
-            PO_DataTable = PO_ds.Tables("Meisai_KihonHosyo")
+            PO_DataTable = dsKihonHosyo.Tables("Meisai_KihonHosyo")
 
             iRtn = 0
 
