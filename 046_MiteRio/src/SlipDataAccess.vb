@@ -748,7 +748,7 @@ Exit_Function:
         Dim iRet As Com01Def.Com01Err
         Dim bTrStart As Boolean = False
 
-        Dim dsFWR_SEIKYU_HD As DataSet
+        Dim dsD11_URI_HD As DataSet
         Try
 
             PO_ErrMsg = ""   'エラーメッセージ初期化
@@ -773,8 +773,8 @@ Exit_Function:
                 ' the row is gone.
                 strSQL.AppendLine("SELECT CNTER FROM D11_URI_HD WHERE DATA_NO = " & strDENNO & " AND KAISYA_CD = '" & gstrKaiCd & "'")
 
-                dsFWR_SEIKYU_HD = New DataSet
-                iRet = gcnnMain.ExecuteAdapter(strSQL.ToString, dsFWR_SEIKYU_HD, "")
+                dsD11_URI_HD = New DataSet
+                iRet = gcnnMain.ExecuteAdapter(strSQL.ToString, dsD11_URI_HD, "")
                 Select Case iRet
                     Case 0    '正常終了
                     Case Com01Def.Com01Err.LockErr  '他処理ロック
@@ -789,8 +789,8 @@ Exit_Function:
                 End Select
 
                 'DataSetクリア
-                dsFWR_SEIKYU_HD.Dispose()
-                dsFWR_SEIKYU_HD = Nothing
+                dsD11_URI_HD.Dispose()
+                dsD11_URI_HD = Nothing
 
                 '売上画面でロックしている可能性もある
 
@@ -853,7 +853,7 @@ Exit_Function:
         Dim iRet As Com01Def.Com01Err
         Dim bTrStart As Boolean = False
 
-        Dim dsFWR_SEIKYU_HD As DataSet
+        Dim dsD11_URI_HD As DataSet
         Try
 
             PO_ErrMsg = ""   'エラーメッセージ初期化
@@ -874,9 +874,9 @@ Exit_Function:
             strSQL.Length = 0
             strSQL.AppendLine("SELECT CNTER FROM D11_URI_HD WHERE DATA_NO = " & strDENNO & " AND KAISYA_CD = '" & gstrKaiCd & "'")
 
-            dsFWR_SEIKYU_HD = New DataSet
+            dsD11_URI_HD = New DataSet
             ' Same lock step as in UpdateFl_DEN_FL; it is applied to the one given row.
-            iRet = gcnnMain.ExecuteAdapter(strSQL.ToString, dsFWR_SEIKYU_HD, "")
+            iRet = gcnnMain.ExecuteAdapter(strSQL.ToString, dsD11_URI_HD, "")
             Select Case iRet
                 Case 0    '正常終了
                 Case Com01Def.Com01Err.LockErr  '他処理ロック
@@ -891,8 +891,8 @@ Exit_Function:
             End Select
 
             'DataSetクリア
-            dsFWR_SEIKYU_HD.Dispose()
-            dsFWR_SEIKYU_HD = Nothing
+            dsD11_URI_HD.Dispose()
+            dsD11_URI_HD = Nothing
 
             '売上画面でロックしている可能性もある
 
