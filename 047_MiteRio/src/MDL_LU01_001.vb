@@ -187,28 +187,28 @@ Partial Module MDL_LU01_001
             '集計期間（開始・終了）が必要な場合
             If m_Joken.NeedKikanFromTo = True Then
                 '重複を避ける
-                Dim L_existKikanFrom As Boolean = True
+                Dim L_needKikanFrom As Boolean = True
                 ' B.KIKAN_FROM and B.KIKAN_TO may already be in the list from the NeedOffYmd
-                ' block. L_existKikanFrom stays True while the column is absent, and True means
+                ' block. L_needKikanFrom stays True while the column is absent, and True means
                 ' add it.
                 For L_j = 0 To L_colList.Count - 1
                     If L_colList(L_j) = "B.KIKAN_FROM" Then
-                        L_existKikanFrom = False
+                        L_needKikanFrom = False
                         Exit For
                     End If
                 Next
-                If L_existKikanFrom = True Then
+                If L_needKikanFrom = True Then
                     L_colList.Add("B.KIKAN_FROM")
                 End If
 
-                Dim L_existKikanTo As Boolean = True
+                Dim L_needKikanTo As Boolean = True
                 For L_j = 0 To L_colList.Count - 1
                     If L_colList(L_j) = "B.KIKAN_TO" Then
-                        L_existKikanTo = False
+                        L_needKikanTo = False
                         Exit For
                     End If
                 Next
-                If L_existKikanTo = True Then
+                If L_needKikanTo = True Then
                     L_colList.Add("B.KIKAN_TO")
                 End If
             End If
