@@ -256,10 +256,10 @@ Module MDL_Main
         Dim ErrMES As String = ""
         Dim exeName As String
         ' Set True only once the mutex is owned, and the release in Finally depends on it.
-        Dim flagTarget As Boolean = False
+        Dim flagMutex As Boolean = False
 
         Try
-            flagTarget = False
+            flagMutex = False
 
             ' Backslashes are stripped because the OS treats a backslash in a mutex name as a
             ' namespace prefix separator. The full folder path stays in the name, so copies
@@ -272,14 +272,14 @@ Module MDL_Main
             ' release it in Finally.
             If Not m_mutex.WaitOne(0, False) Then
                 'プロセスはすでに起動していると判断する
-                flagTarget = False
+                flagMutex = False
                 MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 'アプリケーションの終了
                 Application.Exit()
             Else
                 'プロセスは起動していないと判断する
 
-                flagTarget = True
+                flagMutex = True
                 ' 表示スタイルを適用
                 Application.EnableVisualStyles()
                 ' This must be called before any window is created, or it throws, so it must stay
@@ -326,7 +326,7 @@ Module MDL_Main
             ' Release only when this process acquired the mutex, because ReleaseMutex on an
             ' unowned mutex throws. Finally also runs after the early Return on initialization
             ' failure.
-            If flagTarget Then m_mutex.ReleaseMutex()
+            If flagMutex Then m_mutex.ReleaseMutex()
 
         End Try
     End Sub
