@@ -52,7 +52,7 @@ Public Class FRM_M52_002
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub FRM_M52_003_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FRM_M52_002_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim strMsg As String = ""
         Dim strTmp As String = ""
 
@@ -128,7 +128,7 @@ Public Class FRM_M52_002
     ''' <param name="e"></param>
     ''' <remarks>
     ''' </remarks>
-    Private Sub FRM_M52_003_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FRM_M52_002_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 ' KeyPreview is on, so the form receives Escape before the focused control, and
@@ -577,7 +577,7 @@ Public Class FRM_M52_002
     ''' <remarks>
     ''' </remarks>
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
-        Dim PO_msg As String = ""                                     ' メッセージ
+        Dim strMsg As String = ""                                     ' メッセージ
         Dim frmMstOut As FRM_FK09_001 = Nothing                       ' マスタ項目選択画面
 
         Try
@@ -585,7 +585,7 @@ Public Class FRM_M52_002
             If Com05_CheckFileExist(gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
                 ' The path in this message repeats C_LST_FMT_FILENM by hand and has to change with
                 ' it.
-                PO_msg = "テンプレートファイルがありません" & vbCrLf &
+                strMsg = "テンプレートファイルがありません" & vbCrLf &
                          "(" & gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
                 Exit Sub
             End If
@@ -613,7 +613,7 @@ Public Class FRM_M52_002
                 ' open, for example still open in Excel, and then nothing is written.
                 System.IO.File.Delete(frmMstOut.m_FileName)
             Catch ex As Exception
-                PO_msg = "既存ファイルの削除に失敗しました" & vbCrLf & ex.Message
+                strMsg = "既存ファイルの削除に失敗しました" & vbCrLf & ex.Message
                 Exit Sub
             End Try
 
@@ -621,13 +621,13 @@ Public Class FRM_M52_002
             If CType(sender, Control).Name = "btnExcel" Then
                 ' エクセル出力の場合
                 FK01_WriteOpeLog("エクセル", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
-                ' A negative result means PO_msg holds the reason, which Finally shows. No
+                ' A negative result means strMsg holds the reason, which Finally shows. No
                 ' completion message follows, because the new workbook is opened in Excel.
-                If MakeExcel_Direct(frmMstOut.m_SelCol, frmMstOut.m_FileName, PO_msg) < 0 Then Exit Sub
+                If MakeExcel_Direct(frmMstOut.m_SelCol, frmMstOut.m_FileName, strMsg) < 0 Then Exit Sub
             Else
                 ' テキスト出力の場合
                 FK01_WriteOpeLog("テキスト", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
-                If MakeTxt(frmMstOut.m_SelCol, frmMstOut.m_FileName, frmMstOut.m_ColTitle, frmMstOut.m_Kugiri, frmMstOut.m_Kakomi, PO_msg) < 0 Then Exit Sub
+                If MakeTxt(frmMstOut.m_SelCol, frmMstOut.m_FileName, frmMstOut.m_ColTitle, frmMstOut.m_Kugiri, frmMstOut.m_Kakomi, strMsg) < 0 Then Exit Sub
                 ' This is shown only for text output. A failure has already left through Exit Sub
                 ' above.
                 MessageBox.Show("出力しました", "商品登録", MessageBoxButtons.OK)
@@ -635,7 +635,7 @@ Public Class FRM_M52_002
 
         Catch ex As Exception
             Dim objStkTrc As StackTrace = New StackTrace()
-            PO_msg = ex.Message & vbCrLf & vbCrLf &
+            strMsg = ex.Message & vbCrLf & vbCrLf &
                      objStkTrc.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf &
                      objStkTrc.GetFrame(0).GetMethod.Name
         Finally
@@ -643,7 +643,7 @@ Public Class FRM_M52_002
                 frmMstOut.Dispose()
                 frmMstOut = Nothing
             End If
-            If PO_msg <> "" Then MessageBox.Show(PO_msg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If strMsg <> "" Then MessageBox.Show(strMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
