@@ -897,7 +897,7 @@ Public Class FRM_D13_002
 
 
             '編集行、列と、編集情報格納先であるm_curEditor.Tagから、情報を読出し、適切なエディタへの設定を行う
-            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, WW_DanNo, WW_FldIdx)
+            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, WW_FldIdx, WW_DanNo)
 
             Select Case True
                 Case TypeOf m_curEditor Is Ctl_GcColorText
@@ -1666,7 +1666,7 @@ Public Class FRM_D13_002
         Dim WW_ERRMSG As String = ""        'エラーメッセージ
 
         Dim WW_Hen_sur As Decimal
-        Dim WW_Hen_sur_DelChk As Decimal = 0
+        Dim WW_Hen_sur_Total As Decimal = 0
 
         Try
             ' Sums the grid quantities of rows not marked deleted into the total row at index
@@ -1683,12 +1683,12 @@ Public Class FRM_D13_002
                         WW_Hen_sur = SpdComm.GetCellValue_Decimal(spd1_Main, WW_I, .Retu)
                     End With
                     If Not WW_DelChk_Flg Then
-                        WW_Hen_sur_DelChk = WW_Hen_sur_DelChk + WW_Hen_sur
+                        WW_Hen_sur_Total = WW_Hen_sur_Total + WW_Hen_sur
                     End If
                 Next
                 '合計行の数量を更新する
                 With .Fld(fldId.HENK_SUR)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst.Count, .Retu, WW_Hen_sur_DelChk, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst.Count, .Retu, WW_Hen_sur_Total, False)
                 End With
             End With
 
