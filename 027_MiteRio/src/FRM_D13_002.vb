@@ -743,16 +743,16 @@ Public Class FRM_D13_002
             For Each WW_Child As Control In PI_Container(WW_CtlIdx).Controls
                 Select Case True
                     Case TypeOf WW_Child Is Ctl_GcColorText
-                        DirectCast(DirectCast(WW_Child, Ctl_GcColorText), EditBase).Modified = False
+                        DirectCast(WW_Child, Ctl_GcColorText).Modified = False
                     Case TypeOf WW_Child Is Ctl_GcColorNum
-                        DirectCast(DirectCast(WW_Child, Ctl_GcColorNum), EditBase).Modified = False
+                        DirectCast(WW_Child, Ctl_GcColorNum).Modified = False
                     Case TypeOf WW_Child Is Ctl_GcColorDate
-                        DirectCast(DirectCast(WW_Child, Ctl_GcColorDate), EditBase).Modified = False
+                        DirectCast(WW_Child, Ctl_GcColorDate).Modified = False
                     Case TypeOf WW_Child Is Ctl_GcColorCombo
-                        DirectCast(DirectCast(WW_Child, Ctl_GcColorCombo), EditBase).Modified = False
+                        DirectCast(WW_Child, Ctl_GcColorCombo).Modified = False
 
                     Case TypeOf WW_Child Is Ctl_GcCdBox
-                        DirectCast(DirectCast(WW_Child, Ctl_GcCdBox), EditBase).Modified = False
+                        DirectCast(WW_Child, Ctl_GcCdBox).Modified = False
 
                     Case TypeOf WW_Child Is Panel,
                         TypeOf WW_Child Is GroupBox
@@ -902,7 +902,7 @@ Public Class FRM_D13_002
             Select Case True
                 Case TypeOf m_curEditor Is Ctl_GcColorText
                     DirectCast(m_curEditor, Ctl_GcColorText).Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
-                    DirectCast(DirectCast(m_curEditor, Ctl_GcColorText), EditBase).Modified = False
+                    DirectCast(m_curEditor, Ctl_GcColorText).Modified = False
 
                 Case TypeOf m_curEditor Is Ctl_GcColorNum
                     WW_S_decimalWK = SpdComm.GetCellValue_Decimal(spd1_Main, m_curRow, m_curCol)
@@ -911,11 +911,11 @@ Public Class FRM_D13_002
 
                     DirectCast(m_curEditor, Ctl_GcColorNum).ValueSign = WW_Sign
                     DirectCast(m_curEditor, Ctl_GcColorNum).Value = WW_Decimal
-                    DirectCast(DirectCast(m_curEditor, Ctl_GcColorNum), EditBase).Modified = False
+                    DirectCast(m_curEditor, Ctl_GcColorNum).Modified = False
 
                 Case TypeOf m_curEditor Is Ctl_GcColorDate
                     DirectCast(m_curEditor, Ctl_GcColorDate).Text = SpdComm.GetCellValue_Date(spd1_Main, m_curRow, m_curCol)
-                    DirectCast(DirectCast(m_curEditor, Ctl_GcColorDate), EditBase).Modified = False
+                    DirectCast(m_curEditor, Ctl_GcColorDate).Modified = False
             End Select
 
         Catch ex As Exception
