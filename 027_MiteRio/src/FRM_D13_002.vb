@@ -1407,7 +1407,7 @@ Public Class FRM_D13_002
                         ' other value shows the end-date label. All other rows stay blank.
                         If MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst(WW_I).M52_HOSYO_TYPE_FL = FKDef.genmHosyoTypeFl.TeiGaku AndAlso
                             MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst(WW_I).HIN_SYU_BNR > 102 Then
-                            If MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst(WW_I).HOSYO_TO_FL = 0 Then
+                            If MDL_D13_001.g_SyukkaData(m_nSyukkaLstIdx).HenkLst(WW_I).HOSYO_TO_FL = FKDef.genmHosyoToFl.Henkyaku_Bi Then
                                 SpdComm.SetCellValue_String(spd1_Main, WW_I, .Retu, " 返却日", False)
                             Else
                                 SpdComm.SetCellValue_String(spd1_Main, WW_I, .Retu, "終了日", False)
