@@ -853,7 +853,7 @@ Module MDL_FK28_Henk
                         '保証開始日
                         If PI_UriHd.KEIZOKU_FL = 0 Then
                             'セットなしの場合
-                            If CInt(PI_drD08("D06_HOSYO_FROM_FL")) = 0 Then
+                            If CInt(PI_drD08("D06_HOSYO_FROM_FL")) = genmHosyoFromFl.Haitatu_Bi Then
                                 PO_UriBd.HosyoLine.KIKAN_FROM = CStr(PI_drD08("D06_HAIT_YMD"))
                             Else
                                 PO_UriBd.HosyoLine.KIKAN_FROM = PI_UriHd.START_YMD
@@ -864,7 +864,7 @@ Module MDL_FK28_Henk
                         End If
 
                         '保証終了日
-                        If PI_Henk.HOSYO_TO_FL = 0 Then
+                        If PI_Henk.HOSYO_TO_FL = genmHosyoToFl.Henkyaku_Bi Then
                             ' HOSYO_TO_FL 0 ends the guarantee on the return date. Any other value
                             ' ends it on END_YMD, the billing end.
                             PO_UriBd.HosyoLine.KIKAN_TO = PI_Henk.HENK_YMD
@@ -921,7 +921,7 @@ Module MDL_FK28_Henk
                         '保証開始日
                         If PI_UriHd.KEIZOKU_FL = 0 Then
                             'セットなしの場合
-                            If CInt(PI_drD08("D06_HOSYO_FROM_FL")) = 0 Then
+                            If CInt(PI_drD08("D06_HOSYO_FROM_FL")) = genmHosyoFromFl.Haitatu_Bi Then
                                 PO_UriBd.HosyoLine.KIKAN_FROM = CStr(PI_drD08("D06_HAIT_YMD"))
                             Else
                                 PO_UriBd.HosyoLine.KIKAN_FROM = PI_UriHd.START_YMD
@@ -932,7 +932,7 @@ Module MDL_FK28_Henk
                         End If
 
                         '保証終了日
-                        If PI_Henk.HOSYO_TO_FL = 0 Then
+                        If PI_Henk.HOSYO_TO_FL = genmHosyoToFl.Henkyaku_Bi Then
                             PO_UriBd.HosyoLine.KIKAN_TO = PI_Henk.HENK_YMD
                         Else
                             PO_UriBd.HosyoLine.KIKAN_TO = PI_Henk.END_YMD
