@@ -598,7 +598,7 @@ Module MDL_FK28_Henk
             '継続フラグ
             Select Case CInt(PI_drD08("HIN_SYU_BNR"))
                 Case genmHinSyuBnr.Rent_Ikkatu, genmHinSyuBnr.Rent_HigimeIkkatu
-                    PO_UriHd.KEIZOKU_FL = CType(1, genmKeizokuFl)
+                    PO_UriHd.KEIZOKU_FL = 1
                 Case Else
                     If PO_UriHd.SIME_TYPE = genmSimeType.Tudo Then
                         '都度
@@ -607,7 +607,7 @@ Module MDL_FK28_Henk
                         If PI_preSimeYmd99 < PO_UriHd.START_YMD Then
                             PO_UriHd.KEIZOKU_FL = 0
                         Else
-                            PO_UriHd.KEIZOKU_FL = CType(1, genmKeizokuFl)
+                            PO_UriHd.KEIZOKU_FL = 1
                         End If
                     End If
             End Select
