@@ -463,12 +463,12 @@ Module SalesBreakdownData
     ''' <summary>
     ''' 集計行を追加する
     ''' </summary>
-    ''' <param name="PI_IsKeiType">(IN)集計行種類</param>
+    ''' <param name="PI_KeiType">(IN)集計行種類</param>
     ''' <param name="PI_InsertIdx">(IN)挿入位置</param>
     ''' <param name="PO_dt">(OUT)追加先テーブル</param>
     ''' <param name="PO_ErrMsg">(OUT)エラーメッセージ</param>
     ''' <returns>0=正常終了 0以外=異常終了</returns>
-    Private Function FncAddGokeiRow(ByVal PI_IsKeiType As SalesBreakdownData.enmGroupType, _
+    Private Function FncAddGokeiRow(ByVal PI_KeiType As SalesBreakdownData.enmGroupType, _
                                     ByVal PI_InsertIdx As Integer, _
                                     ByRef PO_dt As DataTable, _
                                     ByRef PO_ErrMsg As String) As Integer
@@ -482,7 +482,7 @@ Module SalesBreakdownData
 
             ' グループ別集計
 
-            Select Case PI_IsKeiType
+            Select Case PI_KeiType
                 Case enmGroupType.CompanySubtotal
                     With m_keiKaisya
                         drNew("GOKEI_ROW_FL") = FKDef.enmGokei.KaisyaKei '合計行
