@@ -387,9 +387,9 @@ Partial Public Class FRM_D11_001
                             Me.lblSetumei.Text = ""
                         End If
                     Case fldId.SIRSK_RM
-                        ' The supplier column depends on the D11_TankaKin display item, not on
+                        ' The supplier column depends on the D11_Sirsk display item, not on
                         ' D11_Genka.
-                        If g_Settei.Hyoji_ItemValue(kbn_Hyoji.D11_TankaKin) = False Then
+                        If g_Settei.Hyoji_ItemValue(kbn_Hyoji.D11_Sirsk) = False Then
                             Me.lblSetumei.Text = ""
                         End If
                     Case fldId.TANKA, fldId.KIN, _

@@ -44,7 +44,7 @@ Module MDL_Main
     ''' <summary>表示項目番号</summary>
     Public Enum kbn_Hyoji As Integer
         D11_Genka = 6
-        D11_TankaKin = 11
+        D11_Sirsk = 11
     End Enum
 
     ''' <summary>伝票複写の設定</summary>
