@@ -88,7 +88,7 @@ Public Class FRM_D11_004
             intRet = m_clsToksk.GetOneToksk(txtTokskCd.Text.Trim, strErrMsg, MstDef.defFindSiyoKbn.SiyoOn)
             If intRet = 0 Then
                 lblTokskNm.Text = m_clsToksk.myData.NM1.Trim & " " & m_clsToksk.myData.NM2.Trim
-            ElseIf intRet = 15 Then
+            ElseIf intRet = CLS_M32_Toksk.RtnCode.NO_DATA Then
                 strErrMsg = "入力された得意先コードは存在しません。"
             End If
         End If
