@@ -645,10 +645,8 @@ Module UnitReportData
             strSQL.AppendLine(" INNER JOIN M52_HIN AS HN ON ")
             strSQL.AppendLine("  HN.TANPIN_FL = " & CType(1, String) & " AND ")
             strSQL.AppendLine("  HN.HIN_CD = SYUKKA.HIN_CD AND HN.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
-            ' #1374
             strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
             strSQL.AppendLine("  TK.TOKSK_CD = SYUKKA.TOKSK_CD AND TK.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
-            ' #1374
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             strSQL.AppendLine("  HNS.HIN_SYU_CD = SYUKKA.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SO ON ")
@@ -809,10 +807,8 @@ Module UnitReportData
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS HN ON ")
             strSQL.AppendLine("  HN.TANPIN_FL = " & CType(1, String) & " AND ")
             strSQL.AppendLine("  HN.HIN_CD = SYUKKA.HIN_CD AND HN.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
-            ' #1374
             strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
             strSQL.AppendLine("  TK.TOKSK_CD = SYUKKA.TOKSK_CD AND TK.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
-            ' #1374
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON ")
             strSQL.AppendLine("  HNS.HIN_SYU_CD = SYUKKA.HIN_SYU_CD AND HNS.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SO ON ")
