@@ -1113,13 +1113,13 @@ Module MDL_F36_001
 
             ' Unlike OFF_YMD, the full shipment list is joined with single spaces and no trailing
             ' one.
-            Dim strAllOff_RecordsetRay As String = ""
+            Dim strAllOffYmd As String = ""
             For i As Integer = 0 To PI_allOffYmdList.Count - 1
-              strAllOff_RecordsetRay &= If(i <> 0, " ", "") & PI_allOffYmdList(i)
+              strAllOffYmd &= If(i <> 0, " ", "") & PI_allOffYmdList(i)
             Next
 
             If PI_UriHd.KEIZOKU_FL = genmKeizokuFl.Tandoku Then
-              If FK23Uri.SetNissuTanka_Kirikae_Syukka(intUriDenpyo, strAllOff_RecordsetRay, PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, _
+              If FK23Uri.SetNissuTanka_Kirikae_Syukka(intUriDenpyo, strAllOffYmd, PI_UriHd.START_YMD, PO_UriBd.KIKAN_TO, _
                                                       PI_UriHd.M32_HOSYO_SEIQ_FL, _
                                                       PO_UriBd.JyuKirikaeNissu, PO_UriBd.JyuHosyoNissu, _
                                                       PO_UriBd.JyuTanka, PO_UriBd.JyuTankaHiwari, PO_UriBd, PO_ErrMsg) < 0 Then
@@ -1127,7 +1127,7 @@ Module MDL_F36_001
               End If
             Else
               If FK23Uri.SetNissuTanka_Kirikae_Keizoku(intUriDenpyo, _
-                                                       strAllOff_RecordsetRay, _
+                                                       strAllOffYmd, _
                                                        PI_UriHd.START_YMD, PO_UriBd.KIKAN_FROM, PO_UriBd.KIKAN_TO, _
                                                        PI_offYmdList, _
                                                        PI_UriHd.M32_HOSYO_SEIQ_FL, _
