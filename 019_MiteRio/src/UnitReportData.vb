@@ -256,12 +256,12 @@ Module UnitReportData
                 ' 月終わりの日付を設定（コマ数のため）
                 If nowMonth <> curDate.Month Then
                     ' 月終わり
-                    Dim gepDate As Date = New Date(curDate.AddMonths(1).Year, curDate.AddMonths(1).Month, 1).AddDays(-1)
-                    ' gepDate is the last day of curDate's month: the 1st of the following month
+                    Dim dateMonthLast As Date = New Date(curDate.AddMonths(1).Year, curDate.AddMonths(1).Month, 1).AddDays(-1)
+                    ' dateMonthLast is the last day of curDate's month: the 1st of the following month
                     ' minus one day. When the range ends before that day, the span stops at the
                     ' range end instead.
-                    If gepDate < m_Joken.dateKikanTo Then
-                        kikan.Initialize(curDate, DateDiff(DateInterval.Day, curDate, gepDate) + 1)
+                    If dateMonthLast < m_Joken.dateKikanTo Then
+                        kikan.Initialize(curDate, DateDiff(DateInterval.Day, curDate, dateMonthLast) + 1)
                     Else
                         kikan.Initialize(curDate, DateDiff(DateInterval.Day, curDate, m_Joken.dateKikanTo) + 1)
                     End If
