@@ -848,7 +848,7 @@ Public Class FRM_MR52_001
             ' For log flag value 1, the user and time come from dr2, the Sub row. dr2 is set only
             ' for records labelled "変更" that have a matching Sub row, so any record with this flag
             ' must meet both conditions.
-            If CInt(dr.Item("LOG_FL")) = 1 Then
+            If CInt(dr.Item("LOG_FL")) = MstDef.defLogFl.UpdBefore Then
                 lblInpman.Text = dr2.Item("INP_NM").ToString
                 ' Invariant culture keeps "/" and ":" literal whatever the regional settings are.
                 txtUpdTime.Text = CDate(dr2.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
