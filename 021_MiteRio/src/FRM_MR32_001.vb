@@ -759,7 +759,7 @@ ExitProc:
             ' Only when LOG_FL is 1 do the person and time come from the matching Sub row; for any
             ' other value they come from the log row itself. A DBNull MNT_YMD makes the Date
             ' conversion throw, which ends in the error message.
-            If CInt(dr("LOG_FL")) = 1 Then
+            If CInt(dr("LOG_FL")) = MstDef.defLogFl.UpdBefore Then
                 '変更レコード
                 If Not (drSub Is Nothing) Then
                     lblInpman.Text = drSub("INP_NM").ToString
