@@ -17,8 +17,7 @@ Public Class FRM_F36_001
 
     ''' <summary>
     ''' Column indices of the fixed part of spd1. Period columns are appended from ListEnd (8)
-    ''' onward. Literal column numbers 0 to 8 elsewhere in this class and COLIDX in
-    ''' SetSpdSyukka_OffYmd depend on this order.
+    ''' onward. COLIDX in SetSpdSyukka_OffYmd depends on this order.
     ''' </summary>
     Private Enum enmCol
         SyukkaDataNo    'H
@@ -675,7 +674,7 @@ Public Class FRM_F36_001
             Dim j_no As Integer
 
             'シートOUTOFBOUNDS対応
-            j_no = CInt(Me.spd1_Sheet1.Cells(e.Row, CInt(1)).Value)  'JDataNo
+            j_no = CInt(Me.spd1_Sheet1.Cells(e.Row, CInt(enmCol.JDataNo)).Value)  'JDataNo
             If j_no = 0 Then Exit Sub
 
             Me.Enabled = False
@@ -983,24 +982,24 @@ subEnd:
                 spd.Cells(0, 0, spd.RowCount - 1, spd.ColumnCount - 1).StyleName = C_STYLENAME_TEXT                            'データは[通常セル]
                 ' Period cells start in the centered style. SetSpdSyukka_OffYmd relies on this to
                 ' tell an in-range marked day (white image) from a grayed one, so this must run
-                ' before the per-row loop. The literal 8 equals enmCol.ListEnd.
-                spd.Cells(0, 8, spd.RowCount - 1, 8 + MDL_F36_001.m_kikanList.Count - 1).StyleName = C_STYLENAME_TEXT_CENTER    '期間開始列～は折り返し[中央寄せセル]
+                ' before the per-row loop.
+                spd.Cells(0, CInt(enmCol.ListEnd), spd.RowCount - 1, CInt(enmCol.ListEnd) + MDL_F36_001.m_kikanList.Count - 1).StyleName = C_STYLENAME_TEXT_CENTER    '期間開始列～は折り返し[中央寄せセル]
 
 
                 For index As Integer = 0 To MDL_F36_001.m_dtSyukka.Rows.Count - 1
 
 
                     Dim rowData As DataRow = MDL_F36_001.m_dtSyukka.Rows(index)
-                    spd.Cells(index, 0).Value = CType(rowData("SYUKKA_DATA_NO"), Integer)
-                    spd.Cells(index, 1).Value = CType(rowData("JDATA_NO"), Integer)
+                    spd.Cells(index, CInt(enmCol.SyukkaDataNo)).Value = CType(rowData("SYUKKA_DATA_NO"), Integer)
+                    spd.Cells(index, CInt(enmCol.JDataNo)).Value = CType(rowData("JDATA_NO"), Integer)
                     ' 0 means unchanged; a click sets 1, and the value is copied back into the
                     ' data row on save.
-                    spd.Cells(index, 2).Value = 0
-                    spd.Cells(index, 3).Text = CType(rowData("HIN_CD"), String)
-                    spd.Cells(index, 4).Text = CType(rowData("HIN_NM1"), String)
-                    spd.Cells(index, 5).Text = CType(rowData("KIKAKU"), String)
-                    spd.Cells(index, 6).Text = CType(rowData("JYU_NO"), String)
-                    spd.Cells(index, 7).Text = CType(rowData("HIN_SYU_RM"), String)
+                    spd.Cells(index, CInt(enmCol.HenkoFl)).Value = 0
+                    spd.Cells(index, CInt(enmCol.HinCd)).Text = CType(rowData("HIN_CD"), String)
+                    spd.Cells(index, CInt(enmCol.HinNm1)).Text = CType(rowData("HIN_NM1"), String)
+                    spd.Cells(index, CInt(enmCol.HinNm2)).Text = CType(rowData("KIKAKU"), String)
+                    spd.Cells(index, CInt(enmCol.JyuNo)).Text = CType(rowData("JYU_NO"), String)
+                    spd.Cells(index, CInt(enmCol.HinSyuRm)).Text = CType(rowData("HIN_SYU_RM"), String)
 
                     ' This row's off days go into both the grid and m_dtOffYmd.
                     Dim offYmdList As List(Of String) = FK21.Make_OffYmdList(CType(rowData("OFF_YMD"), String))
