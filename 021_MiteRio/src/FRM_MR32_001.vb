@@ -272,15 +272,15 @@ Public Class FRM_MR32_001
                     ' This copies the item names from column 1 into the row header, since columns
                     ' 0 and 1 are hidden below. It runs once, over the rows the designer created.
                     For intRow = 0 To .RowCount - 1
-                        .RowHeader.Cells(intRow, 0).Text = .Cells(intRow, 1).Text
+                        .RowHeader.Cells(intRow, 0).Text = .Cells(intRow, enmCol.FieldKm).Text
                     Next
                 End With
 
                 'フィールド名、項目名は表示しない
-                spd1_Sheet1.Columns(0).Visible = False
+                spd1_Sheet1.Columns(enmCol.FieldNm).Visible = False
                 ' Column 0 is hidden, not removed, because MoveRecord reads each row's field name
                 ' from it.
-                spd1_Sheet1.Columns(1).Visible = False
+                spd1_Sheet1.Columns(enmCol.FieldKm).Visible = False
 
                 '説明欄は入力不可
                 spd1_Sheet1.Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
