@@ -381,7 +381,7 @@ Public Class FRM_LG09_001
                 .ColumnHeader.Cells(1, enmCol2.kikaku_Mae).Text = "交換前" & " " & FK01.gstrKIKAKU_TITLE
                 .ColumnHeader.Cells(1, enmCol2.kikaku_Ato).Text = "交換後" & " " & FK01.gstrKIKAKU_TITLE
                 ' Hidden column 0 keeps the shipment number for double-click.
-                .Columns(0).Visible = False
+                .Columns(enmCol1.syukkaDataNo).Visible = False
 
             End With
             returnVal = 0
@@ -424,7 +424,7 @@ Public Class FRM_LG09_001
 
             ' Column 0 is the hidden shipment number written by ShowData on every line. An empty
             ' value or "0" means no shipment, and nothing is launched.
-            Dim sSyukkaDataNo As String = spdBody.ActiveSheet.Cells(e.Row, 0).Text
+            Dim sSyukkaDataNo As String = spdBody.ActiveSheet.Cells(e.Row, enmCol1.syukkaDataNo).Text
             If sSyukkaDataNo = "" Or sSyukkaDataNo = "0" Then Exit Sub
 
             ' The entry program receives these as space-separated positional arguments: company,
