@@ -27,17 +27,12 @@ namespace MiteRio
                 // 一覧表のスタイル設定
                 spdMaster.TabStripPolicy = TabStripPolicy.Always;
 
-                // Each SpdComm helper takes the grid by ref, so it goes through a local and is
-                // written back to spdMaster afterwards. If a helper swaps in another instance, the
-                // field keeps it.
-                FpSpread spd = spdMaster;
-                SpdComm.SetFocusIndicator(ref spd);
-                spdMaster = spd;
-                spd = spdMaster;
+                // Each SpdComm helper takes the grid by ref. If a helper swaps in another
+                // instance, the field keeps it.
+                SpdComm.SetFocusIndicator(ref spdMaster);
                 // An empty key array is passed to ChangeInputmap here; what that does to the key
                 // map is decided inside SpdComm.
-                SpdComm.ChangeInputmap(ref spd, new Keys[] { });
-                spdMaster = spd;
+                SpdComm.ChangeInputmap(ref spdMaster, new Keys[] { });
                 spdMaster.SelectionBlockOptions = SelectionBlockOptions.None;
                 spdMaster.ActiveSheet.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1;
                 FarPoint.Win.Spread.Model.ISheetSelectionModel selection = spdMaster.ActiveSheet.Models.Selection;
@@ -47,29 +42,21 @@ namespace MiteRio
 
                 ////////////////////////////////////////
                 // 一覧表のスタイル登録
-                spd = spdMaster;
                 // Each style registration returns early with RS_ERROR if it fails. The finally
                 // block still runs, so any message SpdComm put into strRESULT is shown before
                 // returning.
-                int styleResult = SpdComm.AddNamedStyle_CheckBox(ref spd, C_STYLENAME_DELCHK, ref strRESULT, false, CellHorizontalAlignment.Center, CellVerticalAlignment.Center);
-                spdMaster = spd;
+                int styleResult = SpdComm.AddNamedStyle_CheckBox(ref spdMaster, C_STYLENAME_DELCHK, ref strRESULT, false, CellHorizontalAlignment.Center, CellVerticalAlignment.Center);
                 if (styleResult != RS_SUCCESS) return intRESULT;
 
-                spd = spdMaster;
-                styleResult = SpdComm.AddNamedStyle_Text(ref spd, C_STYLENAME_TEXT, ref strRESULT, 255, true, CellHorizontalAlignment.Left, CellVerticalAlignment.Center, "");
-                spdMaster = spd;
+                styleResult = SpdComm.AddNamedStyle_Text(ref spdMaster, C_STYLENAME_TEXT, ref strRESULT, 255, true, CellHorizontalAlignment.Left, CellVerticalAlignment.Center, "");
                 if (styleResult != RS_SUCCESS) return intRESULT;
 
-                spd = spdMaster;
-                styleResult = SpdComm.AddNamedStyle_Text(ref spd, C_STYLENAME_TEXT_RIGHT, ref strRESULT, 255, true, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, "");
-                spdMaster = spd;
+                styleResult = SpdComm.AddNamedStyle_Text(ref spdMaster, C_STYLENAME_TEXT_RIGHT, ref strRESULT, 255, true, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, "");
                 if (styleResult != RS_SUCCESS) return intRESULT;
 
-                spd = spdMaster;
                 // The integer style takes values from 0 to 999999999 with no decimal places.
                 // Anything outside that range is kept out by the cell type, not by this form.
-                styleResult = SpdComm.AddNamedStyle_Currency(ref spd, C_STYLENAME_INTEGER, 0, 0d, 999999999d, true, ref strRESULT, true, true, true, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes);
-                spdMaster = spd;
+                styleResult = SpdComm.AddNamedStyle_Currency(ref spdMaster, C_STYLENAME_INTEGER, 0, 0d, 999999999d, true, ref strRESULT, true, true, true, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes);
                 if (styleResult != RS_SUCCESS) return intRESULT;
 
                 ////////////////////////////////////////
