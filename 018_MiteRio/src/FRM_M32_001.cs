@@ -435,7 +435,6 @@ namespace MiteRio
             {
                 PO_ErrMsg = "";
 
-                FpSpread spd;
                 SheetView sheet;
 
                 // An empty registration timestamp in column 104 marks a new row. A new row's
@@ -444,20 +443,18 @@ namespace MiteRio
                 // plain booleans, so the result is the same.
                 if (MDL_M32_Main.m_kengenDel | (spdMaster.ActiveSheet.Cells[PI_FirstRow, 104].Text == ""))
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.Editable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                     // Locked is set directly as well as through SetCellState, so the checkbox
                     // state does not depend only on what the helper sets.
                     spdMaster.ActiveSheet.Cells[PI_FirstRow, 1, PI_LastRow, 1].Locked = false;
                 }
                 else
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                     spdMaster.ActiveSheet.Cells[PI_FirstRow, 1, PI_LastRow, 1].Locked = true;
                 }
 
@@ -467,66 +464,58 @@ namespace MiteRio
                 if ((MDL_M32_Main.m_kengenAdd & (spdMaster.ActiveSheet.Cells[PI_FirstRow, 104].Text == "")) |
                     (MDL_M32_Main.m_kengenEdt & (spdMaster.ActiveSheet.Cells[PI_FirstRow, 104].Text != "")))
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     // Everything from the code column to the last column is opened first. The
                     // lines after then relock selected columns. Reversing this order would leave
                     // the display-only and audit columns editable.
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                     // The customer code can be entered only on a new row. Once saved, it stays
                     // fixed.
                     if (spdMaster.ActiveSheet.Cells[PI_FirstRow, 104].Text != "")
                     {
-                        spd = spdMaster;
-                        sheet = spd.ActiveSheet;
+                        sheet = spdMaster.ActiveSheet;
                         SpdComm.SetCellState(ref sheet, PI_FirstRow, 2, PI_LastRow, 2, SpdComm.genmCellState.UnEditable_Skip);
-                        spd.ActiveSheet = sheet;
+                        spdMaster.ActiveSheet = sheet;
                     }
                     //営業担当名
                     intCNT = 22;
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, intCNT, PI_LastRow, intCNT, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                     //得意先分類略名
                     intCNT = 96;
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, intCNT, PI_LastRow, intCNT, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
 
                     //取引口座名
                     intCNT = 56;
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, intCNT, PI_LastRow, intCNT, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
 
                     //相殺仕入先名
                     intCNT = 58;
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, intCNT, PI_LastRow, intCNT, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
 
                     //最終締切日,最終請求確定日,登録日時,更新日時,入力担当者,更新回数
                     intCNT = 102;
                     int intEND = 107;
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, intCNT, PI_LastRow, intEND, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                     //////////////////////////////////////////////////
                     //セルロックを行ごとにする
                     if (SetSpdCellLock_ByLine(PI_FirstRow, PI_LastRow, ref PO_ErrMsg) < RS_SUCCESS) return intRESULT;
                 }
                 else
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                 }
                 intRESULT = RS_SUCCESS;
             }
@@ -714,24 +703,21 @@ namespace MiteRio
                 //ロックを先に、解除を後に反映する
                 int intARRAY;
                 SheetView sheet;
-                FpSpread spd;
                 // All locks are applied first and all unlocks second. A cell placed in both lists
                 // therefore ends editable, so moving a cell between lists must keep this order in
                 // mind.
                 for (intARRAY = 0; intARRAY <= CELLLOCK.Count - 1; intARRAY++)
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, CELLLOCK[intARRAY].Y, CELLLOCK[intARRAY].X, SpdComm.genmCellState.UnEditable_Skip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                 }
 
                 for (intARRAY = 0; intARRAY <= CELLUNLOCK.Count - 1; intARRAY++)
                 {
-                    spd = spdMaster;
-                    sheet = spd.ActiveSheet;
+                    sheet = spdMaster.ActiveSheet;
                     SpdComm.SetCellState(ref sheet, CELLUNLOCK[intARRAY].Y, CELLUNLOCK[intARRAY].X, SpdComm.genmCellState.Editable_NoSkip);
-                    spd.ActiveSheet = sheet;
+                    spdMaster.ActiveSheet = sheet;
                 }
                 intRESULT = RS_SUCCESS;
             }
