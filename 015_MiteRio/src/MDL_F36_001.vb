@@ -606,7 +606,7 @@ Module MDL_F36_001
   ''' <summary>
   ''' 排他ロック
   ''' </summary>
-  Private Function Lock_D06_JYU_HD(ByVal PI_JyuNo As Integer, _
+  Private Function Lock_D06_JYU_HD(ByVal PI_JDataNo As Integer, _
                                    ByRef PO_ErrMsg As String) As Integer
 
     Dim strSQL As New System.Text.StringBuilder
@@ -621,20 +621,20 @@ Module MDL_F36_001
       ' transaction opened in FncKousinSyukka. A deleted header returns Inv rather than -255.
       strSQL.AppendLine("SELECT CNTER FROM D06_JYU_HD WITH (UPDLOCK) ")
       strSQL.AppendLine("WHERE ")
-      strSQL.AppendLine(" JDATA_NO = " & PI_JyuNo & " AND ")
+      strSQL.AppendLine(" JDATA_NO = " & PI_JDataNo & " AND ")
       strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
 
       dataSet = New Data.DataSet
       iRtn = gcnnMain.ExecuteAdapter(strSQL.ToString, dataSet, "")
 
       If iRtn = Com01Def.Com01Err.LockErr Then  'LOCK中の場合
-        PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JyuNo & "）"
+        PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JDataNo & "）"
         Return -255
       ElseIf iRtn = Com01Def.Com01Err.Inv Then
-        PO_ErrMsg = "他の端末または他の処理により削除されています　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JyuNo & "）"
+        PO_ErrMsg = "他の端末または他の処理により削除されています　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JDataNo & "）"
         Return Com01Def.Com01Err.Inv '15
       ElseIf iRtn <> Com01Def.Com01Err.Success Then 'SQL ERR
-        PO_ErrMsg = "見積受注データのロックに失敗しました　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JyuNo & "）"
+        PO_ErrMsg = "見積受注データのロックに失敗しました　（受注ヘッダ　受注ﾃﾞｰﾀNo= " & PI_JDataNo & "）"
         Return -255
       End If
 
