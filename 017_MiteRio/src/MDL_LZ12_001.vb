@@ -1201,10 +1201,10 @@ exit_try:
     ''' 帳簿在庫返却データを取得
     ''' </summary>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <param name="PO_InOut">入庫=1 出庫=2</param>
+    ''' <param name="PI_InOut">入庫=1 出庫=2</param>
     ''' <returns>取得できたかどうか</returns>
-    Public Function ReadUri_Henk_Cyobo(ByRef PO_ErrMsg As String, ByVal PO_InOut As Integer) As Integer
-        ' Ledger-basis return moves: PO_InOut 1 reads code 812 as inbound, and any other value
+    Public Function ReadUri_Henk_Cyobo(ByRef PO_ErrMsg As String, ByVal PI_InOut As Integer) As Integer
+        ' Ledger-basis return moves: PI_InOut 1 reads code 812 as inbound, and any other value
         ' reads 813 as outbound. Dated INOUT_YMD whatever Hiduke says.
         Dim hSQL As New StringBuilder
         Dim rtn As Integer
@@ -1216,7 +1216,7 @@ exit_try:
             hSQL.Length = 0
 
             hSQL.AppendLine("SELECT")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" " & denTypeNo.HenkChoboNyu & " AS DENPYO_TYPE,")
             Else
                 hSQL.AppendLine(" " & denTypeNo.HenkChoboSyu & " AS DENPYO_TYPE,")
@@ -1231,7 +1231,7 @@ exit_try:
             hSQL.AppendLine(" IsNull(UriB.MEI_SEQ, 0) AS MEI_SEQ,")
             hSQL.AppendLine(" IsNull(UriB.LINE_NO, 0) AS LINE_NO,")
             hSQL.AppendLine(" DN.DENKU_RM,")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 ' The partner warehouse name comes from the other leg. If no partner leg or
                 ' warehouse matches, the concatenation is NULL and SAKI_NM is NULL.
                 hSQL.AppendLine(" '返却で入庫(' + SO_2.SOUKO_RM + 'から移動)' AS SAKI_NM, ")
@@ -1246,7 +1246,7 @@ exit_try:
             hSQL.AppendLine(" 0 AS HENK_SUR,")
             hSQL.AppendLine(" 0 AS URI_SUR,")
             hSQL.AppendLine(" 0 AS SIR_SUR,")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" (CASE WHEN R31.DENKU_CD = '812' THEN R31.SUR ELSE 0 END) AS NYU_SUR,")
                 hSQL.AppendLine(" 0 AS SYU_SUR,")
             Else
@@ -1264,7 +1264,7 @@ exit_try:
             hSQL.AppendLine(" FROM ")
             hSQL.AppendLine(" R31_SOUKO_HIN AS R31 ")
             '2008/09/12 出庫と入庫の相手の倉庫を出したいので、もう一回R31を結合する
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 ' The partner leg shares DATA_NO and MEI_SEQ and carries the opposite code, 813,
                 ' which gives the warehouse the unit came from.
                 hSQL.AppendLine(" LEFT JOIN R31_SOUKO_HIN AS R31_2 ON ")
@@ -1315,7 +1315,7 @@ exit_try:
             hSQL.AppendLine(" DN.KAISYA_CD = '" & gstrKaiCd & "' ")
             hSQL.AppendLine(" WHERE")
             hSQL.AppendLine(" (R31.INOUT_YMD BETWEEN '" & SqlEsc(m_Joken.KikanFr) & "' AND '" & SqlEsc(m_Joken.KikanTo) & "') AND")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" (R31.DENKU_CD = '812') AND")
             Else
                 hSQL.AppendLine(" (R31.DENKU_CD = '813') AND")
@@ -1374,8 +1374,8 @@ exit_try:
     ''' </summary>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>取得できたかどうか</returns>
-    Public Function ReadUri_Kokan_Cyobo(ByRef PO_ErrMsg As String, ByVal PO_InOut As Integer) As Integer
-        ' Ledger-basis exchange moves: PO_InOut 1 reads B13 as inbound, and any other value reads
+    Public Function ReadUri_Kokan_Cyobo(ByRef PO_ErrMsg As String, ByVal PI_InOut As Integer) As Integer
+        ' Ledger-basis exchange moves: PI_InOut 1 reads B13 as inbound, and any other value reads
         ' B14 as outbound.
         Dim hSQL As New StringBuilder
         Dim rtn As Integer
@@ -1387,7 +1387,7 @@ exit_try:
             hSQL.Length = 0
 
             hSQL.AppendLine("SELECT")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" " & denTypeNo.KokanChoboNyu & " AS DENPYO_TYPE,")
             Else
                 hSQL.AppendLine(" " & denTypeNo.KokanChoboSyu & " AS DENPYO_TYPE,")
@@ -1404,7 +1404,7 @@ exit_try:
             hSQL.AppendLine(" 0 AS MEI_SEQ,")
             hSQL.AppendLine(" 0 AS LINE_NO,")
             hSQL.AppendLine(" DN.DENKU_RM,")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" '交換返却で入庫(' + SO_2.SOUKO_RM + 'から移動)' AS SAKI_NM, ")
             Else
                 hSQL.AppendLine(" '交換返却で出庫(' + SO_2.SOUKO_RM + 'へ移動)' AS SAKI_NM, ")
@@ -1417,7 +1417,7 @@ exit_try:
             hSQL.AppendLine(" 0 AS HENK_SUR,")
             hSQL.AppendLine(" 0 AS URI_SUR,")
             hSQL.AppendLine(" 0 AS SIR_SUR,")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" (CASE WHEN R31.DENKU_CD = 'B13' THEN R31.SUR ELSE 0 END) AS NYU_SUR,")
                 hSQL.AppendLine(" 0 AS SYU_SUR,")
             Else
@@ -1435,7 +1435,7 @@ exit_try:
             hSQL.AppendLine(" FROM ")
             hSQL.AppendLine(" R31_SOUKO_HIN AS R31 ")
 
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" LEFT JOIN R31_SOUKO_HIN AS R31_2 ON ")
                 hSQL.AppendLine("  R31_2.DATA_NO = R31.DATA_NO AND ")
                 hSQL.AppendLine("  R31_2.MEI_SEQ = R31_2.MEI_SEQ AND ")
@@ -1471,7 +1471,7 @@ exit_try:
             hSQL.AppendLine(" DN.KAISYA_CD = '" & gstrKaiCd & "' ")
             hSQL.AppendLine(" WHERE")
             hSQL.AppendLine(" (R31.INOUT_YMD BETWEEN '" & SqlEsc(m_Joken.KikanFr) & "' AND '" & SqlEsc(m_Joken.KikanTo) & "') AND")
-            If PO_InOut = 1 Then
+            If PI_InOut = 1 Then
                 hSQL.AppendLine(" (R31.DENKU_CD = 'B13') AND")
             Else
                 hSQL.AppendLine(" (R31.DENKU_CD = 'B14') AND")
