@@ -198,7 +198,7 @@ Partial Public Class FRM_LZ12_001
     Private m_Design_Rows As Integer                                'スプレッドの行数
     Private m_Design_Cols As Integer                                '列数
     Private m_Design_PageRow As Integer                             '最終行
-    Private m_Design_ShtNm As String                                '帳票一括設定(Workシート)    'CL-220024
+    Private m_Design_ShtNm As String                                '帳票一括設定(Workシート)
 #End Region
 
 
