@@ -183,6 +183,7 @@ Partial Public Class FRM_LG02_001
                             Exit Do
                         End If
                     Case Else
+                        strBuf = ""
                         Exit Sub
                 End Select
             Loop
@@ -391,7 +392,7 @@ PROC_EXIT:
             HideEditor(True)
 
             ' btnF5.Enabled is the only "unsaved changes" flag. SubF5Syori disables it after a
-            ' successful save, and printing goes on even if the save fails.
+            ' successful save, and printing stops if it is still enabled after the save.
             If btnF5.Enabled = True Then
                 If MessageBox.Show("データが保存されていません。保存後に印刷されますがよろしいですか？", "入出荷予定表", MessageBoxButtons.YesNo,
                                    MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -400,6 +401,9 @@ PROC_EXIT:
 
                 '変更があるならば更新処理
                 SubF5Syori()
+                If btnF5.Enabled = True Then
+                    Exit Sub
+                End If
             End If
 
             FK01_WriteOpeLog("印刷", "期間: " & txtKikanFr.Text.Trim & "～" & txtKikanTo.Text.Trim & ", 倉庫コード: " & txtSoukoCd.Text.Trim)
