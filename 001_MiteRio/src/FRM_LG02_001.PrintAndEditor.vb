@@ -481,10 +481,10 @@ NextStep:
                 Call Me.ShowEditor(Me.m_curRow, Me.m_curCol)
             Else
                 '表示されているエディタは位置再設定
-                Me.m_curEditor.Top = r.Top + 2
-                Me.m_curEditor.Left = r.Left + 2
-                Me.m_curEditor.Width = r.Width - 1
-                Me.m_curEditor.Height = r.Height - 1
+                Me.m_curEditor.Top = r.Top + 3
+                Me.m_curEditor.Left = r.Left + 3
+                Me.m_curEditor.Width = r.Width - 3
+                Me.m_curEditor.Height = r.Height - 3
             End If
         End If
     End Sub
