@@ -589,11 +589,11 @@ Public Class CLS_M57_Tanpin
                 '何れかの日付が空文字でない → 除却に設定されている。
                 '売上済みでない時、返却残が無ければ除却する事ができない。
                 ret = FncHenkZanCheck(PI_Struct, PO_ErrMsg)
-                If ret < FKCom.Cst_Normal Then
-                    Exit Try
-                ElseIf ret = 15 Then
+                If ret = -100 Then
                     '返却残が残っている時、テーブル更新をさせない。
                     FncUpdate = -105
+                    Exit Try
+                ElseIf ret < FKCom.Cst_Normal Then
                     Exit Try
                 End If
             End If
@@ -1659,6 +1659,12 @@ Public Class CLS_M57_Tanpin
                     FncZaikoSuCheck = -100
                     Exit Try
                 End If
+            ElseIf rtn = Com01Def.Com01Err.Inv Then
+                '在庫数が0の時、除却日を設定してテーブル更新に進ませない。
+                PO_ErrMsg = "商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "] は除却日の在庫数が" & 0D.ToString(gstrFmtSurSyosuDisp) & "のため除却日を登録できません。（在庫数が１の場合のみ、除却日を登録できます）"
+                PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "既に売却済みで除却日を登録したい場合は売上済みをONにすると登録できます"
+                FncZaikoSuCheck = -100
+                Exit Try
             ElseIf rtn <> Com01Def.Com01Err.Inv Then
                 '何らかのSQLエラーが発生した場合
                 PO_ErrMsg = "在庫数のチェックに失敗しました(商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "])"
