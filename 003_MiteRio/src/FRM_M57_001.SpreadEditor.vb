@@ -775,7 +775,7 @@ Partial Public Class FRM_M57_001
             CellUpdateFromEditor()
 
             'エディタの値をスプレッドに書戻し
-            Me.ActiveControl = spdMaster
+            If PI_SpdFocus = True Then Me.ActiveControl = spdMaster
             'エディタ非表示
             m_curEditor.Hide()
             If PI_SpdFocus = True Then
