@@ -220,6 +220,8 @@ Partial Public Class ReturnListForm
                             Exit Do
                         End If
                     Case Else
+                        ' ReadPgHandle has already shown its own message.
+                        WmsgTx = ""
                         Exit Sub
                 End Select
             Loop
