@@ -70,7 +70,7 @@ Module ReturnListQueries
             strSQL.AppendLine(" UB.GYO_SYU_FL = " & 0 & " AND ")
             strSQL.AppendLine(" UB.DATA_NO = UH.DATA_NO AND ")
             strSQL.AppendLine(" UB.HENK_DATA_NO = UH.HENK_DATA_NO AND ")
-            strSQL.AppendLine(" UH.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine(" UB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("INNER JOIN M62_HIN_SYU AS HNS ON ")
             strSQL.AppendLine(" HNS.HIN_SYU_CD = UB.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
