@@ -61,15 +61,15 @@ Module MDL_LZ15_001
             If Read_Rental_UriMeisai(PO_ErrMsg) < 0 Then GoTo PROC_EXIT
 
             ' The main table is never Nothing after a successful call; an empty table is used when
-            ' PO_ds has none.
-            If PO_ds.Tables("main") IsNot Nothing Then
-                m_dtMain = PO_ds.Tables("main")
+            ' m_ds has none.
+            If m_ds.Tables("main") IsNot Nothing Then
+                m_dtMain = m_ds.Tables("main")
             Else
                 m_dtMain = New DataTable
             End If
 
-            If PO_ds.Tables("urimeisai") IsNot Nothing Then
-                m_dtUri = PO_ds.Tables("urimeisai")
+            If m_ds.Tables("urimeisai") IsNot Nothing Then
+                m_dtUri = m_ds.Tables("urimeisai")
             Else
                 m_dtUri = New DataTable
             End If
