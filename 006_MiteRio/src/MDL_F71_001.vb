@@ -766,7 +766,7 @@ PROC_EXIT:
                         ' 2×1×3000 + 2×10×3000/30 = 6000 + 2000 = 8000.
                         .KIN = Com07_RoundDecimal(.SUR * .TUKISU * .TANKA + (.SUR * .NISSU * .TANKA) / 30, 0, KingakuHasuuCD, False)
                         .GENTANKA = PI_SyukkaDr("GENTANKA")
-                        .GENKA = Com07_RoundDecimal(.SUR * .NISSU * .GENTANKA / 30, 0, KingakuHasuuCD, False)
+                        .GENKA = Com07_RoundDecimal(.SUR * .TUKISU * .GENTANKA + (.SUR * .NISSU * .GENTANKA) / 30, 0, KingakuHasuuCD, False)
                     Else '日数指定しない
                         .TUKISU = 0                               '平均月数
                         'off日指定割り対応
@@ -854,7 +854,7 @@ PROC_EXIT:
                     Case Else
                         .ZEIOFF = .KIN '売上金額外税額、内消費税、外税額計算
                         .ZEI = 0
-                        .GEN_ZEIOFF = .GEN_ZEIOFF '原価金額
+                        .GEN_ZEIOFF = .GENKA '原価金額
                         .GEN_ZEI = 0
                 End Select
 
