@@ -417,9 +417,12 @@ Public Class FRM_LG06_001
                     ' GetDocument must be given the same name passed to Report.Start, which is
                     ' m_nowDocNm. The file is written to outFileNm.
                     Dim buf As New FRM_COM01_Preview(C_XLS_SHEET_JISSKIHOUKOKU, outFileNm, "")    'プレビュー画面クラスのインスタンス化
-                    buf.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))               'ドキュメント設定 
-                    buf.ExcelOutDirect()                                                '出力
-                    buf.Dispose()
+                    Try
+                        buf.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))               'ドキュメント設定 
+                        buf.ExcelOutDirect()                                                '出力
+                    Finally
+                        buf.Dispose()
+                    End Try
 
                     '最前面画面にする。
                     FK01_FncToTopGamen(Me.Handle, "")
