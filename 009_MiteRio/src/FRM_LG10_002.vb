@@ -90,7 +90,9 @@ Public Class FRM_LG10_002
             ' The section is the form name with 002 replaced by 001, e.g. FRM_LG10_002 becomes
             ' FRM_LG10_001, the same section InitPrinter reads; renaming the form moves the
             ' setting. Reached only after SetJoken succeeds.
-            IniFileHelper.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                IniFileHelper.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
 
             'モーダルダイアログでOKで閉じる
             Me.DialogResult = DialogResult.OK
