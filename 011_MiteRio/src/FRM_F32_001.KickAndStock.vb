@@ -149,10 +149,12 @@ Partial Public Class FRM_F32_001
             ' Process.Start returns Nothing when no new process is started; this counts as a
             ' launch failure. A thrown exception goes to Catch. In both cases the registration
             ' is released.
-            If System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine) Is Nothing Then
+            Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine)
+            If objProc Is Nothing Then
                 strAraMsg = "『" & m_BgKick_NoWait.TargetPgNm & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            objProc.Dispose()
             gblnStartExeF = True
 
             '// 即時発行バックグラウンド処理監視開始
@@ -595,7 +597,7 @@ Exit_Function:
                                         "（最新実在庫数量＝ " & Format(decZaikoSur, FK01.gstrFmtSurSyosuDisp) & " ）"
                         GoTo Exit_Sub
                     End If
-                    If objZaikoData.SaidaiZai <> 0 Then
+                    If m_SyukkaHinList(intIdx).SaidaiZai <> 0 Then
                         If decZaikoSur > m_SyukkaHinList(intIdx).SaidaiZai Then
                             intRtn = 200
                             PO_ErrMsg = "商品の最新実在庫数量が、最大在庫を超過しています。" & vbCrLf &
@@ -614,14 +616,18 @@ Exit_Function:
                 'キャッシュにはない
 
                 intIdx = CalcGenZaiko_AddSyukkaList(PI_SoukoCd, PI_HinCd, PI_Kikaku, PI_KjnYmd, PO_ErrMsg)
-                ' Only Err_Unknown stops here; Complete and Err_NotExist go on to the new
-                ' entry.
+                ' Complete and Err_NotExist go on to the new entry. A blank warehouse or item
+                ' code (-150) has no stock to check and passes; any other result stops here.
                 Select Case intIdx
                     Case enmKickResult.Complete
 
                     Case enmKickResult.Err_NotExist
 
-                    Case enmKickResult.Err_Unknown
+                    Case -150
+                        intRtn = enmKickResult.Complete
+                        GoTo Exit_Sub
+
+                    Case Else
                         GoTo Exit_Sub
                 End Select
 
@@ -644,7 +650,7 @@ Exit_Function:
                                         "（最新実在庫数量＝ " & Format(decZaikoSur, FK01.gstrFmtSurSyosuDisp) & " ）"
                         GoTo Exit_Sub
                     End If
-                    If objZaikoData.SaidaiZai <> 0 Then
+                    If m_SyukkaHinList(intIdx).SaidaiZai <> 0 Then
                         If decZaikoSur > m_SyukkaHinList(intIdx).SaidaiZai Then
                             intRtn = 200
                             PO_ErrMsg = "商品の最新実在庫数量が、最大在庫を超過しています。" & vbCrLf &
