@@ -901,6 +901,7 @@ Public Class FRM_LG01_001
 
         Try
 
+            If e.ColumnHeader Then Exit Sub
             ' Rows marked "売" open sales entry. Every other row, footer rows included, goes to
             ' estimate and order entry. Each target has its own permission check.
             If Me.m_sht.Cells(e.Row, enmCol.DataSyu).Text = "売" Then
