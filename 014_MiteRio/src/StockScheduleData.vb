@@ -377,7 +377,8 @@ Module StockScheduleData
 
         Catch ex As Exception
             ' GetFrame(0) is this method, so the message names the method where the exception was
-            ' caught. RtnCode stays -255.
+            ' caught. RtnCode is set to -255.
+            RtnCode = -255
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message + vbCrLf +
                 vbCrLf + st.GetMethod().ReflectedType.ToString() + vbCrLf +
@@ -960,6 +961,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
 
             Dim dt As DataTable = m_ds.Tables(C_TABLE_SYURI)
             'データ抽出　処理----------------------------------------------------------------------
@@ -1143,6 +1145,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
 
             Dim dt As DataTable = m_ds.Tables(C_TABLE_HTUZAN)
             'データ抽出　処理----------------------------------------------------------------------
