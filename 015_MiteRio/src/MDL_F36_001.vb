@@ -930,7 +930,7 @@ Module MDL_F36_001
       End If
 
       '請求確定日　（初期化されてない）
-      If Trim(m_TargetToksk.SEIQ_SIM_YMD) <> "" Then
+      If Trim(m_TargetToksk.SEIQ_KAKUTEI_YMD) <> "" Then
 
         Dim strCheckYmd As String = Com06_99toDD(m_TargetToksk.SEIQ_KAKUTEI_YMD)
         Dim strSIME_YMD As String = Com06_99toDD(PI_UriHd.SIME_YMD)
