@@ -192,8 +192,10 @@ Next_Row:
                 spdMain.Sheets(ixx).FrozenTrailingRowCount = m_spdRows
             Next
             ' Sheet 0 is only the template. Index 1 is the first generated tab.
-            spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.Sheets(0).Visible = False
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             ShowData = 0
             Exit Try
@@ -404,6 +406,7 @@ Err_Exit:
                             Exit Do
                         End If
                     Case Else
+                        strErrMsg = ""
                         Exit Sub
                 End Select
             Loop
