@@ -74,16 +74,19 @@ Partial Public Class FRM_LZ12_001
 
             Dim frmVR As FRM_COM01_Preview = New FRM_COM01_Preview("商品台帳", _
                             gstrMyTmpDirNm & "\商品台帳", strUsePrinterNm)
-            frmVR.SetDocument(Me.XlsxReport1.GetDocument("商品台帳"))
+            Try
+                frmVR.SetDocument(Me.XlsxReport1.GetDocument("商品台帳"))
 
-            If Me.chkPreview.Checked = True Then
-                frmVR.ShowDialog(Me)
-            Else
-                'プレビューを表示せず直接印刷を行う
-                frmVR.PrintDirect()
-            End If
-            frmVR.Dispose()
-            frmVR = Nothing
+                If Me.chkPreview.Checked = True Then
+                    frmVR.ShowDialog(Me)
+                Else
+                    'プレビューを表示せず直接印刷を行う
+                    frmVR.PrintDirect()
+                End If
+            Finally
+                frmVR.Dispose()
+                frmVR = Nothing
+            End Try
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names the class and
