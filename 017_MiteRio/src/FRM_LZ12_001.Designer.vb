@@ -419,7 +419,7 @@ Partial Class FRM_LZ12_001
 		'chkPreview
 		'
 		Me.chkPreview.AutoSize = True
-		Me.chkPreview.Location = New System.Drawing.Point(C_DSN_PAGEROW, 114)
+		Me.chkPreview.Location = New System.Drawing.Point(31, 114)
 		Me.chkPreview.Name = "chkPreview"
 		Me.chkPreview.Size = New System.Drawing.Size(152, 17)
 		Me.chkPreview.TabIndex = 7
