@@ -462,6 +462,7 @@ Partial Public Class RentalEquipmentCheckForm
                     Case Else
                         ' Any other result leaves at once. ReadPgHandle has already shown its own
                         ' message.
+                        strMsg = ""
                         Exit Sub
                 End Select
             Loop
