@@ -1421,6 +1421,7 @@ Public Class FRM_LG09_001
                         Call MakeNewPage(PageNo, dtKokan.Rows(idx), dtKokan.TableName, PI_ForExcel)
                         rtn = 0
                         m_xlsOutRowCount = 0
+                        XlsStartRow = Me.m_Design_StartRow + Me.m_xlsOutRowCount - 1
                     End If
 
                     Dim ddr As DataRow = dtKokan.Rows(idx)
