@@ -93,7 +93,9 @@ Public Class FRM_DL12_002
             If SetJoken(ErrMsg) < 0 Then Exit Sub
 
             'プリンタをiniに保存
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL12_Main.m_iniKeyPrinterNm(0), Me.cboPrinter.SelectedItem.Text)
+            If Me.cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL12_Main.m_iniKeyPrinterNm(0), Me.cboPrinter.SelectedItem.Text)
+            End If
 
             '全体設定の保存
             Call MDL_DL12_001.WriteUnyo_Kyoyu()
