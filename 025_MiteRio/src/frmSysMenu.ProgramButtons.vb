@@ -32,7 +32,7 @@ Partial Public Class frmSysMenu
         ' The designer widths must be saved before Load sets both panels to width 0. The toggle
         ' and notice code restore these saved widths later.
         C_npnlDocWidth = pnlDoc.Width
-        C_npnlInfoWidth = pnlInfoMain.Width
+        C_npnlInfoWidth = pnlInfo.Width
     End Sub
 
     ''' <summary>
@@ -113,7 +113,6 @@ Partial Public Class frmSysMenu
             SetTitleColor_FromIni(Label2)
 
             '----最後に入力関連をビジブルにしておく----------------------------------------------------
-            Me.Height = Me.Height - (tabMenu.Size.Height - tabMenu.TabPages(0).Size.Height)
             If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure"
             ElseIf gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
