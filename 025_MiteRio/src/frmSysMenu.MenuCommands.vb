@@ -711,6 +711,7 @@ Partial Public Class frmSysMenu
 
             'pgundoの多重チェック
             ret = FK01_FncCheckHyojiPG("C16", pgHandle, strMsg)
+            If ret < 0 Then Exit Sub
             ' 15 means the program is already displayed. It is brought to the front and the form
             ' is restored here, since no worker runs on this path.
             If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
@@ -850,6 +851,10 @@ Partial Public Class frmSysMenu
 
             'カーソル
             Me.Cursor = Cursors.Default
+
+            If Not bgWorker.IsBusy Then
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
