@@ -244,11 +244,11 @@ Partial Public Class FRM_D13_001
                                                                  , m_SpdInfo.Fld(fldId.PG_SURYOSEISAN_UNPNS_CD).Retu)
 
                 ' The price terms are read from FK02.gusrFK02_Toksk, which this search fills, so
-                ' it must run before the block below. On a non-zero result the sub exits with the
-                ' name, spec and quantity already written but no price, unit or tax code.
-                ' SpdSetCellState_OneLine is skipped, and no message is shown because MsgTxt is
-                ' still empty.
+                ' it must run before the block below. On a non-zero result the line is cleared
+                ' and its cell states refreshed before the sub exits, and no message is shown
+                ' because MsgTxt is still empty.
                 If FK02.FK02_Search_Toksk(l_SKSYCD, False, FK02.FK02Siyokbn.SiyoAll, "") <> 0 Then
+                    SpdInput_On_AddLineHinCd_Clear(PI_FldIdx, PI_FirstRow)
                     Exit Sub
                 End If
 
