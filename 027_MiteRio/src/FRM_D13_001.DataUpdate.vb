@@ -284,10 +284,12 @@ Partial Public Class FRM_D13_001
             ' Process.Start returns Nothing when no new process was started. blnTgtPgInvoked is
             ' set just before this call, so a start that fails or throws leaves the flag pair
             ' (invoked, not started) that releases the launch lock in Finally.
-            If Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine) Is Nothing Then
+            Dim prcTgtPg As Process = Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine)
+            If prcTgtPg Is Nothing Then
                 strErrMsg = "『" & m_BgKick_NoWait.TargetPgNm & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            prcTgtPg.Dispose()
             blnTgtPgStarted = True
 
             '処理結果を監視する非同期処理をキック
