@@ -422,9 +422,9 @@ Partial Public Class FRM_D13_001
             PO_ErrMsg = ""
             w_SyukkaDat.Initialize()
 
-            ' Steps back to the first sheet row of the multi-row record. With DanSuu 3, m_curRow 7
-            ' and PI_curRow 7, 7 Mod 3 is 1 and the top row is 6.
-            w_TargetTopRow = m_curRow - (PI_curRow Mod m_SpdInfo.DanSuu)
+            ' Steps back to the first sheet row of the multi-row record. With DanSuu 3 and
+            ' PI_curRow 7, 7 Mod 3 is 1 and the top row is 6.
+            w_TargetTopRow = PI_curRow - (PI_curRow Mod m_SpdInfo.DanSuu)
 
             With m_SpdInfo.Fld(fldId.SyukkaLstIdx)
                 w_SyukkaDataIdx = SpdComm.GetCellValue_Integer(spd1_Main, w_TargetTopRow + .Dan, .Retu)
