@@ -272,14 +272,15 @@ Public Class FRM_D13_003
     End Function
 
     ''' <summary>
-    ''' The shared values are overwritten before any write is tried. The dialog closes with OK only
-    ''' after all three writes succeed.
+    ''' Each shared value is overwritten only after its own write succeeds. The dialog closes with OK
+    ''' only after all three writes succeed.
     ''' </summary>
     Private Sub SubOkSyori()
 
         Dim sErrMsg As String = ""
         Dim cFocusCtl As Control = Nothing
         Dim bCanNext As Boolean = False
+        Dim sNewCd(3) As String
 
         Try
             ' Disabling the form blocks a second F5 or click while the writes run. Finally always
@@ -289,17 +290,17 @@ Public Class FRM_D13_003
             '単項目チェック
             With Me.txtHinCd_AddLine1
                 .CdCheck()
-                MDL_D13_001.g_sAddLineHinCdDef(1) = .Text.Trim
+                sNewCd(1) = .Text.Trim
             End With
 
             With Me.txtHinCd_AddLine2
                 .CdCheck()
-                MDL_D13_001.g_sAddLineHinCdDef(2) = .Text.Trim
+                sNewCd(2) = .Text.Trim
             End With
 
             With Me.txtHinCd_AddLine3
                 .CdCheck()
-                MDL_D13_001.g_sAddLineHinCdDef(3) = .Text.Trim
+                sNewCd(3) = .Text.Trim
             End With
 
 
@@ -311,13 +312,14 @@ Public Class FRM_D13_003
                 ' "NENRYO_HIN_2".
                 Dim sWriteKey As String = "NENRYO_HIN_" & i
                 If FK01.FK01_WriteUnyoInfo(sGamenId, sReadKey, sWriteKey,
-                                           MDL_D13_001.g_sAddLineHinCdDef(i), sErrMsg,
+                                           sNewCd(i), sErrMsg,
                                            True, False) <> 0 Then
                     ' Finally still runs with bCanNext False, so the dialog stays open and shows
                     ' the write error. Keys written in earlier passes stay written, and the shared
-                    ' array already holds all three new codes.
+                    ' array holds the new codes only for those keys.
                     Exit Sub
                 End If
+                MDL_D13_001.g_sAddLineHinCdDef(i) = sNewCd(i)
             Next
 
             bCanNext = True
