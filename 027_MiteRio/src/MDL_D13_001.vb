@@ -926,6 +926,9 @@ Module MDL_D13_001
                 If CInt(OneRow("SYUKKA_DATA_NO")) <> beforeDataNo Then
                     '変わった場合
                     If beforeDataNo <> -32768 Then
+                        If GetKokanYmdMin(udtWk_SyukkaData.SYUKKA_DATA_NO, udtWk_SyukkaData.KOKAN_YMD_Min, PO_ErrMsg) < 0 Then
+                            Exit Try
+                        End If
                         If Not IsExist_KakuteigoHenkyaku(PI_ReadJoken, udtWk_SyukkaData) Then
                             g_SyukkaData.Add(udtWk_SyukkaData)
                         End If
@@ -1290,7 +1293,7 @@ Module MDL_D13_001
             ' Read_SyukkaData depends on.
             .AppendLine("ORDER BY ")
             .AppendLine(" KEKKA.JYU_NO, KEKKA.JDATA_NO, ")
-            .AppendLine(" KEKKA.D07_LINE_NO, KEKKA.JMEI_SEQ ")
+            .AppendLine(" KEKKA.D07_LINE_NO, KEKKA.JMEI_SEQ, KEKKA.SYUKKA_DATA_NO ")
         End With
 
         Return strSQL.ToString
@@ -1753,13 +1756,14 @@ Module MDL_D13_001
                 .AppendLine(" SYUKKA_DATA_NO = " & PI_SyukkaDataNo & " AND ")
                 .AppendLine(" LINE_NO = 1 AND ")  '交換データの場合、明細Noは1固定
                 .AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
+                .AppendLine("ORDER BY KOKAN_YMD_ATO ")
             End With
 
             'D09_TANPIN_KOKAN読み込み
             ADptKokan = New DataSet
             Select Case gcnnMain.ExecuteAdapter(strSQL.ToString, ADptKokan, "")
                 Case Com01Def.Com01Err.Ok
-                    ' Only the first row is used; the query has no ORDER BY.
+                    ' Only the first row is used; the query orders by exchange date, so it is the smallest.
                     If ADptKokan.Tables(0).Rows.Count > 0 Then
                         PO_KokanYmdMin = ADptKokan.Tables(0).Rows(0).Item("KOKAN_YMD_ATO")
                     End If
@@ -2209,12 +2213,14 @@ Module MDL_D13_001
                 udtDelHd = wkHenkUriHdLst(i).Clone
                 udtDelHd.M32_CNTER = -1
                 udtDelHd.KousinSiji = CLS_D11_Uri.enmKouSiji.Del
-                g_clsUri.DeleteOneDenpyo(udtDelHd,
+                If g_clsUri.DeleteOneDenpyo(udtDelHd,
                                          PI_MntYmd,
                                          False,
                                          PO_ErrMsg,
                                          False,
-                                         False)
+                                         False) <> 0 Then
+                    Exit Try
+                End If
             Next
             Return 0
 
