@@ -86,13 +86,17 @@ Partial Public Class ProductExchangeForm
             'ItemSpreadをパネルのサイズに設定
             ItemSpread.Dock = DockStyle.Fill
 
+            ' This must be created here because Load uses it to fetch the order.
+            OrderRecord = New OrderData(MainGlobals.gcnnMain)
+
             'spdヘッダー
-            If SetSpdDefine() <> 0 Then Exit Try
+            If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
+                Exit Try
+            End If
 
             'その他（コントロールのプロパティ設定等）
             Panel2.Visible = False
-            ' This must be created here because Load uses it to fetch the order.
-            OrderRecord = New OrderData(MainGlobals.gcnnMain)
 
 
             txtItiranCd.Visible = False
