@@ -626,7 +626,6 @@ Partial Public Class ProductExchangeForm
                         Else
                             Call ClearJyuData()
                         End If
-                        Call ShowData()
                     Else
 
                         '入力があった場合、その入力値で検索を行う
