@@ -209,6 +209,8 @@ Partial Public Class ProductExchangeForm
                         ' Clearing the message keeps Finally from showing the stock message after
                         ' the user accepted it.
                         strMsg = ""
+                    Else
+                        strMsg = ""
                     End If
                 End If
             End If
