@@ -59,7 +59,7 @@ Partial Public Class RepairDetailForm
     End Sub
 
     Private Sub btnSelectOutput_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectOutput.Click
-        Dim frmKoumokuSelect As New ItemPickerForm
+        Using frmKoumokuSelect As New ItemPickerForm
         If frmKoumokuSelect.ShowDialog() = DialogResult.OK Then
             With spdOutputItem.ActiveSheet
                 ' The Tag keeps the item ID and the Text shows its name. Choosing an empty ID
@@ -81,6 +81,7 @@ Partial Public Class RepairDetailForm
                 ClearIniWidth()
             End With
         End If
+        End Using
 
     End Sub
 
