@@ -264,7 +264,7 @@ Module RepairReportModule
         ' A value that IsNumeric accepts is written unquoted. Anything else is quoted and escaped.
         ' For example, "12" gives 12 and "1a" gives '1a'.
         If IsNumeric(PI_Value) Then
-            Return PI_Value
+            Return PI_Value.Replace(",", "")
         End If
         Return "'" & SqlStr(PI_Value) & "'"
     End Function
@@ -674,7 +674,7 @@ Module RepairReportModule
                             & " TN.TAN_CD = H.TAN_CD AND " _
                             & "TN.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("LEFT JOIN M20_JIGYOUSYO AS JG ON " _
-                            & "JG.JIGYOU_CD = HN.JIGYOU_CD AND " _
+                            & "JG.JIGYOU_CD = H.JIGYOU_CD AND " _
                             & "JG.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("LEFT JOIN M51_HIN_BNR AS HNB1 ON " _
                             & " HNB1.HIN_BNR_KBN = '1' AND " _
@@ -1820,7 +1820,7 @@ Module RepairReportModule
 
                 Case Else
                     PO_ErrMsg = "指定されたデフォルト条件はありません"
-                    Exit Function
+                    Return rtn
 
             End Select
 
