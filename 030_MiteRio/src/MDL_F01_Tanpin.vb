@@ -477,7 +477,7 @@ exit_:
                             GoTo exit_
                         End If
 
-                        If strValue.Length > 20 Then
+                        If sjisEnc.GetByteCount(strValue) > 20 Then
                             PO_ErrMsg = itemErr + "が" + 20.ToString + "ﾊﾞｲﾄを超えています     値 = " + strValue
                             GoTo exit_
                         End If
@@ -515,7 +515,11 @@ exit_:
                             End If
                         End If
 
-                        PO_Struct.ST_KAZN_YMD = strValue
+                        If strValue = "" OrElse strValue < gunyZAIKO_KAISI_YMD Then
+                            PO_Struct.ST_KAZN_YMD = gunyZAIKO_KAISI_YMD
+                        Else
+                            PO_Struct.ST_KAZN_YMD = strValue
+                        End If
 
                     Case ImportColumn.SOUKO_CD
                         ''チェック・セット
@@ -820,7 +824,7 @@ exit_:
             End If
 
             ' Acquisition date may not be later than the stock start date. ST_KAZN_YMD holds the
-            ' operating default unless the StockStartDate column replaced it.
+            ' operating default unless the StockStartDate column gives a later date.
             If PO_Struct.SYUTOKU_YMD.Trim <> "" AndAlso PO_Struct.ST_KAZN_YMD.Trim <> "" Then
                 If PO_Struct.ST_KAZN_YMD.Trim < PO_Struct.SYUTOKU_YMD.Trim Then
                     PO_ErrMsg = "取得日は倉庫登録日以前の日付を指定してください"
