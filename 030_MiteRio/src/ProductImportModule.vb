@@ -471,9 +471,9 @@ Module ProductImportModule
                             Exit Try
                         End If
                     Case ImportColumn.ProductTypeCode
-                        ' Loaded only while m_clsHinSyu is Nothing. Because the instance is
-                        ' module-level, the list read by the first import is reused by later
-                        ' imports in the same session.
+                        ' The instance is released first, so the product type list is read
+                        ' again on every import in the same session.
+                        m_clsHinSyu = Nothing
                         If m_clsHinSyu Is Nothing = True Then
                             m_clsHinSyu = New ProductTypeStore(gcnnMain)
                             intResult = m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg, False)
@@ -1309,10 +1309,10 @@ Module ProductImportModule
                             PO_ErrMsg = strTitle & "が数値ではありません     値 = " & strWork
                             Exit Try
                         End If
-                        ' Weight must be numeric and from 0 to 9999999. The range is tested with
-                        ' CInt, but the stored value is the full decimal from CDec.
-                        If CInt(strWork) < 0 Or
-                           CInt(strWork) > 9999999 Then
+                        ' Weight must be numeric and from 0 to 9999999. The range is tested on
+                        ' the same full decimal from CDec that is stored.
+                        If CDec(strWork) < 0 Or
+                           CDec(strWork) > 9999999 Then
                             PO_ErrMsg = strTitle & "が範囲外です(指定可能範囲　0～" & 9999999 & ")     値 = " & strWork
                             Exit Try
                         End If
