@@ -235,6 +235,8 @@ PROC_EXIT:
                 ' Closes the progress dialog on every early exit or error. The inner Try swallows
                 ' failures so the form is always re-enabled below.
                 If m_frmSyori Is Nothing = False Then
+                    spdMain.Visible = True
+
                     '最前面に表示
                     FK01_FncToTopGamen(Me.Handle, "")
 
