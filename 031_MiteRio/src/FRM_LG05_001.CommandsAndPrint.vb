@@ -34,9 +34,9 @@ Partial Public Class FRM_LG05_001
 
             ' Covers every row of column 7, one column wide, sized from RowCount at call time, so
             ' rows added later fall outside the border. Only the right side gets a style, and it
-            ' uses the value of C_COL_TANKA as its line style.
+            ' is drawn as a thin line.
             Dim ColEndRangeUriRyo As New FarPoint.Win.Spread.Model.CellRange(0, 7, sv.RowCount, 1)
-            Right = New FarPoint.Win.ComplexBorderSide(CType(C_COL_TANKA, FarPoint.Win.ComplexBorderSideStyle), System.Drawing.Color.Blue)
+            Right = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine, System.Drawing.Color.Blue)
             sv.SetOutlineBorder(ColEndRangeUriRyo, New FarPoint.Win.ComplexBorder(Left, Top, Right, Bottom))
 
             sv = Nothing
