@@ -33,7 +33,7 @@ Module MDL_DL06_001
             w_sb.AppendLine(" JH.TOKSK_NM2, ") '相手先名2
             w_sb.AppendLine(" JH.HAIT_YMD, ") '配達日付
             w_sb.AppendLine(" JH.HAIT_TIME, ") '配達時間
-            w_sb.AppendLine(" JH.START_YMD, ") '使用開始日
+            w_sb.AppendLine(" IsNull(JH.START_YMD, '') AS START_YMD, ") '使用開始日
             w_sb.AppendLine(" JH.GENBA_CD, ") '現場CD
             w_sb.AppendLine(" JH.GENBA_NM1, ") '現場名1
             w_sb.AppendLine(" JH.GENBA_NM2, ") '現場名2
@@ -76,7 +76,6 @@ Module MDL_DL06_001
 
             w_sb.AppendLine(" IsNull(HNS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ") '品種分類
 
-            w_sb.AppendLine(" IsNull(JH.START_YMD, '') AS START_YMD, ") '使用開始日
             w_sb.AppendLine(" IsNull(HAIHEN.HAIHEN_NM, '') AS HAIT_KBN_NM, ") '配変区分名
 
             w_sb.AppendLine(" IsNull(INS.OUTHIN_CD, '') AS OUTHIN_CD, ") '出荷品コード
