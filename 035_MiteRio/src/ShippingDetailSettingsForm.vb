@@ -105,7 +105,9 @@ Public Class ShippingDetailSettingsForm
             If SetJoken(strErr) < 0 Then Exit Try '現在の値をメンバー変数にセット
 
             'iniファイルに書き込む
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName_Kasi", cboPrinter_Kasi.SelectedItem.Text)
+            If cboPrinter_Kasi.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName_Kasi", cboPrinter_Kasi.SelectedItem.Text)
+            End If
 
             '一覧表制御情報を書き込む
             MDL_DL06_001.WriteUnyo_Kyoyu()
