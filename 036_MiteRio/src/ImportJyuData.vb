@@ -398,9 +398,9 @@ EndRoutine:
                 If tabExcel.Rows(Cnt).Item("HTU_NO").ToString <> htuNo Then
                     '更新確定されたものについて
                     intRtn = SetJyuStructForAdd(tabExcel.Rows(Cnt), typJyuHd, PO_ErrMsg)
-                    ' Any nonzero result stops the build, including -50 for a header check error.
-                    ' In that case MakeJyuLst returns -255 and the header message is in PO_ErrMsg.
-                    If intRtn <> 0 Then
+                    ' -50 means the header's errors are already in m_ImpErrLst, and the lines are
+                    ' still built so they are checked too. Any other nonzero result stops the build.
+                    If intRtn <> -50 AndAlso intRtn <> 0 Then
                         GoTo EndRoutine
                     End If
 
@@ -410,9 +410,9 @@ EndRoutine:
                     ' row 1.
                     htuNo = tabExcel.Rows(Cnt).Item("HTU_NO").ToString
                     intJyuBangou = 1
-                    ' The filter uses the order number only, so every row of this order becomes a
-                    ' line whatever its SYORI_FL.
-                    Dim rowstmp() As Data.DataRow = tabExcel.Select("HTU_NO = '" & SqlText(htuNo) & "'", "")
+                    ' The filter uses the order number and SYORI_FL = 2, so only the rows of this
+                    ' order that are to be imported become lines.
+                    Dim rowstmp() As Data.DataRow = tabExcel.Select("HTU_NO = '" & SqlText(htuNo) & "' AND SYORI_FL = 2", "")
 
                     '行数分入る
                     For Cnt3 As Integer = 0 To rowstmp.Length - 1
@@ -699,9 +699,9 @@ EndRoutine:
                 ret = gcnnMain.ExecuteAdapter(sql, sWork, "")
                 If ret <> Com01Err.Success Then
                     If ret = Com01Err.Inv Then
-                        ' On Com01Err.Inv the function returns 0 before PO_BdStruct is
-                        ' initialized, so the caller adds the structure as it stands.
-                        Return 0
+                        ' On Com01Err.Inv no row was found, so the result stays at -255.
+                        PO_ErrMsg = "事業所マスタの倉庫コード取得に失敗しました。"
+                        Exit Function
                     Else
                         PO_ErrMsg = "事業所マスタの倉庫コード取得に失敗しました。"
                         ' Leaves the result at -255, with the reason in PO_ErrMsg.
@@ -731,7 +731,8 @@ EndRoutine:
                 rtn = gcnnMain.ExecuteAdapter(sql, ds, "")
                 If rtn <> Com01Err.Success Then
                     If rtn = Com01Err.Inv Then
-                        Return 0
+                        PO_ErrMsg = "BtoB運用設定マスタの送料商品コード取得に失敗しました。"
+                        Exit Function
                     Else
                         PO_ErrMsg = "BtoB運用設定マスタの送料商品コード取得に失敗しました。"
                         Exit Function
