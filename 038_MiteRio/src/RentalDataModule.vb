@@ -527,9 +527,9 @@ Module RentalDataModule
             cmd.AppendLine(" SYUKKA.HIN_SYU_CD, ")
             cmd.AppendLine(" SYUKKA.URI_SUR AS SUR, ")
             cmd.AppendLine(" IsNull(HENK.HENK_SUR,0) AS SUMI_SUR, ")
-            ' ZAN_SUR subtracts returns from the order line's B.SUR, while SUR in this row is the
-            ' shipment's URI_SUR.
-            cmd.AppendLine(" (B.SUR - IsNull(HENK.HENK_SUR,0)) AS ZAN_SUR, ")
+            ' ZAN_SUR subtracts returns from the shipment's URI_SUR, the same quantity as SUR in
+            ' this row.
+            cmd.AppendLine(" (SYUKKA.URI_SUR - IsNull(HENK.HENK_SUR,0)) AS ZAN_SUR, ")
             cmd.AppendLine(" IsNull(SO.SOUKO_RM, '') AS SOUKO_RM, ")
             cmd.AppendLine(" IsNull(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
             cmd.AppendLine(" IsNull(TK.TOKSK_RM, '') AS TOKSK_RM ")
@@ -762,10 +762,10 @@ Module RentalDataModule
             cmd.AppendLine(" (RTRIM(HENK.HENK_YMD) <> '' AND " &
                                  " SYUKKA.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanFr) & "' AND '" & EscapeSql(m_Joken.KikanTo) & "' < HENK.HENK_YMD) OR ")
             cmd.AppendLine(" (RTRIM(HENK.HENK_YMD) <> '' AND " &
-                                 "'" & EscapeSql(m_Joken.KikanFr) & "' <= SYUKKA.HAIT_YMD AND H.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' AND " &
+                                 "'" & EscapeSql(m_Joken.KikanFr) & "' <= SYUKKA.HAIT_YMD AND SYUKKA.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' AND " &
                                  "'" & EscapeSql(m_Joken.KikanFr) & "' <= HENK.HENK_YMD AND HENK.HENK_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "') OR ")
             cmd.AppendLine(" (RTRIM(HENK.HENK_YMD) <> '' AND " &
-                                 "'" & EscapeSql(m_Joken.KikanFr) & "' <= SYUKKA.HAIT_YMD AND H.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' AND " &
+                                 "'" & EscapeSql(m_Joken.KikanFr) & "' <= SYUKKA.HAIT_YMD AND SYUKKA.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' AND " &
                                  "'" & EscapeSql(m_Joken.KikanTo) & "' <= HENK.HENK_YMD) ")
 
             cmd.AppendLine(" ) AND ")
