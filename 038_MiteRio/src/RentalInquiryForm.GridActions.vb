@@ -336,6 +336,7 @@ Partial Public Class RentalInquiryForm
                 stbErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & stbErrMsg
                 Exit Sub
             End If
+            objPG.Dispose()
 
             '処理中、別フォームのウインドハンドルが取得されるまで、5秒くらい待つ
 
@@ -367,6 +368,7 @@ Partial Public Class RentalInquiryForm
                     ' ReadPgHandle has already shown its own message before this exit.
                     Case Else
                         '失敗
+                        stbErrMsg = ""
                         Exit Sub
                 End Select
             Loop
