@@ -57,7 +57,7 @@ Partial Public Class RentalInquiryForm
                     .Cell("**管理番号現場タイトル", 0, 0).Value = "現場名１＋２"
                 Else
                     '集約：得意先別
-                    WW_strSelect = "集約：得意先別別"
+                    WW_strSelect = "集約：得意先別"
                     If m_Joken.Tanpin = 0 Then
                         '単品別
                         .Cell("**得意先商品タイトル", 0, 0).Value = "得意先[現場]/商品"
