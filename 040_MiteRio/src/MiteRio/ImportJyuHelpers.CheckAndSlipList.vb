@@ -267,14 +267,14 @@ Namespace MiteRio
                                     PO_blnErrFlg = True
                                 End If
                             Case Definitions.genmHinSyuBnr.Rent_TukigimeHiwariNew
-                                If CInt(PO_newRow("HOSYO_NISSU")) < 0 OrElse 30 < CInt(PO_newRow("HOSYO_NISSU")) Then
+                                If CInt(PO_newRow("HOSYO_NISSU")) < 0 OrElse 30 < CInt(PO_newRow("HOSYO_NISSU")) OrElse CInt(PO_newRow("HOSYO_NISSU")) = 28 OrElse CInt(PO_newRow("HOSYO_NISSU")) = 29 Then
                                     Call AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "保証日数が無効です。月極日割は　0～27および30 が指定可能です")
                                     PO_blnErrFlg = True
                                 End If
                             Case Definitions.genmHinSyuBnr.Rent_TukigimeKirikae
                                 ' The upper bound comes from InputScreen.gunyTUKI_KIRIKAE_NISSU at
                                 ' the time of the check.
-                                If CInt(PO_newRow("HOSYO_NISSU")) < 0 OrElse InputScreen.gunyTUKI_KIRIKAE_NISSU < CInt(PO_newRow("HOSYO_NISSU")) Then
+                                If CInt(PO_newRow("HOSYO_NISSU")) < 0 OrElse InputScreen.gunyTUKI_KIRIKAE_NISSU <= CInt(PO_newRow("HOSYO_NISSU")) Then
                                     Call AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "保証日数が無効です。月極切替は　0～" & InputScreen.gunyTUKI_KIRIKAE_NISSU - 1 & " が指定可能です")
                                     PO_blnErrFlg = True
                                 End If
@@ -499,13 +499,9 @@ Namespace MiteRio
                                         Call AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                     End If
                                     Call AddToImpErrLst(m_ImpDataErrLst, CInt(ds_ImpJyu_sameIMP_KEY.Rows(count)("RowIdxInTxtFile")), PO_sLineArray(CInt(ds_ImpJyu_sameIMP_KEY.Rows(count)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo NextRowProcess
                                 End If
                             Next
-                            If m_ImpDataErrLst.Count = 0 OrElse m_joken.TorikomiErrType <> enmTorikomiErrType.AllErr Then
-                            Else
-                                GoTo NextRowProcess
-                            End If
+                            GoTo NextRowProcess
                         End If
 
                         _orderHeaderList.Add(wJyuHd)
