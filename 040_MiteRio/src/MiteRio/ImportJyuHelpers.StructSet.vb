@@ -394,6 +394,7 @@ Partial Module ImportJyuHelpers
                             End If
                         End If
                         '保証原価
+                        .GENTANKA = CType(PO_ImpData("[Hosyo]GENTANKA"), Decimal)
                         If IsKoumokuSelected("[Hosyo]GENKA") Then
                             .GENKA = CType(PO_ImpData("[Hosyo]GENKA"), Decimal)
                         Else
