@@ -244,9 +244,9 @@ Module MDL_C30_003
 
             '売上返却削除 -------------------------------------------------------------------------------------------------
             strSQL.Length = 0
-            ' This is a second pass over R31_SOUKO_HIN for rows with DENKU_CD '810', matched only
-            ' to work rows carrying the same DENKU_CD. The loop above removed only R31 rows of
-            ' type '5'. DISTINCT leaves one work row per number.
+            ' This is a second pass over R31_SOUKO_HIN for rows with DENKU_CD '810', matched
+            ' against the return numbers collected as type '8'. The loop above removed only R31 rows
+            ' of type '5'. DISTINCT leaves one work row per number.
             strSQL.AppendLine("DELETE R31 FROM R31_SOUKO_HIN AS R31 ")
             strSQL.AppendLine("LEFT JOIN ")
             strSQL.AppendLine("( ")
@@ -255,7 +255,7 @@ Module MDL_C30_003
             strSQL.AppendLine("DATA_NO ")
             strSQL.AppendLine("FROM WC30_DEL_DENPYO ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("DENKU_CD ='810' AND KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            strSQL.AppendLine("DEN_BNR_CD ='8' AND KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(") AS WK ON ")
             strSQL.AppendLine("R31.DENKU_CD ='810' AND ")
             strSQL.AppendLine("WK.DATA_NO = R31.DATA_NO AND ")
@@ -887,11 +887,12 @@ Module MDL_C30_003
             End If
 
             strSQL.Length = 0
-            ' R31 rows match on DATA_NO and company alone, with no R31.DEN_BNR_CD condition.
+            ' R31 rows match on DATA_NO and company, limited to R31.DEN_BNR_CD 'A'.
             ' D61_SYURI itself is not deleted in this pass.
             strSQL.AppendLine("DELETE R31 FROM R31_SOUKO_HIN AS R31 ")
             strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON")
             strSQL.AppendLine("WK.DEN_BNR_CD ='A' AND ")
+            strSQL.AppendLine("R31.DEN_BNR_CD ='A' AND ")
             strSQL.AppendLine("WK.DATA_NO = R31.DATA_NO AND ")
             strSQL.AppendLine("WK.KAISYA_CD = R31.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
