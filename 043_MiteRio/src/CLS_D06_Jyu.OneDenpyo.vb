@@ -236,8 +236,11 @@ Partial Public Class CLS_D06_Jyu
             '-------------------------------------------------------------
             If PI_CanCommit Then
                 ' Clearing the flag after the commit keeps Finally from rolling back committed
-                ' work. The return value of Commit is not checked.
-                m_Com01.Commit()
+                ' work. A failed commit returns -255 and leaves the flag set for Finally.
+                If m_Com01.Commit() <> 0 Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Return -255
+                End If
                 PW_TranStartFlg = False
             End If
 
