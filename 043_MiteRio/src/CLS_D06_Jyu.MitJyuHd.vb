@@ -592,6 +592,7 @@ Partial Public Class CLS_D06_Jyu
                 Case Com01Def.Com01Err.Ok
                     '正常
                 Case Com01Def.Com01Err.PrKeyErr
+                    rtn = -100
                     PO_ErrMsg = "既に同じ主キーをもつデータが登録されているため、登録できませんでした。" & vbCrLf &
                                 "(受注データヘッダ　データNo[" & PI_HdStruct.JDATA_NO & "])"
                     Exit Try
