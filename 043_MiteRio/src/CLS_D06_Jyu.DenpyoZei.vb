@@ -291,7 +291,7 @@ Partial Public Class CLS_D06_Jyu
             ' the D08_JYU_SYUKKA rows still exist.
             strSQL.AppendLine(" INNER JOIN D08_JYU_SYUKKA AS D08 ON ")
             strSQL.AppendLine("   D08.SYUKKA_DATA_NO = D09.SYUKKA_DATA_NO AND ")
-            strSQL.AppendLine("   D08.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine("   D08.KAISYA_CD = D09.KAISYA_CD ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" D08.JDATA_NO = " & CStr(PI_JDataNo) & " AND ")
             strSQL.AppendLine(" D08.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
@@ -490,10 +490,10 @@ Partial Public Class CLS_D06_Jyu
                             ' An old tax line with the same category and rate is reused, so it
                             ' keeps its JMEI_SEQ and is marked for update rather than added again.
                             For di As Integer = 0 To ZeiBdOldList.Count - 1
-                                typJyuBd = ZeiBdOldList(di)
-                                If typJyuBd.KAZEI_CD = arySort(j).KAZEI_CD AndAlso
-                                   typJyuBd.ZEIRIT = arySort(j).ZEIRIT Then
+                                If ZeiBdOldList(di).KAZEI_CD = arySort(j).KAZEI_CD AndAlso
+                                   ZeiBdOldList(di).ZEIRIT = arySort(j).ZEIRIT Then
                                     '前の消費税伝票明細に同じ課税・税率の行があれば、明細行番号は引き継ぐ
+                                    typJyuBd = ZeiBdOldList(di)
                                     bolZeiLineFlg = True
                                     Exit For
                                 End If
