@@ -405,7 +405,7 @@ Partial Public Class FRM_D11_001
                 uriBd.NISSU = nissu
                 uriBd.TANKA = tanka
                 uriBd.GENTANKA = genTanka
-                uriBd.KEIZOKU_FL = m_UriOld.KEIZOKU_FL
+                uriBd.KEIZOKU_FL = m_UriNew.KEIZOKU_FL
                 uriBd.KIKAN_FROM = kikanFrom
                 uriBd.KIKAN_TO = kikanTo
                 uriBd.KirikaeYmd_addOffYmd = kirikaeYmd
