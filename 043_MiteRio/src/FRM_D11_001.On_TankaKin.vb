@@ -79,9 +79,9 @@ Partial Public Class FRM_D11_001
                                          WW_Genka, False)
 
             ' The cost must be written to its cell first, because SpdInput_On_Genka reads it back
-            ' from the grid rather than taking it as an argument. False is passed, so totals are
-            ' not recomputed on this path.
-            Call SpdInput_On_Genka(PI_FirstRow, False)
+            ' from the grid rather than taking it as an argument. PI_RefreshTotal is passed on, so
+            ' the cost handler decides whether totals are refreshed.
+            Call SpdInput_On_Genka(PI_FirstRow, PI_RefreshTotal)
 
         Catch ex As Exception
             ' A StackTrace built here has the current method as frame 0, so the message names this
