@@ -556,6 +556,7 @@ Partial Public Class FRM_D11_001
                     m_BgKick_WithWait.IsKickOk = True
 
                     objProc.WaitForExit()
+                    objProc.Dispose()
                     m_BgKick_WithWait.IsKickOk = False
                     m_BgKick_WithWait.IsEntryOk = False
 
