@@ -395,18 +395,19 @@ Partial Public Class FRM_D11_001
                         ' so no pending cell edit is left open while settings change.
                         Call HideEditor(True)
                         spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
-                        Dim frmNew As New FRM_D11_005
-                        If frmNew.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                            Call ChangeFromSettei_Hyoji()
-                            If grpHd.Visible = True Then
-                                ' The header panel is shrunk only in the _2 modes, and only when
-                                ' it is visible, before the function settings are applied.
-                                If m_Mode = MyMode.Add_2 OrElse m_Mode = MyMode.Delete_2 OrElse m_Mode = MyMode.Edit_2 Then
-                                    ShrinkHeaderPanel(strErrMsg)
+                        Using frmNew As New FRM_D11_005
+                            If frmNew.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                Call ChangeFromSettei_Hyoji()
+                                If grpHd.Visible = True Then
+                                    ' The header panel is shrunk only in the _2 modes, and only when
+                                    ' it is visible, before the function settings are applied.
+                                    If m_Mode = MyMode.Add_2 OrElse m_Mode = MyMode.Delete_2 OrElse m_Mode = MyMode.Edit_2 Then
+                                        ShrinkHeaderPanel(strErrMsg)
+                                    End If
                                 End If
+                                Call ChangeFromSettei_Kinou()
                             End If
-                            Call ChangeFromSettei_Kinou()
-                        End If
+                        End Using
                     Case "フォントサイズ大(&B)"
                         ' The size moves by one point per click, and no bound is checked here.
                         ChangeFromSettei_FontSize(Me.Font.Size + 1)
