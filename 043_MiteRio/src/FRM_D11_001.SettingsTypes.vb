@@ -689,6 +689,7 @@ Partial Public Class FRM_D11_001
                 ' A return of 15 clears the fields without a message here.
                 If WW_Ret <> 15 Then
                     MessageBox.Show(WW_ERR_MSG, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    WW_ERR_MSG = ""
                 End If
             End If
 
