@@ -647,7 +647,7 @@ Partial Public Class FRM_D11_001
     Handles txtZeiSum.KeyDown
         Dim i As Integer
         Dim sMsg As String = ""
-        Dim usrFK07 As FRM_D11_007
+        Dim usrFK07 As FRM_D11_007 = Nothing
 
         Try
 
@@ -689,6 +689,10 @@ Partial Public Class FRM_D11_001
             sMsg = ex.Message & vbCrLf & vbCrLf & _
                       sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
+            If usrFK07 IsNot Nothing Then
+                usrFK07.Dispose()
+                usrFK07 = Nothing
+            End If
             If sMsg <> "" Then
                 MessageBox.Show(sMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
