@@ -318,7 +318,7 @@ Partial Public Class FRM_D11_001
                                         ' Cleared so that only the code and short name copied here
                                         ' are set in the held supplier record.
                                         m_MeisaiInput_Sirsk.Initialize()
-                                        m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(nRowNo).SIRSK_CD
+                                        m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(SpdComm.GetCellValue_Integer(spd1_Main, iHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)).SIRSK_CD
                                         ' The previous record's cell lies DanSuu rows up; e.g.
                                         ' iHidRow 6, DanSuu 3 and Dan 1 read row 4.
                                         m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, iHidRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu)
