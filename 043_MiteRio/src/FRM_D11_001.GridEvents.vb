@@ -136,6 +136,8 @@ Partial Public Class FRM_D11_001
                             gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
                             '一覧単価を取得元とした排出事業所別単価マスタ照会ボックス表示
+                            gnrDenkuCd = m_SpdHideFldLst(spdHideIdx).DENKU_CD
+                            gnrDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, gnrDenkuCd)
                             iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, FKDef.genmHinSyuBnr.SystemUse, gnrTanka, False)
                             If iRtn <> 0 Then Exit Select
 
@@ -160,6 +162,8 @@ Partial Public Class FRM_D11_001
                             gnrHinCd = SpdComm.GetCellValue_String(spd1_Main, tmpRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
                             '一覧単価を取得元とした排出事業所別単価マスタ照会ボックス表示
+                            gnrDenkuCd = m_SpdHideFldLst(spdHideIdx).DENKU_CD
+                            gnrDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, gnrDenkuCd)
                             iRtn = FK08.ShowUriTnkBox_Rental(Me, m_FK08UriTnkArg, gnrHinCd, FKDef.genmHinSyuBnr.SystemUse, gnrTanka, True)
                             If iRtn <> 0 Then Exit Select
 
