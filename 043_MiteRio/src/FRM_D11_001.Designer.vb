@@ -6,10 +6,10 @@ Partial Public Class FRM_D11_001
         Me.components = New System.ComponentModel.Container()
         Dim DateMinuteDisplayField1 As GrapeCity.Win.Editors.Fields.DateMinuteDisplayField = New GrapeCity.Win.Editors.Fields.DateMinuteDisplayField()
         Dim DateLiteralDisplayField1 As GrapeCity.Win.Editors.Fields.DateLiteralDisplayField = New GrapeCity.Win.Editors.Fields.DateLiteralDisplayField()
-        Dim DateSecondDisplayField1 As GrapeCity.Win.Editors.Fields.DateSecondDisplayField = New GrapeCity.Win.Editors.Fields.DateSecondDisplayField()
+        Dim DateHourDisplayField1 As GrapeCity.Win.Editors.Fields.DateHourDisplayField = New GrapeCity.Win.Editors.Fields.DateHourDisplayField()
         Dim DateMinuteField1 As GrapeCity.Win.Editors.Fields.DateMinuteField = New GrapeCity.Win.Editors.Fields.DateMinuteField()
         Dim DateLiteralField1 As GrapeCity.Win.Editors.Fields.DateLiteralField = New GrapeCity.Win.Editors.Fields.DateLiteralField()
-        Dim DateSecondField1 As GrapeCity.Win.Editors.Fields.DateSecondField = New GrapeCity.Win.Editors.Fields.DateSecondField()
+        Dim DateHourField1 As GrapeCity.Win.Editors.Fields.DateHourField = New GrapeCity.Win.Editors.Fields.DateHourField()
         Dim ListHeader1 As GrapeCity.Win.Editors.ListHeader = New GrapeCity.Win.Editors.ListHeader()
         Dim ItemTemplate1 As GrapeCity.Win.Editors.ItemTemplate = New GrapeCity.Win.Editors.ItemTemplate()
         Dim ItemTemplate2 As GrapeCity.Win.Editors.ItemTemplate = New GrapeCity.Win.Editors.ItemTemplate()
@@ -1147,13 +1147,13 @@ Partial Public Class FRM_D11_001
         Me.txtHaitTime.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
         Me.txtHaitTime.DisabledBackColor = System.Drawing.Color.FromArgb(219, 255, 150)
         Me.txtHaitTime.DisabledForeColor = System.Drawing.Color.Black
-        DateMinuteDisplayField1.ShowLeadingZero = True
+        DateHourDisplayField1.ShowLeadingZero = True
         DateLiteralDisplayField1.Text = ":"
-        DateSecondDisplayField1.ShowLeadingZero = True
-        Me.txtHaitTime.DisplayFields.AddRange(New GrapeCity.Win.Editors.Fields.DateDisplayField() {DateMinuteDisplayField1, DateLiteralDisplayField1, DateSecondDisplayField1})
+        DateMinuteDisplayField1.ShowLeadingZero = True
+        Me.txtHaitTime.DisplayFields.AddRange(New GrapeCity.Win.Editors.Fields.DateDisplayField() {DateHourDisplayField1, DateLiteralDisplayField1, DateMinuteDisplayField1})
         Me.txtHaitTime.DropDown.AllowDrop = False
         DateLiteralField1.Text = ":"
-        Me.txtHaitTime.Fields.AddRange(New GrapeCity.Win.Editors.Fields.DateField() {DateMinuteField1, DateLiteralField1, DateSecondField1})
+        Me.txtHaitTime.Fields.AddRange(New GrapeCity.Win.Editors.Fields.DateField() {DateHourField1, DateLiteralField1, DateMinuteField1})
         Me.txtHaitTime.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
         Me.txtHaitTime.HighlightText = GrapeCity.Win.Editors.HighlightText.All
         Me.txtHaitTime.ImeMode = System.Windows.Forms.ImeMode.Disable
