@@ -301,11 +301,12 @@ Partial Public Class SalesListEditForm
 
                 Dim intRetcd As Integer
                 intRetcd = AppCommon.FK01_CalcSimeYmd(strNewDataYMD, m_UriMei.Item(PI_FirstRow).UriHd.SIME_TYPE, ArrSime, ArrBikoumei, retSimeYmd)
+                Dim blnSimeOk As Boolean = (intRetcd = C_NOMAL_END)
 
                 If intRetcd = C_NOMAL_END Then
 
                     ' The first row is written only when the result differs from its stored
-                    ' closing date; the following lines are always written.
+                    ' closing date; the following lines are written whenever the date is found.
                     If m_UriMei.Item(PI_FirstRow).UriHd.SIME_YMD.Trim <> retSimeYmd.Trim Then
                         '締日セット
                         SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + SpdInfo_Dan(FieldId.SIME_YMD), SpdInfo_Retu(FieldId.SIME_YMD), retSimeYmd, bsetData)
@@ -350,8 +351,10 @@ Partial Public Class SalesListEditForm
                         Exit For
                     Else
                         '締日セット
-                        SpdComm.SetCellValue_Date(spd1_Main, intRow + SpdInfo_Dan(FieldId.SIME_YMD), SpdInfo_Retu(FieldId.SIME_YMD), retSimeYmd, bsetData)
-                        SetUrimeiListValue(intRow, "SIME_YMD", retSimeYmd)
+                        If blnSimeOk Then
+                            SpdComm.SetCellValue_Date(spd1_Main, intRow + SpdInfo_Dan(FieldId.SIME_YMD), SpdInfo_Retu(FieldId.SIME_YMD), retSimeYmd, bsetData)
+                            SetUrimeiListValue(intRow, "SIME_YMD", retSimeYmd)
+                        End If
                         SetUrimeiListValue(intRow, "SETL_YMD", retKessanYmd)
                         SetUrimeiListValue(intRow, "MON_SIMYMD", retMonSimYmd)
                     End If
