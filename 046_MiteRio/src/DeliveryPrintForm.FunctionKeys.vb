@@ -541,16 +541,19 @@ Partial Public Class DeliveryPrintForm
 
                     Dim XlsxReportPrev As New FRM_COM01_Preview(Me.m_nowDocNm, ParameterDefaults.gstrMyTmpDirNm & "\" & m_nowDocNm, _
                                                         strPrinterNm(i))
-                    XlsxReportPrev.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
+                    Try
+                        XlsxReportPrev.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
 
-                    If chkPreview.Checked = True Then
-                        XlsxReportPrev.ShowDialog(Me)
-                    Else
-                        XlsxReportPrev.PrintDirect()
-                    End If
+                        If chkPreview.Checked = True Then
+                            XlsxReportPrev.ShowDialog(Me)
+                        Else
+                            XlsxReportPrev.PrintDirect()
+                        End If
 
-                    XlsxReportPrev.Dispose()
-                    XlsxReportPrev = Nothing
+                    Finally
+                        XlsxReportPrev.Dispose()
+                        XlsxReportPrev = Nothing
+                    End Try
 
                     '発行済み更新
                     If SlipDataAccess.UpdateFl_DEN_FL(strErrMsg) < 0 Then Exit Sub
