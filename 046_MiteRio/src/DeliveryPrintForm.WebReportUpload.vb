@@ -273,7 +273,7 @@ Partial Public Class DeliveryPrintForm
     End Function
     Private Sub btnAllChoose_Click(sender As Object, e As EventArgs) Handles btnAllChoose.Click
         ' Selects from the top-left cell across every row of the sheet.
-        spdBody.ActiveSheet.AddSelection(0, 0, spdBody_Sheet1.Rows.Count, enmCol.ListEnd - 1)
+        spdBody.ActiveSheet.AddSelection(0, 0, spdBody_Sheet1.Rows.Count, enmCol.ListEnd)
     End Sub
     Private Sub btnAllCancel_Click(sender As Object, e As EventArgs) Handles btnAllCancel.Click
 
@@ -472,13 +472,14 @@ Partial Public Class DeliveryPrintForm
                     For i As Integer = 0 To arySelData.Length - 1
 
                         ' The first row of each slip starts a new database transaction and resets
-                        ' the per-slip customer fields.
+                        ' the error flag and the per-slip customer fields.
                         If i = 0 OrElse
                         (i <> 0 AndAlso
                          CStr(arySelData(i - 1)("DATA_NO")).Trim <> CStr(arySelData(i)("DATA_NO")).Trim) Then
                             '１ページ目　または、当ページと異なる伝票番号
 
                             '****20210118**** 電帳法対応　トランザクション開始
+                            nFlError = 0
                             If gcnnWReport.BeginTrans() <> 0 Then
                                 MessageBox.Show("トランザクションの開始に失敗しました。登録スキップして処理を継続します。", C_XLS_SHEET_NM_NOHIN, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 nFlError = 1
@@ -523,6 +524,12 @@ Partial Public Class DeliveryPrintForm
                             End If
                         End If
 
+
+                        ' A slip without an open transaction (not started or rolled back) is
+                        ' skipped to its end.
+                        If Not blnStart Then
+                            GoTo LNext
+                        End If
 
                         ' The report name joins the sheet name, DATA_NO and the tick string, so
                         ' each slip gets its own name within a run.
@@ -615,7 +622,7 @@ LNext:
                             PO_ErrMsg = "処理を中止しました。"
                             ' Jumping out skips the rest of the run and the temp-folder deletion.
                             ' The return value stays -255, but Finally still ends the report and
-                            ' closes the connection.
+                            ' closes the progress window and the connection.
                             GoTo LError
                         End If
 
@@ -666,6 +673,10 @@ LNext:
                     XlsxReport1.Report.End()
                 Catch ex As Exception
                 End Try
+            End If
+            If m_frmSyori Is Nothing = False Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
             End If
             ' The connection is closed on every path, including the early returns above.
             Try
