@@ -131,6 +131,11 @@ Public Class DeliverySlipSettingsForm
             Me.txtJyuNoFr_Validated(Nothing, Nothing)
             Me.txtJyuNoTo_Validated(Nothing, Nothing)
 
+            '入力チェック
+            If ErrCheck(ErrMsg) < 0 Then
+                Exit Sub
+            End If
+
             '画面の条件をクラスに格納
             If SetJoken(ErrMsg) < 0 Then
                 ' m_Joken is updated before any file write, so a failure after SetJoken leaves the
