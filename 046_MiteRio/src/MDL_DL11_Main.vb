@@ -116,8 +116,8 @@ Module MDL_DL11_Main
 
         Catch ex As Exception
 
-            ' Frame 0 of a trace taken here is Main itself, not the method that threw.
-            Dim st As New System.Diagnostics.StackTrace()
+            ' Frame 0 of the exception's own trace is the method that threw.
+            Dim st As New System.Diagnostics.StackTrace(ex)
             strMessage = ex.Message & vbCrLf & vbCrLf &
                         st.GetFrame(0).GetMethod().ToString()
 
