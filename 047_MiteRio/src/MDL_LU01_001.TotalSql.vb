@@ -241,9 +241,9 @@ Partial Module MDL_LU01_001
                     KeyNM = "ISNULL(KZ.KAZEI_RM, ' ')"
 
                 Case "税率"
-                    ' The rate becomes text, and text order differs from numeric order: "10.00"
-                    ' sorts before "8.00".
-                    KeyCD = "CONVERT(VARCHAR, B.ZEIRIT)"
+                    ' The rate becomes text right-aligned in nine characters, so text order
+                    ' follows numeric order: "8.00" sorts before "10.00".
+                    KeyCD = "RIGHT('         ' + CONVERT(VARCHAR, B.ZEIRIT), 9)"
                     ' The name is a constant of full-width spaces, so it never splits a group.
                     KeyNM = "'　　'"
                 ''外税"外税から内税に切り替え with end: 2022.04.12 ADD START
