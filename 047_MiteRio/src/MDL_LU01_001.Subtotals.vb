@@ -527,6 +527,8 @@ Partial Module MDL_LU01_001
                                     PI_dr(WK_N) = "基本料"
                                 Case genmHinSyuUtiwakeFl.Hosyo
                                     PI_dr(WK_N) = "補償料"
+                                Case genmHinSyuUtiwakeFl.Untin
+                                    PI_dr(WK_N) = "運賃"
                                 Case genmHinSyuUtiwakeFl.Syuri
                                     PI_dr(WK_N) = "修理"
                                 Case genmHinSyuUtiwakeFl.Nenryo
