@@ -190,9 +190,12 @@ Partial Public Class FRM_M52_001
                                 picHinGazo.LoadAsync(Trim(txtGazoPath.Text))
                             Else
                                 ' Image.FromStream needs its stream open for as long as the image
-                                ' is used.
-                                Dim fStr As New FileStream(Trim(txtGazoPath.Text), FileMode.Open, FileAccess.Read)
-                                picHinGazo.Image = Image.FromStream(fStr)
+                                ' is used, so a copy is kept and the stream is closed.
+                                Using fStr As New FileStream(Trim(txtGazoPath.Text), FileMode.Open, FileAccess.Read)
+                                    Using imgSrc As Image = Image.FromStream(fStr)
+                                        picHinGazo.Image = New Bitmap(imgSrc)
+                                    End Using
+                                End Using
                             End If
                         End If
                     Catch errWeb As WebException
@@ -621,7 +624,7 @@ Partial Public Class FRM_M52_001
         Try
 
             ' The result is preset to -255 so that an exception in KousinHin, which the Catch
-            ' below swallows, still reports failure. The completion handler treats -255 as
+            ' below handles, still reports failure. The completion handler treats -255 as
             ' failure.
             e.Result = -255
 
@@ -632,8 +635,9 @@ Partial Public Class FRM_M52_001
             e.Result = iRtn
 
         Catch ex As Exception
-            ' Leaving here keeps e.Result at -255 and e.Error at Nothing, so the failure is seen
-            ' only through the result value.
+            ' Leaving here keeps e.Result at -255 and e.Error at Nothing, so the completion
+            ' handler sees the failure only through the result value.
+            MessageBox.Show(ex.Message, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
 
         End Try
