@@ -547,10 +547,13 @@ Partial Public Class FRM_M52_001
                 Dim sFileName As String = ""
                 Com05.Com05_PathSeparate(myDialog.FileName, sFilePath, sFileName)
                 txtGazoPath.Text = sFilePath & "\" & sFileName
-                ' Image.FromStream needs the stream to stay open while the image is in use, so
-                ' this stream must not be disposed while picHinGazo shows it.
-                Dim myStream As FileStream = New FileStream(txtGazoPath.Text, IO.FileMode.Open, IO.FileAccess.Read)
-                picHinGazo.Image = Image.FromStream(myStream)
+                ' The loaded image is copied into a new Bitmap, so the file stream can be
+                ' closed as soon as loading ends.
+                Using myStream As FileStream = New FileStream(txtGazoPath.Text, IO.FileMode.Open, IO.FileAccess.Read)
+                    Using myImg As Image = Image.FromStream(myStream)
+                        picHinGazo.Image = New System.Drawing.Bitmap(myImg)
+                    End Using
+                End Using
                 ' The record is marked as changed only in edit mode (修正).
                 If lblMode.Text = "修正" Then
                     Call SubChangeMode(MyMode.KobetuEditChanged)
