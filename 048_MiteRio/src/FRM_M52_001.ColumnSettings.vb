@@ -98,10 +98,14 @@ Partial Public Class FRM_M52_001
                     'LoadAsyncだと読込状況をtimerで監視できる
                     picHinGazo.LoadAsync(txtGazoPath.Text)
                 Else
-                    ' The stream stays open here. Image.FromStream needs it for as long as the
-                    ' image is in use.
-                    Dim fs As New FileStream(txtGazoPath.Text, FileMode.Open, FileAccess.Read)
-                    picHinGazo.Image = Image.FromStream(fs)
+                    ' The file is copied into memory and then closed. Image.FromStream needs the
+                    ' memory stream for as long as the image is in use.
+                    Dim ms As New MemoryStream()
+                    Using fs As New FileStream(txtGazoPath.Text, FileMode.Open, FileAccess.Read)
+                        fs.CopyTo(ms)
+                    End Using
+                    ms.Position = 0
+                    picHinGazo.Image = Image.FromStream(ms)
                 End If
 
                 '商品画像も編集対象のため(手動変更モードにしないと、他項目のみ変更⇒登録で商品画像が戻る)
