@@ -293,22 +293,24 @@ Partial Public Class FRM_M52_001
                 ' texts set in SetMyTitleMenu exactly, mnemonic included.
                 Select Case item.Text
                     Case "初期値設定(&D)"
-                        Dim frm As FRM_M52_005 = New FRM_M52_005
-                        If frm.ShowDialog(Me) <> DialogResult.OK Then
-                            Exit Try
-                        End If
+                        Using frm As FRM_M52_005 = New FRM_M52_005
+                            If frm.ShowDialog(Me) <> DialogResult.OK Then
+                                Exit Try
+                            End If
+                        End Using
 
                     Case "一覧表示項目設定(&I)"
-                        Dim frm As FRM_M52_ItiranCol = New FRM_M52_ItiranCol
-                        ' The settings are loaded only if not yet read, so the dialog works on the
-                        ' current column selection. They are saved and applied only on OK.
-                        If m_itiranColSelect Is Nothing Then
-                            ReadSetteiFile()
-                        End If
-                        If frm.ShowDialog(Me) = DialogResult.OK Then
-                            WriteSetteiFile()
-                            SetColumnHyoji_Itiran()
-                        End If
+                        Using frm As FRM_M52_ItiranCol = New FRM_M52_ItiranCol
+                            ' The settings are loaded only if not yet read, so the dialog works on the
+                            ' current column selection. They are saved and applied only on OK.
+                            If m_itiranColSelect Is Nothing Then
+                                ReadSetteiFile()
+                            End If
+                            If frm.ShowDialog(Me) = DialogResult.OK Then
+                                WriteSetteiFile()
+                                SetColumnHyoji_Itiran()
+                            End If
+                        End Using
 
                 End Select
             End If
