@@ -558,7 +558,7 @@ EndSub:
             End If
 
             ' A new row needs the add right, and a saved row needs the edit right. Otherwise the
-            ' Else branch locks everything from the delete column to the last column.
+            ' Else branch locks everything after the delete column to the last column.
             If (m_kengenAdd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, m_trkCol).Text = "") Or
                (m_kengenEdt = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, m_trkCol).Text <> "") Then
                 '新規行 かつ 追加権限あり
@@ -608,7 +608,7 @@ EndSub:
             Else
                 '権限なし（参照のみ）
                 'すべてをﾛｯｸ
-                SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, m_delCol, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip) 'ロック
+                SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, m_delCol + 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip) 'ロック
             End If
 
             ' 0 means the whole range was processed.
