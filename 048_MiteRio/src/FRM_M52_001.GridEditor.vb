@@ -605,7 +605,7 @@ Partial Public Class FRM_M52_001
                 If .Cells(PI_Row, 2).Value Then
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 3, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 3, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     ' A negative result leaves the method with PR_strErr set. Finally still runs,
                     ' so the message is shown.
