@@ -448,10 +448,10 @@ Partial Public Class FRM_M52_001
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(keyData As System.Windows.Forms.Keys) As Boolean
         ' The 9-character prefix test treats every control named txtItiran… or cboItiran… as a
-        ' list-grid editor, and it also matches the filter combo cboItiranJigyou. Only a bare Tab
+        ' list-grid editor; the filter combo cboItiranJigyou shares the prefix and is left out. Only a bare Tab
         ' is taken here: Shift+Tab arrives as Keys.Tab Or Keys.Shift, which is not equal to
         ' Keys.Tab, so it goes to the base handling.
-        If Mid(Me.ActiveControl.Name, 1, 9) = "txtItiran" Or Mid(Me.ActiveControl.Name, 1, 9) = "cboItiran" Then
+        If (Mid(Me.ActiveControl.Name, 1, 9) = "txtItiran" Or Mid(Me.ActiveControl.Name, 1, 9) = "cboItiran") AndAlso Me.ActiveControl.Name <> "cboItiranJigyou" Then
             If keyData = Keys.Tab Then
                 ' Focus moves to the control after spdMaster in tab order instead of the editor's
                 ' own neighbour, so Tab leaves the grid. Returning True stops the base class from
