@@ -156,7 +156,7 @@ Partial Public Class FRM_M52_001
 
                 ' Written back so the box shows the text actually searched. Whitespace-only input
                 ' also becomes empty and then sets no Like condition.
-                txtJoken.Text = Trim(txtJoken.Text)     '先頭のSpaceはTrimで排除しないと対象を絞り込めない
+                Me.Invoke(New MethodInvoker(Sub() txtJoken.Text = Trim(txtJoken.Text)))     '先頭のSpaceはTrimで排除しないと対象を絞り込めない
 
                 If txtJoken.Text <> "" Then             '検索条件が入力されている場合
                     If radSearchCd.Checked Then                             'コード検索
