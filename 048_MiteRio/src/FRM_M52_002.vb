@@ -359,7 +359,7 @@ Public Class FRM_M52_002
                     .Cell("**[ﾚﾝﾀﾙ_月]売上単価３(税抜)", 0, iOfs).Value = listHin(i).URI_TNK3_NUKI_TUKI
                     .Cell("**[ﾚﾝﾀﾙ_月]売上単価４(税抜)", 0, iOfs).Value = listHin(i).URI_TNK4_NUKI_TUKI
                     .Cell("**滅失単価税抜", 0, iOfs).Value = listHin(i).MESSON_TNK_NUKI
-                    .Cell("**在庫単価税込", 0, iOfs).Value = listHin(i).ZAIKO_TNK_NUKI
+                    .Cell("**在庫単価税抜", 0, iOfs).Value = listHin(i).ZAIKO_TNK_NUKI
                     .Cell("**単位", 0, iOfs).Value = listHin(i).TANI_NM
                     .Cell("**備考", 0, iOfs).Value = listHin(i).BIKOU
                     .Cell("**備考2", 0, iOfs).Value = listHin(i).BIKOU2
@@ -1283,11 +1283,11 @@ Public Class FRM_M52_002
             Using objFile As New System.IO.StreamWriter(PI_FileNm, False, System.Text.Encoding.GetEncoding("shift_jis"))
                 ' 見出し作成
                 If PI_ColTitle Then
-                    ' Titles in the header line are always separated by tabs and never wrapped in
+                    ' Titles in the header line are separated by PI_Kugiri and never wrapped in
                     ' PI_Kakomi.
                     strBuf = ""
                     For iCol = 0 To PI_OutList.Count - 1
-                        If iCol <> 0 Then strBuf = strBuf & vbTab
+                        If iCol <> 0 Then strBuf = strBuf & PI_Kugiri
                         strBuf = strBuf & PI_OutList.Item(iCol).JpnColNm
                     Next
                     objFile.WriteLine(strBuf)
@@ -1469,112 +1469,113 @@ Public Class FRM_M52_002
                 XlsFile.Delete()
                 XlsFile = New System.IO.FileInfo(PI_FileNm)
             End If
-            Dim xlPackage As ExcelPackage = New ExcelPackage(XlsFile)
+            Using xlPackage As ExcelPackage = New ExcelPackage(XlsFile)
 
-            Dim xlWorkBook As ExcelWorkbook
-            Dim xlWorkSheet As ExcelWorksheet
+                Dim xlWorkBook As ExcelWorkbook
+                Dim xlWorkSheet As ExcelWorksheet
 
-            xlWorkBook = xlPackage.Workbook
-            ' 新規にシートを作成
-            xlWorkSheet = xlWorkBook.Worksheets.Add("Sheet1")
+                xlWorkBook = xlPackage.Workbook
+                ' 新規にシートを作成
+                xlWorkSheet = xlWorkBook.Worksheets.Add("Sheet1")
 
-            ' 行ポインター設定
-            RowCnt = 1
+                ' 行ポインター設定
+                RowCnt = 1
 
-            ' 見出し出力
-            For iColPtr As Integer = 0 To PI_OutList.Count - 1
-                xlWorkSheet.Cells(RowCnt, iColPtr + 1).Value = PI_OutList(iColPtr).JpnColNm  ' 見出し
-                ' Styles set on a whole column also apply to its header cell.
-                xlWorkSheet.Column(iColPtr + 1).Style.Font.Name = "Meiryo UI"                ' フォント、Meiryo UI
-                ' Only xlGeneral items that have a format string get a number format. Everything
-                ' else is marked "@" so that Excel keeps entries in that column as text.
-                If PI_OutList(iColPtr).XlsDataType = defMstListExcelFormat.xlGeneral _
-                    AndAlso PI_OutList(iColPtr).FormatStr <> "" Then
-                    xlWorkSheet.Column(iColPtr + 1).Style.Numberformat.Format = PI_OutList(iColPtr).FormatStr
-                Else
-                    xlWorkSheet.Column(iColPtr + 1).Style.Numberformat.Format = "@" ' 文字列書式
-                End If
-
-            Next
-            ' The header takes row 1 and data starts at row 2.
-            RowCnt = RowCnt + 1
-
-            ' データ出力
-            For iRec As Integer = 0 To dsSub.Tables(0).Rows.Count - 1
-                Dim drW As DataRow = dsSub.Tables(0).Rows(iRec)
-
-                For iCol As Integer = 0 To PI_OutList.Count - 1
-                    Dim strSql As String = PI_OutList(iCol).SqlColNm
-                    Dim strJpn As String = PI_OutList(iCol).JpnColNm
-                    Select Case strJpn
-
-                        Case "金額端数区分"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKngHsuFl, drW(strSql))
-                        Case "掛率使用要否"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKakerituYouhi, drW(strSql))
-                        Case "在庫管理要否"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listZaikoYouhi, drW(strSql))
-                        Case "棚卸評価法"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listTanaHou, drW(strSql))
-                        Case "販売原価計算法"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listGenkaHou, drW(strSql))
-                        Case "補償料タイプ"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listHosyoTypeFl, drW(strSql))
-
-                        Case "単品管理"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listTanpinFl, drW(strSql))
-                        Case "機材タイプ"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKizaiFl, drW(strSql))
-                        Case "貸渡書印刷"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listNouhinPrinFl, drW(strSql))
-                        Case "出荷指示書印刷"
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listSyukkaPrinFl, drW(strSql))
-
-                        Case "使用区分"
-                            ' Here the display text comes from m_listSiyoKbn rather than from
-                            ' fixed strings.
-                            xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listSiyoKbn, drW(strSql))
-                        Case Else
-                            ' Numeric items are written as Decimal so that Excel treats them as
-                            ' numbers under the column format, and a null is written as 0.
-                            If PI_OutList(iCol).XlsDataType = defMstListExcelFormat.xlGeneral _
-                                And PI_OutList(iCol).FormatStr <> "" Then
-                                If Not drW.IsNull(strSql) Then
-                                    xlWorkSheet.Cells(RowCnt, iCol + 1).Value = CDec(drW(strSql))
-                                Else
-                                    xlWorkSheet.Cells(RowCnt, iCol + 1).Value = 0
-                                End If
-                            Else
-                                If Not drW.IsNull(strSql) Then
-                                    ' Text is trimmed and CRLF replaced by a space, as in MakeTxt.
-                                    ' A null becomes an empty string.
-                                    xlWorkSheet.Cells(RowCnt, iCol + 1).Value = Replace(CType(drW(strSql), String).Trim, vbCrLf, " ")
-                                Else
-                                    xlWorkSheet.Cells(RowCnt, iCol + 1).Value = ""
-                                End If
-                            End If
-
-                    End Select
+                ' 見出し出力
+                For iColPtr As Integer = 0 To PI_OutList.Count - 1
+                    xlWorkSheet.Cells(RowCnt, iColPtr + 1).Value = PI_OutList(iColPtr).JpnColNm  ' 見出し
+                    ' Styles set on a whole column also apply to its header cell.
+                    xlWorkSheet.Column(iColPtr + 1).Style.Font.Name = "Meiryo UI"                ' フォント、Meiryo UI
+                    ' Only xlGeneral items that have a format string get a number format. Everything
+                    ' else is marked "@" so that Excel keeps entries in that column as text.
+                    If PI_OutList(iColPtr).XlsDataType = defMstListExcelFormat.xlGeneral _
+                        AndAlso PI_OutList(iColPtr).FormatStr <> "" Then
+                        xlWorkSheet.Column(iColPtr + 1).Style.Numberformat.Format = PI_OutList(iColPtr).FormatStr
+                    Else
+                        xlWorkSheet.Column(iColPtr + 1).Style.Numberformat.Format = "@" ' 文字列書式
+                    End If
 
                 Next
+                ' The header takes row 1 and data starts at row 2.
                 RowCnt = RowCnt + 1
 
-                ' プログレス画面のカウントアップ
-                m_frmSyori.CountUp(1)
-                Application.DoEvents()
-                ' Cancelling leaves before Save, so nothing is saved under PI_FileNm and Excel is
-                ' not started.
-                If m_frmSyori.CancelClicked Then
-                    PO_ErrMsg = "処理を中止しました。"
-                    Exit Try
-                End If
-            Next
+                ' データ出力
+                For iRec As Integer = 0 To dsSub.Tables(0).Rows.Count - 1
+                    Dim drW As DataRow = dsSub.Tables(0).Rows(iRec)
 
-            ' 列幅を自動調整
-            xlWorkSheet.Cells.AutoFitColumns()
+                    For iCol As Integer = 0 To PI_OutList.Count - 1
+                        Dim strSql As String = PI_OutList(iCol).SqlColNm
+                        Dim strJpn As String = PI_OutList(iCol).JpnColNm
+                        Select Case strJpn
 
-            ' Excelブックを保存
-            xlPackage.Save()
+                            Case "金額端数区分"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKngHsuFl, drW(strSql))
+                            Case "掛率使用要否"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKakerituYouhi, drW(strSql))
+                            Case "在庫管理要否"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listZaikoYouhi, drW(strSql))
+                            Case "棚卸評価法"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listTanaHou, drW(strSql))
+                            Case "販売原価計算法"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listGenkaHou, drW(strSql))
+                            Case "補償料タイプ"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listHosyoTypeFl, drW(strSql))
+
+                            Case "単品管理"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listTanpinFl, drW(strSql))
+                            Case "機材タイプ"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listKizaiFl, drW(strSql))
+                            Case "貸渡書印刷"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listNouhinPrinFl, drW(strSql))
+                            Case "出荷指示書印刷"
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listSyukkaPrinFl, drW(strSql))
+
+                            Case "使用区分"
+                                ' Here the display text comes from m_listSiyoKbn rather than from
+                                ' fixed strings.
+                                xlWorkSheet.Cells(RowCnt, iCol + 1).Value = GetValListNm(m_listSiyoKbn, drW(strSql))
+                            Case Else
+                                ' Numeric items are written as Decimal so that Excel treats them as
+                                ' numbers under the column format, and a null is written as 0.
+                                If PI_OutList(iCol).XlsDataType = defMstListExcelFormat.xlGeneral _
+                                    And PI_OutList(iCol).FormatStr <> "" Then
+                                    If Not drW.IsNull(strSql) Then
+                                        xlWorkSheet.Cells(RowCnt, iCol + 1).Value = CDec(drW(strSql))
+                                    Else
+                                        xlWorkSheet.Cells(RowCnt, iCol + 1).Value = 0
+                                    End If
+                                Else
+                                    If Not drW.IsNull(strSql) Then
+                                        ' Text is trimmed and CRLF replaced by a space, as in MakeTxt.
+                                        ' A null becomes an empty string.
+                                        xlWorkSheet.Cells(RowCnt, iCol + 1).Value = Replace(CType(drW(strSql), String).Trim, vbCrLf, " ")
+                                    Else
+                                        xlWorkSheet.Cells(RowCnt, iCol + 1).Value = ""
+                                    End If
+                                End If
+
+                        End Select
+
+                    Next
+                    RowCnt = RowCnt + 1
+
+                    ' プログレス画面のカウントアップ
+                    m_frmSyori.CountUp(1)
+                    Application.DoEvents()
+                    ' Cancelling leaves before Save, so nothing is saved under PI_FileNm and Excel is
+                    ' not started.
+                    If m_frmSyori.CancelClicked Then
+                        PO_ErrMsg = "処理を中止しました。"
+                        Exit Try
+                    End If
+                Next
+
+                ' 列幅を自動調整
+                xlWorkSheet.Cells.AutoFitColumns()
+
+                ' Excelブックを保存
+                xlPackage.Save()
+            End Using
 
             ' Excel起動
             System.Diagnostics.Process.Start(PI_FileNm)
