@@ -604,11 +604,11 @@ Public Class CLS_M57_Tanpin
                 '（売上済みでないで）除却に設定されている。
                 '1月1日からの在庫が0または2個以上ある場合、除却する事ができない
                 ret = FncZaikoSuCheck(PI_Struct, PO_ErrMsg)
-                If ret < FKCom.Cst_Normal Then
-                    Exit Try
-                ElseIf ret = 15 Then
-                    '返却残が残っている時、テーブル更新をさせない。
+                If ret = -100 Then
+                    '在庫数が1でない時、テーブル更新をさせない。
                     FncUpdate = -105
+                    Exit Try
+                ElseIf ret < FKCom.Cst_Normal Then
                     Exit Try
                 End If
             End If
