@@ -908,7 +908,7 @@ PROC_EXIT:
                                 Case Else
                                     .ZEIOFF = .KIN '売上金額外税額、内消費税、外税額計算
                                     .ZEI = 0
-                                    .GEN_ZEIOFF = .GEN_ZEIOFF '原価金額
+                                    .GEN_ZEIOFF = .GENKA '原価金額
                                     .GEN_ZEI = 0
                             End Select
                             .KousinSiji = CLS_D11_Uri.enmKouSiji.Add
@@ -1003,7 +1003,7 @@ PROC_EXIT:
                         Case Else
                             .ZEIOFF = .KIN '売上金額外税額、内消費税、外税額計算
                             .ZEI = 0
-                            .GEN_ZEIOFF = .GEN_ZEIOFF '原価金額
+                            .GEN_ZEIOFF = .GENKA '原価金額
                             .GEN_ZEI = 0
                     End Select
                     .KousinSiji = CLS_D11_Uri.enmKouSiji.Add
@@ -1151,7 +1151,7 @@ PROC_EXIT:
                                     Case Else
                                         .ZEIOFF = .KIN '売上金額外税額、内消費税、外税額計算
                                         .ZEI = 0
-                                        .GEN_ZEIOFF = .GEN_ZEIOFF '原価金額
+                                        .GEN_ZEIOFF = .GENKA '原価金額
                                         .GEN_ZEI = 0
                                 End Select
                                 .KousinSiji = CLS_D11_Uri.enmKouSiji.Add
@@ -1186,7 +1186,7 @@ PROC_EXIT:
                                 Case Else
                                     .ZEIOFF = .KIN '売上金額外税額、内消費税、外税額計算
                                     .ZEI = 0
-                                    .GEN_ZEIOFF = .GEN_ZEIOFF '原価金額
+                                    .GEN_ZEIOFF = .GENKA '原価金額
                                     .GEN_ZEI = 0
                             End Select
                             .KousinSiji = CLS_D11_Uri.enmKouSiji.Add
