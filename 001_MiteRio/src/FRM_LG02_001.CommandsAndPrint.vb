@@ -605,9 +605,12 @@ PROC_EXIT:
                 End If
 
                 Dim cls As FRM_COM01_Preview = New FRM_COM01_Preview(m_DocNm, strXlsFullPath, "")
-                cls.SetDocument(XlsxReport1.GetDocument(m_DocNm))
-                cls.ExcelOutDirect()
-                cls.Dispose()
+                Try
+                    cls.SetDocument(XlsxReport1.GetDocument(m_DocNm))
+                    cls.ExcelOutDirect()
+                Finally
+                    cls.Dispose()
+                End Try
 
                 ' This opens the saved workbook with the program registered for .xlsx.
                 System.Diagnostics.Process.Start(strXlsFullPath)
