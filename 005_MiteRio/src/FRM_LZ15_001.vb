@@ -181,7 +181,7 @@ Public Class FRM_LZ15_001
             If GetJoken() < 0 Then Exit Try
 
             Me.Cursor = Cursors.WaitCursor
-            '取得した表は渡した DataSet から読まれるので、モジュールの m_ds を渡す
+            '取得した表はモジュールの m_dtMain・m_dtUri に入る
             If GetData(m_ds, strErrMsg) < 0 Then Exit Try
             If m_dtMain.Rows.Count = 0 Then
                 strErrMsg = "該当するデータがありません"
