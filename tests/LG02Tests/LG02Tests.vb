@@ -408,6 +408,36 @@ Public Class LG02Tests
     End Sub
 
     <Fact>
+    Public Sub F10_EditsThatCannotBeSaved_AreNotPrinted()
+        OnDialog = Sub(frm) Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
+        Dim cnn2 As New Com01
+        Dim ds As New DataSet
+        Assert.Equal(0, cnn2.Open(If(Environment.GetEnvironmentVariable("MITERIO_SQL_SERVER"), "127.0.0.1"), "MiteRio", "sa", "MiteRio", ""))
+        Try
+            RunUi(Sub()
+                      Using frm As FRM_LG02_001 = NewList()
+                          DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = True
+                          DirectCast(Fld(frm, "chkPrintHaisoOnly"), CheckBox).Checked = False
+                          Search(frm)
+                          Invoke(frm, "ShowEditor", 1, 10)
+                          DirectCast(Fld(frm, "txtItiranMemo"), Control).Text = "午前着"
+                          Invoke(frm, "HideEditor", True)
+                          cnn2.BeginTrans()
+                          cnn2.ExecuteAdapter("SELECT CNTER FROM D07_JYU_BD WITH (UPDLOCK) WHERE KAISYA_CD = 'L2' AND JDATA_NO = 9001", ds, "")
+                          Invoke(frm, "SubF10Syori")
+                          Assert.True(DirectCast(Fld(frm, "btnF5"), Button).Enabled)
+                      End Using
+                  End Sub)
+        Finally
+            cnn2.RollBack()
+            cnn2.Close()
+        End Try
+        Assert.Equal({"データが保存されていません。保存後に印刷されますがよろしいですか？", "他の処理で処理中のためロックできません"}, Messages.ToArray)
+        Assert.False(File.Exists(Path.Combine(m_strWork, "出庫リスト.xlsx")))
+        Assert.False(File.Exists(Path.Combine(m_strWork, "入庫リスト.xlsx")))
+    End Sub
+
+    <Fact>
     Public Sub F10_DeliveryOnly_WritesTheRowsTheSearchShows()
         OnDialog = Sub(frm) Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
         RunUi(Sub()
