@@ -184,6 +184,19 @@ Public Class LU05Tests
     End Sub
 
     <Fact>
+    Public Sub GetData_Sumi_LeavesOutAnotherCompanysSalesLines()
+        '会社 L6 の売上明細が L5 の売上 101・返却 21 と同じ番号を持つ
+        CleanKaisya("L6", "D12_URI_BD")
+        Try
+            Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, HENK_DATA_NO, HIN_SYU_CD, HIN_CD, HIN_NM1, KIKAKU) VALUES " &
+                 "('L6', 101, 1, 0, 21, 'H1', 'P2', N'投光器', N'T-1')")
+            Assert.Equal("101,104,102", GetRows(0))
+        Finally
+            CleanKaisya("L6", "D12_URI_BD")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MiHenkyaku_ShowsDeliveryLayouts_EmptiesDates_LocksReturnWarehouse()
         RunUi(Sub()
                   Using frm As ReturnListForm = NewForm()
