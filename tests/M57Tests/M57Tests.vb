@@ -380,6 +380,21 @@ Public Class M57Tests
         Assert.Equal("20240630", Tanpin("A-002", "JOKYAKU_YMD"))
         Assert.Equal(-1D, CDec(R31("A-002", 92)))
     End Sub
+
+    <Fact>
+    Public Sub Disposal_DateBeforeAnyStock_RefusedNoDisposalRow()
+        RunUi(Sub()
+                  Using frm As FRM_M57_001 = NewForm()
+                      ShowHin(frm, "T57A")
+                      EditCell(frm, 0, 12, "2023/12/31")
+                      F(frm, 5)
+                  End Using
+              End Sub)
+        Assert.Equal(1, Messages.Count)
+        Assert.StartsWith("商品コード[T57A]、単品管理番号[A-001] は除却日の在庫数が", Messages(0))
+        Assert.Equal("", Tanpin("A-001", "JOKYAKU_YMD"))
+        Assert.Null(R31("A-001", 92))
+    End Sub
 #End Region
 
 #Region "出力"
