@@ -312,10 +312,12 @@ Partial Public Class FRM_F32_001
             gblnAddFK01 = True
 
             FK01.FK01_WriteOpeLog("発行", "納品書")
-            If System.Diagnostics.Process.Start(m_BgKick_NoWait2.ExeFullPath, m_BgKick_NoWait2.ExeCmdLine) Is Nothing Then
+            Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(m_BgKick_NoWait2.ExeFullPath, m_BgKick_NoWait2.ExeCmdLine)
+            If objProc Is Nothing Then
                 strAraMsg = "『" & m_BgKick_NoWait2.TargetPgNm & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            objProc.Dispose()
             gblnStartExeF = True
 
             '// 即時発行バックグラウンド処理監視開始
