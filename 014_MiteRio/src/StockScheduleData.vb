@@ -1193,6 +1193,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
             ' The table is renamed before use. From here on it is found only under
             ' C_TABLE_SIR_UNIT.
             m_ds.Tables(C_TABLE_SIR).TableName = C_TABLE_SIR_UNIT
@@ -1242,6 +1243,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
 
             Dim dt As DataTable = m_ds.Tables(C_TABLE_NYUUKO)
             'データ抽出　処理----------------------------------------------------------------------
@@ -1283,6 +1285,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
 
             Dim dt As DataTable = m_ds.Tables(C_TABLE_SYUKKO)
             'データ抽出　処理----------------------------------------------------------------------
@@ -1331,6 +1334,7 @@ Module StockScheduleData
             If RtnCode < Nothing Then
                 Exit Try
             End If
+            RtnCode = -255
 
             Dim dt As DataTable = m_ds.Tables(C_TABLE_KAISIZAI)
             'データ抽出　処理----------------------------------------------------------------------
