@@ -954,10 +954,12 @@ Public Class FRM_LG01_001
             End If
 
             'プログラムを起動する
-            If System.Diagnostics.Process.Start(strExeFileNm, strParam) Is Nothing Then
+            Dim objProc As Process = System.Diagnostics.Process.Start(strExeFileNm, strParam)
+            If objProc Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            objProc.Dispose()
             ' Keeps this form disabled until the launched program registers its window handle. It
             ' polls every 100 ms and gives up after 51 tries, about 5 seconds. Any result other
             ' than 0 or 15 ends the wait at once.
@@ -966,7 +968,11 @@ Public Class FRM_LG01_001
                 System.Threading.Thread.Sleep(100)
                 intRtn = ReadPgHandle(strNextGamenID, strMsg)
                 If intRtn = 0 Then Exit While
-                If intRtn <> 15 Then Exit Sub
+                If intRtn <> 15 Then
+                    ' ReadPgHandle has already shown its message.
+                    strMsg = ""
+                    Exit Sub
+                End If
                 wCnt = wCnt + 1
                 If wCnt > 50 Then Exit While
             End While
@@ -1280,14 +1286,18 @@ Public Class FRM_LG01_001
             MDL_LG01_Main.m_frmSyori.Close()
             MDL_LG01_Main.m_frmSyori = Nothing
             Dim PrevForm As New FRM_COM01_Preview(C_XLS_SHEET_NM, PI_FilePath, "")
-            PrevForm.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                PrevForm.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            PrevForm.ExcelOutDirect()
-            PrevForm.Dispose()
+                PrevForm.ExcelOutDirect()
+            Finally
+                PrevForm.Dispose()
+            End Try
 
             'Excelファイルを起動する
             If Com05_CheckFileExist(PI_FilePath, False) = 0 Then
-                System.Diagnostics.Process.Start(PI_FilePath)
+                Dim objProc As Process = System.Diagnostics.Process.Start(PI_FilePath)
+                If objProc IsNot Nothing Then objProc.Dispose()
             End If
 
             intRtn = 0
