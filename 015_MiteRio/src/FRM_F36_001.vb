@@ -659,6 +659,7 @@ Public Class FRM_F36_001
         Dim strErr As String = ""
 
         Try
+            If e.ColumnHeader Then Exit Sub
             ' Double-click does nothing unless FK01_Kengen_CanUse allows m_nKyokaKbn_Jyu.
             If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_Jyu) = False Then
                 Exit Sub
@@ -704,10 +705,12 @@ Public Class FRM_F36_001
                 'ロングメッセージの場合もあるのでここではメッセージ表示しない
                 Exit Sub
             End If
-            If System.Diagnostics.Process.Start(strEXE_NAME, strParam) Is Nothing Then
+            Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(strEXE_NAME, strParam)
+            If objProc Is Nothing Then
                 strErr = "プログラムの起動に失敗しました。" & vbCrLf & strErr
                 Exit Sub
             End If
+            objProc.Dispose()
 
             ' Waits on the UI thread until the launched program registers a window handle in
             ' C14_ACTIVE_PG. Each try waits 100 ms; after 51 misses (about 5 seconds) it gives up
@@ -728,6 +731,7 @@ Public Class FRM_F36_001
                     End If
                 Else
                     'データ取得エラーの場合は終了
+                    strErr = ""
                     Exit Sub
                 End If
             Loop
