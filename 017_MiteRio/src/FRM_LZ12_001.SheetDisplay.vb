@@ -384,10 +384,12 @@ Err_Exit:
             End If
             '-------------------------
 
-            If Process.Start(strPath, cmdLine) Is Nothing Then
+            Dim objProc As Process = Process.Start(strPath, cmdLine)
+            If objProc Is Nothing Then
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Sub
             End If
+            objProc.Dispose()
 
             ' Polls every 100 ms until the launched program has put a nonzero HWND for this
             ' program, terminal and company into C14_ACTIVE_PG. After 51 misses (about 5.1 s) it
