@@ -361,6 +361,7 @@ Partial Public Class RentalEquipmentCheckForm
         Dim lngHWND As IntPtr
         Dim strMsg As String = ""
         Try
+            If e.ColumnHeader Then Exit Sub
             Dim nRow As Integer
             ' Each slip takes two grid rows and its data sits on the even (upper) row, so a click
             ' on either row is mapped to that upper row.
@@ -441,6 +442,7 @@ Partial Public Class RentalEquipmentCheckForm
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            prc.Dispose()
             ' This polls C14_ACTIVE_PG every 100 ms until the launched program has stored its
             ' window handle. After 51 "not found" results (about 5 seconds) it stops waiting
             ' without a message. The UI thread is blocked meanwhile and the form stays disabled.
