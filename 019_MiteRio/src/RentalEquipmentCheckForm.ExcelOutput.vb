@@ -298,13 +298,17 @@ Partial Public Class RentalEquipmentCheckForm
 
                 Dim WW_Obj As New FRM_COM01_Preview("貸出機材確認表", PI_FilePath, "")
 
-                WW_Obj.SetDocument(XlsxReport1.GetDocument("貸出機材確認表"))
-                WW_Obj.ExcelOutDirect()
-                WW_Obj.Dispose()
+                Try
+                    WW_Obj.SetDocument(XlsxReport1.GetDocument("貸出機材確認表"))
+                    WW_Obj.ExcelOutDirect()
+                Finally
+                    WW_Obj.Dispose()
+                End Try
             End With
             ' The file is opened only if the export actually produced it.
             If Com05_CheckFileExist(PI_FilePath, False) = 0 Then
-                System.Diagnostics.Process.Start(PI_FilePath)
+                Dim WW_Proc As Process = System.Diagnostics.Process.Start(PI_FilePath)
+                If WW_Proc IsNot Nothing Then WW_Proc.Dispose()
             End If
             Return 0
         Catch ex As Exception
