@@ -17,7 +17,7 @@ Public Class F32Tests
     Private Shared ReadOnly m_asm As Assembly = GetType(FRM_F32_001).Assembly
     Private Shared ReadOnly m_strTables() As String = {"D06_JYU_HD", "D07_JYU_BD", "D08_JYU_SYUKKA", "D11_URI_HD", "D12_URI_BD", "R31_SOUKO_HIN",
                                                        "M32_TOKSK", "M33_GENBA", "M42_SIRSK", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU",
-                                                       "C06_DENKU", "C10_SAIBAN", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG"}
+                                                       "C06_DENKU", "C10_SAIBAN", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG", "M53_SOUKO_HIN"}
     Private ReadOnly m_strDir As String = Path.Combine(Path.GetTempPath(), "F32Tests_" & Guid.NewGuid.ToString("N"))
 
 #Region "準備・後始末"
@@ -252,6 +252,30 @@ Public Class F32Tests
         Assert.Equal(intExpected, intRtn)
         Assert.Equal(intCheck = 1 AndAlso intStock = 0, Messages.Any(Function(m) m.EndsWith("このまま続行してもよろしいですか？")))
         Assert.Equal(intCheck = 2 AndAlso intStock = 0, strErr.StartsWith("最新実在庫数量が最低在庫を割り込んでいます。"))
+    End Sub
+
+    ''' <summary>在庫チェック (警告)：最大在庫を超える同じ商品の明細は、2行目以降も毎回尋ねる</summary>
+    <Fact>
+    Public Sub ZaikoCheck_warns_on_every_line_above_the_maximum_stock()
+        Dim intRtn As Integer
+        Exec("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('F3', '', '', 'CHECK_ZAIKO', '1')")
+        Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, SOUKO_CD, HIN_CD, KANRI_NO, SUR) VALUES ('F3', '3', 1, 1, '20000101', '20000101', '01', 'R1', '', 10)")
+        Exec("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, SAITEI_ZAI, SAIDAI_ZAI) VALUES ('F3', '01', 'R1', 0, 5)")
+        AnswerYesNo = DialogResult.Yes
+        RunUi(Sub()
+                  Using frm As FRM_F32_001 = Search(C_YMD, C_YMD)
+                      Dim dt As DataTable = DirectCast(m_asm.GetType("MiteRio.MDL_F32_001").GetField("m_ds").GetValue(Nothing), DataSet).Tables(0)
+                      Dim dtRental As DataTable = dt.Clone
+                      For Each dr As DataRow In dt.Select("JDATA_NO = 9002")     'R1 の3行 (各2台)
+                          dtRental.ImportRow(dr)
+                      Next
+                      Dim fi As FieldInfo = GetType(FRM_F32_001).GetField("m_SyukkaHinList", C_FLAGS)
+                      fi.SetValue(frm, Activator.CreateInstance(fi.FieldType))
+                      intRtn = CInt(Invoke(frm, "ErrCheck_2", {dtRental, ""}))
+                  End Using
+              End Sub)
+        Assert.Equal(0, intRtn)
+        Assert.Equal(3, Messages.Where(Function(m) m.Contains("商品の最新実在庫数量が、最大在庫を超過しています。")).Count)
     End Sub
 
     ''' <summary>途中で書き込みに失敗したら全て取り消す (売上伝票のデータNoが既にある)</summary>
