@@ -295,6 +295,23 @@ Public Class F36Tests
     End Sub
 
     <Fact>
+    Public Sub F5_RefusesASlipConfirmedForBillingWithoutTheRight()
+        RunUi(Sub()
+                  '4/20 締の売上伝票 (4/10～4/30) を 4/20 まで請求確定済み、請求締年月日は空
+                  Exec("UPDATE D11_URI_HD SET SIME_YMD = '20240420' WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 101")
+                  Exec("UPDATE M32_TOKSK SET SEIQ_KAKUTEI_YMD = '20240420', SEIQ_SIM_YMD = '' WHERE KAISYA_CD = 'F3' AND TOKSK_CD = 'T001'")
+                  Using frm As FRM_F36_001 = NewForm()
+                      Search(frm)
+                      Click(frm, 0, C_COL_DAY1 + 24)          '20240425 を休止
+                      F5(frm)
+                      Assert.Contains(Messages, Function(m) m.Contains("2024/04/20の請求確定済みです。"))
+                      Assert.Equal("20240405", OffYmd(101))
+                      Assert.Equal(2100D, CDec(Scalar("SELECT KIN FROM D12_URI_BD WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 101 AND GYO_SYU_FL = 0")))
+                  End Using
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub HeaderAndCellClick_LeaveGrayDaysAsTheyAre()
         RunUi(Sub()
                   Exec("UPDATE D08_JYU_SYUKKA SET START_YMD = '20240410' WHERE KAISYA_CD = 'F3' AND SYUKKA_DATA_NO = 102")
