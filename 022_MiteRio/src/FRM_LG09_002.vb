@@ -62,10 +62,12 @@ Public Class FRM_LG09_002
             If SetJoken(strErrMsg) < 0 Then Exit Sub
 
             'ini書き込み
-            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
 
-            ' OK is set only after the printer name is written. An exception leaves the dialog
-            ' open and shows a message instead.
+            ' OK is set only after the chosen printer name, if any, is written. An exception
+            ' leaves the dialog open and shows a message instead.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
 
