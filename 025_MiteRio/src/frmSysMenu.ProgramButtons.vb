@@ -506,7 +506,10 @@ Partial Public Class frmSysMenu
             End If
 
             '表示中か？
-            If FK01_FncCheckHyojiPG(strPgId, rtInfo, strErrMsg) = FKDef.enmCheckPGstatus.ShoriYuko Then
+            ' A failed check ends here and Finally shows its message.
+            Dim intHyoji As Integer = FK01_FncCheckHyojiPG(strPgId, rtInfo, strErrMsg)
+            If intHyoji < 0 Then Exit Try
+            If intHyoji = FKDef.enmCheckPGstatus.ShoriYuko Then
                 ' If the program's screen is already showing, it is brought to the front and the
                 ' menu is restored without starting anything. A failure leaves the restore to
                 ' Finally.
