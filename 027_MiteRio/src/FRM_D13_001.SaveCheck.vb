@@ -562,10 +562,12 @@ Exit_Function:
                 w_IniFkStp = True
 
                 '別PGの起動
-                If System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine) Is Nothing Then
+                Dim w_Process As System.Diagnostics.Process = System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine)
+                If w_Process Is Nothing Then
                     w_Msg = "『" & m_BgKick_NoWait.TargetPgNm & "』の起動に失敗しました。"
                     GoTo Exit_Function
                 End If
+                w_Process.Dispose()
                 w_ExecFlg = True
 
                 '操作LOG
