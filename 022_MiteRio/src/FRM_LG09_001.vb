@@ -465,10 +465,12 @@ Public Class FRM_LG09_001
             End If
 
             ' Process.Start returns Nothing when no new process is started.
-            If System.Diagnostics.Process.Start(pgExePath, strParam) Is Nothing Then
+            Dim prcD09 As System.Diagnostics.Process = System.Diagnostics.Process.Start(pgExePath, strParam)
+            If prcD09 Is Nothing Then
                 strMsgText = "プログラムの起動に失敗しました。" & vbCrLf & strMsgText
                 Exit Sub
             End If
+            prcD09.Dispose()
 
             ' Polls every 100 ms until the launched program has stored a window handle. 15 means
             ' not yet; after the 51st such answer (about 5 seconds) the loop gives up without a
@@ -1226,7 +1228,7 @@ Public Class FRM_LG09_001
             MDL_LG09_Main.m_frmSyori = Nothing
 
             '＜＜取り敢えずエクセルを起動するように変更＞＞
-            System.Diagnostics.Process.Start(strOutPath)
+            System.Diagnostics.Process.Start(strOutPath)?.Dispose()
 
         Catch ex As Exception
             strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
