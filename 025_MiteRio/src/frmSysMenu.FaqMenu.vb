@@ -17,7 +17,7 @@ Partial Public Class frmSysMenu
             gstrFAQ_Url = GetFAQ_Url(gstrFAQ_VerNo, gstrFAQ_UserId)
 
             'FAQのURLをブラウザで開く
-            Process.Start(gstrFAQ_Url)
+            Process.Start(gstrFAQ_Url)?.Dispose()
 
         Catch ex As Exception
             ' Frame 0 is this handler itself, so the message names this method rather than the one

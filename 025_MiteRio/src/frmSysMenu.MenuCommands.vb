@@ -20,7 +20,7 @@ Partial Public Class frmSysMenu
                 ' Process.Start then fails.
                 linklbl.LinkVisited = True
 
-                System.Diagnostics.Process.Start(Link)
+                System.Diagnostics.Process.Start(Link)?.Dispose()
             End If
 
             Return
@@ -514,10 +514,12 @@ Partial Public Class frmSysMenu
 
             ' Process.Start returns Nothing when no new process was started, and that is reported
             ' as a launch failure.
-            If System.Diagnostics.Process.Start(m_exePath__InsKaisya, strArg) Is Nothing Then
+            Dim prcInsKaisya As System.Diagnostics.Process = System.Diagnostics.Process.Start(m_exePath__InsKaisya, strArg)
+            If prcInsKaisya Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            prcInsKaisya.Dispose()
 
             Dim errCount As Integer = 0
 
@@ -624,7 +626,7 @@ Partial Public Class frmSysMenu
         Try
             ' The relative path is resolved against the current working directory, not the
             ' executable's folder. The .htm opens in its associated program.
-            System.Diagnostics.Process.Start("..\Manual\G_mokuji(kenki).htm")
+            System.Diagnostics.Process.Start("..\Manual\G_mokuji(kenki).htm")?.Dispose()
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -645,7 +647,7 @@ Partial Public Class frmSysMenu
         Dim strMsg As String = ""
 
         Try
-            System.Diagnostics.Process.Start("..\Manual\S_mokuji(kenki).htm")
+            System.Diagnostics.Process.Start("..\Manual\S_mokuji(kenki).htm")?.Dispose()
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -805,10 +807,12 @@ Partial Public Class frmSysMenu
             ' RunWorkerAsync throws InvalidOperationException if the previous run is still busy,
             ' and the Catch below shows it. On this path the progress animation is ended by
             ' bgWorker_RunWorkerCompleted, not by this method's Finally.
-            If System.Diagnostics.Process.Start(exePathname, arg) Is Nothing Then
+            Dim prcOpelog As System.Diagnostics.Process = System.Diagnostics.Process.Start(exePathname, arg)
+            If prcOpelog Is Nothing Then
                 strMsg = "プログラムの起動に失敗しました。" & vbCrLf & strMsg
                 Exit Sub
             End If
+            prcOpelog.Dispose()
 
             '戻す
             bgWorker.RunWorkerAsync()
@@ -867,7 +871,7 @@ Partial Public Class frmSysMenu
 
         Try
             ' The same working-directory rule applies to this relative path.
-            System.Diagnostics.Process.Start("..\Manual\lornefen_Suport.exe")
+            System.Diagnostics.Process.Start("..\Manual\lornefen_Suport.exe")?.Dispose()
 
         Catch ex As Exception
             Dim st As New StackTrace()

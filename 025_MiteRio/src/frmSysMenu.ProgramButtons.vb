@@ -581,11 +581,13 @@ Partial Public Class frmSysMenu
             End If
 
             '起動
-            If (Process.Start(strPgNm, args) Is Nothing) Then
+            Dim prcPg As Process = Process.Start(strPgNm, args)
+            If (prcPg Is Nothing) Then
                 ' Process.Start returns Nothing when no new process resource is started.
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Try
             Else
+                prcPg.Dispose()
                 ' Marks the launch as done, which keeps the registration and skips the form
                 ' restore in Finally.
                 blnProcessFl = True
