@@ -305,6 +305,33 @@ Public Class LG09Tests
     End Sub
 
     <Fact>
+    Public Sub 改ページ後に始まる出荷の行は新しいページの先頭で結合し色を付ける()
+        '1ページ目: 501 (3行)・502 (2行)・504 の出荷と交換 1～32 (33行) で 38 行、出荷 505 は2ページ目から
+        For i As Integer = 1 To 32
+            AddKokan(504, i, "20261215", "D-" & i, "E-" & i, "M" & i)
+        Next
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO) VALUES ('L9', 9002, 3, 0, 3)")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HAIT_YMD) VALUES " &
+             "('L9', 505, 9002, 3, '    90002', 'K2', 'H002', N'投光器', '20261204')")
+        AddKokan(505, 1, "20261220", "F-1", "F-2", "")
+        AddKokan(505, 2, "20261222", "F-2", "F-3", "")
+        WithList(Sub(frm)
+                     DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = False
+                     Search(frm)
+                     Invoke(frm, "SubF10Syori")
+                 End Sub)
+        Dim ws As IXLWorksheet = BookSheet(Path.Combine(m_strWork, "商品交換リスト.xlsx"))
+        Assert.Equal("M32", ws.Cell(9 + 37, 13).GetString)
+        '2ページ目の9行目が出荷 505 の行
+        Assert.Equal("投光器", ws.Cell(47 + 9, 10).GetString)
+        Assert.True(ws.Cell(47 + 9, 6).IsMerged())
+        Dim rgMerged As IXLRange = ws.Cell(47 + 9, 6).MergedRange()
+        Assert.Equal({6, 9}, {rgMerged.RangeAddress.FirstAddress.ColumnNumber, rgMerged.RangeAddress.LastAddress.ColumnNumber})
+        Assert.Equal(Color.Gainsboro.ToArgb, ws.Cell(47 + 9, 2).Style.Fill.BackgroundColor.Color.ToArgb)
+        Assert.Equal("F-2", ws.Cell(47 + 10, 11).GetString)
+    End Sub
+
+    <Fact>
     Public Sub F11は保存先を選んでブックを書く()
         OnDialog = Sub(dlg) AllControls(dlg).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
         WithList(Sub(frm)
