@@ -245,6 +245,30 @@ Public Class D13Tests
     End Sub
 
     <Fact>
+    Public Sub Checks_RefuseReturnBeforeExchange_AlsoOnAShipmentListedBeforeAnother()
+        '同じ受注の2行目の出荷 5003 が 5001 の後に並ぶ。交換は 5001 だけ
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, SYUKKA_FL, KAZEI_CD, ZEIRIT, SUR, TANI_NM, " &
+             "HOSYO_NISSU, KIRIKAE_NISSU, TANKA, TANKA_HIWARI, GENTANKA, GENTANKA_HIWARI, HAIT_KBN, HENK_KBN, HENK_YMD, TUKISU, NISSU, BIKOU, SIRSK_CD, SET_OYAKO_FL, CHECK_MK, " &
+             "UNSO_NYUUKA_TAN_CD, SOUKO_CD, CNTER) VALUES " &
+             "('D3', 1001, 2, 0, 2, '410', 'H001', N'バックホウ', N'0.1m3', 'R1', 1, '1', 10, 1, N'台', 0, 0, 5000, 5000, 0, 0, '', '', '', 0, 0, N'', '', 0, 0, '', 'S1', 1)")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JYU_NO, JMEI_SEQ, URI_SUR, TOKSK_CD, GENBA_CD, SOUKO_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, " &
+             "OFF_YMD, ODOMETER_START, ODOMETER_END, HEN_SUMI_FL, START_YMD, TANKA, CNTER) VALUES " &
+             "('D3', 5003, 1001, '     1001', 2, 1, 'T001', 'G01', 'S1', 'H001', N'バックホウ', N'0.1m3', 'R1', '', 0, 0, 0, '20261201', 5000, 1)")
+        Exec("INSERT INTO D09_TANPIN_KOKAN (KAISYA_CD, SYUKKA_DATA_NO, LINE_NO, KOKAN_YMD_MAE, KOKAN_YMD_ATO, HIN_CD) VALUES ('D3', 5001, 1, '20261205', '20261205', 'H001')")
+        RunUi(Sub()
+                  Using frm As FRM_D13_001 = NewForm()
+                      Search(frm)
+                      Assert.Equal("5001", Cell(frm, "SYUKKA_DATA_NO"))
+                      EnterReturn(frm, "2026/12/05", 1, "S1")
+                      Save(frm)
+                      Assert.Equal("Kekka", Mode(frm))
+                  End Using
+              End Sub)
+        Assert.Equal({"この商品は交換入力されています。交換日以前の日付を返却日に指定することはできません。" & vbCrLf & "入力された日付で返却する場合は先に交換データを削除してください"}, Messages.ToArray)
+        Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D13_URI_HENKYAK WHERE KAISYA_CD = 'D3'"))
+    End Sub
+
+    <Fact>
     Public Sub History_TickedReturnIsDeleted_AndRemainingComesBack()
         OnDialog = Sub(dlg)
                          SpdComm.SetCellValue_Boolean(DirectCast(Fld(dlg, "spd1_Main"), SheetView), 0, 5, True)   '1件目の返却の削除欄
