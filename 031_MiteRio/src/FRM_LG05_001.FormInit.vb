@@ -99,7 +99,10 @@ Partial Public Class FRM_LG05_001
             '--------------------------------
             ' Spread初期設定
             '--------------------------------
-            If SetSpdDefine() <> 0 Then Exit Try
+            If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
+                Exit Try
+            End If
 
             '--------------------------------
             '貸出入力プログラムの実行権限取得
