@@ -270,8 +270,12 @@ Public Class D09Tests
         WithForm(901, Sub(frm)
                           Fill(frm, 0, m_strKokan, "01", "R100", "A-2", "01")
                           Invoke(frm, "SubF5Syori")
-                          Assert.StartsWith("倉庫＝ 01の 商品ｺｰﾄﾞ＝R100、規格＝ A-2 の在庫がマイナスになります", Assert.Single(Messages))
-                          If intMode = 2 Then Assert.EndsWith("登録できません", Messages(0))
+                          If intMode = 0 Then
+                              Assert.Empty(Messages)
+                          Else
+                              Assert.StartsWith("倉庫＝ 01の 商品ｺｰﾄﾞ＝R100、規格＝ A-2 の在庫がマイナスになります", Assert.Single(Messages))
+                              If intMode = 2 Then Assert.EndsWith("登録できません", Messages(0))
+                          End If
                           Assert.Equal(If(blnSaved, "1", "0"), Scalar("SELECT COUNT(*) FROM D09_TANPIN_KOKAN WHERE KAISYA_CD = 'D9'"))
                       End Sub)
     End Sub
