@@ -144,6 +144,16 @@ Public Class D09Tests
                                 Assert.False(DirectCast(Fld(frm, "Panel2"), Control).Visible)
                             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub 読み直しで受注が読めなければ前の受注の内容を出さない()
+        WithForm(901, Sub(frm)
+                          Assert.Equal("K1", Txt(frm, "txtTokskCd"))
+                          Exec("DELETE FROM D06_JYU_HD WHERE KAISYA_CD = 'D9'")
+                          Reload(frm)
+                          Assert.Equal({"", "", ""}, {"txtTokskCd", "txtGenbaNm1", "txtHinNm"}.Select(Function(s) Txt(frm, s)).ToArray)
+                      End Sub)
+    End Sub
 #End Region
 
 #Region "登録・削除"
