@@ -140,6 +140,13 @@ Public Class LZ03Tests
     End Sub
 
     <Fact>
+    Public Sub AmountWithThousandsSeparator_Filters()
+        LoadDefault("修理明細表")
+        SetJ("KinFr", "1,500") : SetJ("KinTo", "3,000")
+        Assert.Equal("2|3", Rows("DATA_NO"))
+    End Sub
+
+    <Fact>
     Public Sub SortKeys_GiveRowOrder()
         LoadDefault("修理明細表")
         Dim strKey() As String = DirectCast(J("Key"), String())
