@@ -160,6 +160,14 @@ Public Class LZ03Tests
     End Sub
 
     <Fact>
+    Public Sub SlipOfficeKey_NamesTheSlipsOffice()
+        LoadDefault("修理明細表")
+        DirectCast(J("Key"), String())(1) = "伝票事業所"
+        Assert.Equal("J1|J1|J1|J2", Rows("JIGYOU_CD"))
+        Assert.Equal("本社|本社|本社|支店", Rows("JIGYOU_RM"))
+    End Sub
+
+    <Fact>
     Public Sub GokeiData_PerItemWithTotal_SubtotalsForOuterKeys()
         LoadDefault("修理合計表")
         Assert.Equal("0:H01:ドリル:::5:6000|0:H02:発電機:::2:4000|0:＊" & gstrKaiRyk & "計＊::::7:10000", GokeiRows())
