@@ -115,6 +115,16 @@ Public Class F01Tests
     End Sub
 
     <Fact>
+    Public Sub 商品_前の取込の後に追加した種別も次の取込で使える()
+        RunImport(0, {"見出し", "H001	発電機	発電	01	B1	001	必要	A2	100"}, m_idsHin)
+        Assert.Contains("追加 1 件", Messages.Last)
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, SIYO_KBN) VALUES ('F1', '002', N'レンタル', N'レンタル', 1)")
+        RunImport(0, {"見出し", "H003	投光器	投光	01	B1	002	必要	A2	100"}, m_idsHin)
+        Assert.Contains("追加 1 件", Messages.Last)
+        Assert.Equal("002", Hin("H003", "HIN_SYU_CD"))
+    End Sub
+
+    <Fact>
     Public Sub 商品_項目数の足りない行はエラーで何も書かない()
         RunImport(0, {"見出し", "H001	発電機	発電	01	B1	001	必要	A2	100", "H003	投光器"}, m_idsHin)
         Assert.Contains("3行目", Messages.Last)
