@@ -125,6 +125,14 @@ Public Class F01Tests
     End Sub
 
     <Fact>
+    Public Sub 商品_丸めると0になる負の単位重量は範囲外で何も書かない()
+        RunImport(0, {"見出し", "H001	発電機	発電	01	B1	001	必要	A2	100	-0.4"}, m_idsHin.Concat({77}).ToArray)
+        Assert.Contains("単位重量", Messages.Last)
+        Assert.Contains("範囲外", Messages.Last)
+        Assert.Null(Hin("H001", "HIN_NM"))
+    End Sub
+
+    <Fact>
     Public Sub 商品_項目数の足りない行はエラーで何も書かない()
         RunImport(0, {"見出し", "H001	発電機	発電	01	B1	001	必要	A2	100", "H003	投光器"}, m_idsHin)
         Assert.Contains("3行目", Messages.Last)
