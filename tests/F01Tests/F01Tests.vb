@@ -177,6 +177,13 @@ Public Class F01Tests
     End Sub
 
     <Fact>
+    Public Sub 単品_全角の管理Noは20バイトを超えるとエラーで何も書かない()
+        RunImport(1, {"コード	管理No", "H002	発電機一号機ＡＢＣＤＥ"}, New Integer() {})
+        Assert.Contains("20ﾊﾞｲﾄを超えています", Messages.Last)
+        Assert.Null(Scalar("SELECT KANRI_NO FROM M57_TANPIN WHERE KAISYA_CD = 'F1'"))
+    End Sub
+
+    <Fact>
     Public Sub 単品_サンプルの担当者9999は所属事業所の倉庫で2台を追加する()
         CopySample("M02_KAISYA", "1 = 1", C_KAI)
         CopySample("M29_TANTO", "TAN_CD = '9999'", C_KAI)
