@@ -184,6 +184,13 @@ Public Class F01Tests
     End Sub
 
     <Fact>
+    Public Sub 単品_在庫開始日より前の在庫登録日は在庫開始日として取得日と比べる()
+        RunImport(1, {"コード	管理No	在庫登録日	取得日", "H002	K1	20230101	20231201"}, {2, 7})
+        Assert.Contains("追加 1 件", Messages.Last)
+        Assert.Equal("20240401", Scalar("SELECT ST_KAZN_YMD FROM M57_TANPIN WHERE KAISYA_CD = 'F1' AND KANRI_NO = 'K1'").Replace("/", ""))
+    End Sub
+
+    <Fact>
     Public Sub 単品_サンプルの担当者9999は所属事業所の倉庫で2台を追加する()
         CopySample("M02_KAISYA", "1 = 1", C_KAI)
         CopySample("M29_TANTO", "TAN_CD = '9999'", C_KAI)
