@@ -317,6 +317,21 @@ Public Class DL06Tests
     End Sub
 
     <Fact>
+    Public Sub F10_OrderWithoutStartDate_PrintsAnEmptyStartDate_AndMarksIt()
+        Exec("UPDATE D06_JYU_HD SET START_YMD = NULL WHERE KAISYA_CD = 'S6' AND JDATA_NO = 602")
+        RunUi(Sub()
+                  Using frm As FRM_DL06_001 = NewList()
+                      DirectCast(Fld(frm, "chkPreview"), CheckBox).Checked = False
+                      Ctl(frm, "txtTokskCd").Text = "K2"
+                      Search(frm)
+                      Invoke(frm, "SubF10Syori")
+                  End Using
+              End Sub)
+        AssertCells(Book()("出荷指示書"), "H9=受注No: 602", "B8=2026/01/11 13:00", "E8=")
+        Assert.Equal("0,1,1", Denha())
+    End Sub
+
+    <Fact>
     Public Sub FormatString_Sur_FollowsThePrintMode()
         Dim lstVal As New List(Of String)
         RunUi(Sub()
