@@ -264,9 +264,12 @@ Public Class F90Tests
                              SetNouki(frm, 0, Nothing)
                              ChooseSyori(frm, 2, 1)
                              PressF5(frm)
-                             Assert.Contains("回答納期（配達日）は本日以降の日付を入力してください", Messages)
+                             Assert.Equal(3, ImportResult(frm))
                              Assert.Equal(3, sht.RowCount)
                          End Sub)
+        Dim strLog As String = Directory.GetFiles(m_strLog, "BtoB受注インポートエラー_*.txt").Single
+        Assert.Contains("取込データにエラーがありました。" & vbCrLf & "詳細は " & strLog & " を参照して下さい。" & vbCrLf & "取込処理を中断します。", Messages)
+        Assert.Equal({"", "<1行目>", "・回答納期（配達日）が設定されていません", "・回答納期（配達日）は本日以降の日付を入力してください"}, File.ReadAllLines(strLog, Text.Encoding.Default))
         Assert.Equal("0", SlipCount())
         Assert.Equal({"2", "2"}, {State("F9R01"), State("F9R02")})
     End Sub
