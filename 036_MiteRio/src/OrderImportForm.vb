@@ -1646,6 +1646,7 @@ Public Class OrderImportForm
         Try
 
             Call m_TorikomiResult.Initialize()      '前回の取込結果をクリア
+            MDL_F90_Main.g_Errmsg.Clear()           '前回の取込メッセージをクリア
             'エディタを隠す
             Call HideEditor(True)
 
