@@ -291,6 +291,21 @@ Public Class F90Tests
     End Sub
 
     <Fact>
+    Public Sub F5_FreightItemMissing_StopsTheImportAndWritesNothing()
+        Exec("DELETE FROM M52_HIN WHERE KAISYA_CD = 'F9' AND HIN_CD = 'SORYO'")
+        WithList("F9K1", Sub(frm, sht)
+                             SetNouki(frm, 0, Today.AddDays(1))
+                             ChooseSyori(frm, 2, 1)
+                             PressF5(frm)
+                             Assert.Contains("BtoB運用設定マスタの送料商品コード取得に失敗しました。", Messages)
+                             Assert.Equal(5, ImportResult(frm))
+                             Assert.Equal(3, sht.RowCount)
+                         End Sub)
+        Assert.Equal("0", SlipCount())
+        Assert.Equal({"2", "2"}, {State("F9R01"), State("F9R02")})
+    End Sub
+
+    <Fact>
     Public Sub F5_Cancel_WritesNothing()
         WithList("F9K1", Sub(frm, sht)
                              SetNouki(frm, 0, Today.AddDays(1))
