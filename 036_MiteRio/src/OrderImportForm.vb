@@ -1969,7 +1969,7 @@ Public Class OrderImportForm
                 ' was built.
                 If m_sErrLogFullPath <> "" Then
                     Try
-                        System.Diagnostics.Process.Start("notepad.exe", m_sErrLogFullPath)
+                        System.Diagnostics.Process.Start("notepad.exe", m_sErrLogFullPath)?.Dispose()
                     Catch ex As Exception
                         'エラーログの表示は失敗しても握りつぶす。
                     End Try
