@@ -263,7 +263,7 @@ Partial Public Class RentalInquiryForm
             '自動でエクセル起動処理を追加する
             If Com05.Com05_CheckFileExist(PI_FilePath, False) = 0 Then
                 'エクセルを立ち上がる
-                System.Diagnostics.Process.Start(PI_FilePath)
+                System.Diagnostics.Process.Start(PI_FilePath)?.Dispose()
             End If
 
             ' The result becomes 0 only after every step succeeds. Any exception leaves the
