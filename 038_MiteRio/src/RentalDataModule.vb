@@ -686,7 +686,7 @@ Module RentalDataModule
             cmd.AppendLine(" SYUKKA.HIN_SYU_CD, ")
             cmd.AppendLine(" SYUKKA.URI_SUR AS SUR, ")
             cmd.AppendLine(" IsNull(HENK.HENK_SUR,0) AS SUMI_SUR, ")
-            cmd.AppendLine(" (B.SUR - IsNull(HENK.HENK_SUR,0)) AS ZAN_SUR, ")
+            cmd.AppendLine(" (SYUKKA.URI_SUR - IsNull(HENK.HENK_SUR,0)) AS ZAN_SUR, ")
             cmd.AppendLine(" IsNull(SO.SOUKO_RM, '') AS SOUKO_RM, ")
             cmd.AppendLine(" IsNull(HNS.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
             cmd.AppendLine(" IsNull(TK.TOKSK_RM, '') AS TOKSK_RM ")
