@@ -139,6 +139,32 @@ Public Class LG07Tests
     End Sub
 
     <Fact>
+    Public Sub Search_PartialShipments_ShowTheQuantityLeftOfEachShipment()
+        '受注 104 (NOT01 5 台) を 3 台 (15日、貸中) と 2 台 (16日、20日に返却) に分けて出荷
+        Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, GENBA_CD, GENBA_NM1, GENBA_NM2, HAIT_YMD) VALUES " &
+             "('L7', 104, '104', 'K2', N'B建設', N'', '', N'', N'', '20260115')")
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, SOUKO_CD, HENK_YMD, SYUKKA_FL, SUR) VALUES " &
+             "('L7', 104, 1, 0, 1, '410', 'NOT01', N'足場板', '', 'H1', 'S1', '20260125', 1, 5)")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, GENBA_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, SOUKO_CD, HAIT_YMD, URI_SUR) VALUES " &
+             "('L7', 503, 104, 1, '104', 'K2', '', 'NOT01', N'足場板', '', 'H1', 'S1', '20260115', 3), " &
+             "('L7', 504, 104, 1, '104', 'K2', '', 'NOT01', N'足場板', '', 'H1', 'S1', '20260116', 2)")
+        Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, SYUKKA_DATA_NO, HENK_YMD, HENK_SUR) VALUES ('L7', 504, '20260120', 2)")
+        Dim lstRows As New List(Of String)
+        RunUi(Sub()
+                  Using frm As RentalInquiryForm = NewForm()
+                      Search(frm)
+                      Dim sh As SheetView = Sheet(frm)
+                      For r As Integer = 0 To sh.RowCount - 1
+                          If sh.Cells(r, 2).Text = "104" Then lstRows.Add(String.Join(",", {1, 11, 12, 13}.Select(Function(c) sh.Cells(r, c).Text.Trim)))
+                      Next
+                  End Using
+              End Sub)
+        '数量・済数・残数は出荷ごと
+        Assert.Equal({"貸中,3,0,3", "返済,2,2,0"}, lstRows.ToArray)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub PeriodChoices_DayColumnsRunToDayBeforeStartPlusPeriod_OrThroughEndDate()
         RunUi(Sub()
                   Using frm As RentalInquiryForm = NewForm()
