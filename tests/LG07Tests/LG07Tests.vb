@@ -165,6 +165,25 @@ Public Class LG07Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ShipmentReturnedInThePeriod_IsListedThoughTheOrderDateIsLater()
+        '受注 105 の配達日は期間の後 (2/5) だが、先に 15日に出荷して 20日に返却された
+        Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, GENBA_CD, GENBA_NM1, GENBA_NM2, HAIT_YMD) VALUES " &
+             "('L7', 105, '105', 'K2', N'B建設', N'', '', N'', N'', '20260205')")
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, SOUKO_CD, HENK_YMD, SYUKKA_FL, SUR) VALUES " &
+             "('L7', 105, 1, 0, 1, '410', 'NOT01', N'足場板', '', 'H1', 'S1', '20260220', 1, 2)")
+        Exec("INSERT INTO D08_JYU_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, GENBA_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, SOUKO_CD, HAIT_YMD, URI_SUR) VALUES " &
+             "('L7', 505, 105, 1, '105', 'K2', '', 'NOT01', N'足場板', '', 'H1', 'S1', '20260115', 2)")
+        Exec("INSERT INTO D13_URI_HENKYAK (KAISYA_CD, SYUKKA_DATA_NO, HENK_YMD, HENK_SUR) VALUES ('L7', 505, '20260120', 2)")
+        RunUi(Sub()
+                  Using frm As RentalInquiryForm = NewForm()
+                      Search(frm)
+                      Assert.Contains("返済 105 15,16,17,18,19,20", Lines(frm))
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub PeriodChoices_DayColumnsRunToDayBeforeStartPlusPeriod_OrThroughEndDate()
         RunUi(Sub()
                   Using frm As RentalInquiryForm = NewForm()
