@@ -95,6 +95,16 @@ Public Class C30Tests
     End Sub
 
     <Fact>
+    Public Sub 売上の削除は消した返却の倉庫品を消し他の返却の倉庫品は残す()
+        '返却 201 (受注 1 の返却、削除される) と 202 (受注 2、残る)、売上 10 と同じ番号の返却の倉庫品
+        Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, DEN_BNR_CD, DENKU_CD) VALUES ('T3',201,'8','810'), ('T3',202,'8','810'), ('T3',10,'8','810')")
+        PurgeByScreen("20250331", "売上")
+
+        Assert.Equal("202,203", Keys("D13_URI_HENKYAK", "HENK_DATA_NO"))
+        Assert.Equal("10,102,103,202", Keys("R31_SOUKO_HIN", "DATA_NO"))
+    End Sub
+
+    <Fact>
     Public Sub 見積の削除は締日以前の見積を明細ごと消す()
         PurgeByScreen("20250331", "見積")
 
