@@ -105,6 +105,15 @@ Public Class C30Tests
     End Sub
 
     <Fact>
+    Public Sub 修理の削除は同じ番号の他の伝票の倉庫品を残す()
+        Exec("INSERT INTO D61_SYURI (KAISYA_CD, DATA_NO, SYURI_STATE, DEN_YMD, URI_DATA_NO) VALUES ('T3',300,0,'20250301',0)")
+        Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, DEN_BNR_CD) VALUES ('T3',300,'A'), ('T3',300,'7')")
+        PurgeByScreen("20250331", "修理")
+
+        Assert.Equal("7,B,B,B", Keys("R31_SOUKO_HIN", "DEN_BNR_CD"))
+    End Sub
+
+    <Fact>
     Public Sub 見積の削除は締日以前の見積を明細ごと消す()
         PurgeByScreen("20250331", "見積")
 
