@@ -57,7 +57,8 @@ Public Class C22Tests
     End Function
 
     ''' <summary>画面を開き、ファイル・区切り・文字コードを指定して F5 (取込) を押す</summary>
-    Private Sub ImportByScreen(ByVal strPath As String, ByVal blnComma As Boolean, ByVal blnUtf8 As Boolean, Optional ByVal blnAllErr As Boolean = False)
+    Private Sub ImportByScreen(ByVal strPath As String, ByVal blnComma As Boolean, ByVal blnUtf8 As Boolean, Optional ByVal blnAllErr As Boolean = False,
+                               Optional ByVal strAddTag As String = "")
         RunUi(Sub()
                   Using frm As New FRM_C22_001
                       frm.Show()
@@ -65,6 +66,11 @@ Public Class C22Tests
                       Dim lst As ListBox = CType(Fld(frm, "lstKoumoku"), ListBox)
                       lst.SelectedItem = lst.Items.Cast(Of ImportCommon.KoumokuLabel).First(Function(k) k.labelTag = "TUKISU")
                       CType(Fld(frm, "btnAdd"), Button).PerformClick()
+                      '月数の後に加える項目
+                      If strAddTag <> "" Then
+                          lst.SelectedItem = lst.Items.Cast(Of ImportCommon.KoumokuLabel).First(Function(k) k.labelTag = strAddTag)
+                          CType(Fld(frm, "btnAdd"), Button).PerformClick()
+                      End If
                       CType(Fld(frm, "txtFile"), TextBox).Text = strPath
                       CType(Fld(frm, "rdoComma"), RadioButton).Checked = blnComma
                       CType(Fld(frm, "rdoTab"), RadioButton).Checked = Not blnComma
@@ -126,6 +132,21 @@ Public Class C22Tests
         Assert.Equal(4, strRest.Length)
         Assert.StartsWith("受注日", strRest(0))
         Assert.StartsWith("20251341", strRest(1).Replace(ControlChars.Tab, ","c))
+    End Sub
+
+    <Fact>
+    Public Sub 定額補償の商品は補償料原単価から補償料原価を求める()
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_NM, SIYO_KBN) VALUES ('T2','101',101,N'一括',1)")
+        Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM1, HIN_SYU_CD, TANI_NM, ZAIKO_YOUHI, KAZEI_URICD, SIYO_KBN, TANPIN_FL, HOSYO_TYPE_FL) VALUES " &
+             "('T2','L01',N'足場',N'足場','101',N'式',0,'11',1,0,1)")
+        Dim strPath As String = Path.Combine(m_strWork, "hosyo.txt")
+        File.WriteAllLines(strPath, {"受注日,得意先コード,開始日,商品コード,倉庫コード,規格,商品種別コード,受注数量,受注単価,月数,補償料原単価",
+                                     "20250401,TK01,20250401,L01,,,101,2,1000,0,300"}.Select(Function(s) s.Replace(","c, ControlChars.Tab)).ToArray, m_enc)
+        ImportByScreen(strPath, False, False, strAddTag:="[Hosyo]GENTANKA")
+
+        '補償料行 (行種別 2) の原単価・原価
+        Assert.Equal("300", Scalar("SELECT CAST(GENTANKA AS INT) FROM D07_JYU_BD WHERE KAISYA_CD = 'T2' AND GYO_SYU_FL = 2"))
+        Assert.Equal("600", Scalar("SELECT CAST(GENKA AS INT) FROM D07_JYU_BD WHERE KAISYA_CD = 'T2' AND GYO_SYU_FL = 2"))
     End Sub
 
     <Fact>
