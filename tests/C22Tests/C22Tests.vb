@@ -150,6 +150,21 @@ Public Class C22Tests
     End Sub
 
     <Fact>
+    Public Sub 月極日割の保証日数28は誤りとして取り込まない()
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_BNR, HIN_SYU_NM, SIYO_KBN) VALUES ('T2','141',141,N'月極日割',1)")
+        Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM1, HIN_SYU_CD, TANI_NM, ZAIKO_YOUHI, KAZEI_URICD, SIYO_KBN, TANPIN_FL) VALUES " &
+             "('T2','R01',N'足場',N'足場','141',N'式',0,'11',1,0)")
+        Dim strPath As String = Path.Combine(m_strWork, "nissu.txt")
+        File.WriteAllLines(strPath, {"受注日,得意先コード,開始日,商品コード,倉庫コード,規格,商品種別コード,受注数量,受注単価,月数,保証日数",
+                                     "20250401,TK01,20250401,R01,,,141,1,1000,1,28",
+                                     "20250402,TK01,20250402,R01,,,141,1,1000,1,30"}.Select(Function(s) s.Replace(","c, ControlChars.Tab)).ToArray, m_enc)
+        ImportByScreen(strPath, False, False, strAddTag:="HOSYO_NISSU")
+
+        Assert.Equal("30", Scalar("SELECT HOSYO_NISSU FROM D07_JYU_BD WHERE KAISYA_CD = 'T2' AND GYO_SYU_FL = 0"))
+        Assert.Contains("2行目：保証日数が無効です。月極日割は　0～27および30 が指定可能です", File.ReadAllText(Path.Combine(m_strWork, "nissu_エラーログ.txt"), m_enc))
+    End Sub
+
+    <Fact>
     Public Sub 項目数の足りない行があればファイルごと取り込まない()
         ImportByScreen(WriteFile("short.txt", ControlChars.Tab, m_enc, "20250401,TK01,20250401,H01,01,,001,2,1000", "20250402,TK01,20250402,H02"), False, False)
 
