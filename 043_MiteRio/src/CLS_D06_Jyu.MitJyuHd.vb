@@ -770,7 +770,10 @@ Partial Public Class CLS_D06_Jyu
             End If
 
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnDoTransaction = False
             End If
 

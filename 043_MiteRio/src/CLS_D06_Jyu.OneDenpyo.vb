@@ -571,7 +571,10 @@ Partial Public Class CLS_D06_Jyu
             '   終了処理
             '-------------------------------------------------------------
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> 0 Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Return -255
+                End If
                 TranStartFlg = False
             End If
 
@@ -804,7 +807,10 @@ LOOP_END:
             '   終了処理
             '-------------------------------------------------------------
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> 0 Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Return -255
+                End If
                 TranStartFlg = False
             End If
 
