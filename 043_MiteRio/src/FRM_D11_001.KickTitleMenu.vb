@@ -60,10 +60,12 @@ Partial Public Class FRM_D11_001
 
             bIsEntry = True
 
-            If System.Diagnostics.Process.Start(strExePath, strExeCmd) Is Nothing Then
+            Dim objProc As Process = System.Diagnostics.Process.Start(strExePath, strExeCmd)
+            If objProc Is Nothing Then
                 strErrMsg = "『" & PI_MstPgName & "』" & "の起動に失敗しました。"
                 Exit Sub
             End If
+            objProc.Dispose()
             bIsKickExe = True
 
             Call bgwKick_NoWait.RunWorkerAsync()
@@ -147,10 +149,12 @@ Partial Public Class FRM_D11_001
             End If
             bIsEntry = True
 
-            If System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine) Is Nothing Then
+            Dim objProc As Process = System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine)
+            If objProc Is Nothing Then
                 strErrMsg = "『納品書』" & "の起動に失敗しました。"
                 Exit Sub
             End If
+            objProc.Dispose()
             bIsKickExe = True
 
             ' The operation log is written only after the process has started, so refused or

@@ -128,13 +128,15 @@ Partial Public Class FRM_D11_001
             bEntry = True
 
             '貸出機材確認表PGの起動
-            If Process.Start(sPath, sArg) Is Nothing Then
+            Dim objProc As Process = Process.Start(sPath, sArg)
+            If objProc Is Nothing Then
                 'ERROR時には、　エントリー情報のクリアを行う
                 sRtn = "『貸出機材確認表』の起動に失敗しました。"
                 ' bKick is still False, so the Finally block clears the exclusive entry taken just
                 ' above.
                 Exit Sub
             End If
+            objProc.Dispose()
 
             'キック済みフラグをたてる
             bKick = True
@@ -248,12 +250,14 @@ Partial Public Class FRM_D11_001
             bEntry = True
 
             '商品予定表PGの起動
-            If Process.Start(sPath, sArg) Is Nothing Then
+            Dim objProc As Process = Process.Start(sPath, sArg)
+            If objProc Is Nothing Then
                 'ERROR時には、　エントリー情報のクリアを行う
                 sRtn = "『商品予定表』の起動に失敗しました。"
                 ' bKick is still False, so the Finally block releases the exclusive entry.
                 Exit Sub
             End If
+            objProc.Dispose()
 
             'キック済みフラグをたてる
             bKick = True
