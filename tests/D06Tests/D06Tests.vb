@@ -10,7 +10,8 @@ Public Class D06Tests
 
     Private Const C_KAI As String = "D6"
     Private Shared ReadOnly m_strTables() As String = {"D06_JYU_HD", "D07_JYU_BD", "D08_JYU_SYUKKA", "D11_URI_HD", "D12_URI_BD", "R31_SOUKO_HIN",
-                                                       "M32_TOKSK", "M33_GENBA", "M52_HIN", "M57_TANPIN", "M62_HIN_SYU", "C06_DENKU", "C10_SAIBAN", "C15_UNYO"}
+                                                       "M32_TOKSK", "M33_GENBA", "M52_HIN", "M57_TANPIN", "M62_HIN_SYU", "C06_DENKU", "C10_SAIBAN", "C15_UNYO",
+                                                       "D09_TANPIN_KOKAN"}
 
 #Region "準備・後始末"
     Public Sub New()
@@ -183,6 +184,38 @@ Public Class D06Tests
         Dim strRet As String = Ship(1, strSql, strTokskCd)
         Assert.True(strRet.StartsWith(strExpected.Split(" "c)(0) & " ") AndAlso strRet.Contains(strExpected.Split(" "c)(1)), strRet)
         AssertNothingWritten()
+    End Sub
+
+    ''' <summary>出荷取消：この受注の出荷の単品交換だけを消し、他社の同じ出荷データNoの単品交換は残す</summary>
+    <Fact>
+    Public Sub SyukkaTorikesiProc_deletes_own_exchange_rows_only()
+        AddOrder1()
+        Assert.Equal("0 ", Ship(1))
+        Dim strNo As String = Scalar("SELECT CAST(MIN(SYUKKA_DATA_NO) AS VARCHAR) FROM D08_JYU_SYUKKA WHERE KAISYA_CD = 'D6'")
+        Exec("INSERT INTO D09_TANPIN_KOKAN (KAISYA_CD, SYUKKA_DATA_NO, LINE_NO) VALUES ('D6', " & strNo & ", 1), ('D7', " & strNo & ", 1)")
+        For Each strTbl As String In {"D06_JYU_HD", "D07_JYU_BD"}
+            Exec("UPDATE " & strTbl & " SET TRK_YMD = '2026/11/25 09:00:00', MNT_YMD = '2026/11/25 09:00:00', CHG_YMD = '2026/11/25 09:00:00' WHERE KAISYA_CD = 'D6'")
+        Next
+        Try
+            Dim clsJyu As New CLS_D06_Jyu(gcnnMain)
+            Dim clsUri As New CLS_D11_Uri(gcnnMain)
+            Dim typHd As New CLS_D06_Jyu.gtypJyuHd
+            Dim lstUri As New List(Of CLS_D11_Uri.gtypUriHd)
+            Dim strErr As String = ""
+            Assert.True(clsJyu.GetOneDenpyo(1, typHd, strErr) = 0, strErr)
+            clsUri.m_Joken.Initialize()
+            clsUri.m_Joken.JDataNo_Fr = 1
+            clsUri.m_Joken.JDataNo_To = 1
+            Assert.True(clsUri.GetDenpyoLst(lstUri, strErr, False) = 0, strErr)
+            Assert.True(clsJyu.SyukkaTorikesiProc(clsUri, typHd, typHd.CNTER, lstUri, "2026/12/01 10:00:00", True, strErr) = 0, strErr)
+            '出荷・売上は消え、他社の単品交換は残る
+            Assert.Equal("0|0|0|1", Scalar("SELECT CAST((SELECT COUNT(*) FROM D08_JYU_SYUKKA WHERE KAISYA_CD = 'D6') AS VARCHAR) + '|' + " &
+                "CAST((SELECT COUNT(*) FROM D11_URI_HD WHERE KAISYA_CD = 'D6') AS VARCHAR) + '|' + " &
+                "CAST((SELECT COUNT(*) FROM D09_TANPIN_KOKAN WHERE KAISYA_CD = 'D6') AS VARCHAR) + '|' + " &
+                "CAST((SELECT COUNT(*) FROM D09_TANPIN_KOKAN WHERE KAISYA_CD = 'D7') AS VARCHAR)"))
+        Finally
+            CleanKaisya("D7", "D09_TANPIN_KOKAN")
+        End Try
     End Sub
 
     ''' <summary>出荷取消前のメッセージ：請求確定済 (取消不可)、他事業所 (役による)、請求締切済 (請求書発行の有無)、転記済 (赤黒転記の設定)</summary>
