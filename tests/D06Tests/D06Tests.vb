@@ -218,6 +218,34 @@ Public Class D06Tests
         End Try
     End Sub
 
+    ''' <summary>受注の再保存で、前の消費税行と課税区分・税率の合わない税率の消費税行は、前の行の値を持たない新しい行になる</summary>
+    <Fact>
+    Public Sub SetBdList_DenpyoZei_new_rate_gets_fresh_tax_line()
+        Dim clsJyu As New CLS_D06_Jyu(gcnnMain)
+        Dim typOld As New CLS_D06_Jyu.gtypJyuHd
+        typOld.Initialize()
+        typOld.JDATA_NO = 1
+        Dim typOldZei As New CLS_D06_Jyu.gtypJyuBd
+        typOldZei.Initialize()
+        typOldZei.JMEI_SEQ = 5 : typOldZei.LINE_NO = 900 : typOldZei.DENKU_CD = "961" : typOldZei.KAZEI_CD = "11" : typOldZei.ZEIRIT = 10
+        typOldZei.IKKATUZEI = 300 : typOldZei.SYUKKA_FL = FKDef.genmSyukkaFl.All : typOldZei.BIKOU = "前の消費税" : typOldZei.CNTER = 3
+        typOld.Bd.Add(typOldZei)
+        Dim typHd As New CLS_D06_Jyu.gtypJyuHd
+        typHd.Initialize()
+        typHd.JDATA_NO = 1
+        Dim typBd As New CLS_D06_Jyu.gtypJyuBd
+        typBd.Initialize()
+        typBd.JMEI_SEQ = 1 : typBd.LINE_NO = 1 : typBd.KAZEI_CD = "11" : typBd.ZEIRIT = 8 : typBd.KIN = 1000 : typBd.ZEIOFF = 1000
+        typBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
+        typHd.Bd.Add(typBd)
+        Dim strErr As String = ""
+        Assert.True(clsJyu.SetBdList_DenpyoZei(FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxHsuFl.Down, FKDef.genmGenKakeFl.Kake, False, Nothing, typHd, typOld, strErr) = 0, strErr)
+        '8% の消費税行は追加、前の 10% の行は削除
+        Assert.Equal("6/900/8/80/0//-1/Add,5/900/10/300/1/前の消費税/3/Del",
+                     String.Join(",", typHd.Bd.Where(Function(b) b.LINE_NO >= 900).Select(
+                         Function(b) b.JMEI_SEQ & "/" & b.LINE_NO & "/" & b.ZEIRIT & "/" & CInt(b.IKKATUZEI) & "/" & CInt(b.SYUKKA_FL) & "/" & b.BIKOU & "/" & b.CNTER & "/" & b.KousinSiji.ToString)))
+    End Sub
+
     ''' <summary>出荷取消前のメッセージ：請求確定済 (取消不可)、他事業所 (役による)、請求締切済 (請求書発行の有無)、転記済 (赤黒転記の設定)</summary>
     <Theory>
     <InlineData("20261130", "", 0, "1", 1, 0, "2026/11/30の請求確定済みのため、出荷取消はできません。##True")>
