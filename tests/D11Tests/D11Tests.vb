@@ -377,6 +377,22 @@ Partial Public Class D11Tests
             End Sub)
         Assert.Equal("M32A", ReadSlip(1).TOKSK_CD)
     End Sub
+
+    <Fact>
+    Public Sub CostUnitPrice_Edit_RefreshesGrossProfit()
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    InputToksk(frm, "K1")
+                    InputCell(frm, 0, "HIN_CD", "H1")
+                    InputCell(frm, 0, "SUR", 3D)
+                    Assert.Equal("1,200", Ctl(frm, "lblArariGak").Text)     '3,000 - 1,800
+                    InputCell(frm, 0, "GENTANKA", 500D)
+                    Assert.Equal(1500D, CDec(Cell(frm, 0, "GENKA")))
+                    Assert.Equal("1,500", Ctl(frm, "lblArariGak").Text)
+                End Using
+            End Sub)
+    End Sub
 #End Region
 
 #Region "修正・削除"
