@@ -52,7 +52,7 @@ Partial Public Class D11Tests
 
     Private Shared Sub Clean()
         For Each strTbl As String In {"D11_URI_HD", "D12_URI_BD", "R31_SOUKO_HIN", "C06_DENKU", "C10_SAIBAN", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPELOG",
-                                      "M29_TANTO", "M32_TOKSK", "M33_GENBA", "M37_HAIHEN", "M38_TANI", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU"}
+                                      "M29_TANTO", "M32_TOKSK", "M33_GENBA", "M37_HAIHEN", "M38_TANI", "M42_SIRSK", "M50_SOUKO", "M52_HIN", "M62_HIN_SYU"}
             gcnnMain.RunSql("DELETE FROM " & strTbl & " WHERE KAISYA_CD = '" & C_KAI & "'")
         Next
     End Sub
@@ -392,6 +392,30 @@ Partial Public Class D11Tests
                     Assert.Equal("1,500", Ctl(frm, "lblArariGak").Text)
                 End Using
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CtrlF_InSupplierCell_CopiesPreviousLinesSupplier()
+        Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_RM, SIYO_KBN) VALUES ('D1', 'S1', N'甲商会', 1), ('D1', 'S2', N'乙商会', 1)")
+        RunUi(
+            Sub()
+                Using frm As FRM_D11_001 = NewForm()
+                    InputToksk(frm, "K1")
+                    InputCell(frm, 0, "HIN_CD", "H1")
+                    InputCell(frm, 0, "SIRSK_RM", "S1")
+                    InputCell(frm, 1, "HIN_CD", "H1")
+                    InputCell(frm, 1, "SIRSK_RM", "S2")
+                    Assert.Equal("乙商会", Cell(frm, 1, "SIRSK_RM"))
+                    '2行目の仕入先で Ctrl+F
+                    Dim typFld As SpdComm2.gtypSpdFldInfo = SpdInfo(frm).Fld(FldNo("SIRSK_RM"))
+                    Sheet(frm).SetActiveCell(2 + typFld.Dan, typFld.Retu)
+                    Invoke(frm, "ShowEditor", 2 + typFld.Dan, typFld.Retu, True, False)
+                    Invoke(frm, "txtEditorStr_Cd_KeyDown", Ctl(frm, "txtEditorStr_Cd"), New KeyEventArgs(Keys.F Or Keys.Control))
+                    Assert.Equal("甲商会", Cell(frm, 1, "SIRSK_RM"))
+                    Fkey(frm, 5)
+                End Using
+            End Sub)
+        Assert.Equal("S1,S1", String.Join(",", ReadSlip(1).Bd.Where(Function(b) b.HIN_CD = "H1").OrderBy(Function(b) b.LINE_NO).Select(Function(b) b.SIRSK_CD)))
     End Sub
 #End Region
 
