@@ -313,9 +313,8 @@ Module MDL_Main
             End If
         Catch ex As Exception
             'エラーが発生した時の処理
-            Dim st As New StackTrace()
-            ' Frame 0 of a trace created here is Main itself, so the appended method name is
-            ' always Main, not the method that threw.
+            ' Frame 0 of the exception's own trace is the method that threw.
+            Dim st As New StackTrace(ex)
             Dim sf As StackFrame = st.GetFrame(0)
 
             ErrMES = [String].Concat(ex.Message, vbCrLf & vbCrLf, sf.GetMethod().ToString())
