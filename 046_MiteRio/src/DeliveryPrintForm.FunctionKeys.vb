@@ -399,10 +399,11 @@ Partial Public Class DeliveryPrintForm
 
 
             ' The selected rows are passed to the export screen, which is shown modally.
-            Dim frmFK31 As New FRM_FK31_001(FRM_FK31_001.genmFK31_target.Nouhin)
+            Using frmFK31 As New FRM_FK31_001(FRM_FK31_001.genmFK31_target.Nouhin)
 
-            frmFK31.m_FK31_dt = MDL_DL11_Main.m_dtPrintOn
-            frmFK31.ShowDialog(Me)
+                frmFK31.m_FK31_dt = MDL_DL11_Main.m_dtPrintOn
+                frmFK31.ShowDialog(Me)
+            End Using
 
         Catch ex As Exception
 
