@@ -405,6 +405,24 @@ Public Class DL11Tests
     End Sub
 
     <Fact>
+    Public Sub Syosai_OrderNoRangeReversed_IsRefusedAndNotKept()
+        OnDialog = Sub(dlg)
+                       Ctl(dlg, "txtJyuNoFr").Text = "42"
+                       Ctl(dlg, "txtJyuNoTo").Text = "5"
+                       Invoke(dlg, "btnOk_Click", Nothing, EventArgs.Empty)
+                       dlg.Close()
+                   End Sub
+        RunUi(Sub()
+                  Using frm As DeliveryPrintForm = NewList()
+                      Invoke(frm, "btnSyosai_Click", Nothing, EventArgs.Empty)
+                  End Using
+              End Sub)
+        Assert.Equal({"受注Noの範囲指定が不正です"}, Messages.ToArray)
+        Assert.Equal("", CStr(JokenVal("JyuNoFr")).Trim)
+        Assert.Equal("", CStr(JokenVal("JyuNoTo")).Trim)
+    End Sub
+
+    <Fact>
     Public Sub Close_SavesWindowPreviewAndDocuments_NextStartRestoresThem_WebReportStaysHidden()
         RunUi(Sub()
                   Using frm As DeliveryPrintForm = NewList()
