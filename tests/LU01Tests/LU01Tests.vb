@@ -226,6 +226,13 @@ Public Class LU01Tests
     End Sub
 
     <Fact>
+    Public Sub GokeiData_TaxRateKey_LowerRateFirst()
+        LoadDefault("売上合計表(消費税集計)")
+        SetKeys("税率", "", "")
+        Assert.Equal("0:8::::1|0:10::::4|0:＊" & gstrKaiRyk & "計＊::::5", GokeiRows({"SUR"}))
+    End Sub
+
+    <Fact>
     Public Sub GokeiData_Cancel_StopsWithMessage()
         LoadDefault("売上合計表")
         Assert.Equal("処理を中止しました。", GokeiRows({"SUR"}, True))
