@@ -233,6 +233,15 @@ Public Class LU01Tests
     End Sub
 
     <Fact>
+    Public Sub GokeiData_BreakdownKey_NamesFreight()
+        Exec("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_UTIWAKE_FL) VALUES ('LU', 'K3', N'運送', 3)")
+        Exec("UPDATE D12_URI_BD SET HIN_SYU_CD = 'K3' WHERE KAISYA_CD = 'LU' AND DATA_NO = 103")
+        LoadDefault("売上合計表")
+        SetKeys("内訳区分", "", "")
+        Assert.Equal("0:0:レンタル:::4|0:3:運賃:::1|0:＊" & gstrKaiRyk & "計＊::::5", GokeiRows({"SUR"}))
+    End Sub
+
+    <Fact>
     Public Sub GokeiData_Cancel_StopsWithMessage()
         LoadDefault("売上合計表")
         Assert.Equal("処理を中止しました。", GokeiRows({"SUR"}, True))
