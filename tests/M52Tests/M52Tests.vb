@@ -464,7 +464,7 @@ Public Class M52Tests
                   End Using
               End Sub)
         Assert.Equal({"出力しました"}, Messages.ToArray)
-        Assert.Equal({"商品コード	品名", """T001"",""発電機""", """T002"",""投光器"""}, File.ReadAllLines(strFile, Text.Encoding.GetEncoding("shift_jis")))
+        Assert.Equal({"商品コード,品名", """T001"",""発電機""", """T002"",""投光器"""}, File.ReadAllLines(strFile, Text.Encoding.GetEncoding("shift_jis")))
     End Sub
 
     <Fact>
