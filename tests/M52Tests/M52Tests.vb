@@ -442,6 +442,28 @@ Public Class M52Tests
 
 #Region "印刷・出力"
     <Fact>
+    Public Sub Print_WritesStockPriceToTaxExcludedColumn()
+        Exec("UPDATE M52_HIN SET ZAIKO_TNK_NUKI = 1234 WHERE KAISYA_CD = 'M5' AND HIN_CD = 'T001'")
+        gstrXlsDirNm = Path.Combine(Path.GetDirectoryName(New Uri(GetType(M52Tests).Assembly.CodeBase).LocalPath), "templates")
+        RunUi(Sub()
+                  InitLists()
+                  Using frm As New FRM_M52_002
+                      frm.Show()
+                      Application.DoEvents()
+                      Invoke(frm, "btnPrint_Click", Nothing, EventArgs.Empty)
+                  End Using
+              End Sub)
+        Assert.StartsWith("印刷できるプリンタが無いため", Messages.Single)
+        '1件目は6・7行目 (在庫単価税抜は O6、在庫単価税込は AH7)
+        Using wb As New ClosedXML.Excel.XLWorkbook(Path.Combine(m_strWork, "商品登録.xlsx"))
+            Dim ws As ClosedXML.Excel.IXLWorksheet = wb.Worksheet("商品リスト")
+            Assert.Equal("T001", ws.Cell("R6").GetString)
+            Assert.Equal(1234D, ws.Cell("O6").GetValue(Of Decimal))
+            Assert.Equal("", ws.Cell("AH7").GetString)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TextOutput_WritesChosenColumns_WithSeparatorAndQuotes()
         Dim strFile As String = Path.Combine(m_strWork, "hin.csv")
         gstrXlsDirNm = Path.Combine(Path.GetDirectoryName(New Uri(GetType(M52Tests).Assembly.CodeBase).LocalPath), "templates")
