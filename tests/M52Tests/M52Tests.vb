@@ -382,6 +382,21 @@ Public Class M52Tests
     End Sub
 
     <Fact>
+    Public Sub Itiran_DeleteRightWithoutEditRight_LeavesOnlyDeleteCheckOpen()
+        RunUi(Sub()
+                  Using frm As FRM_M52_001 = NewForm()
+                      GetType(FRM_M52_001).Assembly.GetType("MiteRio.MDL_M52_Main").GetField("m_kengenEdt").SetValue(Nothing, False)
+                      ShowList(frm)
+                      Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
+                      Assert.False(sh.Cells(0, 2).Locked)
+                      Assert.True(SpdComm.GetCellState_Editable(sh, 0, 2))
+                      Assert.True(sh.Cells(0, 6).Locked)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub HinWriteList_RefusedRow_RollsBackWholeList()
         Dim objRet() As Object = Nothing
         RunUi(Sub()
