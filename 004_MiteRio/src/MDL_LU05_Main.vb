@@ -66,7 +66,7 @@ Module MDL_LU05_Main
             FK01_Finalize()
 
         Catch ex As Exception
-            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            Dim st As StackFrame = (New StackTrace(ex)).GetFrame(0)
             strErr = ex.Message & vbCrLf & vbCrLf & _
                         st.GetMethod.ToString
         Finally

@@ -40,7 +40,7 @@ Module MDL_LZ15_Main
             End If
 
         Catch ex As Exception
-            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            Dim st As StackFrame = (New StackTrace(ex)).GetFrame(0)
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ToString
         Finally
             If strErrMsg <> "" Then

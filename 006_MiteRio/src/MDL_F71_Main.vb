@@ -39,7 +39,7 @@ Module MDL_F71_Main
             Call FK01_Finalize()
 
         Catch ex As Exception
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & (New StackTrace).GetFrame(0).GetMethod.ToString
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & (New StackTrace(ex)).GetFrame(0).GetMethod.ToString
         Finally
             If strErrMsg <> "" Then
                 Call MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

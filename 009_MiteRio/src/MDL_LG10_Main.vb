@@ -60,7 +60,7 @@ Module MDL_LG10_Main
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = _
-                New System.Diagnostics.StackTrace().GetFrame(0)
+                New System.Diagnostics.StackTrace(ex).GetFrame(0)
             w_Msg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ToString
         Finally
             If w_Msg <> "" Then

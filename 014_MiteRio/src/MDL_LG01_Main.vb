@@ -82,8 +82,7 @@ Module MDL_LG01_Main
             FK01.FK01_Finalize()
 
         Catch ex As Exception
-            ' Frame 0 is this Main method itself.
-            Dim trace As StackFrame = New StackTrace().GetFrame(0)
+            Dim trace As StackFrame = New StackTrace(ex).GetFrame(0)
             strMsg = ex.Message & vbCrLf & vbCrLf & trace.GetMethod.ToString
         Finally
             If strMsg <> "" Then

@@ -123,8 +123,7 @@ Module MDL_LG03_Main
         Catch ex As Exception
             Dim st As StackFrame
 
-            ' Frame 0 of a fresh StackTrace is Sub Main itself, not the method that threw.
-            st = New StackTrace().GetFrame(0)
+            st = New StackTrace(ex).GetFrame(0)
             strExMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ToString
 
         Finally

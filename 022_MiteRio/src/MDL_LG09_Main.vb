@@ -70,8 +70,7 @@ Module MDL_LG09_Main
 
             FK01_Finalize()
         Catch ex As Exception
-            ' Frame 0 is Main itself.
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod().ToString()
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & New StackTrace(ex).GetFrame(0).GetMethod().ToString()
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -107,7 +107,7 @@ Module MDL_DL12_Main
             ' 予期せぬエラー補足
             '-----------------------------------------
             Dim stkFrame As System.Diagnostics.StackFrame
-            stkFrame = New System.Diagnostics.StackTrace().GetFrame(0) 'すくなくともエラー個所はこのモジュールなのでフレーム0を取得
+            stkFrame = New System.Diagnostics.StackTrace(ex).GetFrame(0) 'エラーの発生個所をフレーム0で取得
             '-----------------------------------------
             strErrMsg = ex.Message & vbCrLf & vbCrLf _
                 & stkFrame.GetMethod.ToString

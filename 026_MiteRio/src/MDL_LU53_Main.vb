@@ -67,9 +67,7 @@ Module MDL_LU53_Main
             '終了処理 
             FK01.FK01_Finalize()
         Catch exp As Exception
-            ' Frame 0 is Main itself, so the message names this method, not where the exception
-            ' was thrown.
-            PG_ErrMsg = exp.Message & vbCrLf & vbCrLf & New StackTrace().GetFrame(0).GetMethod.ToString
+            PG_ErrMsg = exp.Message & vbCrLf & vbCrLf & New StackTrace(exp).GetFrame(0).GetMethod.ToString
         Finally
             If PG_ErrMsg <> "" Then
                 MessageBox.Show(PG_ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -103,8 +103,7 @@ Module MDL_D09_Main
 
             FK01_Finalize()
         Catch ex As Exception
-            ' Frame 0 is Main itself, not where the exception was thrown.
-            Dim st As Diagnostics.StackFrame = New Diagnostics.StackTrace().GetFrame(0)
+            Dim st As Diagnostics.StackFrame = New Diagnostics.StackTrace(ex).GetFrame(0)
 
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ToString()
         Finally

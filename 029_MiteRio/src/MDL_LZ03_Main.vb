@@ -90,8 +90,7 @@ Module MDL_LZ03_Main
             End Using
 
         Catch ex As Exception
-            ' Frame 0 is Main itself, so the message always names Main, not the method that threw.
-            Dim objFrame As StackFrame = New StackTrace().GetFrame(0) ' 現在のメソッド情報を取得
+            Dim objFrame As StackFrame = New StackTrace(ex).GetFrame(0) ' 例外が発生したメソッドの情報を取得
             strMsg = ex.Message & vbCrLf & vbCrLf & objFrame.GetMethod().ToString()
         Finally
 

@@ -66,7 +66,7 @@ Module MDL_DL10_Main
             Call FK01_Finalize()
 
         Catch ex As Exception
-            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            Dim st As StackFrame = (New StackTrace(ex)).GetFrame(0)
             strMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf & st.GetMethod.ToString
         Finally
             If strMsg <> "" Then

@@ -96,7 +96,7 @@ Module MDL_DL06_Main
             FK01_Finalize()
 
         Catch ex As Exception
-            Dim objStack As New System.Diagnostics.StackTrace()
+            Dim objStack As New System.Diagnostics.StackTrace(ex)
             Dim objFrame As System.Diagnostics.StackFrame = objStack.GetFrame(0)
             w_ErrMsg = ex.Message & vbCrLf & vbCrLf & objFrame.GetMethod.ToString
 

@@ -218,7 +218,7 @@ Module MDL_F90_Main
             FK01_Finalize()
 
         Catch ex As Exception
-            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            Dim sf As StackFrame = New StackTrace(ex).GetFrame(0)
             strInitMsg = ex.Message & vbCrLf & vbCrLf & _
                          sf.GetMethod().ToString
 

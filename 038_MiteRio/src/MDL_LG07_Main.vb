@@ -118,8 +118,7 @@ Module MDL_LG07_Main
 
         Catch ex As Exception
             ' エラー情報を取得する
-            Dim currentStack As New Diagnostics.StackTrace()
-            ' Frame 0 is Main itself, not the method that threw.
+            Dim currentStack As New Diagnostics.StackTrace(ex)
             Dim currentMethod As Diagnostics.StackFrame = currentStack.GetFrame(0)
             strErrMsg = ex.Message & vbNewLine & vbNewLine & currentMethod.GetMethod.ToString()
 

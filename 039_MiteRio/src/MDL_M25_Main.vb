@@ -64,7 +64,7 @@ Module MDL_M25_Main
             Exit Sub
 
         Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            Dim st As StackFrame = New StackTrace(ex).GetFrame(0)
             LogMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ToString
         Finally
             If LogMsg <> "" Then
