@@ -161,10 +161,12 @@ Partial Public Class FRM_LG02_001
             End If
 
             'プロセス起動
-            If Process.Start(strRefPgNmExeFullPath, strArg) Is Nothing Then
+            Dim objProc As Process = Process.Start(strRefPgNmExeFullPath, strArg)
+            If objProc Is Nothing Then
                 strBuf = "プログラムの起動に失敗しました。" & vbNewLine & strBuf
                 Exit Sub
             End If
+            objProc.Dispose()
 
             ' The launch is synchronous, so the form stays disabled while polling every 100 ms
             ' until the new program has a non-zero HWND row. After more than 50 retries (51 × 100
@@ -613,7 +615,7 @@ PROC_EXIT:
                 End Try
 
                 ' This opens the saved workbook with the program registered for .xlsx.
-                System.Diagnostics.Process.Start(strXlsFullPath)
+                System.Diagnostics.Process.Start(strXlsFullPath)?.Dispose()
             Next
 
 

@@ -355,7 +355,7 @@ Partial Public Class FRM_LG02_001
             FK01.FK01_WriteOpeLog("地図表示", "URL: " & strUrl)
 
             ' On .NET Framework a URL passed to Process.Start opens in the default browser.
-            Process.Start(strUrl)
+            Process.Start(strUrl)?.Dispose()
 
         Catch ex As Exception
             Dim SF As StackFrame = New StackTrace().GetFrame(0)
