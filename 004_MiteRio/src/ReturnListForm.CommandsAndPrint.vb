@@ -87,6 +87,7 @@ Partial Public Class ReturnListForm
         Dim WmsgTx As String = ""
 
         Try
+            If e.ColumnHeader Then Exit Sub
             Dim exePath As String
             Dim PGID As String
             Dim lParam As String
@@ -194,11 +195,13 @@ Partial Public Class ReturnListForm
             End If
 
             ' 処理実行
-            If Process.Start(exePath, lParam) Is Nothing Then
+            Dim objProc As Process = Process.Start(exePath, lParam)
+            If objProc Is Nothing Then
                 ' Any earlier text in WmsgTx is kept below the failure line.
                 WmsgTx = "プログラムの起動に失敗しました。" & vbCrLf & WmsgTx
                 Exit Sub
             End If
+            objProc.Dispose()
 
             ' Polls every 100 ms. A result of 15 means the program is not registered yet, so it
             ' tries up to 51 times, about 5.1 s, and then leaves the loop without a message of its

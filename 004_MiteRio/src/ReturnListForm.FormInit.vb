@@ -75,8 +75,9 @@ Partial Public Class ReturnListForm
 
             'スプレッドの初期化
             If Me.SetSpdDefine() <> 0 Then
-                ' Setup stops here and the later steps are skipped; if strMsg is still empty, no
-                ' message is shown and DialogResult is not set to Abort.
+                ' Setup stops here and the later steps are skipped. SetSpdDefine has shown its own
+                ' message; Abort tells the caller that setup failed.
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Try
             End If
 
