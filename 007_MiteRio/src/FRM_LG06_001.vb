@@ -429,7 +429,7 @@ Public Class FRM_LG06_001
 
                     ' Each report is opened with its associated application as soon as it is
                     ' saved, so checking both reports opens two files.
-                    System.Diagnostics.Process.Start(outFileNm)                            'エクセルへ
+                    System.Diagnostics.Process.Start(outFileNm)?.Dispose()                 'エクセルへ
 
 
                 End If
