@@ -90,9 +90,10 @@ Partial Public Class InspectionScheduleForm
             'FpSpdの初期化
             Me.spdBody.Visible = False
             Me.spdBody.Dock = System.Windows.Forms.DockStyle.Fill
-            ' Returning here skips the permission check, combo setup and default filters. The
-            ' Finally block reports only if strMsg was filled.
+            ' Returning here skips the permission check, combo setup and default filters.
+            ' SetSpdDefine has shown its own message, so only Abort is set here.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
