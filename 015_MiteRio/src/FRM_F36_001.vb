@@ -134,6 +134,7 @@ Public Class FRM_F36_001
 
             ' SetSpdDefine shows its own error message.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
