@@ -55,8 +55,9 @@ Public Class FRM_MR32_001
             'spd初期設定
             spd1.Dock = DockStyle.Fill
             ' SetSpdDefine has already shown any message it collected. Leaving here skips the
-            ' header clearing and initial focus below.
+            ' header clearing and initial focus below, and Abort keeps the form from running.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
@@ -84,8 +85,7 @@ Public Class FRM_MR32_001
         Finally
             If strErrInfo <> "" Then
                 MessageBox.Show(strErrInfo, "得意先履歴照会", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                ' Abort is set only when an exception was caught here. A failure from SetSpdDefine
-                ' returns early with an empty strErrInfo and does not set it.
+                ' Abort tells the caller that setup failed.
                 Me.DialogResult = DialogResult.Abort
             End If
         End Try
