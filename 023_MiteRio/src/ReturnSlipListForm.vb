@@ -174,6 +174,7 @@ Public Class ReturnSlipListForm
 
              'スプレッドの定義
             If Me.SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
