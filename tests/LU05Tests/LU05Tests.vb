@@ -252,6 +252,23 @@ Public Class LU05Tests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnColumnHeader_StartsNothing()
+        File.WriteAllText(Path.Combine(m_strWork, "FkHb_D11.exe"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > """ & Path.Combine(m_strWork, "FkHb_D11.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(m_strWork, "FkHb_D11.exe") & """").WaitForExit()
+        gstrExeDirNm = m_strWork
+        RunUi(Sub()
+                  Using frm As ReturnListForm = NewForm()
+                      Search(frm, D(1), D(30))
+                      Invoke(frm, "spdMain_CellDoubleClick", frm, New CellClickEventArgs(Nothing, 0, 5, 0, 0, MouseButtons.Left, True, False))
+                      Assert.True(frm.Enabled)
+                  End Using
+              End Sub)
+        Threading.Thread.Sleep(500)
+        Assert.False(File.Exists(Path.Combine(m_strWork, "FkHb_D11.txt")))
+        Assert.Equal("0", Scalar("SELECT COUNT(*) FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'L5' AND PG_ID = 'D11'"))
+    End Sub
+
+    <Fact>
     Public Sub F10_FillsLayoutSheet_RuledRows_AndConditionHeader()
         RunUi(Sub()
                   Using frm As ReturnListForm = NewForm()
