@@ -490,6 +490,8 @@ Public Class FRM_LG09_001
                         Exit While
                     End If
                 Else
+                    ' ReadPgHandle has already shown its own message.
+                    strMsgText = ""
                     Exit Sub
                 End If
             End While
