@@ -405,6 +405,7 @@ Public Class FRM_LG09_001
         Dim strMsgText As String = ""
         Try
 
+            If e.ColumnHeader Then Exit Sub
             ' Either edit or view permission for the entry program is enough to open it.
             If (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_KokInp) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_KokInp)) = False Then Exit Sub
 
