@@ -1122,15 +1122,18 @@ Public Class FRM_LG09_001
             If PrintCommon(False, strMsgText) < 0 Then Exit Sub
 
             Dim frmPrev As FRM_COM01_Preview = New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\商品交換リスト", strPrintNm)
-            frmPrev.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            ' The preview box decides between showing the preview dialog and printing straight to
-            ' strPrintNm.
-            If chkPreview.Checked Then
-                frmPrev.ShowDialog(Me)
-            Else
-                frmPrev.PrintDirect()
-            End If
-            frmPrev.Dispose()
+            Try
+                frmPrev.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                ' The preview box decides between showing the preview dialog and printing straight to
+                ' strPrintNm.
+                If chkPreview.Checked Then
+                    frmPrev.ShowDialog(Me)
+                Else
+                    frmPrev.PrintDirect()
+                End If
+            Finally
+                frmPrev.Dispose()
+            End Try
             frmPrev = Nothing
 
             '------------------------↑↑印刷処理
@@ -1203,9 +1206,12 @@ Public Class FRM_LG09_001
 
             ' The workbook must be written to strOutPath before the macro below opens it.
             Dim frmPrev As FRM_COM01_Preview = New FRM_COM01_Preview(C_XLS_SHEET_NM, strOutPath, "")
-            frmPrev.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            frmPrev.ExcelOutDirect()
-            frmPrev.Dispose()
+            Try
+                frmPrev.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                frmPrev.ExcelOutDirect()
+            Finally
+                frmPrev.Dispose()
+            End Try
             '------------------------↑↑印刷処理
 
             '処理中マーク解除
