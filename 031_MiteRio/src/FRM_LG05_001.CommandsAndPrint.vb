@@ -254,6 +254,7 @@ Partial Public Class FRM_LG05_001
                 strErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & strErrMsg
                 Exit Sub
             End If
+            ps.Dispose()
             blnEntry = False
 
             '受注入力画面が開くまで待機
