@@ -283,6 +283,8 @@ Partial Public Class FRM_LG05_001
                         '処理を継続
                     Case Else
                         '終了
+                        ' ReadPgHandle has already shown its own message.
+                        strErrMsg = ""
                         Exit Sub
                 End Select
             End While
