@@ -195,6 +195,7 @@ Partial Public Class FRM_LG05_001
 
         Try
 
+            If e.ColumnHeader Then Exit Sub
             '入力方法権限チェック
             If Not FK01_Kengen_CanUse(m_nKyokaKbn_Jyu) Then
                 Exit Sub
