@@ -458,16 +458,18 @@ Partial Public Class FRM_LG05_001
             Dim frmPreview As FRM_COM01_Preview
             frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\貸出一覧表", strNowPrinter)
 
-            'プレビュー用データセット
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                'プレビュー用データセット
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked Then 'チェックボックスが選択されている場合
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-
-            frmPreview.Dispose()
+                If chkPreview.Checked Then 'チェックボックスが選択されている場合
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+            End Try
             frmPreview = Nothing
 
         Catch ex As Exception
