@@ -277,7 +277,7 @@ Partial Public Class RepairDetailForm
             ' The textbox only gates the action. The file actually opened is m_ExcelTemplateNm,
             ' using the application associated with it by the shell.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+                System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)?.Dispose()
             End If
         Catch ex As Exception
             Dim st As New StackTrace(0)
