@@ -576,12 +576,11 @@ Partial Public Class ProductExchangeForm
             Exit Sub
         End If
 
-        ' These offsets (+2, -1) differ from those in ShowEditor (+3, -3), so a resize shifts the
-        ' editor slightly.
-        m_curEditor.Top = R.Top + 2
-        m_curEditor.Left = R.Left + 2
-        m_curEditor.Width = R.Width - 1
-        m_curEditor.Height = R.Height - 1
+        ' The same offsets as in ShowEditor keep the editor 3 px inside the cell.
+        m_curEditor.Top = R.Top + 3
+        m_curEditor.Left = R.Left + 3
+        m_curEditor.Width = R.Width - 3
+        m_curEditor.Height = R.Height - 3
 
     End Sub
 
