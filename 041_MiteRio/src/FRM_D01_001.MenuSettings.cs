@@ -258,26 +258,28 @@ namespace MiteRio
 								HideEditor(true);
 								this.spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld[0].Retu);
 
-								FRM_D01_005 F_Settei = new FRM_D01_005();
-								if (F_Settei.ShowDialog() == DialogResult.OK)
+								using (FRM_D01_005 F_Settei = new FRM_D01_005())
 								{
-									// 伝票設定の表示項目
-									ChangeFromSettei_Hyoji();
-
-									if (this.grpHd.Visible)
+									if (F_Settei.ShowDialog() == DialogResult.OK)
 									{
-										// The header panel is shrunk only when the header group is
-										// visible and the screen is in one of the *_2 modes.
-										if (m_Mode == MyMode.Add_2 || m_Mode == MyMode.Delete_2 || m_Mode == MyMode.Edit_2)
-										{
-											ShrinkHeaderPanel(ref msg);
-										}
-									}
+										// 伝票設定の表示項目
+										ChangeFromSettei_Hyoji();
 
-									// 伝票設定の機能
-									ChangeFromSettei_Kinou();
-									// 伝票設定のその他
-									ChangeFromSettei_KinouCom();
+										if (this.grpHd.Visible)
+										{
+											// The header panel is shrunk only when the header group is
+											// visible and the screen is in one of the *_2 modes.
+											if (m_Mode == MyMode.Add_2 || m_Mode == MyMode.Delete_2 || m_Mode == MyMode.Edit_2)
+											{
+												ShrinkHeaderPanel(ref msg);
+											}
+										}
+
+										// 伝票設定の機能
+										ChangeFromSettei_Kinou();
+										// 伝票設定のその他
+										ChangeFromSettei_KinouCom();
+									}
 								}
 								break;
 							}
