@@ -54,10 +54,11 @@ namespace MiteRio
                     }
                     rpt.Page.End();
                     rpt.Report.End();
-                    var frm = new FRM_COM01_Preview(C_DOC_NM, FK01.gstrMyTmpDirNm + "\\" + C_DOC_NM + "_" + hd.MIT_NO, "");
-                    frm.SetDocument(rpt.GetDocument(C_DOC_NM));
-                    if (PI_Preview) frm.ShowDialog(PI_OyaFrm); else frm.PrintDirect();
-                    frm.Dispose();
+                    using (var frm = new FRM_COM01_Preview(C_DOC_NM, FK01.gstrMyTmpDirNm + "\\" + C_DOC_NM + "_" + hd.MIT_NO, ""))
+                    {
+                        frm.SetDocument(rpt.GetDocument(C_DOC_NM));
+                        if (PI_Preview) frm.ShowDialog(PI_OyaFrm); else frm.PrintDirect();
+                    }
                 }
                 FK01.FK01_WriteOpeLog("印刷", C_DOC_NM + " 見積No=" + hd.MIT_NO);
                 return 0;
