@@ -250,6 +250,18 @@ Public Class LG09Tests
         Assert.Equal("L9 T01 TEST_LG09 テスト端末 0 即時修正 501", File.ReadAllText(strArgs).Trim)
         Assert.Empty(Messages)
     End Sub
+
+    <Fact>
+    Public Sub 見出しのダブルクリックでは交換入力を起動しない()
+        Dim strArgs As String = FakeD09()
+        WithList(Sub(frm)
+                     Search(frm)
+                     Invoke(frm, "spdBody_CellDoubleClick", Nothing, New FarPoint.Win.Spread.CellClickEventArgs(Nothing, 0, 3, 0, 0, MouseButtons.Left, True, False))
+                 End Sub)
+        Threading.Thread.Sleep(500)
+        Assert.False(File.Exists(strArgs))
+        Assert.Null(Scalar("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'L9' AND PG_ID = 'D09'"))
+    End Sub
 #End Region
 
 #Region "印刷・Excel"
