@@ -276,6 +276,23 @@ Public Class LG05Tests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnColumnHeader_StartsNothing()
+        File.WriteAllText(Path.Combine(m_strWork, "FkHb_D06.exe"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > """ & Path.Combine(m_strWork, "FkHb_D06.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(m_strWork, "FkHb_D06.exe") & """").WaitForExit()
+        gstrExeDirNm = m_strWork
+        RunUi(Sub()
+                  Using frm As FRM_LG05_001 = NewForm()
+                      Search(frm, D(1), D(30))
+                      Invoke(frm, "spdMain_CellDoubleClick", frm, New CellClickEventArgs(Nothing, 1, 8, 0, 0, MouseButtons.Left, True, False))
+                  End Using
+              End Sub)
+        Threading.Thread.Sleep(500)
+        Assert.False(File.Exists(Path.Combine(m_strWork, "FkHb_D06.txt")))
+        Assert.Null(Scalar("SELECT PG_ID FROM C14_ACTIVE_PG WHERE KAISYA_CD = 'G5' AND PG_ID = 'D06'"))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub F4_OnOrderNo_PutsChosenOrderNoInBox()
         OnDialog = Sub(frm)
                        DirectCast(Fld(frm, "txtFilter"), TextBox).Text = "C現場"
