@@ -486,14 +486,16 @@ PROC_EXIT:
                 End If
 
                 Dim frmPreview As New FRM_COM01_Preview(m_DocNm, FK01.gstrMyTmpDirNm & "\" & m_DocNm, strSetPrinterNm)
-                frmPreview.SetDocument(XlsxReport1.GetDocument(m_DocNm))
-                If chkPreview.Checked Then
-                    frmPreview.ShowDialog(Me)
-                Else
-                    frmPreview.PrintDirect()
-                End If
-
-                frmPreview.Dispose()
+                Try
+                    frmPreview.SetDocument(XlsxReport1.GetDocument(m_DocNm))
+                    If chkPreview.Checked Then
+                        frmPreview.ShowDialog(Me)
+                    Else
+                        frmPreview.PrintDirect()
+                    End If
+                Finally
+                    frmPreview.Dispose()
+                End Try
                 frmPreview = Nothing
 
             Next

@@ -360,13 +360,16 @@ Partial Public Class ReturnListForm
             End If
 
             Dim prevDlg As FRM_COM01_Preview = New FRM_COM01_Preview("返却一覧表", SessionContext.gstrMyTmpDirNm & "\" & "返却一覧表", selPrinterName)
-            prevDlg.SetDocument(XlsxReport1.GetDocument("返却一覧表"))
-            If chkPreview.Checked Then
-                prevDlg.ShowDialog(Me)
-            Else
-                prevDlg.PrintDirect()
-            End If
-            prevDlg.Dispose()
+            Try
+                prevDlg.SetDocument(XlsxReport1.GetDocument("返却一覧表"))
+                If chkPreview.Checked Then
+                    prevDlg.ShowDialog(Me)
+                Else
+                    prevDlg.PrintDirect()
+                End If
+            Finally
+                prevDlg.Dispose()
+            End Try
             prevDlg = Nothing
 
 

@@ -215,18 +215,21 @@ Partial Public Class InspectionScheduleForm
                 gstrMyTmpDirNm & "\" & "検査予定・実施表",
                 strPrinterNm)
 
-            ' This name must match the name passed to Report.Start in PrintData, or no document is
-            ' found.
-            frmPreview.SetDocument(Me.XlsxReport1.GetDocument("検査予定・実施表"))
+            Try
+                ' This name must match the name passed to Report.Start in PrintData, or no document is
+                ' found.
+                frmPreview.SetDocument(Me.XlsxReport1.GetDocument("検査予定・実施表"))
 
-            'プレビューモードで表示
-            If Me.chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            ' The preview form is disposed on both paths so that its document is released.
-            frmPreview.Dispose()
+                'プレビューモードで表示
+                If Me.chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+                ' The preview form is disposed on both paths so that its document is released.
+            Finally
+                frmPreview.Dispose()
+            End Try
             frmPreview = Nothing
 
         Catch ex As Exception

@@ -999,15 +999,18 @@ Public Class ReturnSlipListForm
                 frmPre = New FRM_COM01_Preview(m_DocmentNm, _
                                                FK01.gstrMyTmpDirNm & "\" & m_DocmentNm, _
                                                strPrinterNm)
-                frmPre.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
-                ' The same document is shown in the preview or sent straight to strPrinterNm,
-                ' depending on the checkbox.
-                If chkPreview.Checked = True Then
-                    frmPre.ShowDialog(Me)
-                Else
-                    frmPre.PrintDirect()
-                End If
-                frmPre.Dispose()
+                Try
+                    frmPre.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
+                    ' The same document is shown in the preview or sent straight to strPrinterNm,
+                    ' depending on the checkbox.
+                    If chkPreview.Checked = True Then
+                        frmPre.ShowDialog(Me)
+                    Else
+                        frmPre.PrintDirect()
+                    End If
+                Finally
+                    frmPre.Dispose()
+                End Try
                 frmPre = Nothing
             End If
         Catch ex As Exception

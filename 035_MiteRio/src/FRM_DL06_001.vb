@@ -855,15 +855,17 @@ Public Class FRM_DL06_001
                 End Try
 
                 Dim docForm As New FRM_COM01_Preview(m_DocmentNm, gstrMyTmpDirNm & "\" & m_DocmentNm, wkWanPrinterNm)
-                docForm.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
+                Try
+                    docForm.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
 
-                If chkPreview.Checked Then
-                    docForm.ShowDialog(Me)
-                Else
-                    docForm.PrintDirect()
-                End If
-
-                docForm.Dispose()
+                    If chkPreview.Checked Then
+                        docForm.ShowDialog(Me)
+                    Else
+                        docForm.PrintDirect()
+                    End If
+                Finally
+                    docForm.Dispose()
+                End Try
                 docForm = Nothing
             End If
 

@@ -444,15 +444,18 @@ Public Class FRM_M52_002
 
                 ' プレビュー・印刷
                 frmPreview = New FRM_COM01_Preview("商品登録", gstrMyTmpDirNm & "\商品登録", "")
-                frmPreview.SetDocument(XlsxReport1.GetDocument("商品登録"))
-                ' Preview is modal, while direct print goes to the printer without showing the
-                ' document.
-                If PI_IsPreview Then
-                    frmPreview.ShowDialog(Me)
-                Else
-                    frmPreview.PrintDirect()
-                End If
-                frmPreview.Dispose()
+                Try
+                    frmPreview.SetDocument(XlsxReport1.GetDocument("商品登録"))
+                    ' Preview is modal, while direct print goes to the printer without showing the
+                    ' document.
+                    If PI_IsPreview Then
+                        frmPreview.ShowDialog(Me)
+                    Else
+                        frmPreview.PrintDirect()
+                    End If
+                Finally
+                    frmPreview.Dispose()
+                End Try
                 frmPreview = Nothing
             End With
 
