@@ -170,7 +170,7 @@ Partial Public Class FRM_M52_001
             If Trim(txtGazoPath.Text) <> "" Then
                 ' The trimmed path is opened with its associated application, and a web address
                 ' opens in the default browser.
-                System.Diagnostics.Process.Start(Trim(txtGazoPath.Text))
+                System.Diagnostics.Process.Start(Trim(txtGazoPath.Text))?.Dispose()
             End If
 
         Catch ex As Exception

@@ -530,7 +530,7 @@ Public Class FRM_M52_002
     ''' <remarks>
     ''' </remarks>
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
-        System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)?.Dispose()
     End Sub
 
     ''' <summary>
@@ -1581,7 +1581,7 @@ Public Class FRM_M52_002
             End Using
 
             ' Excel起動
-            System.Diagnostics.Process.Start(PI_FileNm)
+            System.Diagnostics.Process.Start(PI_FileNm)?.Dispose()
 
             dsSub.Dispose()
             dsSub = Nothing
