@@ -118,7 +118,7 @@ Public Module Com08
         End Using
         FK01_WriteOpeLog("エクセル", PI_Title & "：" & strPath)
         Try
-            Process.Start(Com05_NormPath(strPath))
+            Process.Start(Com05_NormPath(strPath))?.Dispose()
         Catch ex As Exception
             MessageBox.Show(PI_Title & "を出力しました。" & vbCrLf & strPath, PI_Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

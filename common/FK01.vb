@@ -1027,7 +1027,7 @@ Public Module FK01
                 Exit Try
             End If
             If FK01_FncEntry_PGID(PI_PgId, strDummy, strDummy, strErrMsg, blnDummy) <> 0 Then Exit Try
-            Process.Start(strExe, gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName)
+            Process.Start(strExe, gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName)?.Dispose()
             FK01_WriteJikkoLog("起動 " & strExe)
         Catch ex As Exception
             strErrMsg = ex.Message
