@@ -274,13 +274,16 @@ Public Class FRM_DL10_001
             If PrintData(strTemplate, strErrMsg) < 0 Then Exit Sub
 
             Dim frmPre As New FRM_COM01_Preview(m_DocmentNm, gstrMyTmpDirNm & "\" & m_DocmentNm, "")
-            frmPre.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
-            If m_sokuden Then
-                frmPre.ExcelOutDirect()
-            Else
-                frmPre.PrintDirect()
-            End If
-            frmPre.Dispose()
+            Try
+                frmPre.SetDocument(XlsxReport1.GetDocument(m_DocmentNm))
+                If m_sokuden Then
+                    frmPre.ExcelOutDirect()
+                Else
+                    frmPre.PrintDirect()
+                End If
+            Finally
+                frmPre.Dispose()
+            End Try
 
             '発行済にする
             If UpdateFl_DEN_FL(strErrMsg) < 0 Then Exit Sub
