@@ -92,8 +92,9 @@ Public Class FRM_M65_001
 
             '----- スプレッドの初期設定
             If SetSpdDefine() <> 0 Then
-                ' If grid setup fails, the constructor returns here, before the data classes are
-                ' created.
+                ' SetSpdDefine has shown its message. Abort keeps the start module from running
+                ' the form without its data classes.
+                Me.DialogResult = DialogResult.Abort
                 Return
             End If
 
