@@ -1812,7 +1812,8 @@ Public Class FRM_M65_001
             e.Result = intRet
 
         Catch ex As Exception
-            ' Pass           '---省略---
+            ' e.Result stays -255, which RunWorkerCompleted treats as failure.
+            MessageBox.Show(ex.Message, "現場別商品単価登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
