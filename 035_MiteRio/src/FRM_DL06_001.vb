@@ -123,8 +123,9 @@ Public Class FRM_DL06_001
 
             'SPREAD部分定義 
             If SetSpdDefine() <> 0 Then
-                ' If the grid setup fails, the filter boxes keep their designer placeholder
-                ' text, because the clearing below is skipped.
+                ' SetSpdDefine has shown its message. Abort keeps the start module from running
+                ' the form with the designer placeholder text left in the filter boxes.
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Try
             End If
 
