@@ -150,6 +150,7 @@ Public Class OrderImportForm
             Me.spdMain.Dock = DockStyle.Fill
             '一覧Spread設定
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Try
             End If
             'SPREAD関連
