@@ -249,16 +249,18 @@ Partial Public Class RentalInquiryForm
 
             ' The document is taken after Report.End, so the preview receives the finished sheet.
             Dim frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, PI_FilePath, "")
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            ' 内容をExcelに転送する
-            frmPreview.ExcelOutDirect()
+                ' 内容をExcelに転送する
+                frmPreview.ExcelOutDirect()
 
-            ' The path is saved to the ini only after the direct Excel transfer has returned
-            ' without an exception.
-            Com05.Com05_IniSet(ScreenUtil.gstrMyPgIniFullPath, Me.Name, "XlsPath", PI_FilePath)
-
-            frmPreview.Dispose()
+                ' The path is saved to the ini only after the direct Excel transfer has returned
+                ' without an exception.
+                Com05.Com05_IniSet(ScreenUtil.gstrMyPgIniFullPath, Me.Name, "XlsPath", PI_FilePath)
+            Finally
+                frmPreview.Dispose()
+            End Try
 
             '自動でエクセル起動処理を追加する
             If Com05.Com05_CheckFileExist(PI_FilePath, False) = 0 Then
