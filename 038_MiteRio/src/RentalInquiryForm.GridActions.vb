@@ -266,6 +266,7 @@ Partial Public Class RentalInquiryForm
 
         Try
 
+            If e.ColumnHeader Then Exit Sub
             '個別起動不可の時はメッセージを出して、終わり
             If FK01_Kengen_CanUse(OrderPermissionKind) = False Then
                 Exit Sub
