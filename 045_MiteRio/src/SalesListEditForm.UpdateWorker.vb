@@ -478,12 +478,13 @@ ERR_EXIT:
                         ' open.
                         Call HideEditor(True)
                         Spread.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
-                        Dim frm As New DisplaySettingsForm
-                        If frm.ShowDialog() = DialogResult.OK Then
-                            '親画面の項目反映
-                            Call ChangeFromSettei_Hyoji()
-                            Call ChangeFromSettei_Skip(True)
-                        End If
+                        Using frm As New DisplaySettingsForm
+                            If frm.ShowDialog() = DialogResult.OK Then
+                                '親画面の項目反映
+                                Call ChangeFromSettei_Hyoji()
+                                Call ChangeFromSettei_Skip(True)
+                            End If
+                        End Using
                     Case "フォントサイズ大(&B)"
                         ' The size changes by one point from the form's current font.
                         Call ChangeFromSettei_FontSize(Font.Size + 1)
