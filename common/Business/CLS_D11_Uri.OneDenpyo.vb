@@ -53,7 +53,10 @@ Partial Public Class CLS_D11_Uri
             If WriteBdList(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
 
@@ -121,7 +124,10 @@ Partial Public Class CLS_D11_Uri
             If WriteBdList(PI_HdStruct, PI_MntYmd, PO_ErrMsg) <> 0 Then Exit Try
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
             intRtn = 0
@@ -220,7 +226,10 @@ Partial Public Class CLS_D11_Uri
             Next
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
             intRtn = 0

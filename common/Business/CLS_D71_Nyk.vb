@@ -122,7 +122,10 @@ Public Class CLS_D71_Nyk
             Next
 
             If blnTran Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
             intRet = 0

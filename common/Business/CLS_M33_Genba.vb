@@ -138,7 +138,10 @@ Public Class CLS_M33_Genba
             End With
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
             intRtn = 0

@@ -399,7 +399,10 @@ Public Class CLS_M52_Hin
                     Exit Try
             End Select
             If blnTrans Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTrans = False
             End If
             intRtn = 0

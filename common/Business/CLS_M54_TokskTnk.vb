@@ -145,7 +145,10 @@ Public Class CLS_M54_TokskTnk
                     Exit Try
             End Select
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 blnTran = False
             End If
             intRtn = 0
