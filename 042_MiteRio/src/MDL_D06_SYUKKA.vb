@@ -1012,7 +1012,10 @@ rtnError:
             End If
 
             ' Clearing the flag after commit stops the Finally from rolling back.
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             bolTrans = False
 
             WriteDataToDb = 0
