@@ -177,7 +177,10 @@ Public Module MDL_F71_001
             ' Commit happens only in database mode.
             If Not m_ListOnly Then
                 'トランザクション終了
-                gcnnMain.Commit()
+                If gcnnMain.Commit() <> RTN_OK Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    GoTo PROC_EXIT
+                End If
                 bTransStart = False
             End If
 
@@ -1494,7 +1497,10 @@ PROC_EXIT:
             End If
 
             'トランザクション終了
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> RTN_OK Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                GoTo PROC_EXIT
+            End If
             bTransStart = False
 
             '正常終了
