@@ -531,7 +531,10 @@ Module MDL_F32_001
             ' '} 売上データ１伝票分ループ
 
             'コミット
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> RTN_OK Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             blnBeginTran = False
 
             Return RTN_OK
