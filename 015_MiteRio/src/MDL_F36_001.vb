@@ -584,7 +584,10 @@ Module MDL_F36_001
         End With
       Next
 
-      gcnnMain.Commit()
+      If gcnnMain.Commit() <> Com01Def.Com01Err.Success Then
+        PO_ErrMsg = "コミットに失敗しました。"
+        Return -255
+      End If
       Return Com01Def.Com01Err.Success ' 0
 
     Catch ex As Exception
