@@ -810,7 +810,10 @@ Exit_Function:
             Next iRow
 
             'Commit
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                GoTo Exit_Function
+            End If
             ' Cleared after Commit so that the Finally block never rolls back a committed
             ' transaction.
             bTrStart = False
@@ -909,7 +912,10 @@ Exit_Function:
             End If
 
             'Commit
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                GoTo Exit_Function
+            End If
             ' Cleared after Commit so that the Finally block does not roll back.
             bTrStart = False
 
