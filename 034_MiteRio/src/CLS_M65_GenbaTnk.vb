@@ -499,7 +499,10 @@ Public Class CLS_M65_GenbaTnk
             End Select
 
             If PI_CanCommit = True Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 L_Transaction = False
             End If
 
@@ -610,7 +613,10 @@ Public Class CLS_M65_GenbaTnk
             End Select
 
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 L_Transaction = False
             End If
 
@@ -699,7 +705,10 @@ Public Class CLS_M65_GenbaTnk
 
             'コミット
             If PI_CanCommit Then
-                m_Com01.Commit()
+                If m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 L_Transaction = False
             End If
 
