@@ -1531,7 +1531,10 @@ Module MDL_D13_001
             '追加処理
             If HenkyakData_Add(insertList, g_clsUri, PI_MntYmd, PO_ErrMsg) < 0 Then Exit Try
 
-            Call gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             needTrans = False
 
             ' 0 is returned only after Commit; every other path returns -255 or rolls back first.
@@ -1942,7 +1945,10 @@ Module MDL_D13_001
             End If
 
             ' Commit only after headers, returns, slips and shipments are all written.
-            Call gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             needTrans = False
             conSQLErr = 0
 
