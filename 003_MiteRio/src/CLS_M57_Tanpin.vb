@@ -527,7 +527,10 @@ Public Class CLS_M57_Tanpin
             End If
 
             If PI_CanCommit Then
-                Me.m_Com01.Commit()
+                If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 bCommited = False
             End If
 
@@ -708,7 +711,10 @@ Public Class CLS_M57_Tanpin
             If ret < FKCom.Cst_Normal Then Exit Try
 
             If PI_CanCommit Then
-                Me.m_Com01.Commit()
+                If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 bCommited = False
             End If
 
@@ -826,7 +832,10 @@ Public Class CLS_M57_Tanpin
             End If
 
             If PI_CanCommit Then
-                Me.m_Com01.Commit()
+                If Me.m_Com01.Commit() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "コミットに失敗しました。"
+                    Exit Try
+                End If
                 bCommited = False
             End If
 
