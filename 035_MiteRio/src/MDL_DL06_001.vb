@@ -316,7 +316,10 @@ Module MDL_DL06_001
                 Next i
             End With
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             ' Cleared so the Finally block does not roll back a transaction that has already been
             ' committed.
             w_TransFlg = False
