@@ -198,7 +198,10 @@ Module MDL_F01_GenbaTnk
 
             Next
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             blnTranOpen = False
 
             iFuncRtn = 0

@@ -132,9 +132,12 @@ Module MDL_F01_Tanpin
 
             Next
 
-            ' intRtn is set only after Commit returns. If Commit throws, Finally still sees a
+            ' intRtn is set only after Commit succeeds. If Commit fails, Finally still sees a
             ' failure with isTran True and rolls back.
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                GoTo exit_
+            End If
             isTran = False
             intRtn = 0
             GoTo exit_

@@ -163,7 +163,10 @@ Module MDL_F01_TokskTnk
                     Exit Try
                 End If
             Next
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             blnTrans = False
 
             Ret = 0
