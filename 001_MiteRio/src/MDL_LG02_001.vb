@@ -397,7 +397,10 @@ Module MDL_LG02_001
                 End With
             Next
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             ' The flag is cleared right after Commit so that Finally does not roll back a
             ' committed transaction.
             blnTrans = False
