@@ -134,8 +134,11 @@ Partial Public Class FRM_M57_001
             '****************
             '*   Tran終了   *
             '****************
-            MDL_M57_Main.m_clsTanpin.m_Com01.Commit()
-            ' If Commit throws, wkTrans stays True and FncRtn stays -255, so the Finally block
+            If MDL_M57_Main.m_clsTanpin.m_Com01.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                GoTo PROC_EXIT
+            End If
+            ' If Commit fails, wkTrans stays True and FncRtn stays -255, so the Finally block
             ' still rolls back.
             wkTrans = False
 
