@@ -462,7 +462,11 @@ namespace MiteRio
                         return;
                     }
                 }
-                FK01.gcnnMain.Commit();
+                if (FK01.gcnnMain.Commit() != Com01Def.Com01Err.Ok)
+                {
+                    strErrMsg = "コミットに失敗しました。";
+                    return;
+                }
                 blnTrans = false;
                 FK01.FK01_WriteOpeLog("登録", "");
                 ListUp();
