@@ -76,7 +76,10 @@ Public Class frmDelKaisyaData
                 Exit Function
             End If
         Next
-        gcnnMain.Commit()
+        If gcnnMain.Commit() <> 0 Then
+            PO_ErrMsg = "コミットに失敗しました。"
+            Exit Function
+        End If
         DeleteKaisyaRows = 0
     End Function
 End Class
