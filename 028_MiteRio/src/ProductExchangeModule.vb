@@ -416,7 +416,10 @@ Module ProductExchangeModule
                 If Rc <> 0 Then Exit Try
             End If
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             BeginFlg = False
             RtnVal = 0
 
