@@ -570,7 +570,10 @@ Partial Public Class RepairDetailForm
             ' ★ 条件の登録
             If SaveUserJoken(m_Joken.JokenNm, PI_Joken, wMsg) < 0 Then Exit Try
 
-            AppGlobals.gcnnMain.Commit()
+            If AppGlobals.gcnnMain.Commit() <> 0 Then
+                wMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             wTran = False
             UpdateJokenDB = 0        ' 関数終了コード（0:正常終了）
             Exit Try
@@ -579,7 +582,7 @@ Partial Public Class RepairDetailForm
             Dim st As New StackTrace(0)
             wMsg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & st.GetFrame(0).GetMethod.Name
         Finally
-            ' Rolls back only when the transaction was started and the commit was not reached. The
+            ' Rolls back only when the transaction was started and the commit did not succeed. The
             ' return value is still -255 then.
             If UpdateJokenDB <> 0 And wTran = True Then
                 AppGlobals.gcnnMain.RollBack()
