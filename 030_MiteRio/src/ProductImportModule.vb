@@ -290,8 +290,11 @@ Module ProductImportModule
                 End If
             Next
 
-            gcnnMain.Commit()
-            ' Cleared only after Commit returns. If Commit throws, the flag is still True and
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
+            ' Cleared only after Commit succeeds. If Commit fails, the flag is still True and
             ' intResult is still -255, so Finally rolls back.
             blnBeginTran = False
 
