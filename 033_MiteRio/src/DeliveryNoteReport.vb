@@ -452,7 +452,10 @@ Module DeliveryNoteReport
             End With
 
             '▼▼▼ コミット処理 ▲▲▲
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             ' Cleared so that Finally does not roll back a committed transaction.
             bolTrans = False
 
