@@ -1779,7 +1779,10 @@ Public Class FRM_M65_001
 
             ' Commit is reached only after every item succeeded. Clearing TransBegin keeps Finally
             ' from rolling back.
-            m_clsGenbaTnk.m_Com01.Commit()
+            If m_clsGenbaTnk.m_Com01.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             TransBegin = False
 
             GenbaHinTnkWriteList = 0
