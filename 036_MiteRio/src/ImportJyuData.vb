@@ -273,7 +273,10 @@ Module ImportJyuData
                     End If
 
                     'データの登録が完了したので、コミットする
-                    gcnnMain.Commit()           '／／／コミット／／／
+                    If gcnnMain.Commit() <> Com01Err.Success Then       '／／／コミット／／／
+                        PO_ErrMsg = "コミットに失敗しました。"
+                        GoTo EndRoutine
+                    End If
                     ' The flag is cleared right after Commit so that Finally does not roll back
                     ' work that is already committed.
                     blnTraStart = False
