@@ -111,7 +111,10 @@ Module HolidayRepository
                 End If
             Next
 
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             blnTrnStart = False
             FncWrite_M25_HOLIDAY = 0
 
