@@ -502,7 +502,10 @@ Syuukka_Ok:
             lstJyuHd.Clear()
 
             'トランザクションコミット
-            InputScreen.gcnnMain.Commit()
+            If InputScreen.gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Function
+            End If
             ' Clearing the flag right after Commit keeps the Finally block from rolling back work
             ' that is already committed.
             blnTransBegin = False

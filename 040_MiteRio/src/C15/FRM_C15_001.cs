@@ -357,7 +357,11 @@ namespace MiteRio
 					string strKey = kv.Key, strVal = kv.Value;
 					if (FK01.FK01_WriteUnyoInfo(ref strPgId, ref strTanCd, ref strKey, ref strVal, ref strErrMsg) != 0) return;
 				}
-				FK01.gcnnMain.Commit();
+				if (FK01.gcnnMain.Commit() != Com01Def.Com01Err.Ok)
+				{
+					strErrMsg = "コミットに失敗しました。";
+					return;
+				}
 				blnTran = false;
 
 				FK01.FK01_WriteOpeLog("更新", "");

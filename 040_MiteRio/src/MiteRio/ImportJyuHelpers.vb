@@ -673,7 +673,10 @@ Partial Module ImportJyuHelpers
                     Exit Try
             End Select
             '正常終了
-            InputScreen.gcnnMain.Commit()
+            If InputScreen.gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             tran = False
             ' Counts are handed back only after a commit. A failed or cancelled run returns the
             ' values PO_SyoriCnt.Initialize set at the start.
