@@ -512,7 +512,7 @@ namespace MiteRio
             }
             int ret = m_clsMit.Write_Mit(ref m_MitNew, blnNew, ref PO_ErrMsg);
             if (ret != 0) { FK01.gcnnMain.RollBack(); return ret; }
-            FK01.gcnnMain.Commit();
+            if (FK01.gcnnMain.Commit() != Com01Def.Com01Err.Ok) { PO_ErrMsg = "コミットに失敗しました。"; return -255; }
             FK01.FK01_WriteOpeLog(blnNew ? "新規登録" : "修正登録", "見積No=" + m_MitNew.MIT_NO);
             return 0;
         }
@@ -522,7 +522,7 @@ namespace MiteRio
             FK01.gcnnMain.BeginTrans();
             int ret = m_clsMit.Delete_Mit(m_MitNew, ref PO_ErrMsg);
             if (ret != 0) { FK01.gcnnMain.RollBack(); return ret; }
-            FK01.gcnnMain.Commit();
+            if (FK01.gcnnMain.Commit() != Com01Def.Com01Err.Ok) { PO_ErrMsg = "コミットに失敗しました。"; return -255; }
             FK01.FK01_WriteOpeLog("削除", "見積No=" + m_MitNew.MIT_NO);
             return 0;
         }
