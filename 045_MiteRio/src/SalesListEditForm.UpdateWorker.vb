@@ -278,7 +278,10 @@ Partial Public Class SalesListEditForm
             End If
 
 
-            AppCommon.gcnnMain.Commit()
+            If AppCommon.gcnnMain.Commit() <> 0 Then
+                strMsg = "コミットに失敗しました。"
+                Exit Sub
+            End If
             bTran = False
             Exit Sub
 
@@ -287,7 +290,7 @@ Partial Public Class SalesListEditForm
             strMsg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & st.GetFrame(0).GetMethod.Name
             Exit Sub
         Finally
-            ' bTran is still True whenever Commit was not reached or threw, so the whole batch
+            ' bTran is still True whenever Commit was not reached or failed, so the whole batch
             ' rolls back. After a successful Commit nothing is undone.
             If bTran Then
                 AppCommon.gcnnMain.RollBack()
