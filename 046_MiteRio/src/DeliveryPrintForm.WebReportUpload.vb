@@ -588,7 +588,11 @@ Partial Public Class DeliveryPrintForm
                             Else
                                 ' PO_UploadFl is set to 1 here and never set back, so 1 means at
                                 ' least one slip was committed during the run.
-                                gcnnWReport.Commit()
+                                If gcnnWReport.Commit() <> 0 Then
+                                    PO_ErrMsg = "コミットに失敗しました。"
+                                    nFlError = 1
+                                    GoTo LNext
+                                End If
                                 blnStart = False
                                 PO_UploadFl = 1
 
