@@ -69,7 +69,10 @@ Partial Public Class FRM_M52_001
             Next intCnt
 
             'コミット
-            m_clsHin.m_Com01.Commit()
+            If m_clsHin.m_Com01.Commit() <> 0 Then
+                PO_ErrMsg = "コミットに失敗しました。"
+                Exit Try
+            End If
             'トランザクション中フラグを下げる
             blnTrn = False
 
