@@ -465,11 +465,11 @@ NextStep:
 
     'サイズ変更に伴ってエディタ位置再設定
     Private Sub ResizeEditor()
-        Dim r As Rectangle = MiteRio.SpdComm.GetCellRectangle(spd1, spd1.ActiveSheet, m_curRow, m_curCol)
+        Dim cellRectangle As Rectangle = MiteRio.SpdComm.GetCellRectangle(spd1, spd1.ActiveSheet, m_curRow, m_curCol)
 
         ' A rectangle at or left of/above 0 means the cell is scrolled out of view, so the editor
         ' is closed.
-        If r.Left <= 0 Or r.Top <= 0 Then
+        If cellRectangle.Left <= 0 Or cellRectangle.Top <= 0 Then
             'セルが非表示なのでエディタを閉じるために処理へ
             '"0"としてる理由は、上で列と行が反転している可能性
             Me.HideEditor()
@@ -481,10 +481,10 @@ NextStep:
                 Call Me.ShowEditor(Me.m_curRow, Me.m_curCol)
             Else
                 '表示されているエディタは位置再設定
-                Me.m_curEditor.Top = r.Top + 3
-                Me.m_curEditor.Left = r.Left + 3
-                Me.m_curEditor.Width = r.Width - 3
-                Me.m_curEditor.Height = r.Height - 3
+                Me.m_curEditor.Top = cellRectangle.Top + 3
+                Me.m_curEditor.Left = cellRectangle.Left + 3
+                Me.m_curEditor.Width = cellRectangle.Width - 3
+                Me.m_curEditor.Height = cellRectangle.Height - 3
             End If
         End If
     End Sub
@@ -558,11 +558,9 @@ NextStep:
             Me.ActiveControl = m_curEditor
 
             Dim shWk As SheetView = Me.spd1.ActiveSheet
-            Dim b As Boolean
             '値設定
-            b = True
             ' Select Case True runs the first branch whose TypeOf test matches.
-            Select Case b
+            Select Case True
                 Case TypeOf m_curEditor Is GcComboBox                    'コンボボックス
                     Dim cmb As GcComboBox = CType(m_curEditor, GcComboBox)
                     ' The combo edits column 9 but compares and stores the staff code in column 8
