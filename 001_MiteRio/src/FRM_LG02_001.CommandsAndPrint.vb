@@ -140,7 +140,7 @@ Partial Public Class FRM_LG02_001
 
             ' A return of 15 means the order-entry program is already open on this terminal, so a
             ' second instance is refused.
-            If intRtn = 15 Then       '受注が既に起動中の場合
+            If intRtn = FKDef.enmCheckPGstatus.ShoriYuko Then       '受注が既に起動中の場合
                 '別入力PG表示中？
                 MessageBox.Show(strMidasiCap & "入力画面は表示中です。先に" & strMidasiCap & "入力画面を閉じてください", "入出荷予定表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
@@ -608,12 +608,12 @@ PROC_EXIT:
                     Continue For
                 End If
 
-                Dim cls As FRM_COM01_Preview = New FRM_COM01_Preview(m_DocNm, strXlsFullPath, "")
+                Dim frmPreview As FRM_COM01_Preview = New FRM_COM01_Preview(m_DocNm, strXlsFullPath, "")
                 Try
-                    cls.SetDocument(XlsxReport1.GetDocument(m_DocNm))
-                    cls.ExcelOutDirect()
+                    frmPreview.SetDocument(XlsxReport1.GetDocument(m_DocNm))
+                    frmPreview.ExcelOutDirect()
                 Finally
-                    cls.Dispose()
+                    frmPreview.Dispose()
                 End Try
 
                 ' This opens the saved workbook with the program registered for .xlsx.
