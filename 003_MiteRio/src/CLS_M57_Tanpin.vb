@@ -1674,7 +1674,7 @@ Public Class CLS_M57_Tanpin
                 PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "既に売却済みで除却日を登録したい場合は売上済みをONにすると登録できます"
                 FncZaikoSuCheck = -100
                 Exit Try
-            ElseIf rtn <> Com01Def.Com01Err.Inv Then
+            Else
                 '何らかのSQLエラーが発生した場合
                 PO_ErrMsg = "在庫数のチェックに失敗しました(商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "])"
                 Exit Try
