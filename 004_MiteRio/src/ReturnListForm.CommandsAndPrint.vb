@@ -128,9 +128,8 @@ Partial Public Class ReturnListForm
                     Exit Sub
                 End If
 
-                ' A result equal to C_DSN_COLS_SUMI (15) is treated as the program already being
-                ' shown.
-                If ret = C_DSN_COLS_SUMI Then
+                ' ShoriYuko means the program is already being shown.
+                If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
                     MessageBox.Show("売上入力は表示中です。先に閉じてください", "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
@@ -176,7 +175,7 @@ Partial Public Class ReturnListForm
                     Exit Sub
                 End If
 
-                If ret = C_DSN_COLS_SUMI Then
+                If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
                     MessageBox.Show("見積受注入力は表示中です。先に閉じてください", "返却一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
@@ -287,9 +286,8 @@ Partial Public Class ReturnListForm
 
             '起動していない
             If WR = CommonDefinitions.Com01Err.Inv Then
-                ' Returns 15, the value of C_DSN_COLS_SUMI. The poll in spdMain_CellDoubleClick
-                ' tests the literal 15, so the two must stay equal.
-                ret = C_DSN_COLS_SUMI ' "起動していない"
+                ' Returns 15, which the poll in spdMain_CellDoubleClick tests for.
+                ret = 15 ' "起動していない"
                 Exit Try
             End If
 
