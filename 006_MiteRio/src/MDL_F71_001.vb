@@ -760,7 +760,7 @@ PROC_EXIT:
 
                 '計算====================================================================
                 If PO_UriDen.SIME_TYPE = genmSimeType.Tudo Then
-                    If CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 121 OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 151 OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 141 Then        'レンタル品とリース品は月単位
+                    If CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeOnly OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeKirikae OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeHiwariNew Then        'レンタル品とリース品は月単位
                         .TUKITANKA_KOTEI_FL = 1                  '月単価固定区分
                         FK21.CalcNissuTukisu(.KIKAN_FROM, .KIKAN_TO, .TUKISU, .NISSU, 0D)
                         .TANKA = PI_SyukkaDr("TANKA")
@@ -789,7 +789,7 @@ PROC_EXIT:
                         .GENKA = Com07_RoundDecimal(.SUR * .NISSU * .GENTANKA, 0, KingakuHasuuCD, False)
                     End If
                 Else '前回が月次の場合、前回開始から今回までの月数計をセット
-                    If CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 121 OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 151 OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = 141 Then        'レンタル品とリース品は月単位
+                    If CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeOnly OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeKirikae OrElse CInt(PI_SyukkaDr("HIN_SYU_BNR")) = genmHinSyuBnr.Rent_TukigimeHiwariNew Then        'レンタル品とリース品は月単位
                         ' A period that starts exactly on the day after the previous month's
                         ' closing date is charged as one whole month (SUR × TANKA). Any other
                         ' start is charged by the day at TANKA/30.
