@@ -573,7 +573,6 @@ Exit_Function:
         ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = enmKickResult.Err_Unknown
-        Dim objZaikoData As New typGenZaiko
 
         Try
             PO_ErrMsg = ""
@@ -592,22 +591,20 @@ Exit_Function:
                 End With
 
                 '// 在庫チェック***
-                With objZaikoData
-                    If m_SyukkaHinList(intIdx).SaiteiZai > decZaikoSur Then
-                        intRtn = 100
-                        PO_ErrMsg = "最新実在庫数量が最低在庫を割り込んでいます。" & vbCrLf &
+                If m_SyukkaHinList(intIdx).SaiteiZai > decZaikoSur Then
+                    intRtn = 100
+                    PO_ErrMsg = "最新実在庫数量が最低在庫を割り込んでいます。" & vbCrLf &
+                                    "（最新実在庫数量＝ " & Format(decZaikoSur, FK01.gstrFmtSurSyosuDisp) & " ）"
+                    GoTo Exit_Sub
+                End If
+                If m_SyukkaHinList(intIdx).SaidaiZai <> 0 Then
+                    If decZaikoSur > m_SyukkaHinList(intIdx).SaidaiZai Then
+                        intRtn = 200
+                        PO_ErrMsg = "商品の最新実在庫数量が、最大在庫を超過しています。" & vbCrLf &
                                         "（最新実在庫数量＝ " & Format(decZaikoSur, FK01.gstrFmtSurSyosuDisp) & " ）"
                         GoTo Exit_Sub
                     End If
-                    If m_SyukkaHinList(intIdx).SaidaiZai <> 0 Then
-                        If decZaikoSur > m_SyukkaHinList(intIdx).SaidaiZai Then
-                            intRtn = 200
-                            PO_ErrMsg = "商品の最新実在庫数量が、最大在庫を超過しています。" & vbCrLf &
-                                            "（最新実在庫数量＝ " & Format(decZaikoSur, FK01.gstrFmtSurSyosuDisp) & " ）"
-                            GoTo Exit_Sub
-                        End If
-                    End If
-                End With
+                End If
 
                 '// 名称/在庫数量設定***
                 objWkGenZaiko = m_SyukkaHinList(intIdx)
