@@ -26,7 +26,6 @@ Partial Public Class FRM_LZ12_001
             ' This is the number of sheet rows per record. It is used by AddSpdRow and by the
             ' frozen trailing row count.
             m_spdRows = 1
-            Dim sheetView As SheetView = spdMain.ActiveSheet
             m_frmSyori.SetBarValue(m_dsZan.Tables(0).Rows.Count, 0, 0)
 
             For ii = 0 To m_dsZan.Tables(0).Rows.Count - 1
