@@ -191,7 +191,7 @@ Public Class FRM_LG09_001
             txtGenbaNm.Text = ""
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
 
@@ -228,7 +228,7 @@ Public Class FRM_LG09_001
             Call SubChangeMode(MyMode.Init)
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             If strMsgText <> "" Then
@@ -387,7 +387,7 @@ Public Class FRM_LG09_001
             returnVal = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             If strMsgText <> "" Then
@@ -420,8 +420,8 @@ Public Class FRM_LG09_001
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Dim pSeikyuNo As String
-            Dim pTabIndex As String
+            Dim strKyogoPgId As String
+            Dim strKyogoPgNm As String
 
             ' Column 0 is the hidden shipment number written by ShowData on every line. An empty
             ' value or "0" means no shipment, and nothing is launched.
@@ -443,23 +443,23 @@ Public Class FRM_LG09_001
             If ret < 0 Then Exit Sub
 
             ' 15 means the entry program is already open on this terminal.
-            If ret = 15 Then
+            If ret = FKDef.enmCheckPGstatus.ShoriYuko Then
                 MessageBox.Show(pgNm & "は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
 
-            pSeikyuNo = ""
-            pTabIndex = ""
+            strKyogoPgId = ""
+            strKyogoPgNm = ""
 
 
-            '請求Noの排他チェックと登録をする
-            ret = FK01.FK01_FncEntry_PGID(C_PGID, pSeikyuNo, pTabIndex, strMsgText, False)
-            ' A positive result means another terminal holds the lock named in pTabIndex. A
+            '起動するプログラムの排他チェックと登録をする
+            ret = FK01.FK01_FncEntry_PGID(C_PGID, strKyogoPgId, strKyogoPgNm, strMsgText, False)
+            ' A positive result means another terminal holds the lock named in strKyogoPgNm. A
             ' negative one keeps the message set by the call.
             If ret <> 0 Then
                 If ret > 0 Then
                     '排他エラーの発生
-                    strMsgText = "他の端末で" & " 『" & pTabIndex & "』 " & "が起動されているため、" & vbCrLf &
+                    strMsgText = "他の端末で" & " 『" & strKyogoPgNm & "』 " & "が起動されているため、" & vbCrLf &
                             "この端末で" & " 『" & pgNm & "』 " & "を起動することはできません。"
                 End If
                 Exit Sub
@@ -482,7 +482,7 @@ Public Class FRM_LG09_001
                 ret = ReadPgHandle(C_PGID, strMsgText)
                 If ret = 0 Then
                     Exit While
-                ElseIf ret = 15 Then
+                ElseIf ret = Com01Def.Com01Err.Inv Then
                     '表示中
                     ii = ii + 1
                     If ii <= 50 Then
@@ -500,7 +500,7 @@ Public Class FRM_LG09_001
             '処理終了
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             Me.Enabled = True
@@ -568,7 +568,7 @@ Public Class FRM_LG09_001
                 ' Com01Err.Inv is taken as no matching row and returned as 15. Any other
                 ' non-negative result is success.
                 If rtn = Com01Def.Com01Err.Inv Then
-                    result = 15
+                    result = Com01Def.Com01Err.Inv
                     Exit Try
                 Else
                     result = 0
@@ -577,7 +577,7 @@ Public Class FRM_LG09_001
             End If
 
         Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -602,7 +602,7 @@ Public Class FRM_LG09_001
 
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
             Me.Enabled = True
             Me.Cursor = Cursors.Default
         Finally
@@ -674,7 +674,7 @@ Public Class FRM_LG09_001
             Call SubChangeMode(MyMode.Hyoji)
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             ' On the success path the progress form is already closed and Nothing, so this close
@@ -738,7 +738,7 @@ Public Class FRM_LG09_001
             ret = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strMsgText <> "" Then
                 MessageBox.Show(strMsgText, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -810,7 +810,7 @@ Public Class FRM_LG09_001
             Ret = 0
 
         Catch ex As Exception
-            strBuf = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strBuf = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strBuf <> "" Then
                 MessageBox.Show(strBuf, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -917,7 +917,7 @@ Public Class FRM_LG09_001
             ret = 0
 
         Catch ex As Exception
-            strBuf = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strBuf = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strBuf <> "" Then
                 MessageBox.Show(strBuf, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -997,7 +997,7 @@ Public Class FRM_LG09_001
             m_mode = PI_Mode
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strMsgText <> "" Then
                 MessageBox.Show(strMsgText, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1139,7 +1139,7 @@ Public Class FRM_LG09_001
             '------------------------↑↑印刷処理
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
 
             'プリンタを元に戻す
@@ -1240,7 +1240,7 @@ Public Class FRM_LG09_001
             System.Diagnostics.Process.Start(strOutPath)?.Dispose()
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             Try
@@ -1311,7 +1311,7 @@ Public Class FRM_LG09_001
             PO_PrinterNm = strTargetPrinterNm
             result = 0
         Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         End Try
         Return result
 
@@ -1365,7 +1365,7 @@ Public Class FRM_LG09_001
 
             result = 0
         Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         End Try
         Return result
 
@@ -1390,7 +1390,7 @@ Public Class FRM_LG09_001
     '*********************************************************************************
     Private Function PrintData(ByVal PI_ForExcel As Boolean) As Integer
 
-        Dim rtn As Integer
+        Dim intPageLine As Integer
         Dim strMsgText As String = ""
         Dim dtKokan As DataTable
         Dim result As Integer = -255
@@ -1425,12 +1425,12 @@ Public Class FRM_LG09_001
                     Dim XlsStartRow As Integer = Me.m_Design_StartRow + Me.m_xlsOutRowCount - 1
 
                     ' Before writing a source row, starts a new page once the current one holds 38
-                    ' lines, except on the first and last source rows. rtn counts lines on the
-                    ' current page and starts at 0.
-                    If idx <> 0 And Not idx = dtKokan.Rows.Count - 1 AndAlso rtn >= Me.m_Design_MeiCnt Then
+                    ' lines, except on the first and last source rows. intPageLine counts lines on
+                    ' the current page and starts at 0.
+                    If idx <> 0 And Not idx = dtKokan.Rows.Count - 1 AndAlso intPageLine >= Me.m_Design_MeiCnt Then
                         PageNo += 1
                         Call MakeNewPage(PageNo, dtKokan.Rows(idx), dtKokan.TableName, PI_ForExcel)
-                        rtn = 0
+                        intPageLine = 0
                         m_xlsOutRowCount = 0
                         XlsStartRow = Me.m_Design_StartRow + Me.m_xlsOutRowCount - 1
                     End If
@@ -1442,47 +1442,47 @@ Public Class FRM_LG09_001
                     ' to 8, item name under the after-code marker merged over 9 to 11, and the
                     ' delivery date under the memo marker.
                     If idx = 0 OrElse CInt(dtKokan.Rows(idx - 1)("SYUKKA_DATA_NO")) <> CInt(dtKokan.Rows(idx)("SYUKKA_DATA_NO")) Then
-                        .Cell("**受注No", 0, rtn).Value = ddr("JYU_NO").ToString
-                        .Cell("**得意先コード", 0, rtn).Value = ddr("TOKSK_CD").ToString
-                        .Cell("**得意先略名", 0, rtn).Value = ddr("TOKSK_RM").ToString
+                        .Cell("**受注No", 0, intPageLine).Value = ddr("JYU_NO").ToString
+                        .Cell("**得意先コード", 0, intPageLine).Value = ddr("TOKSK_CD").ToString
+                        .Cell("**得意先略名", 0, intPageLine).Value = ddr("TOKSK_RM").ToString
                         .Pos(3, XlsStartRow, 4, XlsStartRow).Attr.MergeCells = True
-                        .Cell("**交換前商品ｺｰﾄﾞ", 0, rtn).Value = ddr("GENBA_NM1").ToString
+                        .Cell("**交換前商品ｺｰﾄﾞ", 0, intPageLine).Value = ddr("GENBA_NM1").ToString
                         .Pos(5, XlsStartRow, 8, XlsStartRow).Attr.MergeCells = True
-                        .Cell("**交換後商品ｺｰﾄﾞ", 0, rtn).Value = ddr("HIN_NM1").ToString
+                        .Cell("**交換後商品ｺｰﾄﾞ", 0, intPageLine).Value = ddr("HIN_NM1").ToString
                         .Pos(9, XlsStartRow, 11, XlsStartRow).Attr.MergeCells = True
-                        .Cell("**交換メモ", 0, rtn).Value = Com06.Com06_DayFmt(CStr(ddr("HAIT_YMD")))
+                        .Cell("**交換メモ", 0, intPageLine).Value = Com06.Com06_DayFmt(CStr(ddr("HAIT_YMD")))
                         ' Columns 1 to 12 match C_DSN_COLS, the same width PrintKeisen boxes.
                         .Pos(1, XlsStartRow, C_DSN_COLS, XlsStartRow).Attr.BackColor = Color.Gainsboro
                         If PrintKeisen() < 0 Then Exit Try
-                        rtn += 1
+                        intPageLine += 1
                         m_xlsOutRowCount += 1
                     End If
 
                     ' A group line can fill the page, so the check repeats before the exchange
                     ' line. The exchange line then goes to a new page instead of making 39 lines.
-                    If rtn >= Me.m_Design_MeiCnt Then
+                    If intPageLine >= Me.m_Design_MeiCnt Then
                         PageNo += 1
                         Call MakeNewPage(PageNo, dtKokan.Rows(idx), dtKokan.TableName, PI_ForExcel)
-                        rtn = 0
+                        intPageLine = 0
                         m_xlsOutRowCount = 0
                     End If
 
                     ' Exchange line. The before-exchange date uses the customer-name marker
                     ' column, matching the grid, where that date sits under the customer name.
-                    .Cell("**得意先略名", 0, rtn).Value = Com06.Com06_DayFmt(CStr(ddr("KOKAN_YMD_MAE")))
-                    .Cell("**交換前商品ｺｰﾄﾞ", 0, rtn).Value = ddr("HIN_CD_MAE").ToString
-                    .Cell("**交換前単品No", 0, rtn).Value = ddr("KIKAKU_MAE").ToString
-                    .Cell("**交換前_出庫倉庫", 0, rtn).Value = ddr("SOUKO_RM_MAE_SYUKKO").ToString
-                    .Cell("**交換日", 0, rtn).Value = Com06.Com06_DayFmt(CStr(ddr("KOKAN_YMD_ATO")))
-                    .Cell("**入庫倉庫", 0, rtn).Value = ddr("SOUKO_RM_MAE_NYUKO").ToString
-                    .Cell("**交換後商品ｺｰﾄﾞ", 0, rtn).Value = ddr("HIN_CD_ATO").ToString
-                    .Cell("**交換後単品No", 0, rtn).Value = ddr("KIKAKU_ATO").ToString
-                    .Cell("**出庫倉庫", 0, rtn).Value = ddr("SOUKO_RM_ATO_SYUKKO").ToString
-                    .Cell("**交換メモ", 0, rtn).Value = ddr("MEMO").ToString
+                    .Cell("**得意先略名", 0, intPageLine).Value = Com06.Com06_DayFmt(CStr(ddr("KOKAN_YMD_MAE")))
+                    .Cell("**交換前商品ｺｰﾄﾞ", 0, intPageLine).Value = ddr("HIN_CD_MAE").ToString
+                    .Cell("**交換前単品No", 0, intPageLine).Value = ddr("KIKAKU_MAE").ToString
+                    .Cell("**交換前_出庫倉庫", 0, intPageLine).Value = ddr("SOUKO_RM_MAE_SYUKKO").ToString
+                    .Cell("**交換日", 0, intPageLine).Value = Com06.Com06_DayFmt(CStr(ddr("KOKAN_YMD_ATO")))
+                    .Cell("**入庫倉庫", 0, intPageLine).Value = ddr("SOUKO_RM_MAE_NYUKO").ToString
+                    .Cell("**交換後商品ｺｰﾄﾞ", 0, intPageLine).Value = ddr("HIN_CD_ATO").ToString
+                    .Cell("**交換後単品No", 0, intPageLine).Value = ddr("KIKAKU_ATO").ToString
+                    .Cell("**出庫倉庫", 0, intPageLine).Value = ddr("SOUKO_RM_ATO_SYUKKO").ToString
+                    .Cell("**交換メモ", 0, intPageLine).Value = ddr("MEMO").ToString
                     ' PrintKeisen reads m_xlsOutRowCount, so it must run before the count is
                     ' advanced.
                     If PrintKeisen() < 0 Then Exit Try
-                    rtn += 1
+                    intPageLine += 1
                     m_xlsOutRowCount += 1
 
                     '進捗表示
@@ -1501,7 +1501,7 @@ Public Class FRM_LG09_001
             result = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             ' Page and report are ended here on every path, including cancel and errors. Ending
             ' them again after the success path may throw, and that is ignored.
@@ -1606,7 +1606,7 @@ Public Class FRM_LG09_001
             result = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strMsgText <> "" Then
                 MessageBox.Show(strMsgText, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1646,7 +1646,7 @@ Public Class FRM_LG09_001
             returnVal = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             If strMsgText <> "" Then
@@ -1667,7 +1667,7 @@ Public Class FRM_LG09_001
             returnVal = 0
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
 
         Finally
             If strMsgText <> "" Then
@@ -1717,7 +1717,7 @@ Public Class FRM_LG09_001
 
 
         Catch ex As Exception
-            strMsgText = ex.Message & vbCrLf & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & CType(New System.Diagnostics.StackTrace(), System.Diagnostics.StackTrace).GetFrame(0).GetMethod.Name
+            strMsgText = ex.Message & vbCrLf & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod.Name
         Finally
             If strMsgText <> "" Then
                 MessageBox.Show(strMsgText, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
