@@ -133,7 +133,7 @@ Partial Public Class frmSysMenu
                         Case 0
                             'パレットのハンドル情報を取得したら起動完了
                             Exit While
-                        Case 15
+                        Case Com01Def.Com01Err.Inv
                             '該当なしの場合
                             errCount += 1
                             If errCount > 100 Then
@@ -534,7 +534,7 @@ Partial Public Class frmSysMenu
                     Case 0
                         'パレットのハンドル情報を取得したら起動完了
                         Exit While
-                    Case 15
+                    Case Com01Def.Com01Err.Inv
                         '該当なしの場合
                         errCount += 1
                         If errCount > 50 Then
@@ -827,7 +827,7 @@ Partial Public Class frmSysMenu
                     Case 0
                         'パレットのハンドル情報を取得したら起動完了
                         Exit While
-                    Case 15
+                    Case Com01Def.Com01Err.Inv
                         '該当なしの場合
                         errCount += 1
                         If errCount > 50 Then
