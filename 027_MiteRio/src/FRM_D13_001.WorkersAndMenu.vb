@@ -159,7 +159,7 @@ Partial Public Class FRM_D13_001
 
                     Exit Do
 
-                ElseIf w_rtn = 15 Then
+                ElseIf w_rtn = Com01Def.Com01Err.Inv Then
 
                     w_ReTryCnt += 1
 
@@ -239,7 +239,7 @@ Partial Public Class FRM_D13_001
                 If w_rtn = 0 Then
 
                     Exit Do
-                ElseIf w_rtn = 15 Then
+                ElseIf w_rtn = FKDef.enmCheckPGstatus.ShoriYuko Then
 
                     ' 15 means the screen is open, so it is brought to the front before the user
                     ' is asked to close it.
@@ -316,7 +316,7 @@ Partial Public Class FRM_D13_001
                 If w_Er = Com01Def.Com01Err.Inv Then
                     ' 15 is returned only when ExecuteAdapter reports Com01Err.Inv, and the
                     ' polling loop in bgwKick_NoWait2_DoWork retries on it.
-                    ReadPgHandle = 15
+                    ReadPgHandle = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 End If

@@ -908,7 +908,7 @@ Module MDL_D13_001
             Select Case gcnnMain.ExecuteAdapter(SqlString, ADptList, "")
                 Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
-                    conSQLErr = 15
+                    conSQLErr = Com01Def.Com01Err.Inv
                     Exit Try
                 Case Else
                     PO_ErrMsg = "受注出荷履歴等の読み込みに失敗しました。"
@@ -979,7 +979,7 @@ Module MDL_D13_001
             ' Rows were read but every shipment was excluded by the confirmed-return filter; this
             ' is reported the same way as no rows.
             If g_SyukkaData.Count = 0 Then
-                Return 15
+                Return Com01Def.Com01Err.Inv
             End If
 
             conSQLErr = 0
@@ -2282,7 +2282,7 @@ Module MDL_D13_001
                     Return 0
 
                 Case Com01Def.Com01Err.Inv
-                    Return 15
+                    Return Com01Def.Com01Err.Inv
 
                 Case Else
                     PO_ErrMsg = "返却データの読み込みに失敗しました。"
