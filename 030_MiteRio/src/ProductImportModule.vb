@@ -474,15 +474,11 @@ Module ProductImportModule
                             Exit Try
                         End If
                     Case ImportColumn.ProductTypeCode
-                        ' The instance is released first, so the product type list is read
-                        ' again on every import in the same session.
-                        m_clsHinSyu = Nothing
-                        If m_clsHinSyu Is Nothing = True Then
-                            m_clsHinSyu = New ProductTypeStore(gcnnMain)
-                            intResult = m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg, False)
-                            If intResult < 0 Then
-                                Exit Try
-                            End If
+                        ' The product type list is read again on every import in the same session.
+                        m_clsHinSyu = New ProductTypeStore(gcnnMain)
+                        intResult = m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg, False)
+                        If intResult < 0 Then
+                            Exit Try
                         End If
                     Case ImportColumn.TOKSK_CD
                         m_clsToksk = New CLS_M32_Toksk(gcnnMain)
