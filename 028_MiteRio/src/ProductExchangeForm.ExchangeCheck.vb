@@ -184,7 +184,7 @@ Partial Public Class ProductExchangeForm
             PO_row = -1
             PO_col = -1
 
-            '在庫4_11_10追加
+            '在庫チェック
             If PI_KokanList(PI_KokanList.Count - 1).StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.Need AndAlso
                 Not PI_KokanList(PI_KokanList.Count - 1).DeleteFl Then
                 If ZaikoCheck(PI_KokanList(PI_KokanList.Count - 1), strMsg) < 0 Then
