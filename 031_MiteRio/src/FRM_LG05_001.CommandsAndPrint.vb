@@ -19,7 +19,6 @@ Partial Public Class FRM_LG05_001
 
         Try
 
-            '02.2014.07.09 ADD START
             Dim Left As FarPoint.Win.ComplexBorderSide
             Dim Top As FarPoint.Win.ComplexBorderSide
             Dim Right As FarPoint.Win.ComplexBorderSide
@@ -35,15 +34,13 @@ Partial Public Class FRM_LG05_001
             ' Covers every row of column 7, one column wide, sized from RowCount at call time, so
             ' rows added later fall outside the border. Only the right side gets a style, and it
             ' is drawn as a thin line.
-            Dim ColEndRangeUriRyo As New FarPoint.Win.Spread.Model.CellRange(0, 7, sv.RowCount, 1)
+            Dim ColRangeZanSur As New FarPoint.Win.Spread.Model.CellRange(0, enmCol.ZanSur, sv.RowCount, 1)
             Right = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine, System.Drawing.Color.Blue)
-            sv.SetOutlineBorder(ColEndRangeUriRyo, New FarPoint.Win.ComplexBorder(Left, Top, Right, Bottom))
+            sv.SetOutlineBorder(ColRangeZanSur, New FarPoint.Win.ComplexBorder(Left, Top, Right, Bottom))
 
             sv = Nothing
 
             nRet = C_OK
-
-            '02.2014.07.09 ADD END
 
         Catch ex As Exception
 
