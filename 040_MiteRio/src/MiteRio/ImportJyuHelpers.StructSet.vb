@@ -22,9 +22,6 @@ Partial Module ImportJyuHelpers
     Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                         ByRef PO_ErrMsg As String) As Integer
 
-        Dim WW_JyuHdKeys As String
-        Dim WW_DenYmd As String                                 '伝票日付
-        Dim WW_SetlYmd As String                                '決算年月日
         Dim WW_Ret As Integer
         Dim ErrFlg As Boolean = False
 
@@ -138,12 +135,7 @@ Partial Module ImportJyuHelpers
     Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                           ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, ByVal PI_BodySeq As Integer, _
                                           ByRef PO_ErrMsg As String) As Integer
-        Dim WW_DenYmd As String = ""                            '伝票日付
         Dim WW_NobeNissu As Decimal                             '経過月数
-        Dim WW_TUKISU As Decimal                                '月数
-        Dim WW_NISSU As Decimal                                 '日数
-        Dim WW_HosyoKikan As Decimal                            '保証期間
-        Dim WW_Ret As Integer
         Dim ErrFlg As Boolean = False
 
         ' Same codes as the header: -255 exception, -50 row errors logged, 0 success.
@@ -254,10 +246,9 @@ Partial Module ImportJyuHelpers
             PO_BdStruct.CHECK_MK = CType(PO_ImpData("CHECK_MK"), Integer)
 
             PO_BdStruct.KAZEI_CD = PO_ImpData("KAZEI_CD").ToString
-            ' The tax rate is looked up by the header START_YMD, not DEN_YMD, despite the variable
-            ' name. ZEIRIT must be set before the tax calculations below use it.
-            WW_DenYmd = PO_HdStruct.START_YMD
-            PO_BdStruct.ZEIRIT = FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, WW_DenYmd)
+            ' The tax rate is looked up by the header START_YMD, not DEN_YMD. ZEIRIT must be set
+            ' before the tax calculations below use it.
+            PO_BdStruct.ZEIRIT = FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, PO_HdStruct.START_YMD)
             '税込額外額算出
             '通常
             If FK22_AutoCalc_LineZei(PO_BdStruct.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.M32_TAX_HSU_FL, PO_BdStruct.ZEIRIT,
@@ -355,9 +346,8 @@ Partial Module ImportJyuHelpers
                 With PO_BdStruct.HosyoLine
 
                     .KAZEI_CD = PO_ImpData("[Hosyo]KAZEI_CD").ToString
-                    WW_DenYmd = PO_HdStruct.START_YMD
                     ' The guarantee rate is also looked up by START_YMD.
-                    .ZEIRIT = FK14_GetZeirit(g_KazeiAll, .KAZEI_CD, WW_DenYmd)
+                    .ZEIRIT = FK14_GetZeirit(g_KazeiAll, .KAZEI_CD, PO_HdStruct.START_YMD)
                     ' HinLstIdx is used here without the >= 0 check applied to KIKAKU and SOUKO_CD
                     ' above. A negative index raises an exception, and the row returns -255 from
                     ' the Catch block.
