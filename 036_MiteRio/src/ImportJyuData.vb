@@ -354,7 +354,7 @@ EndRoutine:
         Dim typJyuBd As OrderService.gtypJyuBd = New OrderService.gtypJyuBd
 
         Dim intJyuBangou As Integer = 1
-        Dim tabExcel As New DataTable
+        Dim tabCart As New DataTable
         Dim htuNo = ""
         Dim soryoFl As Integer = 0
 
@@ -367,19 +367,19 @@ EndRoutine:
 
             'データセットを発注番号順に並び替える
             '親を作成
-            Dim sorderbyDataRow() As DataRow
+            Dim sortedDataRows() As DataRow
             ' Rows are sorted by customer, order date, order number and record number. ReadCnt
             ' counts a new order each time HTU_NO changes between neighbouring sorted rows.
-            sorderbyDataRow = m_ds_ImpJyu.Tables(0).Select(Nothing, "TOKSK_CD ASC,HTU_YMD ASC,HTU_NO ASC,RECORD_NO ASC ")
+            sortedDataRows = m_ds_ImpJyu.Tables(0).Select(Nothing, "TOKSK_CD ASC,HTU_YMD ASC,HTU_NO ASC,RECORD_NO ASC ")
 
             Dim strHtuNo As String = ""
-            tabExcel = m_ds_ImpJyu.Tables(0).Clone()
+            tabCart = m_ds_ImpJyu.Tables(0).Clone()
 
             'ソートをかけたデータセットからデータテーブスに1行づつインポート
-            For Each datRow As DataRow In sorderbyDataRow
+            For Each datRow As DataRow In sortedDataRows
                 ' Clone copies only the schema. ImportRow then fills the copy in sorted order, and
                 ' every index below refers to this sorted table.
-                tabExcel.ImportRow(datRow)
+                tabCart.ImportRow(datRow)
                 If strHtuNo <> datRow("HTU_NO").ToString Then
                     m_SyoriCnt.ReadCnt += 1
                     strHtuNo = datRow("HTU_NO").ToString
@@ -387,20 +387,20 @@ EndRoutine:
 
             Next
 
-            PI_frmSyori.ShowProgress(1, 0, tabExcel.Rows.Count)
+            PI_frmSyori.ShowProgress(1, 0, tabCart.Rows.Count)
 
-            For Cnt As Integer = 0 To tabExcel.Rows.Count - 1
+            For Cnt As Integer = 0 To tabCart.Rows.Count - 1
 
                 ' Only rows with SYORI_FL = 2 start an order. Rows with other flags are still
                 ' handled in DeleteCartList.
-                If CInt(tabExcel.Rows(Cnt).Item("SYORI_FL")) <> 2 Then
+                If CInt(tabCart.Rows(Cnt).Item("SYORI_FL")) <> enmSyoriFl.Torikomi Then
                     Continue For
                 End If
 
                 '構造体リストに追加
-                If tabExcel.Rows(Cnt).Item("HTU_NO").ToString <> htuNo Then
+                If tabCart.Rows(Cnt).Item("HTU_NO").ToString <> htuNo Then
                     '更新確定されたものについて
-                    intRtn = SetJyuStructForAdd(tabExcel.Rows(Cnt), typJyuHd, PO_ErrMsg)
+                    intRtn = SetJyuStructForAdd(tabCart.Rows(Cnt), typJyuHd, PO_ErrMsg)
                     ' -50 means the header's errors are already in m_ImpErrLst, and the lines are
                     ' still built so they are checked too. Any other nonzero result stops the build.
                     If intRtn <> -50 AndAlso intRtn <> 0 Then
@@ -411,11 +411,11 @@ EndRoutine:
                     ' the same HTU_NO fail the test above, because they were already added as
                     ' lines below. Example: rows A, A, B build A at row 0 and B at row 2, and skip
                     ' row 1.
-                    htuNo = tabExcel.Rows(Cnt).Item("HTU_NO").ToString
+                    htuNo = tabCart.Rows(Cnt).Item("HTU_NO").ToString
                     intJyuBangou = 1
                     ' The filter uses the order number and SYORI_FL = 2, so only the rows of this
                     ' order that are to be imported become lines.
-                    Dim rowstmp() As Data.DataRow = tabExcel.Select("HTU_NO = '" & SqlText(htuNo) & "' AND SYORI_FL = 2", "")
+                    Dim rowstmp() As Data.DataRow = tabCart.Select("HTU_NO = '" & SqlText(htuNo) & "' AND SYORI_FL = " & enmSyoriFl.Torikomi, "")
 
                     '行数分入る
                     For Cnt3 As Integer = 0 To rowstmp.Length - 1
@@ -435,16 +435,16 @@ EndRoutine:
                         If Cnt3 = rowstmp.Length - 1 Then
                             ' The shipping fee is read from the row that started the order. It is
                             ' added once, after the last product line.
-                            If CDec(tabExcel.Rows(Cnt).Item("SORYO_KIN")) > 0 Then
+                            If CDec(tabCart.Rows(Cnt).Item("SORYO_KIN")) > 0 Then
                                 soryoFl = 1
                             End If
                             '送料がある場合は行を追加する
                             If soryoFl = 1 Then
                                 intRtn = SetJyuBdStructForAdd(rowstmp(Cnt3), typJyuHd, typJyuBd, intJyuBangou, 1, _
-                                                              tabExcel.Rows(Cnt).Item("SORYO_KAZEI_URICD").ToString, _
-                                                              tabExcel.Rows(Cnt).Item("SORYO_ZEIRIT").ToString, _
+                                                              tabCart.Rows(Cnt).Item("SORYO_KAZEI_URICD").ToString, _
+                                                              tabCart.Rows(Cnt).Item("SORYO_ZEIRIT").ToString, _
                                                               typJyuHd.TAX_PROC_FL.ToString, _
-                                                              CDec(tabExcel.Rows(Cnt).Item("SORYO_KIN")), PO_ErrMsg)
+                                                              CDec(tabCart.Rows(Cnt).Item("SORYO_KIN")), PO_ErrMsg)
                                 If intRtn <> -50 AndAlso intRtn <> 0 Then
                                     GoTo EndRoutine
                                 End If
@@ -473,7 +473,7 @@ EndRoutine:
                 End If
 
                 '行追加
-                PI_frmSyori.ShowProgress(1, Cnt + 1, tabExcel.Rows.Count)
+                PI_frmSyori.ShowProgress(1, Cnt + 1, tabCart.Rows.Count)
                 ' DoEvents lets the dialog handle a Cancel click. Cancel is checked once per
                 ' sorted row.
                 Application.DoEvents()
@@ -607,10 +607,10 @@ EndRoutine:
                 PO_HdStruct.TEKI_NM = ""
                 'メモ情報
                 PO_HdStruct.MEMO = ""
-                PO_HdStruct.CHECK_FL = CType(0, DomainDefs.genmChkFl)                                        'チェックフラグ
-                PO_HdStruct.DENHA_FL = CType(0, DomainDefs.genmDenhaFl)                                      '電発フラグ
-                PO_HdStruct.HOSYO_FROM_FL = CType(DomainDefs.genmHosyoFromFl.Kaishi_Bi, DomainDefs.genmHosyoFromFl)    '保証期間開始日取得方法
-                PO_HdStruct.IMPORT_FL = CType(DomainDefs.genmImportDenFl.importData, DomainDefs.genmImportDenFl)       'インポートデータフラグ
+                PO_HdStruct.CHECK_FL = DomainDefs.genmChkFl.Off                                             'チェックフラグ
+                PO_HdStruct.DENHA_FL = DomainDefs.genmDenhaFl.Mi                                            '電発フラグ
+                PO_HdStruct.HOSYO_FROM_FL = DomainDefs.genmHosyoFromFl.Kaishi_Bi    '保証期間開始日取得方法
+                PO_HdStruct.IMPORT_FL = DomainDefs.genmImportDenFl.importData       'インポートデータフラグ
 
                 PO_HdStruct.INPMAN = gstrInpMan
 
@@ -856,7 +856,7 @@ EndRoutine:
                 '備考
                 PO_BdStruct.BIKOU = ""
                 'チェック有無
-                PO_BdStruct.CHECK_MK = CType(0, DomainDefs.genmCheckMK)                          'チェックマーク
+                PO_BdStruct.CHECK_MK = DomainDefs.genmCheckMK.Off                          'チェックマーク
                 'ロード銘柄課税区分
                 PO_BdStruct.KAZEI_CD = PO_ImpData.Item("KAZEI_URICD").ToString
                 strSyosyaFrom = PO_HdStruct.START_YMD
@@ -982,7 +982,7 @@ EndRoutine:
                         '保証対象はリースのみ
                         '保証区分=Aの場合は0、％の時は1
 
-                        If CInt(PO_ImpData.Item("Hin_HOSYO_TYPE_FL")) = 0 Then
+                        If CInt(PO_ImpData.Item("Hin_HOSYO_TYPE_FL")) = DomainDefs.genmHosyoType.Rate Then
                             '保証金額
                             If FK22_AutoCalc_HosyoKin(PO_BdStruct.DENKU_CD, PO_BdStruct.HIN_SYU_BNR, PO_BdStruct.KIN, _
                                                       CInt(PO_ImpData.Item("Hin_HOSYO_RITU")), PO_HdStruct.M32_KNG_HSU_FL, .KIN, PO_ErrMsg) <> 0 Then
@@ -1136,7 +1136,7 @@ EndRoutine:
                 '備考
                 PO_BdStruct.BIKOU = ""
                 'チェック有無
-                PO_BdStruct.CHECK_MK = CType(0, DomainDefs.genmCheckMK)                          'チェックマーク
+                PO_BdStruct.CHECK_MK = DomainDefs.genmCheckMK.Off                          'チェックマーク
                 'ロード銘柄課税区分
                 PO_BdStruct.KAZEI_CD = PI_SoryoKazeiUrlCd.Trim
                 '消費税率
@@ -1525,7 +1525,7 @@ EndRoutine:
                             GoTo ExitSub
                         Else
                             ' CartLstDel counts only when the raw flag value is 10.
-                            If CType(sworkdata.Rows(i).Item("SYORI_FL"), Integer) = 10 Then
+                            If CType(sworkdata.Rows(i).Item("SYORI_FL"), Integer) = enmSyoriFl.Del Then
                                 m_SyoriCnt.CartLstDel += 1
                             End If
 
