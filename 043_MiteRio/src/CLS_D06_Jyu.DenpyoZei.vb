@@ -335,7 +335,7 @@ Partial Public Class CLS_D06_Jyu
         Dim i, j As Integer
         Dim intMaxJmeiSeq As Integer = 0
         ' The first tax line gets this number, and each later one is numbered above it.
-        Dim bytMaxLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
+        Dim intZeiLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
         Dim typJyuBd As gtypJyuBd = Nothing
         Dim ZeiBdOldList As New List(Of gtypJyuBd)
 
@@ -352,9 +352,7 @@ Partial Public Class CLS_D06_Jyu
                     End If
 
                     If PO_Hd_old.Bd(i).LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then
-                        Dim bdOldTax As New gtypJyuBd
-                        bdOldTax = PO_Hd_old.Bd(i)
-                        ZeiBdOldList.Add(bdOldTax)
+                        ZeiBdOldList.Add(PO_Hd_old.Bd(i))
                     End If
                 Next i
             End If
@@ -503,18 +501,18 @@ Partial Public Class CLS_D06_Jyu
                             ' entries included. With entries at rates 0, 8 and 10, the two tax
                             ' lines get the base number plus 1 and plus 2.
                             If j <> 0 Then
-                                bytMaxLineNo += 1
+                                intZeiLineNo += 1
                             End If
 
                             ' Reuse only happens when the order has been saved before.
                             If PO_Hd_old.JDATA_NO <> 0 AndAlso bolZeiLineFlg <> False Then
                                 typJyuBd.KousinSiji = enmKouSiji.Upd
-                                SetBd_DenSotoLine(strDenkuCd, bytMaxLineNo, arySort(j), typJyuBd)
+                                SetBd_DenSotoLine(strDenkuCd, intZeiLineNo, arySort(j), typJyuBd)
                             Else
                                 intMaxJmeiSeq += 1
                                 typJyuBd.JMEI_SEQ = intMaxJmeiSeq
                                 typJyuBd.KousinSiji = enmKouSiji.Add
-                                SetBd_DenSotoLine(strDenkuCd, bytMaxLineNo, arySort(j), typJyuBd)
+                                SetBd_DenSotoLine(strDenkuCd, intZeiLineNo, arySort(j), typJyuBd)
                             End If
 
                             PO_Hd.Bd.Add(typJyuBd)
