@@ -182,7 +182,7 @@ Partial Public Class SalesListEditForm
                             ' line is drawn above the first line of each slip.
                             Dim CR As FarPoint.Win.Spread.Model.CellRange = New FarPoint.Win.Spread.Model.CellRange(intRow, 0, 1, spd1_Main.ColumnCount)
                             spd1_Main.SetOutlineBorder(CR, New FarPoint.Win.ComplexBorder(Nothing, _
-                                                                                             New FarPoint.Win.ComplexBorderSide(CType(6, FarPoint.Win.ComplexBorderSideStyle), System.Drawing.Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(189, Byte), Integer), CType(CType(170, Byte), Integer))), _
+                                                                                             New FarPoint.Win.ComplexBorderSide(CType(6, FarPoint.Win.ComplexBorderSideStyle), System.Drawing.Color.FromArgb(170, 189, 170)), _
                                                                                              Nothing, Nothing))
                         Else
                             '2行目から:前のデータ行と同じ項目の前景色を背景色に合わせる
@@ -282,14 +282,14 @@ Partial Public Class SalesListEditForm
         Dim bsetData As Boolean = False     'セルへデータセットしたか
         ' Index 0 stays empty; index 1 takes the customer's closing day and the rest stay "00".
         Dim ArrSime() As String = New String() {"", "00", "00", "00"}
-        Dim ArrBikoumei() As String = New String() {"", ""}
+        Dim ArrKetMd() As String = New String() {"", ""}
 
         Try
             Dim strNewDataYMD As String = m_UriMei.Item(PI_FirstRow).UriHd.DEN_YMD.Trim
             ' Padded to two digits, e.g. 5 becomes "05" and 25 stays "25".
             ArrSime(1) = CStr(m_UriMei.Item(PI_FirstRow).TokskRec.SIME_YMD1).PadLeft(2, "0"c)
-            ArrBikoumei(0) = m_UriMei.Item(PI_FirstRow).TokskRec.CHUKET_MD
-            ArrBikoumei(1) = m_UriMei.Item(PI_FirstRow).TokskRec.HONKET_MD
+            ArrKetMd(0) = m_UriMei.Item(PI_FirstRow).TokskRec.CHUKET_MD
+            ArrKetMd(1) = m_UriMei.Item(PI_FirstRow).TokskRec.HONKET_MD
 
             ' A blank slip date changes nothing and shows no message.
             If strNewDataYMD <> "" Then
@@ -300,7 +300,7 @@ Partial Public Class SalesListEditForm
                 Dim retMonSimYmd As String = ""
 
                 Dim intRetcd As Integer
-                intRetcd = AppCommon.FK01_CalcSimeYmd(strNewDataYMD, m_UriMei.Item(PI_FirstRow).UriHd.SIME_TYPE, ArrSime, ArrBikoumei, retSimeYmd)
+                intRetcd = AppCommon.FK01_CalcSimeYmd(strNewDataYMD, m_UriMei.Item(PI_FirstRow).UriHd.SIME_TYPE, ArrSime, ArrKetMd, retSimeYmd)
                 Dim blnSimeOk As Boolean = (intRetcd = C_NOMAL_END)
 
                 If intRetcd = C_NOMAL_END Then
