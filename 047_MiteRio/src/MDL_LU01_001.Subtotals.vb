@@ -17,8 +17,8 @@ Partial Module MDL_LU01_001
         Try
             Dim Gokei_Key1 As GoukeiStruct = New GoukeiStruct
             Dim Gokei_Key2 As GoukeiStruct = New GoukeiStruct
-            Dim Gokei_Hatei As GoukeiStruct = New GoukeiStruct
-            Gokei_Hatei.Initialize("", "", "", "", "", "")
+            Dim Gokei_Zentai As GoukeiStruct = New GoukeiStruct
+            Gokei_Zentai.Initialize("", "", "", "", "", "")
             Gokei_Key1.Initialize("", "", "", "", "", "")
             Gokei_Key2.Initialize("", "", "", "", "", "")
 
@@ -126,7 +126,7 @@ Partial Module MDL_LU01_001
 
 
                 '全体計の集計
-                Gokei_Hatei.SetValueFromDataRow(PI_dr)
+                Gokei_Zentai.SetValueFromDataRow(PI_dr)
                 I += 1
 
                 m_frmSyori.SetBarValue(PO_dt.Rows.Count, 0, I)
@@ -183,14 +183,14 @@ Partial Module MDL_LU01_001
             '全体計の書き込み
             PO_dt.Rows.Add(0, _
                            "＊" & gstrKaiRyk & "計＊", "", "", "", "", "", _
-                            Gokei_Hatei.Sur, _
-                            Gokei_Hatei.NormalKin, _
-                            Gokei_Hatei.KihonKin, _
-                            Gokei_Hatei.HosyoKin, _
-                            Gokei_Hatei.Kin, _
-                            Gokei_Hatei.GenZeioff, _
-                            Gokei_Hatei.Zeioff - Gokei_Hatei.GenZeioff, _
-                            CalcArariRituStr(Gokei_Hatei.Zeioff, Gokei_Hatei.GenZeioff))
+                            Gokei_Zentai.Sur, _
+                            Gokei_Zentai.NormalKin, _
+                            Gokei_Zentai.KihonKin, _
+                            Gokei_Zentai.HosyoKin, _
+                            Gokei_Zentai.Kin, _
+                            Gokei_Zentai.GenZeioff, _
+                            Gokei_Zentai.Zeioff - Gokei_Zentai.GenZeioff, _
+                            CalcArariRituStr(Gokei_Zentai.Zeioff, Gokei_Zentai.GenZeioff))
 
 
             SetOtherValue = 0
@@ -252,8 +252,8 @@ Partial Module MDL_LU01_001
         Try
             Dim Gokei_Key1 As GoukeiStruct = New GoukeiStruct
             Dim Gokei_Key2 As GoukeiStruct = New GoukeiStruct
-            Dim Gokei_Hatei As GoukeiStruct = New GoukeiStruct
-            Gokei_Hatei.Initialize("", "", "", "", "", "")
+            Dim Gokei_Zentai As GoukeiStruct = New GoukeiStruct
+            Gokei_Zentai.Initialize("", "", "", "", "", "")
             Gokei_Key1.Initialize("", "", "", "", "", "")
             Gokei_Key2.Initialize("", "", "", "", "", "")
 
@@ -351,7 +351,7 @@ Partial Module MDL_LU01_001
 
 
                 '全体計の集計
-                Gokei_Hatei.SetValueFromDataRow(PI_dr)
+                Gokei_Zentai.SetValueFromDataRow(PI_dr)
                 I += 1
 
                 m_frmSyori.SetBarValue(PO_dt.Rows.Count, 0, I)
@@ -395,12 +395,12 @@ Partial Module MDL_LU01_001
             '全体計の書き込み
             PO_dt.Rows.Add(0, _
                            "＊" & gstrKaiRyk & "計＊", "", "", "", "", "", _
-                            Gokei_Hatei.Sur, _
-                            Gokei_Hatei.Kin, _
-                            Gokei_Hatei.Zei, _
-                            Gokei_Hatei.GenZeioff, _
-                            Gokei_Hatei.Zeioff - Gokei_Hatei.GenZeioff, _
-                            CalcArariRituStr(Gokei_Hatei.Zeioff, Gokei_Hatei.GenZeioff))
+                            Gokei_Zentai.Sur, _
+                            Gokei_Zentai.Kin, _
+                            Gokei_Zentai.Zei, _
+                            Gokei_Zentai.GenZeioff, _
+                            Gokei_Zentai.Zeioff - Gokei_Zentai.GenZeioff, _
+                            CalcArariRituStr(Gokei_Zentai.Zeioff, Gokei_Zentai.GenZeioff))
 
             SetOtherValue_Zei = 0
         Catch oExcept As Exception
