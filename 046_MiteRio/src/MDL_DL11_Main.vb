@@ -62,7 +62,7 @@ Module MDL_DL11_Main
     <STAThread>
     Sub Main()
         Dim strMessage As String = ""
-        Dim strMutextName As String
+        Dim strMutexName As String
         Dim flgMutex As Boolean = False
 
         Try
@@ -71,8 +71,8 @@ Module MDL_DL11_Main
             ' Backslashes are removed because Windows reserves them in mutex names for a namespace
             ' prefix. The folder path makes the lock per install, e.g. "C:\Tools" & "DL11" &
             ' ".exe" gives "C:ToolsDL11.exe".
-            strMutextName = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
-            m_mutex = New System.Threading.Mutex(False, strMutextName)
+            strMutexName = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            m_mutex = New System.Threading.Mutex(False, strMutexName)
 
             If m_mutex.WaitOne(0, False) = False Then
                 flgMutex = False
