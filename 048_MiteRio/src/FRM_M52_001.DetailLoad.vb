@@ -57,7 +57,7 @@ Partial Public Class FRM_M52_001
             intRtn = m_clsHin.GetHin(m_hinData, strErrMsg)
             If intRtn < 0 Then Return
 
-            If intRtn = 15 Then
+            If intRtn = Com01Err.Inv Then
                 'データがない場合は追加か修正かを決定
                 If m_kengenAdd = False Then
                     MessageBox.Show("追加権限がないので新しい商品は登録できません", "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)

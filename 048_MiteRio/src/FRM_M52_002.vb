@@ -215,7 +215,7 @@ Public Class FRM_M52_002
             ' On a negative result the message is shown by Finally as GetHin left it. A result of
             ' 15 is the no-data case.
             If iRet < 0 Then Exit Sub
-            If iRet = 15 Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
+            If iRet = Com01Err.Inv Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
                 strMsg = "出力するデータがありません"
                 Exit Sub
             End If
@@ -228,7 +228,7 @@ Public Class FRM_M52_002
                 Exit Sub
             End If
 
-            If iRet = 15 Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
+            If iRet = Com01Err.Inv Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
                 strMsg = "出力するデータがありません"
                 Exit Sub
             End If
@@ -1271,7 +1271,7 @@ Public Class FRM_M52_002
             If iRet < 0 Then Exit Try
             ' No file is created in the no-data case, because the writer is opened only further
             ' down.
-            If iRet = 15 Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
+            If iRet = Com01Err.Inv Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
@@ -1451,7 +1451,7 @@ Public Class FRM_M52_002
             dsSub = New DataSet
             Dim iRet As Integer = m_clsHin.GetHin(dsSub, "", PO_ErrMsg)
             If iRet < 0 Then Exit Try
-            If iRet = 15 Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
+            If iRet = Com01Err.Inv Then    ' MOD 2020/05/19 ゼロ件メッセージが表示されない
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
