@@ -1638,7 +1638,8 @@ Public Class CLS_M57_Tanpin
             'SQLを実行する
             ds = New DataSet
             rtn = Me.m_Com01.ExecuteAdapter(sq.ToString, ds, "")
-            If rtn = Com01Def.Com01Err.Ok Then
+            ' No rows (Inv) is a stock of 0 and is refused below like any total other than 1.
+            If rtn = Com01Def.Com01Err.Ok OrElse rtn = Com01Def.Com01Err.Inv Then
                 '1月1日からの在庫が0または2個以上ある場合、除却する事ができない
                 Dim zaikoSur As Decimal = 0D
                 For index = 0 To ds.Tables(0).Rows.Count - 1
@@ -1668,12 +1669,6 @@ Public Class CLS_M57_Tanpin
                     FncZaikoSuCheck = -100
                     Exit Try
                 End If
-            ElseIf rtn = Com01Def.Com01Err.Inv Then
-                '在庫数が0の時、除却日を設定してテーブル更新に進ませない。
-                PO_ErrMsg = "商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "] は除却日の在庫数が" & 0D.ToString(gstrFmtSurSyosuDisp) & "のため除却日を登録できません。（在庫数が１の場合のみ、除却日を登録できます）"
-                PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "既に売却済みで除却日を登録したい場合は売上済みをONにすると登録できます"
-                FncZaikoSuCheck = -100
-                Exit Try
             Else
                 '何らかのSQLエラーが発生した場合
                 PO_ErrMsg = "在庫数のチェックに失敗しました(商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "])"
