@@ -1073,10 +1073,12 @@ Module ProductExchangeModule
             PO_ErrMsg = ""
 
             ' Loop 0 removes the rows of the item before exchange, and loop 1 removes the B10 row
-            ' of the item after it.
+            ' of the item after it. The B13/B14 transfer rows are written whatever the stock
+            ' requirement, so loop 0 is skipped only when there are none.
             For iloop As Integer = 0 To 1
-                If iloop = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.genmZaikoYouhi.NotNeed Then
-                    Continue For    '交換前商品が在庫不要の場合、帳簿は作られていない
+                If iloop = 0 AndAlso PI_KokanData.StockRequirementBefore = SalesDefinitions.genmZaikoYouhi.NotNeed AndAlso
+                   PI_KokanData.SOUKO_CD_MAE_NYUKO.Trim = PI_KokanData.SOUKO_CD_MAE_SYUKKO.Trim Then
+                    Continue For    '交換前商品が在庫不要で倉庫が同じ場合、帳簿は作られていない
                 ElseIf iloop = 1 AndAlso PI_KokanData.StockRequirementAfter = SalesDefinitions.genmZaikoYouhi.NotNeed Then
                     Continue For    '交換後商品が在庫不要の場合、帳簿は作られていない
                 End If

@@ -214,6 +214,23 @@ Public Class D09Tests
     End Sub
 
     <Fact>
+    Public Sub 在庫不要の商品で倉庫の違う交換を削除すると倉庫間の振替の行も消える()
+        Exec("UPDATE M52_HIN SET ZAIKO_YOUHI = 0 WHERE KAISYA_CD = 'D9' AND HIN_CD = 'R100'")
+        WithForm(901, Sub(frm)
+                          Fill(frm, 0, m_strKokan, "02", "R100", "A-2", "02")
+                          Invoke(frm, "SubF5Syori")
+                          Reload(frm)
+                          Assert.Equal("B13:02:A-1:1,B14:01:A-1:-1", R31())
+
+                          Sheet(frm).Cells(0, 2).Value = True
+                          Invoke(frm, "SubF5Syori")
+                          Assert.Empty(Messages)
+                          Assert.Equal("0", Scalar("SELECT COUNT(*) FROM D09_TANPIN_KOKAN WHERE KAISYA_CD = 'D9'"))
+                          Assert.Equal("", R31())
+                      End Sub)
+    End Sub
+
+    <Fact>
     Public Sub 読んだ後に受注が更新されていれば負100を返し何も書かない()
         WithForm(901, Sub(frm)
                           Fill(frm, 0, m_strKokan, "01", "R100", "A-2", "02")
