@@ -1438,7 +1438,7 @@ exit_try:
             If PI_InOut = 1 Then
                 hSQL.AppendLine(" LEFT JOIN R31_SOUKO_HIN AS R31_2 ON ")
                 hSQL.AppendLine("  R31_2.DATA_NO = R31.DATA_NO AND ")
-                hSQL.AppendLine("  R31_2.MEI_SEQ = R31_2.MEI_SEQ AND ")
+                hSQL.AppendLine("  R31_2.MEI_SEQ = R31.MEI_SEQ AND ")
                 hSQL.AppendLine("  R31_2.DENKU_CD ='B13' AND ")
                 hSQL.AppendLine("  R31_2.KAISYA_CD = '" & gstrKaiCd & "' ")
                 hSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SO_2 ON " & _

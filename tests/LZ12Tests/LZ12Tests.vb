@@ -130,6 +130,20 @@ Public Class LZ12Tests
                                      "2026/01/20,（出庫）,出庫,,,|,＊　ドリル計　＊,,,1,1", Cols(frm, "本社倉庫_ドリル", 0, 1, 4, 6, 8, 9)))
     End Sub
 
+    ''' <summary>帳簿在庫 : 出荷 1 の交換振替 (1/15) と返却 1 の返却振替 (1/16) が同じデータNo 1 の別の明細で S2 から S1 へ 1 ずつ</summary>
+    <Fact>
+    Public Sub Job1_LedgerTransferIn_SameDataNoOtherLine_CountedOnce()
+        Exec("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM, SIYO_KBN) VALUES ('LQ', 'S2', N'第二倉庫', 1)")
+        Exec("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, ZAIK_FUGO, SIYO_KBN) VALUES ('LQ', 'B13', N'振替入', 'B', 1, 1), ('LQ', 'B14', N'振替出', 'B', -1, 1)")
+        Exec("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DEN_BNR_CD, DENKU_CD, DEN_YMD, INOUT_YMD, SOUKO_CD, HIN_CD, KANRI_NO, HIN_SYU_BNR, SUR, ZEIOFF) VALUES " &
+             "('LQ', 1, 1, 'B', 'B14', '20260115', '20260115', 'S2', 'H1', '', 0, -1, 0), ('LQ', 1, 1, 'B', 'B13', '20260115', '20260115', 'S1', 'H1', '', 0, 1, 0), " &
+             "('LQ', 1, 2, '8', 'B13', '20260116', '20260116', 'S1', 'H1', '', 0, 1, 0), ('LQ', 1, 3, '8', 'B14', '20260116', '20260116', 'S2', 'H1', '', 0, -1, 0)")
+        '日付, 伝区, 入庫数量, 残高
+        Search("20260101", "20260131", False, 0,
+               Sub(frm) Assert.Equal(",,,10|2026/01/10,仕入,,13|2026/01/15,振替入,1,14|2026/01/16,振替入,1,15|2026/01/20,出庫,,13|,,2,13", Cols(frm, "本社倉庫_ドリル", 0, 4, 12, 14)))
+        Assert.Empty(Messages)
+    End Sub
+
     <Fact>
     Public Sub Job2_KanaOrder_SheetsByKana()
         Search("20260101", "20260131", False, 1, Sub(frm) Assert.Equal("本社倉庫_発電機,本社倉庫_ドリル", SheetNames(frm)))
