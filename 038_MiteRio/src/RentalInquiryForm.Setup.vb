@@ -181,7 +181,7 @@ Partial Public Class RentalInquiryForm
             If nRet <> 0 Then
                 Exit Try
             End If
-            Com05.Com05_PathBuild(gstrExeDirNm, C_JYU_EXENAME, m_exePath_Uri)
+            Com05.Com05_PathBuild(gstrExeDirNm, C_URI_EXENAME, m_exePath_Uri)
 
             '期間
             txtKikanFr.Text = Now.ToString("yyyyMMdd")

@@ -367,6 +367,16 @@ Public Class LG07Tests
         Assert.Single(Messages)
         Assert.Contains("spdMain_CellDoubleClick", Messages(0))
     End Sub
+
+    <Fact>
+    Public Sub Start_SalesProgramPath_NamesSalesEntry()
+        RunUi(Sub()
+                  Using frm As RentalInquiryForm = NewForm()
+                      Assert.EndsWith("FkHb_D11.exe", CStr(Fld(frm, "m_exePath_Uri")))
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
 #End Region
 
 #Region "Excel・色・画面設定"
