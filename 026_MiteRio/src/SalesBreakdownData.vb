@@ -410,6 +410,24 @@ Module SalesBreakdownData
                 If m_Joken.TokskCdTo.Trim <> "" Then
                     strSql.AppendLine(" TK.TOKSK_CD <= '" & ToSqlText(m_Joken.TokskCdTo) & "' AND ")
                 End If
+                If m_Joken.CustomerBannerCode.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_BNR_CD = '" & ToSqlText(m_Joken.CustomerBannerCode) & "' AND ")
+                End If
+                If m_Joken.TokskKbn1.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_KBN1 = '" & ToSqlText(m_Joken.TokskKbn1) & "' AND ")
+                End If
+                If m_Joken.TokskKbn2.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_KBN2 = '" & ToSqlText(m_Joken.TokskKbn2) & "' AND ")
+                End If
+                If m_Joken.TokskKbn3.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_KBN3 = '" & ToSqlText(m_Joken.TokskKbn3) & "' AND ")
+                End If
+                If m_Joken.TokskKbn4.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_KBN4 = '" & ToSqlText(m_Joken.TokskKbn4) & "' AND ")
+                End If
+                If m_Joken.TokskKbn5.Trim <> "" Then
+                    strSql.AppendLine(" TK.TOKSK_KBN5 = '" & ToSqlText(m_Joken.TokskKbn5) & "' AND ")
+                End If
                 strSql.AppendLine(" UH.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "'")
                 strSql.AppendLine("GROUP BY ")
                 Select Case m_Joken.SheetKind

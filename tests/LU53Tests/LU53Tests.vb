@@ -181,6 +181,13 @@ Public Class LU53Tests
     End Sub
 
     <Fact>
+    Public Sub GetData_NarrowsByCustomerClassAndCategory()
+        Exec("UPDATE M32_TOKSK SET TOKSK_BNR_CD = 'B1', TOKSK_KBN3 = 'X' WHERE KAISYA_CD = 'U3' AND TOKSK_CD = 'K3'")
+        Assert.Equal("C工業|" & C_SIME25 & "|" & C_KAISYA, Names(AllData(0, "CustomerBannerCode", "B1")))
+        Assert.Equal("C工業|" & C_SIME25 & "|" & C_KAISYA, Names(AllData(0, "TokskKbn3", "X")))
+    End Sub
+
+    <Fact>
     Public Sub GetData_SupplierLinesOfFlags0To2_CountAsWRental()
         Dim dr As DataRow = RowOf(AllData(0), "B建設")
         Assert.Equal("Untin=30,Syuri=400,Sonota=900,W_Rental=770", Kin(dr))
