@@ -193,9 +193,7 @@ Partial Public Class FRM_M52_001
                 .Cells(lRow, enmCol.ZaikoYouhi).Text = CStr(CInt(l_gtypHin.ZAIKO_YOUHI))
                 .Cells(lRow, enmCol.ZaikoYouhiNm).Text = MstDef.GetValListNm(m_listZaikoYouhi, CInt(l_gtypHin.ZAIKO_YOUHI))
                 '単品管理フラグ初期表示
-                .Cells(lRow, enmCol.TanpinFl).Text = CStr(l_gtypHin.TANPIN_FL)
-                ' TANPIN_FL is compared with True and mapped to 1 or 0 only for the name lookup.
-                ' The code cell gets CStr of the raw value, not that 1/0.
+                .Cells(lRow, enmCol.TanpinFl).Text = If(l_gtypHin.TANPIN_FL, "1", "0")
                 .Cells(lRow, enmCol.TanpinFlNm).Text = MstDef.GetValListNm(m_listTanpinFl, If(l_gtypHin.TANPIN_FL = True, 1, 0))
 
                 '入力不必要セル背景色設定

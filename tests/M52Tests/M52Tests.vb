@@ -319,6 +319,21 @@ Public Class M52Tests
     End Sub
 
     <Fact>
+    Public Sub Itiran_NewRow_SingleItemComboOpensOnShownValue()
+        RunUi(Sub()
+                  Using frm As FRM_M52_001 = NewForm()
+                      ShowList(frm)
+                      Dim intNew As Integer = Sheet(frm).RowCount - 1
+                      Assert.Equal("しない", Sheet(frm).Cells(intNew, FRM_M52_001.enmCol.TanpinFlNm).Text)
+                      Invoke(frm, "ShowEditor", intNew, CInt(FRM_M52_001.enmCol.TanpinFlNm))
+                      Assert.Equal("しない", Ctl(Of Ctl_GcColorCombo)(frm, "cboItiranCombo").Text)
+                      Invoke(frm, "HideEditor", True)
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
     Public Sub Itiran_F5WritesChangedAddedAndDeletedRows_F11CopiesRow()
         RunUi(Sub()
                   Using frm As FRM_M52_001 = NewForm()
