@@ -1404,9 +1404,14 @@ Public Class FRM_M65_001
 
             With spdMeisai.ActiveSheet
 
+                ' Each row's flag and counter as they were, put back if a lookup below fails.
+                Dim objOld(.RowCount - 1, 1) As Object
+
                 ' Every non-deleted row, whether loaded or typed, is marked changed so it is
                 ' written to the target site. The trailing blank row is skipped.
                 For i As Integer = 0 To .RowCount - 2
+                    objOld(i, 0) = .Cells(i, enmCol.HenkoFlg).Value
+                    objOld(i, 1) = .Cells(i, enmCol.Cnter).Value
                     If CBool(.Cells(i, enmCol.DelBtn).Value) Then
                         Continue For
                     End If
@@ -1423,6 +1428,14 @@ Public Class FRM_M65_001
                         If intRet = 15 Then
                             .Cells(i, enmCol.Cnter).Text = "-1"
                         Else
+                            ' The rows and the site code are put back, so a later save writes
+                            ' the displayed site as before.
+                            For j As Integer = 0 To i
+                                .Cells(j, enmCol.HenkoFlg).Value = objOld(j, 0)
+                                .Cells(j, enmCol.Cnter).Value = objOld(j, 1)
+                            Next j
+                            m_genbaCd = m_genbaCd_bakup
+                            m_genbaCd_bakup = ""
                             Exit Try
                         End If
                     Else

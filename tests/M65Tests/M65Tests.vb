@@ -181,6 +181,31 @@ Public Class M65Tests
     End Sub
 
     <Fact>
+    Public Sub コピー先の読込に失敗したら元の現場のまま登録する()
+        Exec("UPDATE M65_GENBA_HIN_TNK SET INPMAN = NULL WHERE KAISYA_CD = 'M6' AND GENBA_CD = '000002' AND HIN_CD = 'H02'")
+        OnDialog = Sub(dlg As Form)
+                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
+                       txt.Text = "2"
+                       dlg.DialogResult = DialogResult.OK
+                   End Sub
+        Dim strGenba As String = ""
+        RunUi(Sub()
+                  Dim frm As FRM_M65_001 = OpenSite("000001")
+                  Invoke(frm, "SubF9Syori")
+                  WaitWorker(frm)
+                  strGenba = CStr(Fld(frm, "m_genbaCd"))
+                  SetRow(frm, 1, "", 160D)
+                  Invoke(frm, "SubF5Syori")
+                  WaitWorker(frm)
+                  CloseForm(frm)
+              End Sub)
+        Assert.DoesNotContain("コピーしました", Messages)
+        Assert.Equal("000001", strGenba)
+        Assert.Equal("160.0000", Tnk("000001", "H02", "URI_TNK_NUKI"))
+        Assert.Null(Tnk("000002", "H01", "CNTER"))
+    End Sub
+
+    <Fact>
     Public Sub 現場なし_商品コード重複はエラー()
         RunUi(Sub()
                   Dim frm As FRM_M65_001 = OpenSite("")
