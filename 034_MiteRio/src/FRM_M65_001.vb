@@ -1408,11 +1408,13 @@ Public Class FRM_M65_001
                 Dim objOld(.RowCount - 1, 1) As Object
 
                 ' Every non-deleted row, whether loaded or typed, is marked changed so it is
-                ' written to the target site. The trailing blank row is skipped.
+                ' written to the target site. A row ticked for deletion is marked unchanged, so
+                ' nothing is deleted at the target. The trailing blank row is skipped.
                 For i As Integer = 0 To .RowCount - 2
                     objOld(i, 0) = .Cells(i, enmCol.HenkoFlg).Value
                     objOld(i, 1) = .Cells(i, enmCol.Cnter).Value
                     If CBool(.Cells(i, enmCol.DelBtn).Value) Then
+                        .Cells(i, enmCol.HenkoFlg).Value = 0
                         Continue For
                     End If
 

@@ -181,6 +181,28 @@ Public Class M65Tests
     End Sub
 
     <Fact>
+    Public Sub コピーで削除にした行はコピー先から消さない()
+        OnDialog = Sub(dlg As Form)
+                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
+                       txt.Text = "2"
+                       dlg.DialogResult = DialogResult.OK
+                   End Sub
+        RunUi(Sub()
+                  Dim frm As FRM_M65_001 = OpenSite("000001")
+                  Sheet(frm).Cells(1, FRM_M65_001.enmCol.DelBtn).Value = True
+                  Sheet(frm).Cells(1, FRM_M65_001.enmCol.HenkoFlg).Value = 1
+                  Invoke(frm, "SubF9Syori")
+                  WaitWorker(frm)
+                  CloseForm(frm)
+              End Sub)
+        Assert.Contains("コピーしました", Messages)
+        Assert.Equal("100.0000", Tnk("000001", "H01", "URI_TNK_NUKI"))
+        Assert.Equal("100.0000", Tnk("000002", "H01", "URI_TNK_NUKI"))
+        Assert.Equal("999.0000", Tnk("000002", "H02", "URI_TNK_NUKI"))
+        Assert.Equal("110.0000", Tnk("000001", "H02", "URI_TNK_NUKI"))
+    End Sub
+
+    <Fact>
     Public Sub コピー先の読込に失敗したら元の現場のまま登録する()
         Exec("UPDATE M65_GENBA_HIN_TNK SET INPMAN = NULL WHERE KAISYA_CD = 'M6' AND GENBA_CD = '000002' AND HIN_CD = 'H02'")
         OnDialog = Sub(dlg As Form)
