@@ -754,7 +754,7 @@ namespace MiteRio
 						case (int)FRM_D01_001.enmMeisaiRetuList.Enm_Hennatu_Km:
 							//変圧(H)の値を取る
 							wk_chrHenkKbn = SpdComm.GetCellValue_String(ref w_Spd, w_GyoIdx + m_SpdInfo.Fld[(int)FRM_D01_001.enmMeisaiRetuList.Enm_Hennatu_Cd].Dan, m_SpdInfo.Fld[(int)FRM_D01_001.enmMeisaiRetuList.Enm_Hennatu_Cd].Retu);
-							w_Idx = FK07.FK07_GetHaiHenIdx(ref m_HaitKbn, wk_chrHenkKbn);
+							w_Idx = FK07.FK07_GetHaiHenIdx(ref m_HenkKbn, wk_chrHenkKbn);
 							var _with78 = (Ctl_GcColorCombo)m_curEditor;
 							_with78.SelectedIndex = w_Idx;
 							_with78.Modified = false;
