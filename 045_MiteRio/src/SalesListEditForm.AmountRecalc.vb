@@ -53,9 +53,9 @@ Partial Public Class SalesListEditForm
             If m_UriMei(PI_FirstRow).UriHd.TAX_PROC_FL = genmTaxProcFl.GyoSoto Then
                 SetUrimeiListValue(PI_FirstRow, "IKKATUZEI", wZei) '   List値設定
             End If
-            ' The guarantee amount is derived only for the eKihon guarantee type. For any other
-            ' type, the grid cell and HOSYO_KIN are left unchanged.
-            If m_UriMei(PI_FirstRow).UriBd.Hin_HOSYO_TYPE_FL = genmHosyoTypeFl.eKihon Then
+            ' The guarantee amount is derived only for the rate (TeiRitu) guarantee type. For a
+            ' fixed-amount type, the grid cell and HOSYO_KIN are left unchanged.
+            If m_UriMei(PI_FirstRow).UriBd.Hin_HOSYO_TYPE_FL = genmHosyoTypeFl.TeiRitu Then
                 '//品種の保証タイプが発生の場合、保証金額を算出-----------------------------------
                 With m_UriMei(PI_FirstRow)
                     Call FK23Uri.AutoCalc_HosyoKin(.UriBd.DENKU_CD, .UriBd.HIN_SYU_BNR, wKin, _

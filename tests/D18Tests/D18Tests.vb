@@ -28,7 +28,7 @@ Public Class D18Tests
     End Sub
 
     Private Shared Sub Clean()
-        CleanKaisya(C_KAI, "D11_URI_HD", "D12_URI_BD", "M32_TOKSK", "M33_GENBA", "M62_HIN_SYU", "M20_JIGYOUSYO", "C06_DENKU",
+        CleanKaisya(C_KAI, "D11_URI_HD", "D12_URI_BD", "M32_TOKSK", "M33_GENBA", "M52_HIN", "M62_HIN_SYU", "M20_JIGYOUSYO", "C06_DENKU",
                     "C15_UNYO", "C14_ACTIVE_PG", "C16_OPELOG")
     End Sub
 
@@ -232,6 +232,23 @@ Public Class D18Tests
                   End Using
               End Sub)
         Assert.Equal({"伝票の事業所以外のいずれかの条件を指定してください。", "売上日の範囲指定が不正です"}, Messages.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub AmountEdit_RateGuaranteeItem_RecalculatesGuaranteeAmount()
+        Exec("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HOSYO_TYPE_FL, HOSYO_RITU) VALUES ('D8', 'H1', N'発電機', 0, 10)")
+        Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, GYO_SYU_FL, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, " &
+             "SUR, TANKA, KIN, ZEIOFF, ZEI, ZEIRIT, KAZEI_CD, BIKOU, KIKAN_FROM, KIKAN_TO, OFF_YMD) VALUES " &
+             "('D8', 101, 1, 2, 1, '510', 'H1', N'発電機', '', '001', 0, 0, 1000, 1000, 0, 10, '11', N'', '', '', '')")
+        RunUi(Sub()
+                  Using frm As SalesListEditForm = NewForm()
+                      Search(frm, "K1")
+                      Edit(frm, 0, "KIN", 20000D)
+                      Assert.Equal(2000D, frm.m_UriMei(0).UriBd.HosyoLine.KIN)
+                      Assert.Equal(2000D, CDec(Sheet(frm).Cells(0, Col("HOSYO_KIN")).Value))
+                  End Using
+              End Sub)
+        Assert.Empty(Messages)
     End Sub
 
     <Fact>
