@@ -411,22 +411,22 @@ Module SalesBreakdownData
                     strSql.AppendLine(" TK.TOKSK_CD <= '" & ToSqlText(m_Joken.TokskCdTo) & "' AND ")
                 End If
                 If m_Joken.CustomerBannerCode.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_BNR_CD = '" & ToSqlText(m_Joken.CustomerBannerCode) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_BNR_CD = @TOKSK_BNR_CD AND ")
                 End If
                 If m_Joken.TokskKbn1.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_KBN1 = '" & ToSqlText(m_Joken.TokskKbn1) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_KBN1 = @TOKSK_KBN1 AND ")
                 End If
                 If m_Joken.TokskKbn2.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_KBN2 = '" & ToSqlText(m_Joken.TokskKbn2) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_KBN2 = @TOKSK_KBN2 AND ")
                 End If
                 If m_Joken.TokskKbn3.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_KBN3 = '" & ToSqlText(m_Joken.TokskKbn3) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_KBN3 = @TOKSK_KBN3 AND ")
                 End If
                 If m_Joken.TokskKbn4.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_KBN4 = '" & ToSqlText(m_Joken.TokskKbn4) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_KBN4 = @TOKSK_KBN4 AND ")
                 End If
                 If m_Joken.TokskKbn5.Trim <> "" Then
-                    strSql.AppendLine(" TK.TOKSK_KBN5 = '" & ToSqlText(m_Joken.TokskKbn5) & "' AND ")
+                    strSql.AppendLine(" TK.TOKSK_KBN5 = @TOKSK_KBN5 AND ")
                 End If
                 strSql.AppendLine(" UH.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "'")
                 strSql.AppendLine("GROUP BY ")
@@ -452,7 +452,11 @@ Module SalesBreakdownData
 
                 ' A negative result stops before later items are read. The message gives the item
                 ' index.
-                If gcnnMain.ExecuteAdapter(strSql.ToString(), PO_ds, "Table_" & ii) < 0 Then
+                If gcnnMain.ExecuteAdapter(strSql.ToString(), PO_ds, "Table_" & ii,
+                    New SqlClient.SqlParameter("@TOKSK_BNR_CD", m_Joken.CustomerBannerCode),
+                    New SqlClient.SqlParameter("@TOKSK_KBN1", m_Joken.TokskKbn1), New SqlClient.SqlParameter("@TOKSK_KBN2", m_Joken.TokskKbn2),
+                    New SqlClient.SqlParameter("@TOKSK_KBN3", m_Joken.TokskKbn3), New SqlClient.SqlParameter("@TOKSK_KBN4", m_Joken.TokskKbn4),
+                    New SqlClient.SqlParameter("@TOKSK_KBN5", m_Joken.TokskKbn5)) < 0 Then
                     PO_ErrMsg = "内訳データの取得に失敗しました(" & ii & ")"
                     Exit Function
                 End If
