@@ -90,6 +90,15 @@ Public Class M65Tests
         End With
     End Sub
 
+    ''' <summary>コピー先現場コードの入力ボックスに答える</summary>
+    Private Shared Sub AnswerCopyTarget(ByVal strGenba As String)
+        OnDialog = Sub(dlg As Form)
+                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
+                       txt.Text = strGenba
+                       dlg.DialogResult = DialogResult.OK
+                   End Sub
+    End Sub
+
     ''' <summary>閉じる時の確認には「はい」で答える</summary>
     Private Shared Sub CloseForm(ByVal frm As FRM_M65_001)
         AnswerYesNo = DialogResult.Yes
@@ -158,11 +167,7 @@ Public Class M65Tests
 
     <Fact>
     Public Sub 別の現場へコピーする()
-        OnDialog = Sub(dlg As Form)
-                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
-                       txt.Text = "2"
-                       dlg.DialogResult = DialogResult.OK
-                   End Sub
+        AnswerCopyTarget("2")
         Dim strGenba As String = ""
         RunUi(Sub()
                   Dim frm As FRM_M65_001 = OpenSite("000001")
@@ -182,11 +187,7 @@ Public Class M65Tests
 
     <Fact>
     Public Sub コピーで削除にした行はコピー先から消さない()
-        OnDialog = Sub(dlg As Form)
-                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
-                       txt.Text = "2"
-                       dlg.DialogResult = DialogResult.OK
-                   End Sub
+        AnswerCopyTarget("2")
         RunUi(Sub()
                   Dim frm As FRM_M65_001 = OpenSite("000001")
                   Sheet(frm).Cells(1, FRM_M65_001.enmCol.DelBtn).Value = True
@@ -205,11 +206,7 @@ Public Class M65Tests
     <Fact>
     Public Sub コピー先の読込に失敗したら元の現場のまま登録する()
         Exec("UPDATE M65_GENBA_HIN_TNK SET INPMAN = NULL WHERE KAISYA_CD = 'M6' AND GENBA_CD = '000002' AND HIN_CD = 'H02'")
-        OnDialog = Sub(dlg As Form)
-                       Dim txt As Control = dlg.Controls.Cast(Of Control).SelectMany(Function(c) If(c.HasChildren, c.Controls.Cast(Of Control), {c})).First(Function(c) TypeOf c Is TextBox)
-                       txt.Text = "2"
-                       dlg.DialogResult = DialogResult.OK
-                   End Sub
+        AnswerCopyTarget("2")
         Dim strGenba As String = ""
         RunUi(Sub()
                   Dim frm As FRM_M65_001 = OpenSite("000001")
