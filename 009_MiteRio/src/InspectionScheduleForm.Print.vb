@@ -642,6 +642,7 @@ Partial Public Class InspectionScheduleForm
 
                 ' The Finally block calls Page.End and Report.End again in separate Try blocks, so
                 ' an early exit still closes the report; errors from closing twice are ignored.
+                .Page.End()
                 .Report.End()
             End With
             RtnInt = 0

@@ -1022,6 +1022,7 @@ Public Class FRM_DL06_001
                 Next
 
 
+                .Page.End()
                 .Report.End()
 
             End With
