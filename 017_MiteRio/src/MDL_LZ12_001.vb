@@ -2579,7 +2579,7 @@ exit_try:
                 hSQL.AppendLine("WHERE ")
                 ' The three quantity branches mirror the three sources in GetZandaka's sales-side
                 ' branch. Branch 1 is opening stock or DEN_BNR_CD 'A' with no lower date bound.
-                ' Branch 2 is HIN_SYU_BNR below Kaisi from gunyZAIKO_KAISI_YMD onward. Branch 3 is
+                ' Branch 2 is HIN_SYU_BNR below Kaisi from gunyZAIKO_KAISI_YMD onward with a slip link. Branch 3 is
                 ' HIN_SYU_BNR at or above Kaisi with a slip link. If a condition changes on one
                 ' side and not the other, the per-unit and per-item balances drift apart.
                 Select Case j
@@ -2600,7 +2600,7 @@ exit_try:
                         End If
                         hSQL.AppendLine("(R31.HIN_SYU_BNR = " & FKDef.ecHin_SYU_BNR.KaiSiZaiko & " OR R31.DEN_BNR_CD = 'A') AND  ")
                     ' Sales part: HIN_SYU_BNR below Kaisi, from gunyZAIKO_KAISI_YMD onward,
-                    ' excluding opening rows.
+                    ' excluding opening rows and rows without a slip category or number.
                     Case 2
                         If m_Joken.Hiduke = FKDef.genmZaikoKjn.DenYmd Then   '伝票日付
                             hSQL.AppendLine(" R31.DEN_YMD >= '" & FK01.gunyZAIKO_KAISI_YMD & "' AND ")
@@ -2612,6 +2612,7 @@ exit_try:
                         hSQL.AppendLine(" R31.HIN_SYU_BNR <> " & FKDef.ecHin_SYU_BNR.KaiSiZaiko & " AND  ")
                         hSQL.AppendLine(" R31.DEN_BNR_CD <> 'A' AND  ")
                         hSQL.AppendLine(" R31.HIN_SYU_BNR < '" & FKDef.ecHin_SYU_BNR.Kaisi & "' AND  ")
+                        hSQL.AppendLine(" R31.DEN_BNR_CD <>'' AND R31.DATA_NO <> 0 AND  ")
                     ' Rental part: HIN_SYU_BNR at or above Kaisi, with a slip link, and no lower
                     ' date bound.
                     Case Else

@@ -170,6 +170,15 @@ Public Class LZ12Tests
                End Sub)
     End Sub
 
+    ''' <summary>営業在庫 : 伝票区分も伝票No も無い販売系の行 (12/15 に 4) は商品の繰越と同じく単品の繰越にも入らない</summary>
+    <Fact>
+    Public Sub Job2_EigyoTanpin_RowWithoutSlip_LeftOutOfUnitOpening()
+        AddTanpin()
+        AddR31(0, "", "", "20251215", "H1", 1, 4)
+        Search("20260101", "20260131", True, 2,
+               Sub(frm) Assert.Equal("【繰越】,10|,|【繰越 】,10|山田商事,13|（出庫）,11|＊　計　＊,11|,|【繰越 K01】,0|山田商事,1|＊　K01計　＊,1|＊　計　＊,12", Cols(frm, "本社倉庫_ドリル", 1, 14)))
+    End Sub
+
     <Fact>
     Public Sub Job3_KanriNoCombo_NarrowsToUnit()
         AddTanpin()
