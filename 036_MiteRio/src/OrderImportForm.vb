@@ -1300,6 +1300,8 @@ Public Class OrderImportForm
                 Call AppContext.FK01_FncToTopGamen(Me.Handle, strErrStack)
                 MDL_F90_Main.m_frmSyori.Close()
                 MDL_F90_Main.m_frmSyori = Nothing
+                Me.spdMain.ActiveSheet.RowCount = 0
+                SubChangeMode(MyMode.Init)
                 Exit Try
             End If
 

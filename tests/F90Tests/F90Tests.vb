@@ -191,7 +191,7 @@ Public Class F90Tests
     End Sub
 
     <Fact>
-    Public Sub Search_CancelWhileShowing_ClosesProgress()
+    Public Sub Search_CancelWhileShowing_ClosesProgressAndEmptiesList()
         For i As Integer = 10 To 39
             Cart("F9R" & i, 2, "F9K2", -3, "F90TEST-D-0000000000" & i, 7, 1, 0)
         Next
@@ -200,9 +200,10 @@ Public Class F90Tests
                   Using frm As New OrderImportForm
                       frm.Show()
                       Dim sht As SheetView = DirectCast(Fld(frm, "spdMain"), FpSpread).ActiveSheet
+                      Invoke(frm, "FRM_F90_001_KeyDown", frm, New KeyEventArgs(Keys.F1))
                       Dim tmr As New Timer With {.Interval = 1}
                       AddHandler tmr.Tick, Sub()
-                                               '一覧の表示中に中止を押す
+                                               '二度目の一覧の表示中に中止を押す
                                                If fi.GetValue(Nothing) Is Nothing OrElse sht.RowCount = 0 Then Return
                                                tmr.Stop()
                                                Invoke(fi.GetValue(Nothing), "btnCancel_Click", Nothing, EventArgs.Empty)
@@ -213,6 +214,9 @@ Public Class F90Tests
                       Assert.Contains("処理を中止しました。", Messages)
                       Assert.Null(fi.GetValue(Nothing))
                       Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is FRM_COM09_001)
+                      '途中まで埋まった一覧は残らず、取込 (F5) のできない初期の状態に戻る
+                      Assert.Equal(0, sht.RowCount)
+                      Assert.Equal("Init", Fld(frm, "m_mode").ToString)
                   End Using
               End Sub)
     End Sub
