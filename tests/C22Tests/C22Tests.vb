@@ -239,12 +239,9 @@ Public Class C22Tests
                       frm.Show()
                       CType(Fld(frm, "dtpTrkYmdFr"), Ctl_GcColorDate).Value = dtmTrk
                       CType(Fld(frm, "dtpTrkYmdTo"), Ctl_GcColorDate).Value = dtmTrk
-                      WithTimer(Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                        If f.GetType.Name = "MessageBoxForm" Then AnswerYesNo = fnAns(CStr(f.GetType.GetField("msgbox_text", C_FLAGS).GetValue(f)))
-                                    Next
-                                End Sub,
-                                Sub() Invoke(frm, "SubF6Syori"))
+                      AnswerFor = fnAns
+                      Invoke(frm, "SubF6Syori")
+                      AnswerFor = Nothing
                   End Using
               End Sub)
     End Sub

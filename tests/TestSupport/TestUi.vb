@@ -10,6 +10,8 @@ Public Module TestUi
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>Yes/No のメッセージボックスへの答え</summary>
     Public AnswerYesNo As DialogResult = DialogResult.Yes
+    ''' <summary>Yes/No の問いに文言ごとに答える時の処理 (Nothing なら AnswerYesNo)</summary>
+    Public AnswerFor As Func(Of String, DialogResult) = Nothing
     ''' <summary>メッセージボックス以外のモーダル画面が開いた時の処理</summary>
     Public OnDialog As Action(Of Form) = Nothing
 
@@ -31,6 +33,7 @@ Public Module TestUi
         Messages.Clear()
         OnDialog = Nothing
         AnswerYesNo = DialogResult.Yes
+        AnswerFor = Nothing
     End Sub
 
     Public Sub Exec(ByVal strSql As String)
@@ -107,10 +110,11 @@ Public Module TestUi
             If frm.GetType.Name = "MessageBoxForm" Then
                 If frm.Tag IsNot Nothing Then Continue For
                 frm.Tag = True
-                Messages.Add(CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm)))
+                Dim strMsg As String = CStr(frm.GetType.GetField("msgbox_text", C_FLAGS).GetValue(frm))
+                Messages.Add(strMsg)
                 Select Case CType(frm.GetType.GetField("msgbox_buttons", C_FLAGS).GetValue(frm), MessageBoxButtons)
                     Case MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel
-                        frm.DialogResult = AnswerYesNo
+                        frm.DialogResult = If(AnswerFor Is Nothing, AnswerYesNo, AnswerFor(strMsg))
                     Case MessageBoxButtons.OKCancel
                         frm.DialogResult = If(AnswerYesNo = DialogResult.Yes, DialogResult.OK, DialogResult.Cancel)
                     Case Else
