@@ -196,7 +196,6 @@ Public Class C22Tests
 
         '出荷済みは削除しない (No) → 何も消えない
         Messages.Clear()
-        AnswerYesNo = DialogResult.Yes
         DeleteByScreen(Date.Today, Function(m) If(m.Contains("出荷済み"), DialogResult.No, DialogResult.Yes))
         Assert.Equal("2", Scalar("SELECT COUNT(*) FROM D06_JYU_HD WHERE KAISYA_CD = 'T2'"))
         Assert.Contains("受注番号:" & strJyuNo & "：受注出荷履歴が発生しているため、このデータを削除できません。",
